@@ -1,0 +1,4 @@
+Partial Class SlidingDoorDetails
+    Inherits System.Windows.Forms.Form
+
+End Class

@@ -1,0 +1,4 @@
+Partial Class partDisplay
+    Inherits System.Windows.Forms.Form
+
+End Class
