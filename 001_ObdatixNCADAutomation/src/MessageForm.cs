@@ -88,6 +88,16 @@ namespace Obdatix.NCAD.Automation
             base.WndProc(ref m);
         }
 
+        /// <summary>
+        /// Takes a message NCAD sent over the loopback connection (NcadConnection), where window
+        /// messages between processes are not to be had.
+        /// </summary>
+        /// <param name="m">The received message.</param>
+        internal void Receive(ref Message m)
+        {
+            WndProc(ref m);
+        }
+
         #endregion Methodes
     }
 
