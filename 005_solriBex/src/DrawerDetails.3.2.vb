@@ -85,12 +85,12 @@ Partial Public Class DrawerDetails
                     Else
                         currentCNCHole.holePosZEval = ""
                     End If
-                    ' Only drawers in the selected family lose holes. They are matched by holeName
+                    ' Only drawers in the selected family lose holes. They are matched by position and diameter
                     ' against the hole built from the current inputs.
                     If drawerItem.drawerFamilyName = ComboBoxEx3.Text Then
                         drawerItem.drawerHoles.RemoveAll(
                             Function(a As cncHoles)
-                                Return a.holeName = currentCNCHole.holeName
+                                Return a.holePosX = currentCNCHole.holePosX And a.holePosY = currentCNCHole.holePosY And a.holePosZ = currentCNCHole.holePosZ And a.holeDiameter = currentCNCHole.holeDiameter
                             End Function)
                     End If
 

@@ -141,7 +141,7 @@ Partial Public Class DrawerDetails
     ''' drawID 11 it copies the hole's values into the edit fields and sets the marker from the
     ''' hole's reference ID, then redraws everything. Picks without partDetails are ignored.
     ''' </summary>
-    Private Sub ViewportLayout1_SelectionChanged(sender As Object, e As devDept.Eyeshot.Environment.SelectionChangedEventArgs)
+    Private Sub ViewportLayout1_SelectionChanged(sender As Object, e As devDept.Eyeshot.Environment.SelectionChangedEventArgs) Handles ViewportLayout1.SelectionChanged
         entSelected = ViewportLayout1.GetEntityUnderMouseCursor(mousePos, True)
 
 
@@ -440,14 +440,14 @@ Partial Public Class DrawerDetails
         ViewportLayout1.Invalidate()
     End Sub
 
-    Private Sub TextBoxX1_KeyDown(ByVal sender As Object, ByVal e As KeyEventArgs)
+    Private Sub TextBoxX1_KeyDown(ByVal sender As Object, ByVal e As KeyEventArgs) Handles TextBoxX1.KeyDown
 
     End Sub
 
     ''' <summary>
     ''' Closes the dialog.
     ''' </summary>
-    Private Sub ButtonX1_Click(ByVal sender As Object, ByVal e As EventArgs)
+    Private Sub ButtonX1_Click(ByVal sender As Object, ByVal e As EventArgs) Handles ButtonX1.Click
         Me.Close()
     End Sub
 End Class

@@ -275,7 +275,7 @@ Partial Public Class DrawerDetails
 
     End Sub
 
-    Private Sub ListBox1_SelectedIndexChanged(sender As Object, e As EventArgs)
+    Private Sub ListBox1_SelectedIndexChanged(sender As Object, e As EventArgs) Handles ListBox1.SelectedIndexChanged
 
         ' This guard stops the handler from running again while it is still updating the form.
         If Not listBoxChangeAcctive Then
@@ -373,7 +373,7 @@ Partial Public Class DrawerDetails
     End Sub
 
 
-    Private Sub Button1_Click(sender As Object, e As EventArgs)
+    Private Sub Button1_Click(sender As Object, e As EventArgs) Handles Button1.Click
         ' A width of 0 hides the list. The button moves with the list's right edge and its arrows
         ' show the direction it will toggle.
         If ListBox1.Width = 0 Then

@@ -5,7 +5,7 @@ Imports devDept.Eyeshot.Translators
 Partial Public Class DrawerDetails
     Inherits System.Windows.Forms.Form
 
-    Private Sub ComboBoxEx2_SelectedIndexChanged(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub ComboBoxEx2_SelectedIndexChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles ComboBoxEx2.SelectedIndexChanged
 
         If drawID = 11 Then
 
@@ -136,7 +136,7 @@ Partial Public Class DrawerDetails
             End If
         Next
     End Sub
-    Private Sub ComboBoxEx3_SelectedIndexChanged(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub ComboBoxEx3_SelectedIndexChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles ComboBoxEx3.SelectedIndexChanged
         ignoreTextChanged = True
         If drawID = 11 Then
 
@@ -149,7 +149,7 @@ Partial Public Class DrawerDetails
     End Sub
 
 
-    Private Sub ComboBoxEx4_SelectedIndexChanged(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub ComboBoxEx4_SelectedIndexChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles ComboBoxEx4.SelectedIndexChanged
         If drawID = 11 Then
             If Val(ComboBoxEx4.Text) = 1 Then
                 detailIDrawerB = 1
@@ -173,7 +173,7 @@ Partial Public Class DrawerDetails
     End Sub
 
 
-    Private Sub ComboBoxEx5_SelectedIndexChanged(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub ComboBoxEx5_SelectedIndexChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles ComboBoxEx5.SelectedIndexChanged
         ignoreTextChanged = True
         If drawID = 11 Then
 
@@ -231,124 +231,124 @@ Partial Public Class DrawerDetails
         ignoreTextChanged = False
     End Sub
 
-    Private Sub ComboBoxEx1_SelectedIndexChanged(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub ComboBoxEx1_SelectedIndexChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles ComboBoxEx1.SelectedIndexChanged
     End Sub
-    Private Sub ComboBoxEx1_TextChanged(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub ComboBoxEx1_TextChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles ComboBoxEx1.TextChanged
 
     End Sub
-    Private Sub ComboBoxEx2_TextChanged(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub ComboBoxEx2_TextChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles ComboBoxEx2.TextChanged
 
 
     End Sub
-    Private Sub CheckBoxX2_CheckedChanged(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub CheckBoxX2_CheckedChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles CheckBoxX2.CheckedChanged
         redrawAll()
     End Sub
 
 
-    Private Sub TextBoxX8_TextChanged(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub TextBoxX8_TextChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles TextBoxX8.TextChanged
         If Val(TextBoxX8.Text) > 50 And ignoreTextChanged = False Then redrawAll()
     End Sub
 
 
-    Private Sub TextBoxX7_TextChanged(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub TextBoxX7_TextChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles TextBoxX7.TextChanged
         If Val(TextBoxX7.Text) > 0 And ignoreTextChanged = False Then redrawAll()
     End Sub
 
     Private Sub ButtonX2_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
     End Sub
 
-    Private Sub TextBoxX7_GotFocus(sender As Object, e As EventArgs)
+    Private Sub TextBoxX7_GotFocus(sender As Object, e As EventArgs) Handles TextBoxX7.GotFocus
         idTextbox = 7
         Call redrawAll()
     End Sub
 
-    Private Sub TextBoxX8_GotFocus(sender As Object, e As EventArgs)
+    Private Sub TextBoxX8_GotFocus(sender As Object, e As EventArgs) Handles TextBoxX8.GotFocus
         idTextbox = 8
         Call redrawAll()
     End Sub
 
-    Private Sub TextBoxX9_GotFocus(sender As Object, e As EventArgs)
+    Private Sub TextBoxX9_GotFocus(sender As Object, e As EventArgs) Handles TextBoxX9.GotFocus
         idTextbox = 9
         Call redrawAll()
     End Sub
 
-    Private Sub TextBoxX10_GotFocus(sender As Object, e As EventArgs)
+    Private Sub TextBoxX10_GotFocus(sender As Object, e As EventArgs) Handles TextBoxX10.GotFocus
         idTextbox = 10
         Call redrawAll()
     End Sub
 
-    Private Sub TextBoxX11_GotFocus(sender As Object, e As EventArgs)
+    Private Sub TextBoxX11_GotFocus(sender As Object, e As EventArgs) Handles TextBoxX11.GotFocus
         idTextbox = 11
         Call redrawAll()
     End Sub
 
-    Private Sub TextBoxX12_GotFocus(sender As Object, e As EventArgs)
+    Private Sub TextBoxX12_GotFocus(sender As Object, e As EventArgs) Handles TextBoxX12.GotFocus
         idTextbox = 12
         Call redrawAll()
     End Sub
 
-    Private Sub TextBoxX13_GotFocus(sender As Object, e As EventArgs)
+    Private Sub TextBoxX13_GotFocus(sender As Object, e As EventArgs) Handles TextBoxX13.GotFocus
         idTextbox = 13
         Call redrawAll()
     End Sub
 
-    Private Sub TextBoxX7_LostFocus(sender As Object, e As EventArgs)
+    Private Sub TextBoxX7_LostFocus(sender As Object, e As EventArgs) Handles TextBoxX7.LostFocus
         idTextbox = -1
         Call redrawAll()
     End Sub
 
-    Private Sub TextBoxX8_LostFocus(sender As Object, e As EventArgs)
+    Private Sub TextBoxX8_LostFocus(sender As Object, e As EventArgs) Handles TextBoxX8.LostFocus
         idTextbox = -1
         Call redrawAll()
     End Sub
 
-    Private Sub TextBoxX9_LostFocus(sender As Object, e As EventArgs)
+    Private Sub TextBoxX9_LostFocus(sender As Object, e As EventArgs) Handles TextBoxX9.LostFocus
         idTextbox = -1
         Call redrawAll()
     End Sub
 
-    Private Sub TextBoxX10_LostFocus(sender As Object, e As EventArgs)
+    Private Sub TextBoxX10_LostFocus(sender As Object, e As EventArgs) Handles TextBoxX10.LostFocus
         idTextbox = -1
         Call redrawAll()
     End Sub
 
-    Private Sub TextBoxX11_LostFocus(sender As Object, e As EventArgs)
+    Private Sub TextBoxX11_LostFocus(sender As Object, e As EventArgs) Handles TextBoxX11.LostFocus
         idTextbox = -1
         Call redrawAll()
     End Sub
 
-    Private Sub TextBoxX12_LostFocus(sender As Object, e As EventArgs)
+    Private Sub TextBoxX12_LostFocus(sender As Object, e As EventArgs) Handles TextBoxX12.LostFocus
         idTextbox = -1
         Call redrawAll()
     End Sub
 
-    Private Sub TextBoxX13_LostFocus(sender As Object, e As EventArgs)
+    Private Sub TextBoxX13_LostFocus(sender As Object, e As EventArgs) Handles TextBoxX13.LostFocus
         idTextbox = -1
         Call redrawAll()
     End Sub
 
-    Private Sub TextBoxX9_TextChanged(sender As Object, e As EventArgs)
+    Private Sub TextBoxX9_TextChanged(sender As Object, e As EventArgs) Handles TextBoxX9.TextChanged
         If ignoreTextChanged Then Exit Sub
         Call redrawAll()
     End Sub
 
-    Private Sub TextBoxX10_TextChanged(sender As Object, e As EventArgs)
+    Private Sub TextBoxX10_TextChanged(sender As Object, e As EventArgs) Handles TextBoxX10.TextChanged
         If ignoreTextChanged Then Exit Sub
         Call redrawAll()
     End Sub
 
-    Private Sub TextBoxX11_TextChanged(sender As Object, e As EventArgs)
+    Private Sub TextBoxX11_TextChanged(sender As Object, e As EventArgs) Handles TextBoxX11.TextChanged
         If ignoreTextChanged Then Exit Sub
         Call redrawAll()
     End Sub
 
-    Private Sub TextBoxX12_TextChanged(sender As Object, e As EventArgs)
+    Private Sub TextBoxX12_TextChanged(sender As Object, e As EventArgs) Handles TextBoxX12.TextChanged
         If ignoreTextChanged Then Exit Sub
         Call redrawAll()
     End Sub
 
 
-    Private Sub ButtonX10_Click(sender As Object, e As EventArgs)
+    Private Sub ButtonX10_Click(sender As Object, e As EventArgs) Handles ButtonX10.Click
         Dim kdSoftware As String = "tapio"
         If TextBoxX1.Text.ToUpper = "IFURN" And kdSoftware = "tapio" Then
             Dim url0 As String = "https://stageconnect.ifurn.net/"
@@ -499,7 +499,7 @@ Partial Public Class DrawerDetails
     End Sub
 
 
-    Private Sub ButtonX9_Click(sender As Object, e As EventArgs)
+    Private Sub ButtonX9_Click(sender As Object, e As EventArgs) Handles ButtonX9.Click
         If Me.TextBoxX1.Text.EndsWith(".dwg") Then
             Call importDWG(TextBoxX1.Text)
             Call redrawAll()

@@ -205,7 +205,7 @@ Partial Public Class FreePattern
     ''' When a hole entity is picked while drawID is 12, loads that hole's values into the text
     ''' boxes and combo boxes. Every pick that carries a partDetails tag then ends with redrawAll.
     ''' </summary>
-    Private Sub ViewportLayout1_SelectionChanged(sender As Object, e As devDept.Eyeshot.Environment.SelectionChangedEventArgs)
+    Private Sub ViewportLayout1_SelectionChanged(sender As Object, e As devDept.Eyeshot.Environment.SelectionChangedEventArgs) Handles ViewportLayout1.SelectionChanged
         ' Hit-tests at the stored press point instead of reading the selection from the event
         ' arguments.
         entSelected = ViewportLayout1.GetEntityUnderMouseCursor(mousePos)

@@ -166,7 +166,7 @@ Partial Public Class FreePattern
         ButtonX2.Text = ButtonItem2.Text
     End Sub
 
-    Private Sub TextBoxX1_KeyDown(sender As Object, e As KeyEventArgs)
+    Private Sub TextBoxX1_KeyDown(sender As Object, e As KeyEventArgs) Handles TextBoxX1.KeyDown
         If e.KeyCode = Keys.Enter Then
             ' Commas are turned into dots because Val only reads a dot as the decimal separator.
             ' Without this, "1,5" would be read as 1. arrowName is cleared after the value is
@@ -176,7 +176,7 @@ Partial Public Class FreePattern
         End If
     End Sub
 
-    Private Sub ButtonX1_Click(sender As Object, e As EventArgs)
+    Private Sub ButtonX1_Click(sender As Object, e As EventArgs) Handles ButtonX1.Click
         Me.Close()
     End Sub
 
@@ -185,7 +185,7 @@ Partial Public Class FreePattern
     ''' and posDiff. The corner and side give the origin and diffZ. A test position in the preview
     ''' frame decides axisDiff, and the hole is stored only when depth and diameter are valid.
     ''' </summary>
-    Private Sub ButtonX3_Click(sender As Object, e As EventArgs)
+    Private Sub ButtonX3_Click(sender As Object, e As EventArgs) Handles ButtonX3.Click
         If drawID = 12 Then
             Dim drawStart As vec3DTC
             Dim posDiff As Integer
@@ -460,7 +460,7 @@ Partial Public Class FreePattern
     ''' user must type it first and a mismatch aborts. A shorter or empty stored value disables the
     ''' prompt.
     ''' </summary>
-    Private Sub ButtonX4_Click(sender As Object, e As EventArgs)
+    Private Sub ButtonX4_Click(sender As Object, e As EventArgs) Handles ButtonX4.Click
         If INI.Lesen("PWD", "HW", iniTelteDex).Length > 5 Then
             If InputBox("Zum Löschen bitte PWD eingeben!", "PWD") <> INI.Lesen("PWD", "HW", iniTelteDex) Then
                 MessageBox.Show("Falsches Passwort.")
@@ -482,7 +482,7 @@ Partial Public Class FreePattern
     ''' Writes currentHinge and the type and part-list settings under the name in ComboBoxEx3. It
     ''' then saves, reloads and refills the form, keeping the chosen name.
     ''' </summary>
-    Private Sub ButtonX5_Click(sender As Object, e As EventArgs)
+    Private Sub ButtonX5_Click(sender As Object, e As EventArgs) Handles ButtonX5.Click
 
         ' An empty type is stored as "-", the same as the "no type" entry in ComboBoxEx4.
         If ComboBoxEx4.Text = "" Then ComboBoxEx4.Text = "-"

@@ -6,7 +6,7 @@ Partial Public Class FreePattern
     ''' ObenRechts with Hinten gives (481, 500, 981). Vorn matches no face branch, so Y keeps the 0
     ''' set by the corner step.
     ''' </summary>
-    Private Sub ComboBoxEx2_SelectedIndexChanged(sender As Object, e As EventArgs)
+    Private Sub ComboBoxEx2_SelectedIndexChanged(sender As Object, e As EventArgs) Handles ComboBoxEx2.SelectedIndexChanged
 
         If drawID = 12 Then
             'Fill Hole Position
@@ -61,7 +61,7 @@ Partial Public Class FreePattern
     ''' the list wins. If none matches, the fields keep their old values. redrawAll runs in every
     ''' case, even when drawID is not 12.
     ''' </summary>
-    Private Sub ComboBoxEx3_SelectedIndexChanged(sender As Object, e As EventArgs)
+    Private Sub ComboBoxEx3_SelectedIndexChanged(sender As Object, e As EventArgs) Handles ComboBoxEx3.SelectedIndexChanged
         Dim cPos As String
 
         If drawID = 12 Then
@@ -159,7 +159,7 @@ Partial Public Class FreePattern
         End If
         redrawAll()
     End Sub
-    Private Sub ComboBoxEx4_SelectedIndexChanged(sender As Object, e As EventArgs)
+    Private Sub ComboBoxEx4_SelectedIndexChanged(sender As Object, e As EventArgs) Handles ComboBoxEx4.SelectedIndexChanged
 
         If drawID = 12 Then
         End If
@@ -168,7 +168,7 @@ Partial Public Class FreePattern
     ''' Computes the marker exactly as ComboBoxEx2_SelectedIndexChanged does. Changing either the
     ''' corner or the face therefore gives the same position for the same pair of choices.
     ''' </summary>
-    Private Sub ComboBoxEx5_SelectedIndexChanged(sender As Object, e As EventArgs)
+    Private Sub ComboBoxEx5_SelectedIndexChanged(sender As Object, e As EventArgs) Handles ComboBoxEx5.SelectedIndexChanged
 
         If drawID = 12 Then
             If ComboBoxEx2.Text = useLanguage.SettingsFreePattern_ObenLinks Then
@@ -221,27 +221,27 @@ Partial Public Class FreePattern
 
     End Sub
 
-    Private Sub ComboBoxEx1_SelectedIndexChanged(sender As Object, e As EventArgs)
+    Private Sub ComboBoxEx1_SelectedIndexChanged(sender As Object, e As EventArgs) Handles ComboBoxEx1.SelectedIndexChanged
 
 
     End Sub
 
-    Private Sub ComboBoxEx1_TextChanged(sender As Object, e As EventArgs)
+    Private Sub ComboBoxEx1_TextChanged(sender As Object, e As EventArgs) Handles ComboBoxEx1.TextChanged
 
     End Sub
 
-    Private Sub ComboBoxEx2_TextChanged(sender As Object, e As EventArgs)
+    Private Sub ComboBoxEx2_TextChanged(sender As Object, e As EventArgs) Handles ComboBoxEx2.TextChanged
 
     End Sub
 
     ''' <summary>
     ''' Any change of the part-list check box triggers a full redraw.
     ''' </summary>
-    Private Sub CheckBoxX2_CheckedChanged(sender As Object, e As EventArgs)
+    Private Sub CheckBoxX2_CheckedChanged(sender As Object, e As EventArgs) Handles CheckBoxX2.CheckedChanged
         redrawAll()
     End Sub
 
-    Private Sub TextBoxX8_TextChanged(sender As Object, e As EventArgs)
+    Private Sub TextBoxX8_TextChanged(sender As Object, e As EventArgs) Handles TextBoxX8.TextChanged
         ' Val reads only the leading number. "60mm" gives 60 and "abc" gives 0, so only amounts
         ' above 50 trigger a redraw.
         If Val(TextBoxX8.Text) > 50 Then
@@ -249,14 +249,14 @@ Partial Public Class FreePattern
         End If
     End Sub
 
-    Private Sub TextBoxX7_TextChanged(sender As Object, e As EventArgs)
+    Private Sub TextBoxX7_TextChanged(sender As Object, e As EventArgs) Handles TextBoxX7.TextChanged
         ' Redraws only for a positive leading number. Empty, zero, negative or non-numeric text
         ' causes no redraw.
         If Val(TextBoxX7.Text) > 0 Then
             redrawAll()
         End If
     End Sub
-    Private Sub ButtonX2_Click(sender As Object, e As EventArgs)
+    Private Sub ButtonX2_Click(sender As Object, e As EventArgs) Handles ButtonX2.Click
 
     End Sub
 
@@ -264,7 +264,7 @@ Partial Public Class FreePattern
     ''' Deletes the pattern named in ComboBoxEx3 after an optional password prompt and a
     ''' confirmation. It then saves and reloads the hardware data and refills the pattern combo.
     ''' </summary>
-    Private Sub ButtonX8_Click(sender As Object, e As EventArgs)
+    Private Sub ButtonX8_Click(sender As Object, e As EventArgs) Handles ButtonX8.Click
         Dim i As Integer
         Dim x As Integer
         ' The password prompt appears only when the stored value is longer than 5 characters.
@@ -320,16 +320,16 @@ Partial Public Class FreePattern
         End If
 
     End Sub
-    Private Sub ButtonItem2_Click(sender As Object, e As EventArgs)
+    Private Sub ButtonItem2_Click(sender As Object, e As EventArgs) Handles ButtonItem2.Click
         ' Copies the chosen menu item's caption onto ButtonX2.
         ButtonX2.Text = ButtonItem2.Text
     End Sub
 
-    Private Sub ButtonItem3_Click(sender As Object, e As EventArgs)
+    Private Sub ButtonItem3_Click(sender As Object, e As EventArgs) Handles ButtonItem3.Click
         ButtonX2.Text = ButtonItem3.Text
     End Sub
 
-    Private Sub ButtonX10_Click(sender As Object, e As EventArgs)
+    Private Sub ButtonX10_Click(sender As Object, e As EventArgs) Handles ButtonX10.Click
         Dim importDialog As New OpenFileDialog
         ' Only files with the tcHW extension are offered. The chosen path is only stored in
         ' TextBoxX1 and is not read here.
@@ -339,7 +339,7 @@ Partial Public Class FreePattern
         End If
     End Sub
 
-    Private Sub ButtonX9_Click(sender As Object, e As EventArgs)
+    Private Sub ButtonX9_Click(sender As Object, e As EventArgs) Handles ButtonX9.Click
         ' Imports from whatever path TextBoxX1 holds at click time, whether chosen, typed or
         ' empty. The import runs before the ImportHardware form is shown, so the form opens with
         ' the imported data already handed over.
@@ -352,7 +352,7 @@ Partial Public Class FreePattern
     ''' Shows the hole picked in ListBox1. For each of position, depth and diameter, it shows the
     ''' stored formula when the Eval text starts with "=", and the numeric value otherwise.
     ''' </summary>
-    Private Sub ListBox1_SelectedIndexChanged(sender As Object, e As EventArgs)
+    Private Sub ListBox1_SelectedIndexChanged(sender As Object, e As EventArgs) Handles ListBox1.SelectedIndexChanged
         Dim cPos As String
 
         If Not listBoxChangeAcctive Then
@@ -454,7 +454,7 @@ Partial Public Class FreePattern
     ''' Toggles the hole list between hidden (width 0) and 200 pixels wide. The button is moved to
     ''' the list's right edge and its arrows are flipped.
     ''' </summary>
-    Private Sub Button1_Click(sender As Object, e As EventArgs)
+    Private Sub Button1_Click(sender As Object, e As EventArgs) Handles Button1.Click
         If ListBox1.Width = 0 Then
             ListBox1.Width = 200
             Button1.Text = "<<<<"

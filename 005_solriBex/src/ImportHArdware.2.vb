@@ -32,7 +32,7 @@ Partial Public Class ImportHardware
     ''' This appends the ticked catalogue entries to the global hardware lists, confirms, saves the
     ''' library and reloads it.
     ''' </summary>
-    Private Sub ButtonX1_Click(sender As Object, e As EventArgs)
+    Private Sub ButtonX1_Click(sender As Object, e As EventArgs) Handles ButtonX1.Click
         ' If either of the first two boxes is hidden, the fields are copied inline for all ten
         ' categories. Otherwise the per-row helpers run, and only hinges, drawers and legs are
         ' imported.

@@ -131,17 +131,17 @@ Partial Public Class ImportHardware
     ''' <summary>
     ''' Sets the tick column of every row to the state of the "all" box.
     ''' </summary>
-    Private Sub CheckBox1_CheckedChanged(sender As Object, e As EventArgs)
+    Private Sub CheckBox1_CheckedChanged(sender As Object, e As EventArgs) Handles CheckBox1.CheckedChanged
         For XCount As Integer = 0 To DataGridView1.Rows.Count - 1
             DataGridView1.Rows.Item(XCount).Cells(0).Value = CheckBox1.Checked
         Next
     End Sub
 
-    Private Sub CheckBox2_CheckedChanged(sender As Object, e As EventArgs)
+    Private Sub CheckBox2_CheckedChanged(sender As Object, e As EventArgs) Handles CheckBox2.CheckedChanged
 
     End Sub
 
-    Private Sub DataGridView1_CellContentClick(sender As Object, e As DataGridViewCellEventArgs)
+    Private Sub DataGridView1_CellContentClick(sender As Object, e As DataGridViewCellEventArgs) Handles DataGridView1.CellContentClick
         ' Reads the row of the current cell, not the row from the event arguments.
         Dim checkBoxName As String = DataGridView1.Item(1, DataGridView1.CurrentCell.RowIndex).Value
         ' The click has not yet been written to the cell here, so the new state is the negation of
@@ -159,7 +159,7 @@ Partial Public Class ImportHardware
     ''' <summary>
     ''' Labels come from the active language, so this must run before the form is shown.
     ''' </summary>
-    Private Sub ImportHardware_Load(sender As Object, e As EventArgs)
+    Private Sub ImportHardware_Load(sender As Object, e As EventArgs) Handles Me.Load
         CheckBoxX1.Text = globalVars.useLanguage.textTopfband
         CheckBoxX2.Text = globalVars.useLanguage.textAuszug
         CheckBoxX3.Text = globalVars.useLanguage.textSockelfuss

@@ -19,7 +19,7 @@ Public Class LidDetails
     ''' Mouse-down location, kept so SelectionChanged can ask which entity lies under the point
     ''' where the click started.
     ''' </summary>
-    Dim mousePos As Point
+    Dim mousePos As Drawing.Point
     ''' <summary>
     ''' Index into ViewportLayout1.Entities of the last picked entity, or a negative value when the
     ''' pick hit nothing.
@@ -775,7 +775,7 @@ Public Class LidDetails
 
     End Sub
 
-    Private Sub TextBoxX1_KeyDown(sender As Object, e As KeyEventArgs)
+    Private Sub TextBoxX1_KeyDown(sender As Object, e As KeyEventArgs) Handles TextBoxX1.KeyDown
         If e.KeyCode = Keys.Enter Then
             takeTextFromTextBox(Val(Replace(TextBoxX1.Text, ",", ".")))
             arrowName = ""
@@ -1066,10 +1066,10 @@ Public Class LidDetails
     Private Sub CheckBoxX2_CheckedChanged(sender As Object, e As EventArgs)
         redrawAll()
     End Sub
-    Private Sub TextBoxX8_TextChanged(sender As Object, e As EventArgs)
+    Private Sub TextBoxX8_TextChanged(sender As Object, e As EventArgs) Handles TextBoxX8.TextChanged
 
     End Sub
-    Private Sub TextBoxX7_TextChanged(sender As Object, e As EventArgs)
+    Private Sub TextBoxX7_TextChanged(sender As Object, e As EventArgs) Handles TextBoxX7.TextChanged
 
     End Sub
 

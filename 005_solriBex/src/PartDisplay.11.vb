@@ -200,15 +200,15 @@ Partial Public Class partDisplay
         beschreibungEdgeLeftID = Split(ComboBoxEx10.Text, trennerDescription)
         beschreibungEdgeLeftID(0).Trim()
 
-        Dim newPanel As List(Of Panels) = cabPanelList.Where(Function(a) a.panelGroupID = beschreibungBatchID(0).Trim).ToList
-        Dim newSurfacesFront As List(Of Surfaces) = cabSurfaceList.Where(Function(a) a.surfaceGroupID = beschreibungDecorSurfaceFrontID(0).Trim And a.surfaceID = beschreibungSurfaceFrontID(0).Trim).ToList
-        Dim newSurfacesBack As List(Of Surfaces) = cabSurfaceList.Where(Function(a) a.surfaceGroupID = beschreibungDecorSurfaceFrontID(0).Trim And a.surfaceID = beschreibungSurfaceBackID(0).Trim).ToList
-        Dim newVeneersFront As List(Of Veneers) = cabVeneerList.Where(Function(a) a.veneerGroupID = beschreibungVeneerFrontID(0).Trim).ToList
-        Dim newVeneersBack As List(Of Veneers) = cabVeneerList.Where(Function(a) a.veneerGroupID = beschreibungVeneerBackID(0).Trim).ToList
-        Dim newEdgesFront As List(Of Edges) = cabEdgeList.Where(Function(a) a.edgeGroupID = beschreibungEdgeFrontID(0).Trim).ToList
-        Dim newEdgesBack As List(Of Edges) = cabEdgeList.Where(Function(a) a.edgeGroupID = beschreibungEdgeBackID(0).Trim).ToList
-        Dim newEdgesLeft As List(Of Edges) = cabEdgeList.Where(Function(a) a.edgeGroupID = beschreibungEdgeLeftID(0).Trim).ToList
-        Dim newEdgesRight As List(Of Edges) = cabEdgeList.Where(Function(a) a.edgeGroupID = beschreibungEdgeLeftID(0).Trim).ToList
+        Dim newPanel As List(Of Panels) = cabPanelList.Where(Function(a) a.panelName = beschreibungBatchID(0).Trim).ToList
+        Dim newSurfacesFront As List(Of Surfaces) = cabSurfaceList.Where(Function(a) a.surfaceName = beschreibungDecorSurfaceFrontID(0).Trim And a.surfaceID = beschreibungSurfaceFrontID(0).Trim).ToList
+        Dim newSurfacesBack As List(Of Surfaces) = cabSurfaceList.Where(Function(a) a.surfaceName = beschreibungDecorSurfaceFrontID(0).Trim And a.surfaceID = beschreibungSurfaceBackID(0).Trim).ToList
+        Dim newVeneersFront As List(Of Veneers) = cabVeneerList.Where(Function(a) a.veneerName = beschreibungVeneerFrontID(0).Trim).ToList
+        Dim newVeneersBack As List(Of Veneers) = cabVeneerList.Where(Function(a) a.veneerName = beschreibungVeneerBackID(0).Trim).ToList
+        Dim newEdgesFront As List(Of Edges) = cabEdgeList.Where(Function(a) a.edgeName = beschreibungEdgeFrontID(0).Trim).ToList
+        Dim newEdgesBack As List(Of Edges) = cabEdgeList.Where(Function(a) a.edgeName = beschreibungEdgeBackID(0).Trim).ToList
+        Dim newEdgesLeft As List(Of Edges) = cabEdgeList.Where(Function(a) a.edgeName = beschreibungEdgeLeftID(0).Trim).ToList
+        Dim newEdgesRight As List(Of Edges) = cabEdgeList.Where(Function(a) a.edgeName = beschreibungEdgeLeftID(0).Trim).ToList
 
         ' An empty choice appends a default-constructed entry so a list is not empty at the count
         ' check below. Item(0) still prefers a real match when one exists.

@@ -15,6 +15,7 @@ Partial Public Module PelraTo
     ''' </summary>
     Sub findKlappen(ByVal refBottomIDs() As String, ByVal cabAreaInID As String, ByVal useLid As cncLid, ByVal drawerWidth As Double, ByVal drawerLength As Double, ByVal drawerHeight As Double, ByVal refZPos As Double)
         Dim partRelIDString As String = ""
+        Dim objName As String = useLid.lidName
         ' Index of the last part. Every condition reads that part's m3OBJIDPartlist field, split
         ' at "/".
         Dim partsList As Integer = cabParameterList(cabParameterActive).cabPartList.Count - 1

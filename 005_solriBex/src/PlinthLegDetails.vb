@@ -20,7 +20,7 @@ Public Class PlinthLegDetails
     ''' Client position of the last mouse-down; SelectionChanged hit-tests at this point instead of
     ''' at the live cursor.
     ''' </summary>
-    Dim mousePos As Point
+    Dim mousePos As Drawing.Point
     ''' <summary>
     ''' Entity index from the last pick, or a negative value when nothing was hit; drawArrows reads
     ''' it as well.
@@ -641,7 +641,7 @@ Public Class PlinthLegDetails
         ViewportLayout1.Invalidate()
     End Sub
 
-    Private Sub TextBoxX1_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs)
+    Private Sub TextBoxX1_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles TextBoxX1.KeyDown
         ' Enter (key code 13) applies the value. Commas become dots because Val reads only a dot
         ' as the decimal sign, so "12,5" gives 12.5.
         If e.KeyCode = 13 Then
@@ -909,7 +909,7 @@ Public Class PlinthLegDetails
         End If
     End Sub
 
-    Private Sub TextBoxX7_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub TextBoxX7_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles TextBoxX7.TextChanged
     End Sub
 
     Private Sub ButtonX1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ButtonX1.Click

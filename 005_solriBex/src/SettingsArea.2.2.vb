@@ -106,7 +106,7 @@ Partial Public Class SettingsArea
 #End Region
     Private WithEvents txtmontant As DataGridViewTextBoxEditingControl
 
-    Private Sub DataGridView1_EditingControlShowing(sender As Object, e As DataGridViewEditingControlShowingEventArgs)
+    Private Sub DataGridView1_EditingControlShowing(sender As Object, e As DataGridViewEditingControlShowingEventArgs) Handles DataGridView1.EditingControlShowing
         ' Only the value column (index 1) gets the key filter. For other columns it is detached,
         ' and any failure of that is ignored.
         If DataGridView1.CurrentCell.ColumnIndex = 1 Then
@@ -169,7 +169,7 @@ Partial Public Class SettingsArea
 
     End Sub
 
-    Private Sub ListBox1_SelectedIndexChanged(sender As Object, e As EventArgs)
+    Private Sub ListBox1_SelectedIndexChanged(sender As Object, e As EventArgs) Handles ListBox1.SelectedIndexChanged
         Select Case DataGridView1(0, DataGridView1.CurrentCell.RowIndex).Value
             Case listSettings(68).nameSetting
                 ' listSettings 68, 69 and 70 write to rows idNameDrawerFamily, +1 and +2, so both
@@ -182,7 +182,7 @@ Partial Public Class SettingsArea
         End Select
     End Sub
 
-    Private Sub CheckedListBox1_SelectedIndexChanged(sender As Object, e As EventArgs)
+    Private Sub CheckedListBox1_SelectedIndexChanged(sender As Object, e As EventArgs) Handles CheckedListBox1.SelectedIndexChanged
         Select Case DataGridView1(0, DataGridView1.CurrentCell.RowIndex).Value
             Case listSettings(71).nameSetting
                 ' The row gets the number of checked items, not their names.
@@ -191,7 +191,7 @@ Partial Public Class SettingsArea
     End Sub
 
 
-    Private Sub ComboBox1_SelectedIndexChanged(sender As Object, e As EventArgs)
+    Private Sub ComboBox1_SelectedIndexChanged(sender As Object, e As EventArgs) Handles ComboBox1.SelectedIndexChanged
         ' For example, "cubeArea3_1" gives "3_1" and area 3. Val returns 0 for a non-numeric
         ' start, which selects area 0.
         Dim splitNumbers() As String = Split(Replace(hotspotSelected, "cubeArea", ""), "_")

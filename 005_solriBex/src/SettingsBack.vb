@@ -1,3 +1,5 @@
+Imports cabOneFront = solriBex.cabAreaParameter.front
+Imports cabOneArea = solriBex.cabArea
 ''' <summary>
 ''' Edits the settings of one cabinet front in a two-column grid and shows a 3D preview of the
 ''' cabinet for whichever setting row is current. The constructor picks the renderer from INI

@@ -376,7 +376,7 @@ Partial Public Class SlidingDoorDetails
 
     End Sub
 
-    Private Sub TextBoxX1_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs)
+    Private Sub TextBoxX1_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles TextBoxX1.KeyDown
         ' Key code 13 is Enter.
         If e.KeyCode = 13 Then
             ' Val reads only "." as the decimal separator and stops at the first character it

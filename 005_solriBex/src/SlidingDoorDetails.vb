@@ -118,26 +118,17 @@ Partial Public Class SlidingDoorDetails
     ''' Point is a value type, so this field starts at (0,0) and copies of it never share state with
     ''' the field.
     ''' </summary>
-    Private mousePos As Point
+    Private mousePos As Drawing.Point
     ''' <summary>
     ''' Integer fields start at 0 until code assigns them.
     ''' </summary>
     Private entSelected As Integer
     Private lastPartSelected As Integer
-    ''' <summary>
-    ''' Declared without New, so this list is Nothing until some code creates it. Calling Add or
-    ''' Count before that throws a NullReferenceException.
-    ''' </summary>
-    Private listArrows As List(Of Integer)
     Private drawID As Integer
     ''' <summary>
     ''' Starts as Nothing, not an empty string, until it is assigned.
     ''' </summary>
     Private arrowName As String
-    ''' <summary>
-    ''' Boolean fields start as False.
-    ''' </summary>
-    Private firstDraw As Boolean
     ''' <summary>
     ''' These three Doubles together hold one X, Y, Z position. Each starts at 0.0, so before any
     ''' assignment the position is the origin.
@@ -145,15 +136,4 @@ Partial Public Class SlidingDoorDetails
     Private markerPosX As Double
     Private markerPosY As Double
     Private markerPosZ As Double
-    ''' <summary>
-    ''' Like listArrows, this list of cncHoles is Nothing until it is assigned, so code that reads
-    ''' it must run after it has been created.
-    ''' </summary>
-    Private currentSlidingDoor As List(Of cncHoles)
-    Private holeSelected As Integer
-    Private hingeTypeSelected As Integer
-    ''' <summary>
-    ''' This flag also starts as False.
-    ''' </summary>
-    Private ignoreTextChanged As Boolean
 End Class

@@ -26,7 +26,7 @@ Imports RestSharp
 
 Partial Public Class TelteDex2017
     Inherits DevComponents.DotNetBar.Metro.MetroForm
-    Private Sub model1_MouseDown(ByVal sender As Object, ByVal e As MouseEventArgs)
+    Private Sub model1_MouseDown(ByVal sender As Object, ByVal e As MouseEventArgs) Handles Model1.MouseDown
 
         ' entType is cleared on every press, so a value left from an earlier click never survives
         ' into this one. Only the Dimension branch sets it again, to "dim"; the partDetails branch
@@ -526,7 +526,7 @@ Partial Public Class TelteDex2017
 
                             ' Part backups get the same two-way remapping as the area backups, for
                             ' the same reason.
-                            For Each cabPartsBackup In cabPartsBackupList
+                            For Each cabPartsBackup As cabPartsParameter In cabPartsBackupList
                                 If cabPartsBackup.cabParameterActiveID = hotspotCabinetSelected Then
                                     cabPartsBackup.cabParameterActiveID = ced.partCabParameterActive
                                 ElseIf cabPartsBackup.cabParameterActiveID = ced.partCabParameterActive Then
@@ -551,7 +551,7 @@ Partial Public Class TelteDex2017
                             ' must resolve to part details under the mouse.
                             hotspotCabinetSelected = pickedParameters.partCabParameterActive
 
-                            Dim cabIDActive As Integer = Val(Replace(hotspotSelected, "cubeCabinet", ""))
+                            Dim cabIDActive As Integer = Val(Strings.Replace(hotspotSelected, "cubeCabinet", ""))
 
                             cabParameterActive = pickedParameters.partCabParameterActive
                             If ShiftDown = True Then
@@ -559,7 +559,7 @@ Partial Public Class TelteDex2017
                             Else
                                 ' Radial menu locations are form coordinates, so the mouse
                                 ' position inside Model1 is offset by the control's Left and Top.
-                                RadialMenuCabParameters.Location = New Point(Me.Model1.Left + e.Location.X,
+                                RadialMenuCabParameters.Location = New System.Drawing.Point(Me.Model1.Left + e.Location.X,
                                                                                          Me.Model1.Top + e.Location.Y)
                                 RadialMenuCabParameters.IsOpen = True
                             End If
@@ -624,7 +624,7 @@ Partial Public Class TelteDex2017
                             End If
                             ' Both sides open the same corner menu at the click point; only icons
                             ' and tooltips differ.
-                            RadialMenuCornerDetails.Location = New Point(Me.Model1.Left + e.Location.X,
+                            RadialMenuCornerDetails.Location = New System.Drawing.Point(Me.Model1.Left + e.Location.X,
                                                                         Me.Model1.Top + e.Location.Y)
                             RadialMenuCornerDetails.IsOpen = True
                         ElseIf ced.partNameprop = "cubeURV" Or ced.partNameprop = "cubeURH" Or ced.partNameprop = "cubeULV" Or ced.partNameprop = "cubeULH" Then
@@ -678,7 +678,7 @@ Partial Public Class TelteDex2017
                                 RadialMenuRemoveVertical.Tooltip = useLanguage.nameSeiteRechtsLanguage & " : " & useLanguage.detailsLoeschen
                                 RadialMenuRemoveHorizontal.Tooltip = useLanguage.nameBodenUntenLanguage & " : " & useLanguage.detailsLoeschen
                             End If
-                            RadialMenuCornerDetails.Location = New Point(Me.Model1.Left + e.Location.X,
+                            RadialMenuCornerDetails.Location = New System.Drawing.Point(Me.Model1.Left + e.Location.X,
                                                                         Me.Model1.Top + e.Location.Y)
                             RadialMenuCornerDetails.IsOpen = True
                         ElseIf ced.partNameprop = "cubeORVCR" Or ced.partNameprop = "cubeORHCR" Or ced.partNameprop = "cubeOLVCL" Or ced.partNameprop = "cubeOLHCL" Then
@@ -710,7 +710,7 @@ Partial Public Class TelteDex2017
                                     RadialMenuOverlapTopLeftRight.Image = My.Resources.Icon_126a
                                 End If
                             End If
-                            RadialMenuCornerDetails.Location = New Point(Me.Model1.Left + e.Location.X,
+                            RadialMenuCornerDetails.Location = New System.Drawing.Point(Me.Model1.Left + e.Location.X,
                                                                         Me.Model1.Top + e.Location.Y)
                             RadialMenuCornerDetails.IsOpen = True
                         ElseIf ced.partNameprop = "cubeURVCR" Or ced.partNameprop = "cubeURHCR" Or ced.partNameprop = "cubeULVCL" Or ced.partNameprop = "cubeULHCL" Then
@@ -742,7 +742,7 @@ Partial Public Class TelteDex2017
                                     RadialMenuOverlapTopLeftRight.Image = My.Resources.Icon_128a
                                 End If
                             End If
-                            RadialMenuCornerDetails.Location = New Point(Me.Model1.Left + e.Location.X,
+                            RadialMenuCornerDetails.Location = New System.Drawing.Point(Me.Model1.Left + e.Location.X,
                                                                         Me.Model1.Top + e.Location.Y)
                             RadialMenuCornerDetails.IsOpen = True
                         ElseIf ced.partNameprop.StartsWith("cubeFront") Then
@@ -801,7 +801,7 @@ Partial Public Class TelteDex2017
                                     RadialMenuFrontOverlapRight.Image = My.Resources.TelteDex_Icons_103a
                                 End If
 
-                                RadialMenuFront.Location = New Point(Me.Model1.Left + e.Location.X,
+                                RadialMenuFront.Location = New System.Drawing.Point(Me.Model1.Left + e.Location.X,
                                                                          Me.Model1.Top + e.Location.Y)
                                 RadialMenuFront.IsOpen = True
                             ElseIf hotspotSelected.Contains("_edge") Then
@@ -927,7 +927,7 @@ Partial Public Class TelteDex2017
                                 End If
                                 ' The front menu opens at the click point in form coordinates,
                                 ' like the corner menus.
-                                RadialMenuFront.Location = New Point(Me.Model1.Left + e.Location.X,
+                                RadialMenuFront.Location = New System.Drawing.Point(Me.Model1.Left + e.Location.X,
                                                                          Me.Model1.Top + e.Location.Y)
                                 RadialMenuFront.IsOpen = True
                             Else
@@ -961,7 +961,7 @@ Partial Public Class TelteDex2017
                                     RadialMenuFrontOverlapLeft.Image = My.Resources.B_Icon_182a
                                     RadialMenuFrontOverlapBottom.Image = My.Resources.B_Icon_179a
                                 End If
-                                RadialMenuFront.Location = New Point(Me.Model1.Left + e.Location.X,
+                                RadialMenuFront.Location = New System.Drawing.Point(Me.Model1.Left + e.Location.X,
                                                                      Me.Model1.Top + e.Location.Y)
                                 RadialMenuFront.IsOpen = True
                             End If
@@ -1013,7 +1013,7 @@ Partial Public Class TelteDex2017
                             End If
                             ' This menu is placed at the raw mouse coordinates, without the Model1
                             ' offset used by most other menus.
-                            RadialMenuCabParts.Location = New Point(e.Location.X,
+                            RadialMenuCabParts.Location = New System.Drawing.Point(e.Location.X,
                                                       e.Location.Y)
                             ' When the menu's Left equals hidePosRadialMenuLeft, it is closed
                             ' before being opened. The location is assigned again after IsOpen is
@@ -1023,14 +1023,14 @@ Partial Public Class TelteDex2017
                             End If
                             RadialMenuCabParts.IsOpen = True
 
-                            RadialMenuCabParts.Location = New Point(e.Location.X,
+                            RadialMenuCabParts.Location = New System.Drawing.Point(e.Location.X,
                                                       e.Location.Y)
 
                         ElseIf ced.partNameprop = "cubeMLV" Or ced.partNameprop = "cubeMRV" Then
                             ' The exact names "cubeMLV" and "cubeMRV" open the end-of-cabinet
                             ' menu.
                             hotspotSelected = ced.partNameprop
-                            RadialMenuEndOfCabinet.Location = New Point(Me.Model1.Left + e.Location.X,
+                            RadialMenuEndOfCabinet.Location = New System.Drawing.Point(Me.Model1.Left + e.Location.X,
                                                                    Me.Model1.Top + e.Location.Y)
                             RadialMenuEndOfCabinet.IsOpen = True
                         ElseIf ced.partNameprop = "cubeMLH" Or ced.partNameprop = "cubeMRH" Or ced.partNameprop = "cubeOMH" Or ced.partNameprop = "cubeUMH" Then
@@ -1049,7 +1049,7 @@ Partial Public Class TelteDex2017
                                 RadialMenuAddCabBibBack.Visible = False
                             End If
                             hotspotSelected = ced.partNameprop
-                            RadialMenuBack.Location = New Point(Me.Model1.Left + e.Location.X,
+                            RadialMenuBack.Location = New System.Drawing.Point(Me.Model1.Left + e.Location.X,
                                                                  Me.Model1.Top + e.Location.Y)
                             RadialMenuBack.IsOpen = True
                         ElseIf ced.partNameprop = "CA" Or ced.partNameprop = "cubeArea" Then
@@ -1248,7 +1248,7 @@ Partial Public Class TelteDex2017
                             End If
                             ' Like the parts menu, the area menu is placed at the raw mouse
                             ' coordinates.
-                            RadialMenuArea.Location = New Point(e.Location.X,
+                            RadialMenuArea.Location = New System.Drawing.Point(e.Location.X,
                                                                 e.Location.Y)
                             RadialMenuArea.IsOpen = True
                         ElseIf ced.partNameprop = "ArrowCabWidth" Then
@@ -1628,15 +1628,15 @@ Partial Public Class TelteDex2017
                             ' the same way at the click point; lower ids open nothing.
                             If pickedParameters.partAreaIDprop >= 1000 Then
                                 If pickedParameters.partAreaIDprop < 2000 Then
-                                    RadialMenuRoomElements.Location = New Point(Me.Model1.Left + e.Location.X,
+                                    RadialMenuRoomElements.Location = New System.Drawing.Point(Me.Model1.Left + e.Location.X,
                                                          Me.Model1.Top + e.Location.Y)
                                     RadialMenuRoomElements.IsOpen = True
                                 ElseIf pickedParameters.partAreaIDprop < 3000 Then
-                                    RadialMenuRoomElements.Location = New Point(Me.Model1.Left + e.Location.X,
+                                    RadialMenuRoomElements.Location = New System.Drawing.Point(Me.Model1.Left + e.Location.X,
                                                       Me.Model1.Top + e.Location.Y)
                                     RadialMenuRoomElements.IsOpen = True
                                 Else
-                                    RadialMenuRoomElements.Location = New Point(Me.Model1.Left + e.Location.X,
+                                    RadialMenuRoomElements.Location = New System.Drawing.Point(Me.Model1.Left + e.Location.X,
                                                       Me.Model1.Top + e.Location.Y)
                                     RadialMenuRoomElements.IsOpen = True
                                 End If
@@ -1671,7 +1671,7 @@ Partial Public Class TelteDex2017
                             ' The panel is looked up by partID in the active cabinet's part list.
                             ' Only the first match is used, and at least one is required, because
                             ' index 0 of an empty list throws.
-                            Dim cabPartList = cabParameterList(cabParameterActive).cabPartList.Where(Function(x) x.partID = ced.partIDprop).ToList()
+                            Dim cabPartList = cabParameterList(cabParameterActive).cabPartList.Where(Function(x) x.idPartprop = ced.partIDprop).ToList()
                             ' The panel's orientation decides which faces get arrows: XY/YX get X
                             ' and Y arrows, XZ/ZX get X and Z, and ZY/YZ get Y and Z. Arrows sit
                             ' at the centre of the other two axes and point outward; the handle
@@ -1835,12 +1835,12 @@ Partial Public Class TelteDex2017
                             If NrMS >= 0 And NrMS < cabParameterList(pickedParameters.partCabParameterActive).cabPartList.Count Then
                                 ' Field 4 of the row passes through valFromString and has its
                                 ' commas turned into dots; field 5 is copied unchanged.
-                                TextBoxX1.Text = Replace(valFromString(cabParameterList(pickedParameters.partCabParameterActive).cabPartList(NrMS).partListArray(4)), ",", ".")
+                                TextBoxX1.Text = Strings.Replace(valFromString(cabParameterList(pickedParameters.partCabParameterActive).cabPartList(NrMS).partListArray(4)), ",", ".")
                                 TextBoxX11.Text = cabParameterList(pickedParameters.partCabParameterActive).cabPartList(NrMS).partListArray(5)
                             End If
                         ElseIf startBox = True Then
                             If System.IO.File.Exists(Application.StartupPath & "\box\" & pickedParameters.partNameprop) Then
-                                RadialMenuRoomElements.Location = New Point(Me.Model1.Left + e.Location.X,
+                                RadialMenuRoomElements.Location = New System.Drawing.Point(Me.Model1.Left + e.Location.X,
                                                                   Me.Model1.Top + e.Location.Y)
                                 RadialMenuRoomElements.IsOpen = True
                                 ' entityIndex is overwritten here with the part's area id rather

@@ -11,7 +11,7 @@ Partial Public Class TelteDex2017
     ''' rotateWallIn of exactly 270 changes orientation; every other value uses the default layout.
     ''' A DragStr that matches no branch adds nothing.
     ''' </summary>
-    Private Sub InitDrag(ByVal ePoint As Point, ByVal widthCabIn As Double, _
+    Private Sub InitDrag(ByVal ePoint As Drawing.Point, ByVal widthCabIn As Double, _
                          ByVal heightCabIn As Double, ByVal depthCabIn As Double, _
                          ByVal rotateWallIn As Integer)
         ' Entities.Count before any preview box is added, so this is the index the first preview

@@ -25,7 +25,7 @@ Partial Public Class TelteDex2017
     ''' Writes the cutting list, the material sizes and the project data to files, then starts
     ''' BrararioOPT; startBrararioOPT below runs the same steps for callers without a button.
     ''' </summary>
-    Private Sub Button4_Click(ByVal sender As Object, ByVal e As EventArgs)
+    Private Sub Button4_Click(ByVal sender As Object, ByVal e As EventArgs) Handles Button4.Click
         ' OrElse short-circuits, so handleGoOnly only runs when the check string is unchanged and
         ' goOnly or noOPT is set; for example, 40 parts with factor 2 pass 80 and the text "OPT :
         ' Parts : 40;BrararioPOINTS : 80".
@@ -124,11 +124,11 @@ Partial Public Class TelteDex2017
                 ' panel's sizes. Only the first match in each list is used.
                 helpPanels = globalVars.cabPanelList.Where(
                 Function(item As Panels)
-                    Return item.panelMaterialCode = materialstrs(matID)
+                    Return item.panelName = materialstrs(matID)
                 End Function).ToList
                 helpVeneers = globalVars.cabVeneerList.Where(
                 Function(item As Veneers)
-                    Return item.veneerMaterialCode = materialstrs(matID)
+                    Return item.veneerName = materialstrs(matID)
                 End Function).ToList
                 If helpPanels.Count > 0 Then
                     If materialstrs(matID) <> "" Then
@@ -280,11 +280,11 @@ Partial Public Class TelteDex2017
                 Function(item As Panels)
                     ' The match needs the exact code; an empty code from the split can still match
                     ' items but is filtered out by the checks below.
-                    Return item.panelMaterialCode = materialstrs(matID)
+                    Return item.panelName = materialstrs(matID)
                 End Function).ToList
                 helpVeneers = globalVars.cabVeneerList.Where(
                 Function(item As Veneers)
-                    Return item.veneerMaterialCode = materialstrs(matID)
+                    Return item.veneerName = materialstrs(matID)
                 End Function).ToList
                 If helpPanels.Count > 0 Then
                     If materialstrs(matID) <> "" Then

@@ -192,10 +192,10 @@ Partial Public Class TelteDex2017
 
 
 
-    Private Sub ButtonItem179_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub ButtonItem179_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ButtonItem179.Click
     End Sub
 
-    Private Sub ButtonItem227_Click(sender As Object, e As EventArgs)
+    Private Sub ButtonItem227_Click(sender As Object, e As EventArgs) Handles ButtonItem227.Click
     End Sub
 
 End Class

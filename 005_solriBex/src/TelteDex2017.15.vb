@@ -9,7 +9,7 @@ Imports UtilityFunctions
 Partial Public Class TelteDex2017
     Inherits DevComponents.DotNetBar.Metro.MetroForm
 
-    Private Sub model1_DoubleClick(sender As Object, e As EventArgs)
+    Private Sub model1_DoubleClick(sender As Object, e As EventArgs) Handles Model1.DoubleClick
         ' A double-click with the right button is ignored. The flag is reset either way, so only a
         ' new press can set it again.
         If lastMouseButtonPressed = 2 Then

@@ -20,7 +20,7 @@ Partial Public Class TelteDex2017
     ''' new item (entities entCabinetNewStart to entCabinetNewEnd) to a wall, or, over a part, tints
     ''' it and fits the item to the hovered compartment or wall, or previews a dropped material.
     ''' </summary>
-    Private Sub model1_DragOver(ByVal sender As Object, ByVal e As System.Windows.Forms.DragEventArgs)
+    Private Sub model1_DragOver(ByVal sender As Object, ByVal e As System.Windows.Forms.DragEventArgs) Handles Model1.DragOver
 
 
         Dim index1 As Integer
@@ -67,7 +67,7 @@ Partial Public Class TelteDex2017
             End If
         End If
 
-        Dim cursorposition1 = Model1.PointToClient(New Point(e.X, e.Y))
+        Dim cursorposition1 = Model1.PointToClient(New System.Drawing.Point(e.X, e.Y))
         Model1.ScreenToPlane(cursorposition1, globalVars.movePlane, dragTo)
 
         Dim Vx1 As Point3D = New Point3D(0, 0, 0)
@@ -93,7 +93,7 @@ Partial Public Class TelteDex2017
             End If
         End If
 
-        index1 = Model1.GetEntityUnderMouseCursor(Model1.PointToClient(New Point(e.X, e.Y)), True)
+        index1 = Model1.GetEntityUnderMouseCursor(Model1.PointToClient(New System.Drawing.Point(e.X, e.Y)), True)
         ' This is stored so the next event can restore this entity's color and material.
         globalVars.entityIndexLast = index1
 

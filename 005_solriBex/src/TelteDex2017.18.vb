@@ -1,7 +1,7 @@
 Partial Public Class TelteDex2017
     Inherits DevComponents.DotNetBar.Metro.MetroForm
 
-    Private Sub model1_MouseMove(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs)
+    Private Sub model1_MouseMove(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles Model1.MouseMove
 
         ' Hover and drag handling stay off while an Eyeshot action such as rotate, zoom or pan is
         ' running, or while the cursor is over the viewport toolbar.

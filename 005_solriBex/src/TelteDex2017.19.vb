@@ -11,7 +11,7 @@ Partial Public Class TelteDex2017
     ''' Only double-clicks below the column header row count. The Materialschema view never opens
     ''' the part editor.
     ''' </summary>
-    Private Sub DataGridView1_DoubleClick(sender As Object, e As MouseEventArgs)
+    Private Sub DataGridView1_DoubleClick(sender As Object, e As MouseEventArgs) Handles DataGridView1.DoubleClick
         If ComboBox2.Text <> useLanguage.Materialschema AndAlso checkVersionOK(202140) AndAlso e.Y > DataGridView1.ColumnHeadersHeight Then
             partDisplay.partActiveIDs = ""
             Dim sp1 As Integer
@@ -138,7 +138,7 @@ Partial Public Class TelteDex2017
         End If
     End Sub
 
-    Private Sub DataGridView1_CellEnter(sender As Object, e As EventArgs)
+    Private Sub DataGridView1_CellEnter(sender As Object, e As EventArgs) Handles DataGridView1.CellEnter
         ' In the Materialschema view the rows are not parts, so nothing is highlighted.
         If ComboBox2.Text <> useLanguage.Materialschema Then
 

@@ -234,7 +234,7 @@ Partial Public Class TelteDex2017
 
         ' GetCommandLineArgs puts the executable path at index 0, so the first real argument is
         ' args(1).
-        args = Environment.GetCommandLineArgs()
+        args = System.Environment.GetCommandLineArgs()
 
         ' Add any initialization after the InitializeComponent() call.
 

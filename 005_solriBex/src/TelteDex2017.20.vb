@@ -7,7 +7,7 @@ Partial Public Class TelteDex2017
     '--------------------------------------------------------------------
 
 
-    Private Sub DataGridView1_DragDrop(sender As Object, e As DragEventArgs)
+    Private Sub DataGridView1_DragDrop(sender As Object, e As DragEventArgs) Handles DataGridView1.DragDrop
         Dim partID As Integer
         Dim partType As Integer
         ' Only drags started with DragStr "Mat" are handled here.
@@ -65,7 +65,7 @@ Partial Public Class TelteDex2017
                         ' Get the Materialset ID
                         Dim cei = Split(DragVal, ";")
 
-                        Dim availableMatsets As List(Of Materialsets) = (From s In cabMaterialsetList Where s.Id = cei(0)).ToList
+                        Dim availableMatsets As List(Of Materialsets) = (From s In cabMaterialsetList Where s.materialID = cei(0)).ToList
 
                         '--------------------------------------
                         ' apply material changes only to active persitent variable

@@ -13,7 +13,7 @@ Imports System.Drawing
 Partial Public Class TelteDex2017
     Inherits DevComponents.DotNetBar.Metro.MetroForm
 
-    Private Sub Button3_Click(sender As System.Object, e As System.EventArgs)
+    Private Sub Button3_Click(sender As System.Object, e As System.EventArgs) Handles Button3.Click
         Dim exportSep As String
 
         If ASCIISeparator = "" Then
@@ -342,7 +342,7 @@ Partial Public Class TelteDex2017
 
     End Sub
 
-    Private Sub Button10_Click(sender As System.Object, e As System.EventArgs)
+    Private Sub Button10_Click(sender As System.Object, e As System.EventArgs) Handles Button10.Click
         Try
             PrintDialog1.PrinterSettings = PrintDocument1.PrinterSettings
             'Mit dem PrintDialog auswählen & einrichten

@@ -12,7 +12,7 @@ Partial Public Class TelteDex2017
     ''' Lays the current design out as flat 2D views, writes it to front.dxf in the startup folder
     ''' with a JPEG preview beside it, and then redraws the normal scene.
     ''' </summary>
-    Private Sub ButtonItem228_Click(sender As Object, e As EventArgs)
+    Private Sub ButtonItem228_Click(sender As Object, e As EventArgs) Handles ButtonItem228.Click
         MetroAppButton1.ClosePopup()
 
         If no2D Then

@@ -15,7 +15,7 @@ Imports solriBex.ArrayII
 Partial Public Class TelteDex2017
     Inherits DevComponents.DotNetBar.Metro.MetroForm
 
-    Private Sub ButtonItem149_Click(ByVal sender As Object, ByVal e As EventArgs)
+    Private Sub ButtonItem149_Click(ByVal sender As Object, ByVal e As EventArgs) Handles ButtonItem149.Click
         MetroAppButton1.ClosePopup()
 
         If no2D = True Then

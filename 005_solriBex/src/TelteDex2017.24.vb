@@ -13,7 +13,7 @@ Imports DevComponents.DotNetBar.Metro
 Partial Public Class TelteDex2017
     Inherits DevComponents.DotNetBar.Metro.MetroForm
 
-    Private Sub ButtonItem288_Click(sender As Object, e As EventArgs)
+    Private Sub ButtonItem288_Click(sender As Object, e As EventArgs) Handles ButtonItem288.Click
         MetroAppButton1.ClosePopup()
         If no2D Then
             ShowMessageErwerben()

@@ -5,7 +5,6 @@ Imports devDept.Eyeshot.Rendering
 Imports devDept.Graphics
 Imports devDept.Geometry
 Imports DevComponents.DotNetBar
-Imports DevComponents.DotNetBar.Controls
 
 Imports System.Math
 Imports Newtonsoft 'json read write

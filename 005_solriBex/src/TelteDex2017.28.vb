@@ -591,7 +591,7 @@ Partial Public Class TelteDex2017
                     Catch ex As Exception
                     End Try
 
-                    Dim urlOK = protectAPP.getNewFiles(PelraToDownload, DownloadTempFile, Application.StartupPath)
+                    protectAPP.getNewFiles(PelraToDownload, DownloadTempFile, Application.StartupPath)
 
 
                 ElseIf xlsVersion.Contains("Error") Then
@@ -615,7 +615,7 @@ Partial Public Class TelteDex2017
                     Catch ex As Exception
                     End Try
 
-                    Dim urlOK = protectAPP.getNewExe(PelraToDownload, DownloadTempFile)
+                    protectAPP.getNewExe(PelraToDownload, DownloadTempFile)
 
                 ElseIf osVersionDate.Contains("Error") Then
 

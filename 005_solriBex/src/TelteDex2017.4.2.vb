@@ -180,14 +180,14 @@ Partial Public Class TelteDex2017
 
         ' Both lists are taken before RemoveAll, so the selected entries can still be cloned after
         ' their removal.
-        Dim deleteFrontListTmp = (From area In cabAreaParameterBackupList Where area.cabParameterActiveID = cabParameterActiveOld And area.cabAreaParameters.areaIDString.StartsWith(areaCopyStrAct)).ToList()
+        Dim deleteFrontListTmp = (From area In cabAreaParameterBackupList Where area.cabParameterActiveID = cabParameterActiveOld And area.areaIDString.StartsWith(areaCopyStrAct)).ToList()
 
-        Dim deleteFrontListTmp1 = (From area In cabAreaParameterBackupList Where area.cabParameterActiveID = cabParameterActiveOld And area.cabAreaParameters.areaIDString = areaCopyStr).ToList()
+        Dim deleteFrontListTmp1 = (From area In cabAreaParameterBackupList Where area.cabParameterActiveID = cabParameterActiveOld And area.areaIDString = areaCopyStr).ToList()
 
 
         ' And binds tighter than Or, so entries equal to areaCopyStr are removed whatever cabinet
         ' they belong to.
-        cabAreaParameterBackupList.RemoveAll(Function(cabarea) cabarea.cabParameterActiveID = cabParameterActiveOld And (cabarea.cabAreaParameters.areaIDString.StartsWith(areaCopyStrAct)) Or cabarea.cabAreaParameters.areaIDString = areaCopyStr)
+        cabAreaParameterBackupList.RemoveAll(Function(cabarea) cabarea.cabParameterActiveID = cabParameterActiveOld And (cabarea.areaIDString.StartsWith(areaCopyStrAct)) Or cabarea.areaIDString = areaCopyStr)
 
         For Each area In deleteFrontListTmp
             Dim frontedList As New List(Of cabAreaParameter.front)

@@ -22,7 +22,7 @@ Partial Class TelteDex2017
     ''' so the normalisation below does not reach the caller.
     ''' </summary>
     Public Sub pmApplyMaterial(pm As Object, partOrientation As String, panelNameUsed As String, panelLX As [Double], panelLY As [Double], panelLZ As [Double],
-                               panelTexture As [String], panelAreaID As Integer, panelName As String, grainRotated As Boolean, scaleX As [Double], scaleY As [Double])
+                               panelTexture As [String], panelAreaID As Integer, panelName As String, grainRotated As Boolean, Optional scaleX As [Double] = 1, Optional scaleY As [Double] = 1)
         Dim rotatterWall As Boolean = True
 
         Dim panelTexture1 As [String] = panelTexture

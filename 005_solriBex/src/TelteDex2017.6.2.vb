@@ -217,13 +217,13 @@ Partial Public Class TelteDex2017
                                                                 End If
                                                             Next
                                                             For Each checkGroove In cabPart.partGrooves
-                                                                If (From cpartGroove In cpartPoly(j).partGrooves Where cpartGroove.drillPosX = checkGroove.drillPosX And cpartGroove.drillPosY = checkGroove.drillPosY).ToList.Count = 0 Then
+                                                                If (From cpartGroove In cpartPoly(j).partGrooves Where cpartGroove.groovePosX = checkGroove.groovePosX And cpartGroove.groovePosY = checkGroove.groovePosY).ToList.Count = 0 Then
                                                                     foundIdent = -1
                                                                     Exit For
                                                                 End If
                                                             Next
                                                             For Each checkCutout In cabPart.partCutouts
-                                                                If (From cpartCutout In cpartPoly(j).partCutouts Where cpartCutout.cutOutStart = checkCutout.cutOutStart).ToList.Count = 0 Then
+                                                                If (From cpartCutout In cpartPoly(j).partCutouts Where cpartCutout.cutoutString = checkCutout.cutoutString).ToList.Count = 0 Then
                                                                     foundIdent = -1
                                                                     Exit For
                                                                 End If

@@ -233,7 +233,7 @@ Partial Public Class TelteDex2017
             ' The panel is found by substring match on column 23 and only the first match is used.
             ' With no match, no size check happens.
             Dim findRow = From Panels In cabPanelList
-        Where Panels.panelNameDimension.Contains(cabPartTemp.partListArray(23))
+        Where Panels.panelName.Contains(cabPartTemp.partListArray(23))
             Dim c As List(Of Panels) = findRow.ToList
             If c.Count > 0 Then
                 Dim length As Double = cabMath.maxWert(c(0).panelRawLength, c(0).panelRawWidth)

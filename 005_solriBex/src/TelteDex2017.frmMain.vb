@@ -6,7 +6,6 @@ Imports devDept.Eyeshot.Entities
 Imports devDept.Eyeshot.Translators
 Imports devDept.Geometry
 Imports devDept.Graphics
-Imports Action = System.Action
 Imports Newtonsoft
 Imports Newtonsoft.Json
 

@@ -1448,13 +1448,13 @@ Partial Public Class TelteDex2017
     ''' Point is a structure, so epointDragOver starts at (0,0) and assigning it copies the
     ''' coordinates. Changing the copy never alters the source.
     ''' </summary>
-    Dim epointDragOver As Point
+    Dim epointDragOver As Drawing.Point
 
     ''' <summary>
     ''' mousePos is a Point structure, copied on every assignment. partListStrAktuell is Nothing
     ''' until a string is stored.
     ''' </summary>
-    Dim mousePos As Point
+    Dim mousePos As Drawing.Point
 
     'corpora directory export
 

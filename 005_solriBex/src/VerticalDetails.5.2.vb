@@ -70,7 +70,7 @@ Partial Public Class VerticalDetails
         End If
     End Sub
 
-    Private Sub ButtonX2_Click(sender As Object, e As EventArgs)
+    Private Sub ButtonX2_Click(sender As Object, e As EventArgs) Handles ButtonX2.Click
 
     End Sub
 End Class

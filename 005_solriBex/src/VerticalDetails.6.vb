@@ -20,7 +20,7 @@ Partial Public Class VerticalDetails
     ''' before drawing, and prepareConnections makes sure createConnection has at least one item for
     ''' the handler to index.
     ''' </summary>
-    Private Sub ViewportLayout1_SelectionChanged(sender As Object, e As devDept.Eyeshot.Environment.SelectionChangedEventArgs)
+    Private Sub ViewportLayout1_SelectionChanged(sender As Object, e As devDept.Eyeshot.Environment.SelectionChangedEventArgs) Handles ViewportLayout1.SelectionChanged
         Dim selectedEntity As Entity
         ' The hit comes from mousePos rather than the event arguments, so mousePos must already
         ' hold the cursor position when selection changes; a negative index means nothing is under
@@ -320,7 +320,7 @@ Partial Public Class VerticalDetails
     ''' Unlike the other view buttons, this one also clears listArrows and calls drawArrows after
     ''' drawing. It does not call Refresh or Invalidate itself.
     ''' </summary>
-    Private Sub ButtonItem1_Click(sender As Object, e As EventArgs)
+    Private Sub ButtonItem1_Click(sender As Object, e As EventArgs) Handles ButtonItem1.Click
         listArrows.Clear()
         ViewportLayout1.Entities.Clear()
         drawCabinetDetails()
@@ -331,35 +331,35 @@ Partial Public Class VerticalDetails
     ''' The remaining view buttons follow one pattern: clear the entities, draw one detail set,
     ''' refresh and invalidate the viewport, and show the chosen view's caption in ButtonX2.
     ''' </summary>
-    Private Sub ButtonItem2_Click(sender As Object, e As EventArgs)
+    Private Sub ButtonItem2_Click(sender As Object, e As EventArgs) Handles ButtonItem2.Click
         ViewportLayout1.Entities.Clear()
         drawMiddlesideDetails()
         ViewportLayout1.Refresh()
         ViewportLayout1.Invalidate()
         ButtonX2.Text = ButtonItem2.Text
     End Sub
-    Private Sub ButtonItem3_Click(sender As Object, e As EventArgs)
+    Private Sub ButtonItem3_Click(sender As Object, e As EventArgs) Handles ButtonItem3.Click
         ViewportLayout1.Entities.Clear()
         drawBackDetails()
         ViewportLayout1.Refresh()
         ViewportLayout1.Invalidate()
         ButtonX2.Text = ButtonItem3.Text
     End Sub
-    Private Sub ButtonItem4_Click(sender As Object, e As EventArgs)
+    Private Sub ButtonItem4_Click(sender As Object, e As EventArgs) Handles ButtonItem4.Click
         ViewportLayout1.Entities.Clear()
         drawPlinthDetails()
         ViewportLayout1.Refresh()
         ViewportLayout1.Invalidate()
         ButtonX2.Text = ButtonItem4.Text
     End Sub
-    Private Sub ButtonItem5_Click(sender As Object, e As EventArgs)
+    Private Sub ButtonItem5_Click(sender As Object, e As EventArgs) Handles ButtonItem5.Click
         ViewportLayout1.Entities.Clear()
         drawTrimDetails()
         ViewportLayout1.Refresh()
         ViewportLayout1.Invalidate()
         ButtonX2.Text = ButtonItem5.Text
     End Sub
-    Private Sub ButtonItem6_Click(sender As Object, e As EventArgs)
+    Private Sub ButtonItem6_Click(sender As Object, e As EventArgs) Handles ButtonItem6.Click
         ViewportLayout1.Entities.Clear()
         drawShelfDetails()
         ViewportLayout1.Refresh()
@@ -370,7 +370,7 @@ Partial Public Class VerticalDetails
     ''' The drawer view hides every editor, including TextBoxX1, so no overlap or hole values can be
     ''' edited here. It then fills ComboBoxEx3 with drawer names.
     ''' </summary>
-    Private Sub ButtonItem7_Click(sender As Object, e As EventArgs)
+    Private Sub ButtonItem7_Click(sender As Object, e As EventArgs) Handles ButtonItem7.Click
         TextBoxX1.Visible = False
         TextBoxX2.Visible = False
         TextBoxX3.Visible = False
@@ -408,14 +408,14 @@ Partial Public Class VerticalDetails
         ViewportLayout1.Invalidate()
         ButtonX2.Text = ButtonItem7.Text
     End Sub
-    Private Sub ButtonItem8_Click(sender As Object, e As EventArgs)
+    Private Sub ButtonItem8_Click(sender As Object, e As EventArgs) Handles ButtonItem8.Click
         ViewportLayout1.Entities.Clear()
         drawFrontDetails()
         ViewportLayout1.Refresh()
         ViewportLayout1.Invalidate()
         ButtonX2.Text = ButtonItem8.Text
     End Sub
-    Private Sub ButtonItem9_Click(sender As Object, e As EventArgs)
+    Private Sub ButtonItem9_Click(sender As Object, e As EventArgs) Handles ButtonItem9.Click
         ' The work is in the public prepareConnectors, so the same setup can run without a button
         ' click.
         prepareConnectors()
@@ -469,7 +469,7 @@ Partial Public Class VerticalDetails
         ViewportLayout1.Invalidate()
         ButtonX2.Text = ButtonItem9.Text
     End Sub
-    Private Sub ButtonItem10_Click(sender As Object, e As EventArgs)
+    Private Sub ButtonItem10_Click(sender As Object, e As EventArgs) Handles ButtonItem10.Click
         ' The work is in the public prepareConnections, so the same setup can run without a button
         ' click.
         prepareConnections()

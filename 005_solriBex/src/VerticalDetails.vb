@@ -129,17 +129,8 @@ Partial Public Class VerticalDetails
     ''' </summary>
     Private entSelected As Integer
     Private lastPartSelected As Integer
-    ''' <summary>
-    ''' Like the other List fields, this is Nothing until it is assigned, so calling Add or Count on
-    ''' it before then throws a NullReferenceException.
-    ''' </summary>
-    Private listArrows As List(Of Integer)
     Private drawID As Integer
     Private arrowName As String
-    ''' <summary>
-    ''' Starts as False because Boolean fields default that way.
-    ''' </summary>
-    Private firstDraw As Boolean
     ''' <summary>
     ''' The three doubles together make one 3D point, stored as separate coordinates rather than as
     ''' a single point value.
@@ -167,34 +158,9 @@ Partial Public Class VerticalDetails
     Private detailIDrawerB As Integer
     Private detailFront As Integer
 
-    ''' <summary>
-    ''' The three hole lists share the cncHoles type, so connector, drawer and hinge patterns are
-    ''' stored in the same way, and holeSelected indexes into whichever list is active.
-    ''' </summary>
-    Private createConnector As List(Of cncHoles)
-    Private createDrawer As List(Of cncHoles)
-    Private createHinge As List(Of cncHoles)
-    Private holeSelected As Integer
 
-    ''' <summary>
-    ''' Connections are kept separately from the hole lists, and connectorSelected and
-    ''' patternSelected act as a pair of positions into this data.
-    ''' </summary>
-    Private createConnection As List(Of cncConnections)
-    Private connectorSelected As Integer
-    Private patternSelected As Integer
 
-    ''' <summary>
-    ''' These two fields hold lookup results and are kept apart from the user's current choices in
-    ''' connectorSelected and patternSelected.
-    ''' </summary>
-    Private patternFound As Integer
-    Private connectionFound As Integer
 
-    ''' <summary>
-    ''' An Integer code for the chosen hinge type, separate from the hinge hole list.
-    ''' </summary>
-    Private hingeTypeSelected As Integer
 
     ''' <summary>
     ''' The shelf setbacks are Doubles, one for each side: front, back, left and right.

@@ -549,7 +549,7 @@ Partial Module cabDrawing
     ''' <summary>
     ''' Passes every argument unchanged to drawPanelRegion.
     ''' </summary>
-    Sub drawPanel(posX As Double, posY As Double, posZ As Double, panelLX As Double, panelLY As Double, panelLZ As Double, panelID As Integer, panelName As String, partOrientation As String, partTyp As Integer, partSubType As Integer, panelAreaID As Integer, rotAngle As Double, rotAxisX As Double, rotAxisY As Double, rotAxisZ As Double)
+    Sub drawPanel(posX As Double, posY As Double, posZ As Double, panelLX As Double, panelLY As Double, panelLZ As Double, panelID As Integer, panelName As String, partOrientation As String, partTyp As Integer, Optional partSubType As Integer = 0, Optional panelAreaID As Integer = 0, Optional rotAngle As Double = 0, Optional rotAxisX As Double = 0, Optional rotAxisY As Double = 0, Optional rotAxisZ As Double = 0)
 
         drawPanelRegion(posX, posY, posZ, panelLX, panelLY, panelLZ, panelID, panelName, partOrientation, partTyp, partSubType, panelAreaID, rotAngle, rotAxisX, rotAxisY, rotAxisZ)
 
@@ -558,7 +558,7 @@ Partial Module cabDrawing
     ''' <summary>
     ''' Passes every argument unchanged to TelteDex2017.drawArrow.
     ''' </summary>
-    Sub drawArrowTC(arrowStart As devDept.Geometry.Point3D, arrowL1 As Double, arrowL2 As Double, arrowRad1 As Double, arrowRad2 As Double, arrowDir3D As devDept.Geometry.Vector3D, arrowName As String, arrowRotate As Double)
+    Sub drawArrowTC(arrowStart As devDept.Geometry.Point3D, arrowL1 As Double, arrowL2 As Double, arrowRad1 As Double, arrowRad2 As Double, arrowDir3D As devDept.Geometry.Vector3D, arrowName As String, Optional arrowRotate As Double = 0)
 
         TelteDex2017.drawArrow(arrowStart, arrowL1, arrowL2, arrowRad1, arrowRad2, arrowDir3D, arrowName, arrowRotate)
 

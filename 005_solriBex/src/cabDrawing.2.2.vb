@@ -161,189 +161,7 @@ Partial Module cabDrawing
             Next
         End If
 
-        'draw Einzelteile
-        If cabParameterList(cabParameterActive).cabIndividualPartsList.Count > 0 Then
-            Dim ypositionBottom As Double = 0
-            Dim subcactie As cj = Nothing
-            ' Each single-part record is split on ";". It needs at least 17 fields: name suffix,
-            ' width, height, name, four veneer/surface names, four edge names, and the copy count
-            ' in field 16.
-            For Each s In cabParameterList(cabParameterActive).cabIndividualPartsList
-                ' subcactie carries this record's names for the filter delegates used in the
-                ' lookups below.
-                subcactie = New cj(subcactie)
-                Dim einzelInfos() As String = Split(s, ";")
-                Dim strEinzelteil As String = strEinzelteilMarker & einzelInfos(0)
-                ' Val returns 0 for text that is not a number, so a bad width or height becomes 0
-                ' rather than an error.
-                Dim einzelWidth As Double = Val(einzelInfos(1))
-                Dim einzelHeight As Double = Val(einzelInfos(2))
-                If iniHHOSSwapDash = "1" Then
-                    ' The "$_$" masking is undone on both the field and the extracted name, so
-                    ' stored names keep "_-_".
-                    einzelInfos(3) = Replace(einzelInfos(3), "_-_", "$_$", 1, -1)
-                End If
-                ' The name is the text before the first " - ". Appending " - " makes sure InStr
-                ' finds a match, so "Shelf - oak" gives "Shelf", "Shelf" stays "Shelf", and an
-                ' empty field gives "".
-                subcactie.einzelName = Trim(Mid(einzelInfos(3), 1, InStr(einzelInfos(3) & " - ", " - ") - 1))
-                If iniHHOSSwapDash = "1" Then
-                    einzelInfos(3) = Replace(einzelInfos(3), "$_$", "_-_", 1, -1)
-                    subcactie.einzelName = Replace(subcactie.einzelName, "$_$", "_-_", 1, -1)
-                End If
-                ' These fields are cut at the first plain "-" and not at " - ". For example,
-                ' "V12-Oak" gives "V12", and an empty field gives "".
-                Dim einzelPVL As String = Trim(Mid(einzelInfos(4), 1, InStr(einzelInfos(4) & " - ", "-") - 1))
-                Dim einzelPVR As String = Trim(Mid(einzelInfos(5), 1, InStr(einzelInfos(5) & " - ", "-") - 1))
-                Dim einzelPLO As String = Trim(Mid(einzelInfos(6), 1, InStr(einzelInfos(6) & " - ", "-") - 1))
-                Dim einzelPLU As String = Trim(Mid(einzelInfos(7), 1, InStr(einzelInfos(7) & " - ", "-") - 1))
-                subcactie.einzelEdgeL = Trim(Mid(einzelInfos(8), 1, InStr(einzelInfos(8) & " - ", "-") - 1))
-                subcactie.einzelEdgeO = Trim(Mid(einzelInfos(9), 1, InStr(einzelInfos(9) & " - ", "-") - 1))
-                subcactie.einzelEdgeR = Trim(Mid(einzelInfos(10), 1, InStr(einzelInfos(10) & " - ", "-") - 1))
-                subcactie.einzelEdgeU = Trim(Mid(einzelInfos(11), 1, InStr(einzelInfos(11) & " - ", "-") - 1))
-                ' Field 16 is used as the number of copies drawn. 0 or non-numeric text draws
-                ' none.
-                Dim einzelThick As Double = Val(einzelInfos(16))
-
-                ' Only the first matching panel is used. Without a match the record is skipped
-                ' entirely and the next part is not moved along.
-                Dim einzelPanel As List(Of Panels) = cabPanelList.Where(AddressOf subcactie.paneLstfi).ToList()
-
-                Dim einzelEL As List(Of Edges) = cabEdgeList.Where(AddressOf subcactie.ediLstfi).ToList()
-                Dim einzelEO As List(Of Edges) = cabEdgeList.Where(AddressOf subcactie.ediOstfi).ToList()
-                Dim einzelER As List(Of Edges) = cabEdgeList.Where(AddressOf subcactie.ediRstfi).ToList()
-                Dim einzelEU As List(Of Edges) = cabEdgeList.Where(AddressOf subcactie.ediUstfi).ToList()
-                If einzelPanel.Count > 0 Then
-                    Dim einzelMaterialName As String
-                    Dim einzelColor As Color
-                    ' A panel texture takes priority, and the colour is only read when the texture
-                    ' is empty.
-                    If einzelPanel(0).panelTexture <> "" Then
-                        einzelMaterialName = einzelPanel(0).panelTexture
-                    Else
-                        einzelColor = einzelPanel(0).panelRGB
-                    End If
-                    Dim einzelMaterialName2 As String
-
-                    ' An unassigned string is Nothing, which VB's = treats as equal to "", so
-                    ' panels without texture get a colour name such as "ARGB_255_200_180_150".
-                    If einzelMaterialName = "" Then
-                        einzelMaterialName2 = "ARGB_" & einzelColor.A & "_" & einzelColor.R & "_" & einzelColor.G & "_" & einzelColor.B
-                    Else
-                        einzelMaterialName2 = einzelMaterialName
-                    End If
-                    Dim einzelPartTypeList As List(Of PartTypes) = cabParameterList(cabParameterActive).partType.Where(AddressOf subcactie.parType).ToList()
-                    Dim kpt As Integer
-                    If einzelPartTypeList.Count = 0 Then
-                        cabParameterList(cabParameterActive).partType.Add(New PartTypes(1, subcactie.einzelName, einzelMaterialName, einzelPanel(0).panelThickness, 899))
-                        kpt = cabParameterList(cabParameterActive).partType.Count - 1
-                        cabParameterList(cabParameterActive).partType(kpt).partTypeID = kpt
-                        ' Empty veneer or surface names replace the object with an empty one
-                        ' before the loop below writes the names.
-                        If einzelPVL = "" Then
-                            cabParameterList(cabParameterActive).partType(kpt).partTypeVeneerInside = New Veneers("", 0, "", 0)
-                        End If
-                        If einzelPVR = "" Then
-                            cabParameterList(cabParameterActive).partType(kpt).partTypeVeneerOutside = New Veneers("", 0, "", 0)
-                        End If
-                        If einzelPLO = "" Then
-                            cabParameterList(cabParameterActive).partType(kpt).partTypeSurfaceInside = New Surfaces("", 0, "", 0)
-                        End If
-                        If einzelPLU = "" Then
-                            cabParameterList(cabParameterActive).partType(kpt).partTypeSurfaceOutside = New Surfaces("", 0, "", 0)
-                        End If
-                    Else
-                        kpt = einzelPartTypeList(0).partTypeID
-                        If einzelPVL = "" Then
-                            cabParameterList(cabParameterActive).partType(kpt).partTypeVeneerInside = New Veneers("", 0, "", 0)
-                        End If
-                        If einzelPVR = "" Then
-                            cabParameterList(cabParameterActive).partType(kpt).partTypeVeneerOutside = New Veneers("", 0, "", 0)
-                        End If
-                        If einzelPLO = "" Then
-                            cabParameterList(cabParameterActive).partType(kpt).partTypeSurfaceInside = New Surfaces("", 0, "", 0)
-                        End If
-                        If einzelPLU = "" Then
-                            cabParameterList(cabParameterActive).partType(kpt).partTypeSurfaceOutside = New Surfaces("", 0, "", 0)
-                        End If
-                    End If
-                    ' The single part's type index is kept globally while it is drawn.
-                    partTypeIDEinzelteil = kpt
-                    ' The cabinet's Z angle is set to 0 while single parts are drawn. It and
-                    ' cabWall are put back afterwards.
-                    Dim zAngleOld As Double = cabParameterList(cabParameterActive).cabAngleZprop
-                    Dim cabWallOld As Integer = cabParameterList(cabParameterActive).cabWall
-                    cabParameterList(cabParameterActive).cabAngleZprop = 0
-                    ' Each copy is drawn 100 higher in the third position argument: copy 0 at 0,
-                    ' copy 1 at 100.
-                    For i1 As Integer = 0 To einzelThick - 1
-                        cabParameterList(cabParameterActive).partType(kpt).partTypePanel.panelName = subcactie.einzelName
-                        cabParameterList(cabParameterActive).partType(kpt).partTypePanel.panelRGB = einzelPanel(0).panelRGB
-                        cabParameterList(cabParameterActive).partType(kpt).partTypePanel.panelTexture = einzelPanel(0).panelTexture
-                        cabParameterList(cabParameterActive).partType(kpt).partTypeMaterialName = einzelMaterialName2
-                        cabParameterList(cabParameterActive).partType(kpt).partTypeVeneerInside.veneerName = einzelPVL
-                        cabParameterList(cabParameterActive).partType(kpt).partTypeVeneerOutside.veneerName = einzelPVR
-                        cabParameterList(cabParameterActive).partType(kpt).partTypeSurfaceInside.surfaceName = einzelPLO
-                        cabParameterList(cabParameterActive).partType(kpt).partTypeSurfaceOutside.surfaceName = einzelPLU
-                        ' Edge names map L to front, O to back, U to right and R to left.
-                        cabParameterList(cabParameterActive).partType(kpt).partTypeEdgeFront.edgeName = subcactie.einzelEdgeL
-                        cabParameterList(cabParameterActive).partType(kpt).partTypeEdgeBack.edgeName = subcactie.einzelEdgeO
-                        cabParameterList(cabParameterActive).partType(kpt).partTypeEdgeRight.edgeName = subcactie.einzelEdgeU
-                        cabParameterList(cabParameterActive).partType(kpt).partTypeEdgeLeft.edgeName = subcactie.einzelEdgeR
-                        ' When no catalogue edge matches, the thickness keeps its previous value
-                        ' on this part type.
-                        If einzelEL.Count > 0 Then
-                            cabParameterList(cabParameterActive).partType(kpt).partTypeEdgeFront.edgeThickness = einzelEL(0).edgeThickness
-                        End If
-                        If einzelEO.Count > 0 Then
-                            cabParameterList(cabParameterActive).partType(kpt).partTypeEdgeBack.edgeThickness = einzelEO(0).edgeThickness
-                        End If
-
-                        If einzelER.Count > 0 Then
-                            cabParameterList(cabParameterActive).partType(kpt).partTypeEdgeRight.edgeThickness = einzelER(0).edgeThickness
-                        End If
-
-                        If einzelEU.Count > 0 Then
-                            cabParameterList(cabParameterActive).partType(kpt).partTypeEdgeLeft.edgeThickness = einzelEU(0).edgeThickness
-                        End If
-
-                        ' A texture is set only when a catalogue edge matched and the name is not
-                        ' empty; otherwise it is cleared. Because part types are reused, a texture
-                        ' from an earlier record would otherwise stay.
-                        If einzelEL.Count > 0 And subcactie.einzelEdgeL <> "" Then
-                            cabParameterList(cabParameterActive).partType(kpt).partTypeEdgeFront.edgeTexture = einzelEL(0).edgeTexture
-                        Else
-                            cabParameterList(cabParameterActive).partType(kpt).partTypeEdgeFront.edgeTexture = ""
-                        End If
-                        If einzelEO.Count > 0 And subcactie.einzelEdgeO <> "" Then
-                            cabParameterList(cabParameterActive).partType(kpt).partTypeEdgeBack.edgeTexture = einzelEO(0).edgeTexture
-                        Else
-                            cabParameterList(cabParameterActive).partType(kpt).partTypeEdgeBack.edgeTexture = ""
-                        End If
-                        If einzelEU.Count > 0 And subcactie.einzelEdgeU <> "" Then
-                            cabParameterList(cabParameterActive).partType(kpt).partTypeEdgeRight.edgeTexture = einzelEU(0).edgeTexture
-                        Else
-                            cabParameterList(cabParameterActive).partType(kpt).partTypeEdgeRight.edgeTexture = ""
-                        End If
-                        If einzelER.Count > 0 And subcactie.einzelEdgeR <> "" Then
-                            cabParameterList(cabParameterActive).partType(kpt).partTypeEdgeLeft.edgeTexture = einzelER(0).edgeTexture
-                        Else
-                            cabParameterList(cabParameterActive).partType(kpt).partTypeEdgeLeft.edgeTexture = ""
-                        End If
-
-                        ' The second position argument is cabParameterActive * 2000, which puts
-                        ' each cabinet's single parts in their own strip. The id passed is 10000 +
-                        ' kpt.
-                        drawPart(ypositionBottom, cabParameterActive * 2000, 100 * i1, einzelWidth, einzelHeight, einzelPanel(0).panelThickness, 1, strEinzelteil, "XY", 0, 0, kpt, 10000 + kpt)
-                    Next
-                    cabParameterList(cabParameterActive).cabWall = cabWallOld
-                    cabParameterList(cabParameterActive).cabAngleZprop = zAngleOld
-                    ' The next single part is moved by this part's width plus a 250 gap; for
-                    ' example, a width of 600 moves it by 850.
-                    ypositionBottom = ypositionBottom + einzelWidth + 250
-                End If
-            Next
-        End If
+        drawEinzelteil()
         Dim timeDiff As Long = DateDiff("S", Now, timerstart0)
         changeVarsUI.addToTimeStr(timeDiff.ToString() & "  : CalcConnection")
         ' Connector areas are recalculated only while the mouse is not moving. Part types 998 and
@@ -883,4 +701,194 @@ Partial Module cabDrawing
     End Sub
 
 
+
+    ''' <summary>
+    ''' Draws the single parts (cabIndividualPartsList) of the active cabinet in their own strip,
+    ''' one record after the other; the cabinet and the box build call it.
+    ''' </summary>
+    Public Sub drawEinzelteil()
+        'draw Einzelteile
+        If cabParameterList(cabParameterActive).cabIndividualPartsList.Count > 0 Then
+            Dim ypositionBottom As Double = 0
+            Dim subcactie As cj = Nothing
+            ' Each single-part record is split on ";". It needs at least 17 fields: name suffix,
+            ' width, height, name, four veneer/surface names, four edge names, and the copy count
+            ' in field 16.
+            For Each s In cabParameterList(cabParameterActive).cabIndividualPartsList
+                ' subcactie carries this record's names for the filter delegates used in the
+                ' lookups below.
+                subcactie = New cj(subcactie)
+                Dim einzelInfos() As String = Split(s, ";")
+                Dim strEinzelteil As String = strEinzelteilMarker & einzelInfos(0)
+                ' Val returns 0 for text that is not a number, so a bad width or height becomes 0
+                ' rather than an error.
+                Dim einzelWidth As Double = Val(einzelInfos(1))
+                Dim einzelHeight As Double = Val(einzelInfos(2))
+                If iniHHOSSwapDash = "1" Then
+                    ' The "$_$" masking is undone on both the field and the extracted name, so
+                    ' stored names keep "_-_".
+                    einzelInfos(3) = Replace(einzelInfos(3), "_-_", "$_$", 1, -1)
+                End If
+                ' The name is the text before the first " - ". Appending " - " makes sure InStr
+                ' finds a match, so "Shelf - oak" gives "Shelf", "Shelf" stays "Shelf", and an
+                ' empty field gives "".
+                subcactie.einzelName = Trim(Mid(einzelInfos(3), 1, InStr(einzelInfos(3) & " - ", " - ") - 1))
+                If iniHHOSSwapDash = "1" Then
+                    einzelInfos(3) = Replace(einzelInfos(3), "$_$", "_-_", 1, -1)
+                    subcactie.einzelName = Replace(subcactie.einzelName, "$_$", "_-_", 1, -1)
+                End If
+                ' These fields are cut at the first plain "-" and not at " - ". For example,
+                ' "V12-Oak" gives "V12", and an empty field gives "".
+                Dim einzelPVL As String = Trim(Mid(einzelInfos(4), 1, InStr(einzelInfos(4) & " - ", "-") - 1))
+                Dim einzelPVR As String = Trim(Mid(einzelInfos(5), 1, InStr(einzelInfos(5) & " - ", "-") - 1))
+                Dim einzelPLO As String = Trim(Mid(einzelInfos(6), 1, InStr(einzelInfos(6) & " - ", "-") - 1))
+                Dim einzelPLU As String = Trim(Mid(einzelInfos(7), 1, InStr(einzelInfos(7) & " - ", "-") - 1))
+                subcactie.einzelEdgeL = Trim(Mid(einzelInfos(8), 1, InStr(einzelInfos(8) & " - ", "-") - 1))
+                subcactie.einzelEdgeO = Trim(Mid(einzelInfos(9), 1, InStr(einzelInfos(9) & " - ", "-") - 1))
+                subcactie.einzelEdgeR = Trim(Mid(einzelInfos(10), 1, InStr(einzelInfos(10) & " - ", "-") - 1))
+                subcactie.einzelEdgeU = Trim(Mid(einzelInfos(11), 1, InStr(einzelInfos(11) & " - ", "-") - 1))
+                ' Field 16 is used as the number of copies drawn. 0 or non-numeric text draws
+                ' none.
+                Dim einzelThick As Double = Val(einzelInfos(16))
+
+                ' Only the first matching panel is used. Without a match the record is skipped
+                ' entirely and the next part is not moved along.
+                Dim einzelPanel As List(Of Panels) = cabPanelList.Where(AddressOf subcactie.paneLstfi).ToList()
+
+                Dim einzelEL As List(Of Edges) = cabEdgeList.Where(AddressOf subcactie.ediLstfi).ToList()
+                Dim einzelEO As List(Of Edges) = cabEdgeList.Where(AddressOf subcactie.ediOstfi).ToList()
+                Dim einzelER As List(Of Edges) = cabEdgeList.Where(AddressOf subcactie.ediRstfi).ToList()
+                Dim einzelEU As List(Of Edges) = cabEdgeList.Where(AddressOf subcactie.ediUstfi).ToList()
+                If einzelPanel.Count > 0 Then
+                    Dim einzelMaterialName As String
+                    Dim einzelColor As Color
+                    ' A panel texture takes priority, and the colour is only read when the texture
+                    ' is empty.
+                    If einzelPanel(0).panelTexture <> "" Then
+                        einzelMaterialName = einzelPanel(0).panelTexture
+                    Else
+                        einzelColor = einzelPanel(0).panelRGB
+                    End If
+                    Dim einzelMaterialName2 As String
+
+                    ' An unassigned string is Nothing, which VB's = treats as equal to "", so
+                    ' panels without texture get a colour name such as "ARGB_255_200_180_150".
+                    If einzelMaterialName = "" Then
+                        einzelMaterialName2 = "ARGB_" & einzelColor.A & "_" & einzelColor.R & "_" & einzelColor.G & "_" & einzelColor.B
+                    Else
+                        einzelMaterialName2 = einzelMaterialName
+                    End If
+                    Dim einzelPartTypeList As List(Of PartTypes) = cabParameterList(cabParameterActive).partType.Where(AddressOf subcactie.parType).ToList()
+                    Dim kpt As Integer
+                    If einzelPartTypeList.Count = 0 Then
+                        cabParameterList(cabParameterActive).partType.Add(New PartTypes(1, subcactie.einzelName, einzelMaterialName, einzelPanel(0).panelThickness, 899))
+                        kpt = cabParameterList(cabParameterActive).partType.Count - 1
+                        cabParameterList(cabParameterActive).partType(kpt).partTypeID = kpt
+                        ' Empty veneer or surface names replace the object with an empty one
+                        ' before the loop below writes the names.
+                        If einzelPVL = "" Then
+                            cabParameterList(cabParameterActive).partType(kpt).partTypeVeneerInside = New Veneers("", 0, "", 0)
+                        End If
+                        If einzelPVR = "" Then
+                            cabParameterList(cabParameterActive).partType(kpt).partTypeVeneerOutside = New Veneers("", 0, "", 0)
+                        End If
+                        If einzelPLO = "" Then
+                            cabParameterList(cabParameterActive).partType(kpt).partTypeSurfaceInside = New Surfaces("", 0, "", 0)
+                        End If
+                        If einzelPLU = "" Then
+                            cabParameterList(cabParameterActive).partType(kpt).partTypeSurfaceOutside = New Surfaces("", 0, "", 0)
+                        End If
+                    Else
+                        kpt = einzelPartTypeList(0).partTypeID
+                        If einzelPVL = "" Then
+                            cabParameterList(cabParameterActive).partType(kpt).partTypeVeneerInside = New Veneers("", 0, "", 0)
+                        End If
+                        If einzelPVR = "" Then
+                            cabParameterList(cabParameterActive).partType(kpt).partTypeVeneerOutside = New Veneers("", 0, "", 0)
+                        End If
+                        If einzelPLO = "" Then
+                            cabParameterList(cabParameterActive).partType(kpt).partTypeSurfaceInside = New Surfaces("", 0, "", 0)
+                        End If
+                        If einzelPLU = "" Then
+                            cabParameterList(cabParameterActive).partType(kpt).partTypeSurfaceOutside = New Surfaces("", 0, "", 0)
+                        End If
+                    End If
+                    ' The single part's type index is kept globally while it is drawn.
+                    partTypeIDEinzelteil = kpt
+                    ' The cabinet's Z angle is set to 0 while single parts are drawn. It and
+                    ' cabWall are put back afterwards.
+                    Dim zAngleOld As Double = cabParameterList(cabParameterActive).cabAngleZprop
+                    Dim cabWallOld As Integer = cabParameterList(cabParameterActive).cabWall
+                    cabParameterList(cabParameterActive).cabAngleZprop = 0
+                    ' Each copy is drawn 100 higher in the third position argument: copy 0 at 0,
+                    ' copy 1 at 100.
+                    For i1 As Integer = 0 To einzelThick - 1
+                        cabParameterList(cabParameterActive).partType(kpt).partTypePanel.panelName = subcactie.einzelName
+                        cabParameterList(cabParameterActive).partType(kpt).partTypePanel.panelRGB = einzelPanel(0).panelRGB
+                        cabParameterList(cabParameterActive).partType(kpt).partTypePanel.panelTexture = einzelPanel(0).panelTexture
+                        cabParameterList(cabParameterActive).partType(kpt).partTypeMaterialName = einzelMaterialName2
+                        cabParameterList(cabParameterActive).partType(kpt).partTypeVeneerInside.veneerName = einzelPVL
+                        cabParameterList(cabParameterActive).partType(kpt).partTypeVeneerOutside.veneerName = einzelPVR
+                        cabParameterList(cabParameterActive).partType(kpt).partTypeSurfaceInside.surfaceName = einzelPLO
+                        cabParameterList(cabParameterActive).partType(kpt).partTypeSurfaceOutside.surfaceName = einzelPLU
+                        ' Edge names map L to front, O to back, U to right and R to left.
+                        cabParameterList(cabParameterActive).partType(kpt).partTypeEdgeFront.edgeName = subcactie.einzelEdgeL
+                        cabParameterList(cabParameterActive).partType(kpt).partTypeEdgeBack.edgeName = subcactie.einzelEdgeO
+                        cabParameterList(cabParameterActive).partType(kpt).partTypeEdgeRight.edgeName = subcactie.einzelEdgeU
+                        cabParameterList(cabParameterActive).partType(kpt).partTypeEdgeLeft.edgeName = subcactie.einzelEdgeR
+                        ' When no catalogue edge matches, the thickness keeps its previous value
+                        ' on this part type.
+                        If einzelEL.Count > 0 Then
+                            cabParameterList(cabParameterActive).partType(kpt).partTypeEdgeFront.edgeThickness = einzelEL(0).edgeThickness
+                        End If
+                        If einzelEO.Count > 0 Then
+                            cabParameterList(cabParameterActive).partType(kpt).partTypeEdgeBack.edgeThickness = einzelEO(0).edgeThickness
+                        End If
+
+                        If einzelER.Count > 0 Then
+                            cabParameterList(cabParameterActive).partType(kpt).partTypeEdgeRight.edgeThickness = einzelER(0).edgeThickness
+                        End If
+
+                        If einzelEU.Count > 0 Then
+                            cabParameterList(cabParameterActive).partType(kpt).partTypeEdgeLeft.edgeThickness = einzelEU(0).edgeThickness
+                        End If
+
+                        ' A texture is set only when a catalogue edge matched and the name is not
+                        ' empty; otherwise it is cleared. Because part types are reused, a texture
+                        ' from an earlier record would otherwise stay.
+                        If einzelEL.Count > 0 And subcactie.einzelEdgeL <> "" Then
+                            cabParameterList(cabParameterActive).partType(kpt).partTypeEdgeFront.edgeTexture = einzelEL(0).edgeTexture
+                        Else
+                            cabParameterList(cabParameterActive).partType(kpt).partTypeEdgeFront.edgeTexture = ""
+                        End If
+                        If einzelEO.Count > 0 And subcactie.einzelEdgeO <> "" Then
+                            cabParameterList(cabParameterActive).partType(kpt).partTypeEdgeBack.edgeTexture = einzelEO(0).edgeTexture
+                        Else
+                            cabParameterList(cabParameterActive).partType(kpt).partTypeEdgeBack.edgeTexture = ""
+                        End If
+                        If einzelEU.Count > 0 And subcactie.einzelEdgeU <> "" Then
+                            cabParameterList(cabParameterActive).partType(kpt).partTypeEdgeRight.edgeTexture = einzelEU(0).edgeTexture
+                        Else
+                            cabParameterList(cabParameterActive).partType(kpt).partTypeEdgeRight.edgeTexture = ""
+                        End If
+                        If einzelER.Count > 0 And subcactie.einzelEdgeR <> "" Then
+                            cabParameterList(cabParameterActive).partType(kpt).partTypeEdgeLeft.edgeTexture = einzelER(0).edgeTexture
+                        Else
+                            cabParameterList(cabParameterActive).partType(kpt).partTypeEdgeLeft.edgeTexture = ""
+                        End If
+
+                        ' The second position argument is cabParameterActive * 2000, which puts
+                        ' each cabinet's single parts in their own strip. The id passed is 10000 +
+                        ' kpt.
+                        drawPart(ypositionBottom, cabParameterActive * 2000, 100 * i1, einzelWidth, einzelHeight, einzelPanel(0).panelThickness, 1, strEinzelteil, "XY", 0, 0, kpt, 10000 + kpt)
+                    Next
+                    cabParameterList(cabParameterActive).cabWall = cabWallOld
+                    cabParameterList(cabParameterActive).cabAngleZprop = zAngleOld
+                    ' The next single part is moved by this part's width plus a 250 gap; for
+                    ' example, a width of 600 moves it by 850.
+                    ypositionBottom = ypositionBottom + einzelWidth + 250
+                End If
+            Next
+        End If
+    End Sub
 End Module

@@ -1,3 +1,4 @@
+Imports cabinetlib = solriBex
 Imports devDept.Eyeshot
 Imports devDept.Eyeshot.Entities
 Imports devDept.Geometry

@@ -32,8 +32,8 @@ Partial Module cabDrawing
                 ' The opening lists are filtered with wallID as the caller passed it, before the
                 ' angle remap below. The remap therefore picks the comparison branch only; it
                 ' never changes which openings are tested.
-                roomwindows = cabDimensions.wallWindows.Where(Function(x) x.cabID = wallID).ToList
-                roomdoors = cabDimensions.doors.Where(Function(x) x.cabID = wallID).ToList
+                roomwindows = cabDimensions.wallWindows.Where(Function(x) x.windowWallID = wallID).ToList
+                roomdoors = cabDimensions.doors.Where(Function(x) x.doorWallID = wallID).ToList
                 ' Val reads leading digits with "." as the decimal mark, whatever the culture. An
                 ' empty or non-numeric text gives 0, so any opening whose bottom edge is above 0
                 ' then counts as high enough to lower the top to.

@@ -96,7 +96,7 @@ Partial Module cabDrawing
 
         ' Earlier records of this part under the same parameter index. Only Item(0), the first
         ' match in list order, is used as the source for kept values.
-        Dim tmpPartList As List(Of cabPartsParameter) = cabPartsBackupList.Where(Function(i) i.cabParameterActiveID = cabParameterActivePart And i.cabPartsBackupCADName = idPartStr).ToList   'ElseIf-Zweig: Einfügen eines Bauteils
+        Dim tmpPartList As List(Of cabPartsParameter) = cabPartsBackupList.Where(Function(i) i.cabParameterActiveID = cabParameterActivePart And i.partIDStr = idPartStr).ToList   'ElseIf-Zweig: Einfügen eines Bauteils
 
         ' Both branches append a new entry rather than edit the earlier one. Every write below
         ' goes to cabPartsBackupList.Last, so nothing may be added to the list before this method
@@ -186,7 +186,7 @@ Partial Module cabDrawing
                 idpartStrRef = Replace(idPartStr, nameSeiteRechts & "XZ", nameSeiteRechts)
             End If
 
-            Dim tmpPart As List(Of cabParts) = cabParameterList(cabParameterActivePart).cabPartList.Where(Function(i) i.articleID = (idpartStrRef)).ToList
+            Dim tmpPart As List(Of cabParts) = cabParameterList(cabParameterActivePart).cabPartList.Where(Function(i) i.idPartStr = (idpartStrRef)).ToList
 
             ' Edges not taken from the set are restored here. They come from the earlier record
             ' when there is one. Otherwise they come from the cabEdgeList entry named by the
@@ -281,10 +281,10 @@ Partial Module cabDrawing
                 idpartStrRef = Replace(idPartStr, nameSeiteRechts & "XZ", nameSeiteRechts)
             End If
 
-            Dim articlePartList As List(Of cabParts) = cabParameterList(cabParameterActivePart).cabPartList.Where(Function(i) i.articleID = (idpartStrRef)).ToList
+            Dim articlePartList As List(Of cabParts) = cabParameterList(cabParameterActivePart).cabPartList.Where(Function(i) i.idPartStr = (idpartStrRef)).ToList
 
             If articlePartList.Count > 0 Then
-                Dim subPanelList As List(Of Panels) = cabPanelList.Where(Function(i) i.panelName = articlePartList.Item(0).PanelInfo).ToList
+                Dim subPanelList As List(Of Panels) = cabPanelList.Where(Function(i) i.panelName = articlePartList.Item(0).Materialprop).ToList
 
                 If subPanelList.Count > 0 Then
                     If setPanel Then
@@ -292,7 +292,7 @@ Partial Module cabDrawing
                     Else
                         ' Uses the panel named by the article number. This happens only if a panel
                         ' named by PanelInfo also exists; otherwise the empty Panels stays.
-                        Dim intArtPartList As List(Of Panels) = cabPanelList.Where(Function(i) i.panelName = "" & articlePartList.Item(0).articleArtikelNummer).ToList
+                        Dim intArtPartList As List(Of Panels) = cabPanelList.Where(Function(i) i.panelName = "" & articlePartList.Item(0).Materialprop).ToList
 
                         If intArtPartList.Count > 0 Then
                             cabPartsBackupList.Last.partMaterialPanel = intArtPartList.Item(0)
@@ -308,7 +308,7 @@ Partial Module cabDrawing
                     cabPartsBackupList.Last.partMaterialEdgeFront = intArtPartList.Item(0)                                                                           'Standardrand setzen
                     cabPartsBackupList.Last.partMaterialEdgeInfoFront = articlePartList.Item(0).edgeInfoFrontprop
 
-                    Dim intArtPartList2 As List(Of Edges) = cabEdgeList.Where(Function(i) i.edgeName = "" & articlePartList.Item(0).edgeArtikelNummerFront).ToList      'Standardrand überschreiben, wenn gibt...(optional)
+                    Dim intArtPartList2 As List(Of Edges) = cabEdgeList.Where(Function(i) i.edgeName = "" & articlePartList.Item(0).edgeFrontprop).ToList      'Standardrand überschreiben, wenn gibt...(optional)
                     If intArtPartList2.Count > 0 Then
                         cabPartsBackupList.Last.partMaterialEdgeFront = intArtPartList2.Item(0)
 
@@ -319,7 +319,7 @@ Partial Module cabDrawing
                     cabPartsBackupList.Last.partMaterialEdgeBack = intArtPartList.Item(0)                                                                              'Standardrand setzen         
                     cabPartsBackupList.Last.partMaterialEdgeInfoBack = articlePartList.Item(0).edgeInfoBackprop
 
-                    Dim intArtPartList2 As List(Of Edges) = cabEdgeList.Where(Function(i) i.edgeName = "" & articlePartList.Item(0).edgeArtikelNummerBack).ToList         'Standardrand überschreiben, wenn gibt...(optional)
+                    Dim intArtPartList2 As List(Of Edges) = cabEdgeList.Where(Function(i) i.edgeName = "" & articlePartList.Item(0).edgeBackprop).ToList         'Standardrand überschreiben, wenn gibt...(optional)
                     If intArtPartList2.Count > 0 Then
                         cabPartsBackupList.Last.partMaterialEdgeBack = intArtPartList2.Item(0)
                     End If
@@ -329,7 +329,7 @@ Partial Module cabDrawing
                     cabPartsBackupList.Last.partMaterialEdgeLeft = intArtPartList.Item(0)                                                                           'Standardrand setzen
                     cabPartsBackupList.Last.partMaterialEdgeInfoLeft = articlePartList.Item(0).edgeInfoLeftprop
 
-                    Dim intArtPartList2 As List(Of Edges) = cabEdgeList.Where(Function(i) i.edgeName = "" & articlePartList.Item(0).edgeArtikelNummerLeft).ToList       'Standardrand überschreiben, wenn gibt...(optional)
+                    Dim intArtPartList2 As List(Of Edges) = cabEdgeList.Where(Function(i) i.edgeName = "" & articlePartList.Item(0).edgeLeftprop).ToList       'Standardrand überschreiben, wenn gibt...(optional)
                     If intArtPartList2.Count > 0 Then
                         cabPartsBackupList.Last.partMaterialEdgeLeft = intArtPartList2.Item(0)
                     End If
@@ -339,7 +339,7 @@ Partial Module cabDrawing
                     cabPartsBackupList.Last.partMaterialEdgeRight = intArtPartList.Item(0)                                                                              'Standardrand setzen  
                     cabPartsBackupList.Last.partMaterialEdgeInfoRight = articlePartList.Item(0).edgeInfoRightprop
 
-                    Dim intArtPartList2 As List(Of Edges) = cabEdgeList.Where(Function(i) i.edgeName = "" & articlePartList.Item(0).edgeArtikelNummerRight).ToList      'Standardrand überschreiben, wenn gibt...(optional)
+                    Dim intArtPartList2 As List(Of Edges) = cabEdgeList.Where(Function(i) i.edgeName = "" & articlePartList.Item(0).edgeRightprop).ToList      'Standardrand überschreiben, wenn gibt...(optional)
                     If intArtPartList2.Count > 0 Then
                         cabPartsBackupList.Last.partMaterialEdgeRight = intArtPartList2.Item(0)
                     End If

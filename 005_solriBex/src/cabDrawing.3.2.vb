@@ -327,7 +327,7 @@ Partial Module cabDrawing
             ' The side panel's material thickness from the parts backup is used when such a part
             ' exists. Otherwise the partType(5) thickness is kept.
             cabParameter = (From a As cabPartsParameter In cabPartsBackupList
-                Where a.partNameString = "1_part" & partDividedStr & "_" & nameSeiteLinks & "XZ").ToList
+                Where a.partIDStr = "1_part" & partDividedStr & "_" & nameSeiteLinks & "XZ").ToList
             If cabParameter.Count > 0 Then
                 widthL3 = cabParameter(0).partMaterialPanel.panelThickness
             End If
@@ -389,7 +389,7 @@ Partial Module cabDrawing
             widthL3 = cabParameterList(cabParameterActive).partType(6).partTypeThickness
             Dim cabParameter As List(Of cabPartsParameter)
             cabParameter = (From a As cabPartsParameter In cabPartsBackupList
-                            Where a.partNameString = "1_part" & partDividedStr & "_" & nameSeiteRechts & "XZ").ToList
+                            Where a.partIDStr = "1_part" & partDividedStr & "_" & nameSeiteRechts & "XZ").ToList
             If cabParameter.Count > 0 Then
                 widthL3 = cabParameter(0).partMaterialPanel.panelThickness
             End If

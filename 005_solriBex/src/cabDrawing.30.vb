@@ -41,7 +41,7 @@ Partial Module cabDrawing
 
         ' An area is added only if none with the same level, sub-area number and ID string exists.
         ' A repeated call with the same key changes nothing, including the tree.
-        If cabParameterList(cabParameterActive).cabAreaList.Where(Function(x) x.idLevelAreaProp = idCALevel And x.idSubAreaprop = idSub And x.areaIDStringProp = areaIDstr).ToList.Count <= 0 Then
+        If cabParameterList(cabParameterActive).cabAreaList.Where(Function(x) x.idLevelprop = idCALevel And x.idSubAreaprop = idSub And x.cabAreaParameters.areaIDString = areaIDstr).ToList.Count <= 0 Then
             ' Tree nodes are not added while movingMouse is set, but the area itself still is.
             If movingMouse = False Then
                 ' The parent node key is the ID string without its last segment, and it is
@@ -296,7 +296,7 @@ Partial Module cabDrawing
                 ' This second backup lookup is keyed on level and sub-area number instead of the
                 ' ID string. It replaces the list found above, so the idAddBackLevel check further
                 ' down tests this result for sub areas numbered 10 or higher.
-                cabParameterBackupList = cabAreaParameterBackupList.Where(Function(x) x.idAreaProp = idCALevel And x.idSubAreaprop = idSub).ToList
+                cabParameterBackupList = cabAreaParameterBackupList.Where(Function(x) x.cabIDLevel = idCALevel And x.cabIDSubArea = idSub).ToList
                 If cabParameterBackupList.Count <> 0 Then
                     cabParameterList(cabParameterActive).cabAreaList(cabParameterList(cabParameterActive).cabAreaList.Count - 1).cabAreaParameters.zDiffTop =
                          cabParameterBackupList(0).zDiffTop

@@ -85,6 +85,7 @@ Partial Module cabDrawing
             End If
 
             ' If no connection set matches this area, no connector is counted or drilled.
+            checkConnectorName = connectorName
             listOfCNCConnections = globalVars.cabCNCConnectionList.Where(Function(a) checkConnectionSet(a, ca)).ToList
 
             If listOfCNCConnections.Count > 0 Then
@@ -1335,7 +1336,7 @@ Partial Module cabDrawing
                                 Catch err As Exception
 
                                 End Try
-                                Dim selOffsetPosXList = globalVars.cabPartsBackupList.Where(Function(a) a.partName = saveCabNameOrPartNamePlusIndexPlusHoleIndex).ToList
+                                Dim selOffsetPosXList = globalVars.cabPartsBackupList.Where(Function(a) a.partIDStr = saveCabNameOrPartNamePlusIndexPlusHoleIndex).ToList
 
                                 If selOffsetPosXList.Count > 0 Then
                                     ' Offsets are applied only for the exact directions listed for

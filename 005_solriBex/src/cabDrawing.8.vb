@@ -212,7 +212,7 @@ Partial Module cabDrawing
     ''' </summary>
     Public Sub drawPart(ByVal posX As Double, ByVal posY As Double, ByVal posZ As Double, _
                                ByVal panelLX As Double, ByVal panelLY As Double, ByVal panelLZ As Double,
-                               ByVal panelID As Integer, ByVal panelName As String, ByVal partOrientation As String, ByVal panelAreaID As Integer, ByVal frontPartID As String, Optional ByVal partTyp As Integer = 0, Optional ByVal partSubType As Integer = 0, Optional ByVal rotAngle As Double = 0, Optional ByVal rotAxisX As Double = 0, Optional ByVal rotAxisY As Double = 0, Optional ByVal rotAxisZ As Double = 0)
+                               ByVal panelID As Integer, ByVal panelName As String, ByVal partOrientation As String, ByVal panelAreaID As Integer, Optional ByVal frontPartID As String = "", Optional ByVal partTyp As Integer = 0, Optional ByVal partSubType As Integer = 0, Optional ByVal rotAngle As Double = 0, Optional ByVal rotAxisX As Double = 0, Optional ByVal rotAxisY As Double = 0, Optional ByVal rotAxisZ As Double = 0)
 
         ' Trims and plinths get no overlap adjustment when cabAngleZprop is negative or the name
         ' starts with the single part marker. They are drawn at the given size.

@@ -57,7 +57,7 @@ Partial Module cabDrawingMiddle
         Dim cabPlinthLegString As String = cabParameterList(cabParameterActive).cabPlinthLegName
         ' The leg type is matched by name, and the first match supplies diameter and holes.
         ' Without a match no legs are drawn at all.
-        Dim cncPlinthLegList As List(Of cncPlinthLeg) = globalVars.cabCNCPlinthLegList.Where(Function(ls) ls.name = cabPlinthLegString).ToList
+        Dim cncPlinthLegList As List(Of cncPlinthLeg) = globalVars.cabCNCPlinthLegList.Where(Function(ls) ls.legName = cabPlinthLegString).ToList
         If cncPlinthLegList.Count = 0 Then Exit Sub
         ' Default Sockelfuss-Durchmesser ist 30mm
         If cncPlinthLegList(0).legDiameter > 0 Then

@@ -61,7 +61,7 @@ Partial Module cabDrawingLeft
         Dim hingeCount As Integer
         ' Only the first hinge of type 4 or 5 is used. With none defined, the loop below is
         ' skipped and nothing is priced or drilled.
-        Dim createHingeList As List(Of cncHinges) = (From hinge In globalVars.cabCNCHingesList Where (hinge.hingeTypeID = 4 Or hinge.hingeTypeID = 5)).ToList
+        Dim createHingeList As List(Of cncHinges) = (From hinge In globalVars.cabCNCHingesList Where (hinge.hingeType = 4 Or hinge.hingeType = 5)).ToList
 
 
         hingeCount = Int((doorWidthLid - globalVars.cabParameterList(globalVars.cabParameterActive).cabHingeDistBottom - globalVars.cabParameterList(globalVars.cabParameterActive).cabHingeDistTop) / globalVars.cabParameterList(globalVars.cabParameterActive).cabHingeMaxDist)

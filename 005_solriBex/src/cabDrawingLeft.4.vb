@@ -114,7 +114,7 @@ Partial Module cabDrawingLeft
         ' If a backed-up part with the same generated name exists, its panel thickness is kept.
         ' Otherwise the thickness of part type 5 is used.
         Dim partName As String = globalVars.cabParameterList(globalVars.cabParameterActive).cabAreaList(0).cabAreaParameters.areaIDString & "_part" & globalVars.partDividedStr & "_" & cabConstants.nameSeiteLinks & "XZ"
-        Dim cabPartsBackupList1 As List(Of cabPartsParameter) = globalVars.cabPartsBackupList.Where(Function(p) p.cabPartParameter.partNameParameter.namePart = partName).ToList
+        Dim cabPartsBackupList1 As List(Of cabPartsParameter) = globalVars.cabPartsBackupList.Where(Function(p) p.partIDStr = partName).ToList
         If cabPartsBackupList1.Count > 0 Then
             thicknessPF = cabPartsBackupList1(0).partMaterialPanel.panelThickness
         End If

@@ -83,7 +83,7 @@ Partial Module cabDrawingLeft
             ' AndAlso binds tighter than OrElse, so each alternative carries its own top-edge
             ' check. A neighbour counts when its height span strictly contains this area's bottom
             ' and its top matches this area's top within 0.2.
-            Dim areaList As List(Of cabArea) = globalVars.cabParameterList(globalVars.cabParameterActive).cabAreaList.Where(Function(area) cabAreaIn.posZprop > area.posZprop AndAlso cabAreaIn.posZprop < area.posZprop + area.heightprop AndAlso (area.idCI > 0 AndAlso area.cabAreaParameters.Fronttype = 11 AndAlso area.Child Is Nothing AndAlso Math.Abs(area.posZprop + area.heightprop - (cabAreaIn.posZprop + cabAreaIn.heightprop)) < 0.2 OrElse area.idCI > 1 AndAlso area.cabAreaParameters.Fronttype <> 0 AndAlso area.idCI <> cabAreaIn.idCI AndAlso Math.Abs(area.posZprop + area.heightprop - (cabAreaIn.posZprop + cabAreaIn.heightprop)) < 0.2)).ToList()
+            Dim areaList As List(Of cabArea) = globalVars.cabParameterList(globalVars.cabParameterActive).cabAreaList.Where(Function(area) cabAreaIn.posZprop > area.posZprop AndAlso cabAreaIn.posZprop < area.posZprop + area.heightprop AndAlso (area.idCI > 0 AndAlso area.cabAreaParameters.Fronttype = 11 AndAlso area.noDividersprop = 0 AndAlso Math.Abs(area.posZprop + area.heightprop - (cabAreaIn.posZprop + cabAreaIn.heightprop)) < 0.2 OrElse area.idCI > 1 AndAlso area.cabAreaParameters.Fronttype <> 0 AndAlso area.idCI <> cabAreaIn.idCI AndAlso Math.Abs(area.posZprop + area.heightprop - (cabAreaIn.posZprop + cabAreaIn.heightprop)) < 0.2)).ToList()
 
             If areaList.Count > 0 Then
                 ' When several doors match, the last one visited sets drawerHingeDist. It stays 0
@@ -98,7 +98,7 @@ Partial Module cabDrawingLeft
                 Next
             End If
             'check for areas at the right
-            Dim areaList2 As List(Of cabArea) = globalVars.cabParameterList(globalVars.cabParameterActive).cabAreaList.Where(Function(area) cabAreaIn.posZprop > area.posZprop AndAlso cabAreaIn.posZprop < area.posZprop + area.heightprop AndAlso (area.idCI > 0 AndAlso area.cabAreaParameters.Fronttype = 13 AndAlso area.Child Is Nothing AndAlso Math.Abs(area.posYprop - (cabAreaIn.posYprop + cabAreaIn.depthprop)) < 0.2 OrElse area.idCI > 1 AndAlso area.cabAreaParameters.Fronttype <> 0 AndAlso area.idCI <> cabAreaIn.idCI AndAlso Math.Abs(area.posYprop - (cabAreaIn.posYprop + cabAreaIn.depthprop)) < 0.2)).ToList()
+            Dim areaList2 As List(Of cabArea) = globalVars.cabParameterList(globalVars.cabParameterActive).cabAreaList.Where(Function(area) cabAreaIn.posZprop > area.posZprop AndAlso cabAreaIn.posZprop < area.posZprop + area.heightprop AndAlso (area.idCI > 0 AndAlso area.cabAreaParameters.Fronttype = 13 AndAlso area.noDividersprop = 0 AndAlso Math.Abs(area.posYprop - (cabAreaIn.posYprop + cabAreaIn.depthprop)) < 0.2 OrElse area.idCI > 1 AndAlso area.cabAreaParameters.Fronttype <> 0 AndAlso area.idCI <> cabAreaIn.idCI AndAlso Math.Abs(area.posYprop - (cabAreaIn.posYprop + cabAreaIn.depthprop)) < 0.2)).ToList()
             Dim innerDrawerHingeDistRight As Double
             If areaList2.Count > 0 Then
                 For Each areaItem In areaList2
@@ -180,7 +180,7 @@ Partial Module cabDrawingLeft
         End If
 
         'new algorithm: get drawer depth
-        Dim cncDrawersList1 As List(Of cncDrawers) = globalVars.cabCNCDrawersList.Where(Function(drawer) (drawer.drawerMake = 2 OrElse drawer.drawerMake = 4 AndAlso (drawer.SystemDrawerType = 9 OrElse drawer.SystemDrawerType = 0)) AndAlso drawer.drawerHeightMin <= drawerHeight).ToList()
+        Dim cncDrawersList1 As List(Of cncDrawers) = globalVars.cabCNCDrawersList.Where(Function(drawer) (drawer.drawerMake = 2 OrElse drawer.drawerMake = 4 AndAlso (drawer.drawerType = 9 OrElse drawer.drawerType = 0)) AndAlso drawer.drawerMinHeight <= drawerHeight).ToList()
 
         Dim minDrawerDepth As Double = 0
         For Each item1 In cncDrawersList1
@@ -189,7 +189,7 @@ Partial Module cabDrawingLeft
             End If
         Next
         'new algorithm: get drawer depth
-        Dim cncDrawersList2 As List(Of cncDrawers) = cncDrawersList1.Where(Function(drawer) drawer.DrawerMinInnerDepth <= drawerWidth AndAlso drawer.drawerLengthBottomSystemDrawer >= drawerWidth).ToList()
+        Dim cncDrawersList2 As List(Of cncDrawers) = cncDrawersList1.Where(Function(drawer) drawer.drawerMinDepth <= drawerWidth AndAlso drawer.drawerLengthBottomSystemDrawer >= drawerWidth).ToList()
 
         ' List 2 keeps models whose depth range covers drawerWidth: DrawerMinInnerDepth <=
         ' drawerWidth <= drawerLengthBottomSystemDrawer. The candidates hold only drawerMake 2, or
@@ -197,7 +197,7 @@ Partial Module cabDrawingLeft
         ' nothing is drawn and no message is given.
         If cncDrawersList2.Count > 0 Then
 
-            Dim cncDrawersList3 As List(Of cncDrawers) = cncDrawersList2.Where(Function(drawer) drawer.drawerHeightMin <= drawerHeight).ToList()
+            Dim cncDrawersList3 As List(Of cncDrawers) = cncDrawersList2.Where(Function(drawer) drawer.drawerMinHeight <= drawerHeight).ToList()
 
             Dim minDrawerHeight As Double = 0
             For Each item2 In cncDrawersList3

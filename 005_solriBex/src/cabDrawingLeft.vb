@@ -439,7 +439,7 @@ Partial Module cabDrawingLeft
             Dim partFachBodenName As String = caIDString & "_part_" & nameFachBoden
 
             Dim partFach = (From c In cabPartsBackupList Where c.
-                    partIDString = partFachBodenName).ToList()
+                    partIDStr = partFachBodenName).ToList()
 
             ' Shelf thickness per compartment: if a stored shelf part has both surface materials
             ' set, it is the sum of panel, both veneers and both surfaces; otherwise it is the

@@ -488,7 +488,7 @@ Partial Module cabDrawingMiddle
                             Dim divThickness As Double = globalvars.cabParameterList(globalvars.cabParameterActive).partType(6).partTypeThickness
                             Dim checkstrDiv As String = globalvars.cabParameterList(globalvars.cabParameterActive).cabAreaList(0).cabAreaParameters.areaIDString + "_part" + partDividedStr + "_" + nameSeiteRechts + "XZ"
 
-                            Dim nameQueryDiv As List(Of cabPartsParameter) = globalvars.cabPartsBackupList.Where(AddressOf checkstrDiv.Equals).ToList
+                            Dim nameQueryDiv As List(Of cabPartsParameter) = globalvars.cabPartsBackupList.Where(Function(p) checkstrDiv.Equals(p.partIDStr)).ToList
 
                             If nameQueryDiv.Count > 0 Then
                                 ' A stored part with the matching name overrides the default

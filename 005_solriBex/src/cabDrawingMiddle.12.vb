@@ -280,7 +280,7 @@ Partial Module cabDrawingMiddle
                 ' with panel plus veneer and surface on both sides; missing layers count as 0.
                 ' Example: panel 16, veneers 0.5 each and surfaces 0.2 each give 17.4. Only the
                 ' first match is used, and only if it has a panel material.
-                Dim listCabPartsBackup As List(Of cabPartsParameter) = globalVars.cabPartsBackupList.Where(Function(a) a.partID = area_part_HorizontalDividerM).ToList
+                Dim listCabPartsBackup As List(Of cabPartsParameter) = globalVars.cabPartsBackupList.Where(Function(a) a.partIDStr = area_part_HorizontalDividerM).ToList
 
                 If listCabPartsBackup.Count > 0 Then
                     If listCabPartsBackup(0).partMaterialPanel IsNot Nothing Then
@@ -304,9 +304,9 @@ Partial Module cabDrawingMiddle
                 If .posXprop = globalVars.cabParameterList(globalVars.cabParameterActive).cabAreaList(0).posXprop And checkVersionOK(202210) Then
                     If globalVars.cabParameterList(globalVars.cabParameterActive).cabDetailTopLeftprop = 2 And globalVars.cabParameterList(globalVars.cabParameterActive).cabDetailBottomLeftprop = 2 Then
                         ' The first search looks for open areas directly in front of this one
-                        ' (their back face at this front) that start at the same X, with areaID(1)
-                        ' other than 0.
-                        Dim lstOpenAreas As List(Of cabArea) = globalVars.cabParameterList(globalVars.cabParameterActive).cabAreaList.Where(Function(a) a.posYprop + a.depthprop = .posYprop And a.posXprop = .posXprop AndAlso a.cabAreaParameters.areaID(1) <> 0).ToList
+                        ' (their back face at this front) that start at the same X and are not the root
+                        ' area (idCAprop 0).
+                        Dim lstOpenAreas As List(Of cabArea) = globalVars.cabParameterList(globalVars.cabParameterActive).cabAreaList.Where(Function(a) a.posYprop + a.depthprop = .posYprop And a.posXprop = .posXprop AndAlso a.idCAprop <> 0).ToList
                         If lstOpenAreas.Count > 0 Then
                             For Each tmpArea As cabArea In lstOpenAreas
                                 If tmpArea.cabAreaParameters.openArea Then
@@ -320,8 +320,8 @@ Partial Module cabDrawingMiddle
                         End If
 cont1:
                         ' The second search looks for open areas in front whose right side meets
-                        ' this area's left side, with areaID(1) equal to 0.
-                        Dim lstOpenAreas2 As List(Of cabArea) = globalVars.cabParameterList(globalVars.cabParameterActive).cabAreaList.Where(Function(a) a.posYprop + a.depthprop = .posYprop And a.posXprop < .posXprop And .posYprop = a.posYprop And a.posXprop + a.widthprop = .posXprop AndAlso a.cabAreaParameters.areaID(1) = 0).ToList
+                        ' this area's left side, that are the root area (idCAprop 0).
+                        Dim lstOpenAreas2 As List(Of cabArea) = globalVars.cabParameterList(globalVars.cabParameterActive).cabAreaList.Where(Function(a) a.posYprop + a.depthprop = .posYprop And a.posXprop < .posXprop And .posYprop = a.posYprop And a.posXprop + a.widthprop = .posXprop AndAlso a.idCAprop = 0).ToList
                         If lstOpenAreas2.Count > 0 Then
                             For Each tmpArea As cabArea In lstOpenAreas2
                                 If tmpArea.cabAreaParameters.openArea Then
@@ -338,9 +338,9 @@ cont2:
                 'Wenn der aktuelle Bereich ganz rechts und hinten ein Offen-Bereich ist, 
                 If Math.Abs(.posXprop + .widthprop - (globalVars.cabParameterList(globalVars.cabParameterActive).cabAreaList(0).posXprop + globalVars.cabParameterList(globalVars.cabParameterActive).cabAreaList(0).widthprop)) < 0.01 And checkVersionOK(202210) Then
                     If globalVars.cabParameterList(globalVars.cabParameterActive).cabDetailTopRightprop = 2 And globalVars.cabParameterList(globalVars.cabParameterActive).cabDetailBottomRightprop = 2 Then
-                        ' Open areas directly in front that start at this area's right side, with
-                        ' areaID(1) other than 0.
-                        Dim lstOpenAreasP As List(Of cabArea) = globalVars.cabParameterList(globalVars.cabParameterActive).cabAreaList.Where(Function(a) a.posYprop + a.depthprop = .posYprop And a.posXprop = .posXprop + .widthprop AndAlso a.cabAreaParameters.areaID(1) <> 0).ToList
+                        ' Open areas directly in front that start at this area's right side, that
+                        ' are not the root area.
+                        Dim lstOpenAreasP As List(Of cabArea) = globalVars.cabParameterList(globalVars.cabParameterActive).cabAreaList.Where(Function(a) a.posYprop + a.depthprop = .posYprop And a.posXprop = .posXprop + .widthprop AndAlso a.idCAprop <> 0).ToList
                         If lstOpenAreasP.Count > 0 Then
                             For Each tmpArea As cabArea In lstOpenAreasP
                                 If tmpArea.cabAreaParameters.openArea Then
@@ -351,7 +351,7 @@ cont2:
                             Next
                         End If
 cont3:
-                        Dim lstOpenAreas2P As List(Of cabArea) = globalVars.cabParameterList(globalVars.cabParameterActive).cabAreaList.Where(Function(a) a.posYprop + a.depthprop = .posYprop And a.posXprop - globalVars.cabParameterList(globalVars.cabParameterActive).partType(5).partTypeThickness = .posXprop And a.posXprop < .posXprop AndAlso a.cabAreaParameters.areaID(1) = 0).ToList
+                        Dim lstOpenAreas2P As List(Of cabArea) = globalVars.cabParameterList(globalVars.cabParameterActive).cabAreaList.Where(Function(a) a.posYprop + a.depthprop = .posYprop And a.posXprop - globalVars.cabParameterList(globalVars.cabParameterActive).partType(5).partTypeThickness = .posXprop And a.posXprop < .posXprop AndAlso a.idCAprop = 0).ToList
                         If lstOpenAreas2P.Count > 0 Then
                             For Each tmpArea As cabArea In lstOpenAreas2P
                                 If tmpArea.cabAreaParameters.openArea Then

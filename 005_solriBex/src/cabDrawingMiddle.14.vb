@@ -14,7 +14,7 @@ Partial Module cabDrawingMiddle
         ' Direct children on that level. With one or none, or with a divided top, the single-area
         ' branch below runs instead.
         Dim cabAreas = cabParameterList(cabParameterActive).cabAreaList.Where(Function(x)
-                                                                                   Return (x.idParentCA = cabAreaIn.idCAprop) And (x.idLevel = idLevelOfArea)
+                                                                                   Return (x.idParentCAprop = cabAreaIn.idCAprop) And (x.idLevelprop = idLevelOfArea)
                                                                                End Function).ToList
         Dim i As Integer
         'Topplatte 
@@ -475,7 +475,7 @@ Partial Module cabDrawingMiddle
 
                     ' All areas sharing the input's idSubArea, in list order.
                     Dim AreasOnthisLevel = cabParameterList(cabParameterActive).cabAreaList.Where(Function(x)
-                                                                                                      If x.idSubArea = idSubAreaOfArea Then
+                                                                                                      If x.idSubAreaprop = idSubAreaOfArea Then
                                                                                                           Return True
                                                                                                       Else
                                                                                                           Return False

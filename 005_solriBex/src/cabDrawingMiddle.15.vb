@@ -172,7 +172,7 @@ Partial Module cabDrawingMiddle
 
             ' Only the first matching onlay hinge of type 6 is used. With no match, nothing is
             ' drilled.
-            Dim cncHingesListFiltered As List(Of cncHinges) = cabCNCHingesList.Where(Function(a) a.Name = hingeBasedOnName And a.type = hingeBasedOnType).ToList
+            Dim cncHingesListFiltered As List(Of cncHinges) = cabCNCHingesList.Where(Function(a) a.hingeName = hingeBasedOnName And a.hingeType = hingeBasedOnType).ToList
             Dim i As Integer
             ' This counts the gaps between hinges that fit within cabHingeMaxDist. Example: length
             ' 1000, bottom 100, top 100, max 400 gives Int(800 / 400) = 2, so the loop draws 4

@@ -99,7 +99,7 @@ Module cabDrawingMiddle
                 areaID = .cabAreaList(idCAParent).cabAreaParameters.areaIDString & "_" & CStr(ii + 1)
                 Dim partNameZB As String = areaID & "_part_" & cabConstants.nameZwischenBoden
 
-                parts = cabPartsBackupList.Where(Function(pp) pp.partName = partNameZB).ToList
+                parts = cabPartsBackupList.Where(Function(pp) pp.partIDStr = partNameZB).ToList
                 If parts.Count > 0 Then
                     If parts(0).partMaterialPanel IsNot Nothing Then
                         sumThickness.Add(parts(0).partMaterialPanel.panelThickness + parts(0).partMaterialVeneerInside.veneerThickness + parts(0).partMaterialVeneerOutside.veneerThickness + parts(0).partMaterialSurfaceInside.surfaceThickness + parts(0).partMaterialSurfaceOutside.surfaceThickness)

@@ -187,7 +187,7 @@ Partial Module cabDrawingMiddle
                         changeVarsUI.cabParameterList_cabPartList_partGrooves_Add(cabParameterActive, idTrimFront, New cabParts.Groove(posXTrim, posYPanel, posZPanel, posXPanel - grooveWidthInside, posYPanel, lengthPanel, posXPanel - posXTrim - grooveWidthInside, rebauDepth, lengthPanel - posZPanel, "rebate", New vec3DTC(1, 0, 0)))
                     Else
                         changeVarsUI.cabParameterList_cabConnectionAreas_Add(cabParameterActive, New connectionAreas(posXTrim, posYPanel, posZPanel, posXPanel, posYPanel, lengthPanel, idPanelBack, cabParameterList(cabParameterActive).partType(cabParameterList(cabParameterActive).cabPartList(idPanelBack).partType).partTypeThickness, _
-                                                cabParameterList(cabParameterActive).cabPartList(idPanelBack).rotateYprop, idTrimFront, cabParameterList(cabParameterActive).partType(cabParameterList(cabParameterActive).cabPartList(idTrimFront).partType).partTypeThickness, cabParameterList(cabParameterActive).cabPartList(idTrimFront).rotateYprop, angleArea, 0, isAngle90, "XZ", lengthPanel - posZPanel, posXPanel - posXTrim, , angleVertical))
+                                                cabParameterList(cabParameterActive).cabPartList(idPanelBack).rotateYprop, idTrimFront, cabParameterList(cabParameterActive).partType(cabParameterList(cabParameterActive).cabPartList(idTrimFront).partType).partTypeThickness, cabParameterList(cabParameterActive).cabPartList(idTrimFront).rotateYprop, angleArea, 0, isAngle90, "XZ", lengthPanel - posZPanel, posXPanel - posXTrim, 0, angleVertical))
                     End If
                     ' A second connection area is added only when the trim drew at least two
                     ' parts. The back-part index is clamped to the last list entry.
@@ -206,7 +206,7 @@ Partial Module cabDrawingMiddle
                             posXPanel = posXTrim + cabParameterList(cabParameterActive).cabPartList(idPanelBack).partLength
                         End If
                         changeVarsUI.cabParameterList_cabConnectionAreas_Add(cabParameterActive, New connectionAreas(posXTrim, posYPanel, posZPanel, posXPanel, posYPanel, lengthPanel, idPanelBack, cabParameterList(cabParameterActive).partType(cabParameterList(cabParameterActive).cabPartList(idPanelBack).partType).partTypeThickness, _
-                                                cabParameterList(cabParameterActive).cabPartList(idPanelBack).rotateYprop, idTrimFront, cabParameterList(cabParameterActive).partType(cabParameterList(cabParameterActive).cabPartList(idTrimFront).partType).partTypeThickness, cabParameterList(cabParameterActive).cabPartList(idTrimFront).rotateYprop, angleArea, 0, isAngle90, "XZ", lengthPanel - posZPanel, posXPanel - posXTrim, , angleVertical))
+                                                cabParameterList(cabParameterActive).cabPartList(idPanelBack).rotateYprop, idTrimFront, cabParameterList(cabParameterActive).partType(cabParameterList(cabParameterActive).cabPartList(idTrimFront).partType).partTypeThickness, cabParameterList(cabParameterActive).cabPartList(idTrimFront).rotateYprop, angleArea, 0, isAngle90, "XZ", lengthPanel - posZPanel, posXPanel - posXTrim, 0, angleVertical))
                     End If
                     If cabParameterList(cabParameterActive).cabConnectionAreas.Count - 1 > lengthCA0 Then
                         cabDrawing.rotateConnectionAreaToWall(cabParameterList(cabParameterActive).cabConnectionAreas.Count - 1)
@@ -235,7 +235,7 @@ Partial Module cabDrawingMiddle
                 angleVertical = 0
                 isAngle90 = True
                 changeVarsUI.cabParameterList_cabConnectionAreas_Add(cabParameterActive, New connectionAreas(posXTrim, posYPanel, posZPanel, posXPanel, posYPanel, lengthPanel, idPanelBack, cabParameterList(cabParameterActive).partType(cabParameterList(cabParameterActive).cabPartList(idPanelBack).partType).partTypeThickness,
-                                                    cabParameterList(cabParameterActive).cabPartList(idPanelBack).rotateYprop, idTrimFront, cabParameterList(cabParameterActive).partType(cabParameterList(cabParameterActive).cabPartList(idTrimFront).partType).partTypeThickness, cabParameterList(cabParameterActive).cabPartList(idTrimFront).rotateYprop, angleArea, 0, isAngle90, "XZ", lengthPanel - posZPanel, posXPanel - posXTrim, , angleVertical))
+                                                    cabParameterList(cabParameterActive).cabPartList(idPanelBack).rotateYprop, idTrimFront, cabParameterList(cabParameterActive).partType(cabParameterList(cabParameterActive).cabPartList(idTrimFront).partType).partTypeThickness, cabParameterList(cabParameterActive).cabPartList(idTrimFront).rotateYprop, angleArea, 0, isAngle90, "XZ", lengthPanel - posZPanel, posXPanel - posXTrim, 0, angleVertical))
                 cabDrawing.rotateConnectionAreaToWall(cabParameterList(cabParameterActive).cabConnectionAreas.Count - 1)
             ElseIf Not cabParameterList(cabParameterActive).cabTrimConnection Is Nothing AndAlso (checkVersionOK(202511) And Not cabParameterList(cabParameterActive).cabTrimConnectionPanel And cabParameterList(cabParameterActive).cabTrimConnection.ToUpper.Contains("KEKU")) Then
                 posXTrim = cabParameterList(cabParameterActive).cabPosXprop
@@ -269,7 +269,7 @@ Partial Module cabDrawingMiddle
                     posXPanel = -cabParameterList(cabParameterActive).cabPartList(idTrimFront).posYprop
                 End If
                 changeVarsUI.cabParameterList_cabConnectionAreas_Add(cabParameterActive, New connectionAreas(posXTrim, posYPanel, posZPanel, posXPanel, posYPanel, lengthPanel, idTrimFront, cabParameterList(cabParameterActive).partType(cabParameterList(cabParameterActive).cabPartList(idPanelBack).partType).partTypeThickness, _
-                                                                    cabParameterList(cabParameterActive).cabPartList(idPanelBack).rotateYprop, idPanelBack, cabParameterList(cabParameterActive).partType(cabParameterList(cabParameterActive).cabPartList(idTrimFront).partType).partTypeThickness, cabParameterList(cabParameterActive).cabPartList(idTrimFront).rotateYprop, angleArea, 0, isAngle90, "XZ", lengthPanel - posZPanel, posXPanel - posXTrim, , angleVertical))
+                                                                    cabParameterList(cabParameterActive).cabPartList(idPanelBack).rotateYprop, idPanelBack, cabParameterList(cabParameterActive).partType(cabParameterList(cabParameterActive).cabPartList(idTrimFront).partType).partTypeThickness, cabParameterList(cabParameterActive).cabPartList(idTrimFront).rotateYprop, angleArea, 0, isAngle90, "XZ", lengthPanel - posZPanel, posXPanel - posXTrim, 0, angleVertical))
                 cabDrawing.rotateConnectionAreaToWall(cabParameterList(cabParameterActive).cabConnectionAreas.Count - 1)
             End If
         End If
@@ -291,7 +291,7 @@ Partial Module cabDrawingMiddle
                 ' posXTrim and posXPanel still carry whatever the connection branch above left in
                 ' them.
                 changeVarsUI.cabParameterList_cabConnectionAreas_Add(cabParameterActive, New connectionAreas(posXTrim, posYPanel, posZPanel, posXPanel, posYPanel, lengthPanelAfterTrim, idPanelBack, cabParameterList(cabParameterActive).partType(cabParameterList(cabParameterActive).cabPartList(idPanelBack).partType).partTypeThickness, _
-                                                                    cabParameterList(cabParameterActive).cabPartList(idPanelBack).rotateYprop, idTrimFront, cabParameterList(cabParameterActive).partType(cabParameterList(cabParameterActive).cabPartList(idTrimFront).partType).partTypeThickness, cabParameterList(cabParameterActive).cabPartList(idTrimFront).rotateYprop, angleArea, 0, isAngle90, "XZ", panelNotchRightlength, posXPanel - posXTrim, , angleVertical))
+                                                                    cabParameterList(cabParameterActive).cabPartList(idPanelBack).rotateYprop, idTrimFront, cabParameterList(cabParameterActive).partType(cabParameterList(cabParameterActive).cabPartList(idTrimFront).partType).partTypeThickness, cabParameterList(cabParameterActive).cabPartList(idTrimFront).rotateYprop, angleArea, 0, isAngle90, "XZ", panelNotchRightlength, posXPanel - posXTrim, 0, angleVertical))
                 cabDrawing.rotateConnectionAreaToWall(cabParameterList(cabParameterActive).cabConnectionAreas.Count - 1)
             End If
         End If

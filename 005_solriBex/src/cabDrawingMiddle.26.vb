@@ -132,7 +132,7 @@ Partial Module cabDrawingMiddle
             ' side.
             If globalVars.cabParameterList(globalVars.cabParameterActive).cabTrimFaceFrame Then
                 If cabAreaIn.idLeftprop.Count <> 0 Then
-                    If globalVars.cabParameterList(globalVars.cabParameterActive).cabPartList(cabAreaIn.idLeftprop(0)).partName = useLanguage.nameMittelSeite Then
+                    If globalVars.cabParameterList(globalVars.cabParameterActive).cabPartList(cabAreaIn.idLeftprop(0)).partName = cabConstants.nameMittelSeite Then
                         Width_inner_left = globalVars.cabParameterList(globalVars.cabParameterActive).cabTrimFaceFrameWidth / 2 - _
                                            globalVars.cabParameterList(globalVars.cabParameterActive).cabPartList(cabAreaIn.idLeftprop(0)).partThickness / 2
                         distfronttrim = 5
@@ -144,7 +144,7 @@ Partial Module cabDrawingMiddle
                     End If
                 End If
                 If cabAreaIn.idRightprop.Count <> 0 Then
-                    If globalVars.cabParameterList(globalVars.cabParameterActive).cabPartList(cabAreaIn.idRightprop(0)).partName = useLanguage.nameMittelSeite Then
+                    If globalVars.cabParameterList(globalVars.cabParameterActive).cabPartList(cabAreaIn.idRightprop(0)).partName = cabConstants.nameMittelSeite Then
                         Width_inner_right = globalVars.cabParameterList(globalVars.cabParameterActive).cabTrimFaceFrameWidth / 2 - _
                                             globalVars.cabParameterList(globalVars.cabParameterActive).cabPartList(cabAreaIn.idRightprop(0)).partThickness / 2
                         distfronttrim = 5
@@ -158,7 +158,7 @@ Partial Module cabDrawingMiddle
                 ' Only the lowest front (index 0) is lifted by the bottom trim, using the same
                 ' half/full rule for an intermediate bottom.
                 If cabAreaIn.idBottomprop.Count <> 0 Then
-                    If globalVars.cabParameterList(globalVars.cabParameterActive).cabPartList(cabAreaIn.idBottomprop(0)).partName = useLanguage.nameZwischenBoden And ID5front = 0 Then
+                    If globalVars.cabParameterList(globalVars.cabParameterActive).cabPartList(cabAreaIn.idBottomprop(0)).partName = cabConstants.nameZwischenBoden And ID5front = 0 Then
                         safetyTop += globalVars.cabParameterList(globalVars.cabParameterActive).cabTrimFaceFrameWidth / 2 - globalVars.cabParameterList(globalVars.cabParameterActive).cabPartList(cabAreaIn.idBottomprop(0)).partThickness / 2
                     ElseIf ID5front = 0 Then
                         safetyTop += globalVars.cabParameterList(globalVars.cabParameterActive).cabTrimFaceFrameWidth - globalVars.cabParameterList(globalVars.cabParameterActive).cabPartList(cabAreaIn.idBottomprop(0)).partThickness
@@ -190,14 +190,14 @@ Partial Module cabDrawingMiddle
                                     ' A handle on either door edge widens the Z tolerance from 5
                                     ' to 30. A door near the drawer then still counts as
                                     ' overlapping.
-                                    If globalVars.cabParameterList(globalVars.cabParameterActive).cabPartList(idFrontNext2).edgeRightprop.Contains(useLanguage.nameHandle) Or _
-                                        globalVars.cabParameterList(globalVars.cabParameterActive).cabPartList(idFrontNext2).edgeLeftprop.Contains(useLanguage.nameHandle) Then
+                                    If globalVars.cabParameterList(globalVars.cabParameterActive).cabPartList(idFrontNext2).edgeRightprop.Contains(cabConstants.nameHandle) Or _
+                                        globalVars.cabParameterList(globalVars.cabParameterActive).cabPartList(idFrontNext2).edgeLeftprop.Contains(cabConstants.nameHandle) Then
                                         distFrontDoor = 30
                                     Else
                                         distFrontDoor = 5
                                     End If
-                                    If globalVars.cabParameterList(globalVars.cabParameterActive).cabPartList(idFrontNext2).partName = useLanguage.nameDoorLeft Or _
-                                        globalVars.cabParameterList(globalVars.cabParameterActive).cabPartList(idFrontNext2).partName = useLanguage.nameDoorRight Or _
+                                    If globalVars.cabParameterList(globalVars.cabParameterActive).cabPartList(idFrontNext2).partName = cabConstants.nameDoorLeft Or _
+                                        globalVars.cabParameterList(globalVars.cabParameterActive).cabPartList(idFrontNext2).partName = cabConstants.nameDoorRight Or _
                                         globalVars.cabParameterList(globalVars.cabParameterActive).cabPartList(idFrontNext2).idPartStr.Contains("LDOL\") Then
                                         ' Overlap test between the door Z range, widened by the
                                         ' tolerance, and the drawer slot. A match sets the left
@@ -216,7 +216,7 @@ Partial Module cabDrawingMiddle
                     ' distance set for this area.
                     If globalVars.cabParameterList(globalVars.cabParameterActive).cabTrimFaceFrame Then
                         If elementnext2.idLeftprop.Count <> 0 Then
-                            If globalVars.cabParameterList(globalVars.cabParameterActive).cabPartList(elementnext2.idLeftprop(0)).partName = useLanguage.nameMittelSeite Then
+                            If globalVars.cabParameterList(globalVars.cabParameterActive).cabPartList(elementnext2.idLeftprop(0)).partName = cabConstants.nameMittelSeite Then
                                 Width_inner_left = globalVars.cabParameterList(globalVars.cabParameterActive).cabTrimFaceFrameWidth / 2 - _
                                                 globalVars.cabParameterList(globalVars.cabParameterActive).cabPartList(elementnext2.idLeftprop(0)).partThickness / 2
                                 distfronttrim = 5
@@ -242,9 +242,9 @@ Partial Module cabDrawingMiddle
                         If (frontsNext2.typeID = 2 Or frontsNext2.typeID = 3) And cabAreaIn.idSubAreaprop = elementnext2.idSubAreaprop Then
                             If elementnext2.idFrontprop.Count > 0 Then
                                 For Each idFrontNext2 As Integer In elementnext2.idFrontprop
-                                    If (globalVars.cabParameterList(globalVars.cabParameterActive).cabPartList(idFrontNext2).partName = useLanguage.nameDoorLeft Or _
+                                    If (globalVars.cabParameterList(globalVars.cabParameterActive).cabPartList(idFrontNext2).partName = cabConstants.nameDoorLeft Or _
                                         globalVars.cabParameterList(globalVars.cabParameterActive).cabPartList(idFrontNext2).idPartStr.Contains("LDOL\") Or
-                                        globalVars.cabParameterList(globalVars.cabParameterActive).cabPartList(idFrontNext2).partName = useLanguage.nameDoorRight Or
+                                        globalVars.cabParameterList(globalVars.cabParameterActive).cabPartList(idFrontNext2).partName = cabConstants.nameDoorRight Or
                                         globalVars.cabParameterList(globalVars.cabParameterActive).cabPartList(idFrontNext2).idPartStr.Contains("RDOR\")) Then
                                         If globalVars.cabParameterList(globalVars.cabParameterActive).cabPartList(idFrontNext2).posZprop <= drawerPosZ + drawerHeight And _
                                                                         globalVars.cabParameterList(globalVars.cabParameterActive).cabPartList(idFrontNext2).posZprop + _
@@ -260,7 +260,7 @@ Partial Module cabDrawingMiddle
                     ' right side.
                     If globalVars.cabParameterList(globalVars.cabParameterActive).cabTrimFaceFrame Then
                         If elementnext2.idRightprop.Count <> 0 Then
-                            If globalVars.cabParameterList(globalVars.cabParameterActive).cabPartList(elementnext2.idRightprop(0)).partName = useLanguage.nameMittelSeite Then
+                            If globalVars.cabParameterList(globalVars.cabParameterActive).cabPartList(elementnext2.idRightprop(0)).partName = cabConstants.nameMittelSeite Then
                                 Width_inner_right = globalVars.cabParameterList(globalVars.cabParameterActive).cabTrimFaceFrameWidth / 2 - _
                                                 globalVars.cabParameterList(globalVars.cabParameterActive).cabPartList(elementnext2.idRightprop(0)).partThickness / 2
                                 distfronttrim = 5
@@ -628,7 +628,7 @@ Partial Module cabDrawingMiddle
             ' Candidates match the name or its "_b_" variant. Non-"_b_" entries also need a width
             ' of at least the drawer depth.
             Dim drawerListCNC1A As List(Of cncDrawers) = drawerListCNC1.Where(Function(elem) ((elem.DrawerName Like drawerName & "*" OrElse elem.DrawerName = "/" & drawerName) OrElse
-                                                                                      (elem.DrawerName Like "*_b_*" AndAlso elem.DrawerName Like drawerName & "_b_")) AndAlso (elem.drawerWidth >= drawerDepth OrElse elem.DrawerName Like "*_b_*")).ToList
+                                                                                      (elem.DrawerName Like "*_b_*" AndAlso elem.DrawerName Like drawerName & "_b_")) AndAlso (elem.drawerLengthWoodenDrawer >= drawerDepth OrElse elem.DrawerName Like "*_b_*")).ToList
             drawerListCNC1A_maxHeight = 0
             For Each add As cncDrawers In drawerListCNC1A
                 If add.drawerMinHeight > drawerListCNC1A_maxHeight Then
@@ -856,9 +856,9 @@ Partial Module cabDrawingMiddle
                     ' name and panel material replaces it with panel plus both veneers plus both
                     ' surfaces.
                     bottomThickness = globalVars.cabParameterList(globalVars.cabParameterActive).partType(26).partTypeThickness
-                    Dim bottomGroupName As String = cabAreaIn.cabAreaParameters.areaIDString & "_part_D" & ID5front.ToString & "_" & useLanguage.nameDrawerboxBottom
+                    Dim bottomGroupName As String = cabAreaIn.cabAreaParameters.areaIDString & "_part_D" & ID5front.ToString & "_" & cabConstants.nameDrawerboxBottom
                     If checkVersionOK(202349) Then
-                        Dim panelSchublade001 As List(Of cabPartsParameter) = globalVars.cabPartsBackupList.Where(Function(elem) elem.partName = bottomGroupName).ToList
+                        Dim panelSchublade001 As List(Of cabPartsParameter) = globalVars.cabPartsBackupList.Where(Function(elem) elem.partIDStr = bottomGroupName).ToList
                         If panelSchublade001.Count > 0 Then
                             If Not panelSchublade001(0).partMaterialPanel Is Nothing Then
                                 bottomThickness = panelSchublade001(0).partMaterialPanel.panelThickness + panelSchublade001(0).partMaterialVeneerInside.veneerThickness + panelSchublade001(0).partMaterialVeneerOutside.veneerThickness + panelSchublade001(0).partMaterialSurfaceInside.surfaceThickness + panelSchublade001(0).partMaterialSurfaceOutside.surfaceThickness
@@ -917,10 +917,10 @@ Partial Module cabDrawingMiddle
                             If drawerType = 2 Then
                                 ' Interior: the bottom starts behind the front board and is
                                 ' shorter by its thickness.
-                                drawPart(neuposx, distanceleft + globalVars.cabParameterList(globalVars.cabParameterActive).partType(20).partTypeThickness, neuposy, widthElement, drawerDepthback - globalVars.cabParameterList(globalVars.cabParameterActive).partType(20).partTypeThickness, bottomThickness, 0, useLanguage.nameDrawerboxBottom, "XY", cabAreaIn.idCAprop, ID5front, 0, 0, 0, 0, 0, 0)
+                                drawPart(neuposx, distanceleft + globalVars.cabParameterList(globalVars.cabParameterActive).partType(20).partTypeThickness, neuposy, widthElement, drawerDepthback - globalVars.cabParameterList(globalVars.cabParameterActive).partType(20).partTypeThickness, bottomThickness, 0, cabConstants.nameDrawerboxBottom, "XY", cabAreaIn.idCAprop, ID5front, 0, 0, 0, 0, 0, 0)
                                 idDrawerBottom = globalVars.cabParameterList(globalVars.cabParameterActive).cabPartList.Count - 1
                                 drawPart(neuposx, distanceTFront, neuposy + DD_DistFrontBottomInterior, widthElement, globalVars.cabParameterList(globalVars.cabParameterActive).partType(20).partTypeThickness, _
-                                drawerHeightMore - DD_DistFrontBottomInterior - DD_DistFrontTopInterior, 0, useLanguage.nameDrawerboxFront, "XZ", cabAreaIn.idCAprop, ID5front, 0, 0, 0, 0, 0, 0)
+                                drawerHeightMore - DD_DistFrontBottomInterior - DD_DistFrontTopInterior, 0, cabConstants.nameDrawerboxFront, "XZ", cabAreaIn.idCAprop, ID5front, 0, 0, 0, 0, 0, 0)
                                 idDrawerFront = globalVars.cabParameterList(globalVars.cabParameterActive).cabPartList.Count - 1
                                 ' Joint between bottom and front board, recorded at the Y of the
                                 ' bottom's front edge over the full box width and height.
@@ -946,7 +946,7 @@ Partial Module cabDrawingMiddle
                                     0,
                                     0))
                             Else
-                                drawPart(neuposx, distanceleft, neuposy, widthElement, drawerDepthback, bottomThickness, 0, useLanguage.nameDrawerboxBottom, "XY", cabAreaIn.idCAprop, ID5front, 0, 0, 0, 0, 0, 0)
+                                drawPart(neuposx, distanceleft, neuposy, widthElement, drawerDepthback, bottomThickness, 0, cabConstants.nameDrawerboxBottom, "XY", cabAreaIn.idCAprop, ID5front, 0, 0, 0, 0, 0, 0)
                             End If
 
                         End If
@@ -1127,8 +1127,8 @@ Partial Module cabDrawingMiddle
 
                                         ' The sides are drawn with the grip type already cleared
                                         ' when it was below 50.
-                                        drawPart(neuposx, distanceleft, neuposy, panelStrength, drawerDepthback, drawerHeightMore, 0, useLanguage.pelratoSchubkastenTeil + suffixInterior, "YZ", cabAreaIn.idCAprop, ID5front, 0, 0, 0, 0, 0, 0)
-                                        drawPart(neuposx + widthElement - panelStrength, distanceleft, neuposy, panelStrength, drawerDepthback, drawerHeightMore, 0, useLanguage.pelratoSchubkastenTeil + suffixInterior, "YZ", cabAreaIn.idCAprop, ID5front, 0, 0, 0, 0, 0, 0)
+                                        drawPart(neuposx, distanceleft, neuposy, panelStrength, drawerDepthback, drawerHeightMore, 0, cabConstants.pelratoSchubkastenTeil + suffixInterior, "YZ", cabAreaIn.idCAprop, ID5front, 0, 0, 0, 0, 0, 0)
+                                        drawPart(neuposx + widthElement - panelStrength, distanceleft, neuposy, panelStrength, drawerDepthback, drawerHeightMore, 0, cabConstants.pelratoSchubkastenTeil + suffixInterior, "YZ", cabAreaIn.idCAprop, ID5front, 0, 0, 0, 0, 0, 0)
 
 
                                         If globalVars.cabParameterList(globalVars.cabParameterActive).cabAngleZprop = 90 Then
@@ -1141,21 +1141,21 @@ Partial Module cabDrawingMiddle
                                             ' length. Unrotated, they sit at the start and at
                                             ' start + length - panel.
                                             drawPart(neuposx - AbstandLinks_Vorderteil, distanceleft + panelStrength, neuposy - AbstandUnten_Vorderteil, widthElement + AbstandLinks_Vorderteil + AbstandRechts_Vorderteil, _
-                                                     Int(panelStrength), drawerHeightMore + AbstandUnten_Vorderteil + AbstandOben_Vorderteil, 0, useLanguage.pelratoSchubkastenTeil + suffixInterior, "XZ", cabAreaIn.idCAprop, ID5front, 0, 0, 0, 0, 0, 0)
+                                                     Int(panelStrength), drawerHeightMore + AbstandUnten_Vorderteil + AbstandOben_Vorderteil, 0, cabConstants.pelratoSchubkastenTeil + suffixInterior, "XZ", cabAreaIn.idCAprop, ID5front, 0, 0, 0, 0, 0, 0)
                                             globalVars.InnenSchubGriffTyp = 0
-                                            drawPart(neuposx, distanceleft + drawerDepthback - panelStrength + panelStrength, neuposy - AbstandUnten_RW, widthElement, panelStrength, drawerHeightMore + AbstandUnten_RW + AbstandOben_RW, 0, useLanguage.pelratoSchubkastenTeil + suffixInterior, "XZ", cabAreaIn.idCAprop, ID5front, 0, 0, 0, 0, 0, 0)
+                                            drawPart(neuposx, distanceleft + drawerDepthback - panelStrength + panelStrength, neuposy - AbstandUnten_RW, widthElement, panelStrength, drawerHeightMore + AbstandUnten_RW + AbstandOben_RW, 0, cabConstants.pelratoSchubkastenTeil + suffixInterior, "XZ", cabAreaIn.idCAprop, ID5front, 0, 0, 0, 0, 0, 0)
                                         ElseIf globalVars.cabParameterList(globalVars.cabParameterActive).cabAngleZprop = 270 Then
                                             globalVars.InnenSchubGriffTyp = InnenSchubGriffTyp_actual
                                             drawPart(neuposx - AbstandLinks_Vorderteil, distanceleft + panelStrength, neuposy - AbstandUnten_Vorderteil, widthElement + AbstandLinks_Vorderteil + AbstandRechts_Vorderteil, _
-                                                     Int(panelStrength), drawerHeightMore + AbstandUnten_Vorderteil + AbstandOben_Vorderteil, 0, useLanguage.pelratoSchubkastenTeil + suffixInterior, "XZ", cabAreaIn.idCAprop, ID5front, 0, 0, 0, 0, 0, 0)
+                                                     Int(panelStrength), drawerHeightMore + AbstandUnten_Vorderteil + AbstandOben_Vorderteil, 0, cabConstants.pelratoSchubkastenTeil + suffixInterior, "XZ", cabAreaIn.idCAprop, ID5front, 0, 0, 0, 0, 0, 0)
                                             globalVars.InnenSchubGriffTyp = 0
-                                            drawPart(neuposx, distanceleft + drawerDepthback - panelStrength + panelStrength, neuposy - AbstandUnten_RW, widthElement, panelStrength, drawerHeightMore + AbstandUnten_RW + AbstandOben_RW, 0, useLanguage.pelratoSchubkastenTeil + suffixInterior, "XZ", cabAreaIn.idCAprop, ID5front, 0, 0, 0, 0, 0, 0)
+                                            drawPart(neuposx, distanceleft + drawerDepthback - panelStrength + panelStrength, neuposy - AbstandUnten_RW, widthElement, panelStrength, drawerHeightMore + AbstandUnten_RW + AbstandOben_RW, 0, cabConstants.pelratoSchubkastenTeil + suffixInterior, "XZ", cabAreaIn.idCAprop, ID5front, 0, 0, 0, 0, 0, 0)
                                         Else
                                             globalVars.InnenSchubGriffTyp = InnenSchubGriffTyp_actual
                                             drawPart(neuposx - AbstandLinks_Vorderteil, distanceleft, neuposy - AbstandUnten_Vorderteil, widthElement + AbstandLinks_Vorderteil + AbstandRechts_Vorderteil, _
-                                                     Int(panelStrength), drawerHeightMore + AbstandUnten_Vorderteil + AbstandOben_Vorderteil, 0, useLanguage.pelratoSchubkastenTeil + suffixInterior, "XZ", cabAreaIn.idCAprop, ID5front, 0, 0, 0, 0, 0, 0) '' front part of the drawer
+                                                     Int(panelStrength), drawerHeightMore + AbstandUnten_Vorderteil + AbstandOben_Vorderteil, 0, cabConstants.pelratoSchubkastenTeil + suffixInterior, "XZ", cabAreaIn.idCAprop, ID5front, 0, 0, 0, 0, 0, 0) '' front part of the drawer
                                             globalVars.InnenSchubGriffTyp = 0
-                                            drawPart(neuposx, distanceleft + drawerDepthback - panelStrength, neuposy - AbstandUnten_RW, widthElement, panelStrength, drawerHeightMore + AbstandUnten_RW + AbstandOben_RW, 0, useLanguage.pelratoSchubkastenTeil + suffixInterior, "XZ", cabAreaIn.idCAprop, ID5front, 0, 0, 0, 0, 0, 0) '' back wall of the drawer
+                                            drawPart(neuposx, distanceleft + drawerDepthback - panelStrength, neuposy - AbstandUnten_RW, widthElement, panelStrength, drawerHeightMore + AbstandUnten_RW + AbstandOben_RW, 0, cabConstants.pelratoSchubkastenTeil + suffixInterior, "XZ", cabAreaIn.idCAprop, ID5front, 0, 0, 0, 0, 0, 0) '' back wall of the drawer
                                         End If
 
                                         ' With a lower distance on the front piece, the bottom
@@ -1163,9 +1163,9 @@ Partial Module cabDrawingMiddle
                                         ' overlap into the sides. Otherwise the bottom runs the
                                         ' full length from the start.
                                         If AbstandUnten_Vorderteil > 0 Then
-                                            drawPart(neuposx + panelStrength - Ueberstand_SchubkastenbodenInSeiten, distanceleft + panelStrength - Ueberstand_SchubkastenbodenInSeiten, neuposy + AbstandUnten_Schubkastenboden, widthElement - 2 * panelStrength + 2 * Ueberstand_SchubkastenbodenInSeiten, drawerDepthback - 1 * panelStrength + 1 * Ueberstand_SchubkastenbodenInSeiten, bottomStrength, 0, useLanguage.pelratoSchubkastenTeil + suffixInterior, "XY", cabAreaIn.idCAprop, ID5front, 0, 0, 0, 0, 0, 0)
+                                            drawPart(neuposx + panelStrength - Ueberstand_SchubkastenbodenInSeiten, distanceleft + panelStrength - Ueberstand_SchubkastenbodenInSeiten, neuposy + AbstandUnten_Schubkastenboden, widthElement - 2 * panelStrength + 2 * Ueberstand_SchubkastenbodenInSeiten, drawerDepthback - 1 * panelStrength + 1 * Ueberstand_SchubkastenbodenInSeiten, bottomStrength, 0, cabConstants.pelratoSchubkastenTeil + suffixInterior, "XY", cabAreaIn.idCAprop, ID5front, 0, 0, 0, 0, 0, 0)
                                         Else
-                                            drawPart(neuposx + panelStrength - Ueberstand_SchubkastenbodenInSeiten, distanceleft, neuposy + AbstandUnten_Schubkastenboden, widthElement - 2 * panelStrength + 2 * Ueberstand_SchubkastenbodenInSeiten, drawerDepthback, bottomStrength, 0, useLanguage.pelratoSchubkastenTeil + suffixInterior, "XY", cabAreaIn.idCAprop, ID5front, 0, 0, 0, 0, 0, 0)
+                                            drawPart(neuposx + panelStrength - Ueberstand_SchubkastenbodenInSeiten, distanceleft, neuposy + AbstandUnten_Schubkastenboden, widthElement - 2 * panelStrength + 2 * Ueberstand_SchubkastenbodenInSeiten, drawerDepthback, bottomStrength, 0, cabConstants.pelratoSchubkastenTeil + suffixInterior, "XY", cabAreaIn.idCAprop, ID5front, 0, 0, 0, 0, 0, 0)
                                         End If '' drawer bottom
                                         ' This holds an index into the Eyeshot entity list, not
                                         ' into cabPartList.
@@ -1178,7 +1178,7 @@ Partial Module cabDrawingMiddle
 
                                     ' Other INI-free drawers of wooden type 0 are drawn as one
                                     ' block.
-                                    drawPart(neuposx, distanceleft, neuposy, widthElement, drawerDepthback, drawerHeightMore, 0, useLanguage.nameDrawerBox, "XY", cabAreaIn.idCAprop, ID5front, 0, 0, 0, 0, 0, 0)
+                                    drawPart(neuposx, distanceleft, neuposy, widthElement, drawerDepthback, drawerHeightMore, 0, cabConstants.nameDrawerBox, "XY", cabAreaIn.idCAprop, ID5front, 0, 0, 0, 0, 0, 0)
 
                                 End If
                             End If
@@ -1197,9 +1197,9 @@ Partial Module cabDrawingMiddle
 
                         ' Wooden type 1: sides run the full length, and front and back sit between
                         ' them.
-                        drawPart(neuposx, distanceleft, neuposy, globalVars.cabParameterList(globalVars.cabParameterActive).partType(21).partTypeThickness, drawerDepthback, drawerHeightS, 0, useLanguage.nameDrawerboxSideLeft, "YZ", cabAreaIn.idCAprop, ID5front, 0, 0, 0, 0, 0, 0)
+                        drawPart(neuposx, distanceleft, neuposy, globalVars.cabParameterList(globalVars.cabParameterActive).partType(21).partTypeThickness, drawerDepthback, drawerHeightS, 0, cabConstants.nameDrawerboxSideLeft, "YZ", cabAreaIn.idCAprop, ID5front, 0, 0, 0, 0, 0, 0)
                         middleLeft2 = globalVars.cabParameterList(globalVars.cabParameterActive).cabPartList.Count - 1
-                        drawPart(neuposx + widthElement - globalVars.cabParameterList(globalVars.cabParameterActive).partType(22).partTypeThickness, distanceleft, neuposy, globalVars.cabParameterList(globalVars.cabParameterActive).partType(22).partTypeThickness, drawerDepthback, drawerHeightBack, 0, useLanguage.nameDrawerboxSideRight, "YZ", cabAreaIn.idCAprop, ID5front, 0, 0, 0, 0, 0, 0)  '' update 21.10.2016
+                        drawPart(neuposx + widthElement - globalVars.cabParameterList(globalVars.cabParameterActive).partType(22).partTypeThickness, distanceleft, neuposy, globalVars.cabParameterList(globalVars.cabParameterActive).partType(22).partTypeThickness, drawerDepthback, drawerHeightBack, 0, cabConstants.nameDrawerboxSideRight, "YZ", cabAreaIn.idCAprop, ID5front, 0, 0, 0, 0, 0, 0)  '' update 21.10.2016
                         middleRight2 = globalVars.cabParameterList(globalVars.cabParameterActive).cabPartList.Count - 1
 
                         ' The front grip is set only for values above 0 and up to 5. It is cleared
@@ -1209,12 +1209,12 @@ Partial Module cabDrawingMiddle
                         End If
                         drawPart(neuposx + globalVars.cabParameterList(globalVars.cabParameterActive).partType(21).partTypeThickness, distanceTFront, neuposy + DD_DistFrontBottomInterior, _
                                widthElement - globalVars.cabParameterList(globalVars.cabParameterActive).partType(22).partTypeThickness - globalVars.cabParameterList(globalVars.cabParameterActive).partType(21).partTypeThickness, globalVars.cabParameterList(globalVars.cabParameterActive).partType(20).partTypeThickness, _
-                               drawerHeightMore - DD_DistFrontBottomInterior - DD_DistFrontTopInterior, 0, useLanguage.nameDrawerboxFront, "XZ", cabAreaIn.idCAprop, ID5front, 0, 0, 0, 0, 0, 0)
+                               drawerHeightMore - DD_DistFrontBottomInterior - DD_DistFrontTopInterior, 0, cabConstants.nameDrawerboxFront, "XZ", cabAreaIn.idCAprop, ID5front, 0, 0, 0, 0, 0, 0)
                         globalVars.InnenSchubGriffTyp = 0
                         idDrawerFront = globalVars.cabParameterList(globalVars.cabParameterActive).cabPartList.Count - 1
                         drawPart(neuposx + globalVars.cabParameterList(globalVars.cabParameterActive).partType(21).partTypeThickness, distanceT, neuposy + DD_DistBackBottom, _
                               widthElement - globalVars.cabParameterList(globalVars.cabParameterActive).partType(22).partTypeThickness - globalVars.cabParameterList(globalVars.cabParameterActive).partType(21).partTypeThickness, globalVars.cabParameterList(globalVars.cabParameterActive).partType(23).partTypeThickness, _
-                              drawerHeightMore - DD_DistBackBottom - DD_DistBackTop, 0, useLanguage.nameDrawerboxBack, "XZ", cabAreaIn.idCAprop, ID5front, 0, 0, 0, 0, 0, 0)
+                              drawerHeightMore - DD_DistBackBottom - DD_DistBackTop, 0, cabConstants.nameDrawerboxBack, "XZ", cabAreaIn.idCAprop, ID5front, 0, 0, 0, 0, 0, 0)
                         idDrawerBack = globalVars.cabParameterList(globalVars.cabParameterActive).cabPartList.Count - 1
                         Dim offsetBackBottom As Double = 0
                         ' A back raised above the bottom lets the bottom run under it by the back
@@ -1230,12 +1230,12 @@ Partial Module cabDrawingMiddle
                             drawPart(neuposx + globalVars.cabParameterList(globalVars.cabParameterActive).partType(21).partTypeThickness - distanceBottom, distanceleft + globalVars.cabParameterList(globalVars.cabParameterActive).partType(20).partTypeThickness - distanceBottom, _
                        neuposy + DD_DistFrontBottom, widthElement - globalVars.cabParameterList(globalVars.cabParameterActive).partType(22).partTypeThickness - globalVars.cabParameterList(globalVars.cabParameterActive).partType(21).partTypeThickness + distanceBottom + distanceBottom, _
                             drawerDepthback - globalVars.cabParameterList(globalVars.cabParameterActive).partType(23).partTypeThickness - globalVars.cabParameterList(globalVars.cabParameterActive).partType(20).partTypeThickness + distanceBottom + distanceBottom + offsetBackBottom, _
-                        bottomThickness, 0, useLanguage.nameDrawerboxBottom, "XY", cabAreaIn.idCAprop, ID5front, 0, 0, 0, 0, 0, 0)  ''bottom
+                        bottomThickness, 0, cabConstants.nameDrawerboxBottom, "XY", cabAreaIn.idCAprop, ID5front, 0, 0, 0, 0, 0, 0)  ''bottom
                         Else
                             drawPart(neuposx + globalVars.cabParameterList(globalVars.cabParameterActive).partType(21).partTypeThickness - distanceBottom, distanceleft + globalVars.cabParameterList(globalVars.cabParameterActive).partType(20).partTypeThickness - distanceBottom, _
                        neuposy + DD_DistFrontBottom, widthElement - globalVars.cabParameterList(globalVars.cabParameterActive).partType(22).partTypeThickness - globalVars.cabParameterList(globalVars.cabParameterActive).partType(21).partTypeThickness + distanceBottom + distanceBottom, _
                             drawerDepthback - globalVars.cabParameterList(globalVars.cabParameterActive).partType(23).partTypeThickness - globalVars.cabParameterList(globalVars.cabParameterActive).partType(20).partTypeThickness + distanceBottom + distanceBottom + offsetBackBottom, _
-                        bottomThickness, 0, useLanguage.nameDrawerboxBottom, "XY", cabAreaIn.idCAprop, ID5front, 0, 0, 0, 0, 0, 0)  ''bottom
+                        bottomThickness, 0, cabConstants.nameDrawerboxBottom, "XY", cabAreaIn.idCAprop, ID5front, 0, 0, 0, 0, 0, 0)  ''bottom
                         End If
                         idDrawerBottom = globalVars.cabParameterList(globalVars.cabParameterActive).cabPartList.Count - 1
                         ' Joints front-to-sides and back-to-sides, recorded at each board's Y.
@@ -1253,29 +1253,29 @@ Partial Module cabDrawingMiddle
                         ' Wooden type 2: front and back stand on the bottom, so they start above
                         ' the bottom distance plus the bottom thickness and are shorter by the
                         ' same amount. The bottom runs the full length.
-                        drawPart(neuposx, distanceleft, neuposy, globalVars.cabParameterList(globalVars.cabParameterActive).partType(21).partTypeThickness, drawerDepthback, drawerHeightS, 0, useLanguage.nameDrawerboxSideLeft, "YZ", cabAreaIn.idCAprop, ID5front, 0, 0, 0, 0, 0, 0)
+                        drawPart(neuposx, distanceleft, neuposy, globalVars.cabParameterList(globalVars.cabParameterActive).partType(21).partTypeThickness, drawerDepthback, drawerHeightS, 0, cabConstants.nameDrawerboxSideLeft, "YZ", cabAreaIn.idCAprop, ID5front, 0, 0, 0, 0, 0, 0)
                         middleLeft2 = globalVars.cabParameterList(globalVars.cabParameterActive).cabPartList.Count - 1
-                        drawPart(neuposx + widthElement - globalVars.cabParameterList(globalVars.cabParameterActive).partType(22).partTypeThickness, distanceleft, neuposy, globalVars.cabParameterList(globalVars.cabParameterActive).partType(22).partTypeThickness, drawerDepthback, drawerHeightBack, 0, useLanguage.nameDrawerboxSideRight, "YZ", cabAreaIn.idCAprop, ID5front, 0, 0, 0, 0, 0, 0)
+                        drawPart(neuposx + widthElement - globalVars.cabParameterList(globalVars.cabParameterActive).partType(22).partTypeThickness, distanceleft, neuposy, globalVars.cabParameterList(globalVars.cabParameterActive).partType(22).partTypeThickness, drawerDepthback, drawerHeightBack, 0, cabConstants.nameDrawerboxSideRight, "YZ", cabAreaIn.idCAprop, ID5front, 0, 0, 0, 0, 0, 0)
                         middleRight2 = globalVars.cabParameterList(globalVars.cabParameterActive).cabPartList.Count - 1
                         ' Subareas from 10 on place the front board one front thickness further
                         ' forward.
                         If cabAreaIn.idSubAreaprop >= 10 Then
                             drawPart(neuposx + globalVars.cabParameterList(globalVars.cabParameterActive).partType(21).partTypeThickness, distanceTFront - globalVars.cabParameterList(globalVars.cabParameterActive).partType(20).partTypeThickness, _
                             neuposy + DD_DistFrontBottomInterior + DD_DistFrontBottom + bottomThickness, widthElement - globalVars.cabParameterList(globalVars.cabParameterActive).partType(22).partTypeThickness - globalVars.cabParameterList(globalVars.cabParameterActive).partType(21).partTypeThickness, globalVars.cabParameterList(globalVars.cabParameterActive).partType(20).partTypeThickness,
-                            drawerHeightMore - DD_DistFrontBottomInterior - DD_DistFrontTopInterior - (DD_DistFrontBottom + bottomThickness), 0, useLanguage.nameDrawerboxFront, "XZ", cabAreaIn.idCAprop, ID5front, 0, 0, 0, 0, 0, 0)
+                            drawerHeightMore - DD_DistFrontBottomInterior - DD_DistFrontTopInterior - (DD_DistFrontBottom + bottomThickness), 0, cabConstants.nameDrawerboxFront, "XZ", cabAreaIn.idCAprop, ID5front, 0, 0, 0, 0, 0, 0)
                         Else
                             drawPart(neuposx + globalVars.cabParameterList(globalVars.cabParameterActive).partType(21).partTypeThickness, distanceTFront, neuposy + DD_DistFrontBottomInterior + DD_DistFrontBottom + bottomThickness, widthElement - globalVars.cabParameterList(globalVars.cabParameterActive).partType(22).partTypeThickness - globalVars.cabParameterList(globalVars.cabParameterActive).partType(21).partTypeThickness, globalVars.cabParameterList(globalVars.cabParameterActive).partType(20).partTypeThickness,
-                            drawerHeightMore - DD_DistFrontBottomInterior - DD_DistFrontTopInterior - (DD_DistFrontBottom + bottomThickness), 0, useLanguage.nameDrawerboxFront, "XZ", cabAreaIn.idCAprop, ID5front, 0, 0, 0, 0, 0, 0)
+                            drawerHeightMore - DD_DistFrontBottomInterior - DD_DistFrontTopInterior - (DD_DistFrontBottom + bottomThickness), 0, cabConstants.nameDrawerboxFront, "XZ", cabAreaIn.idCAprop, ID5front, 0, 0, 0, 0, 0, 0)
                         End If
 
                         idDrawerFront = globalVars.cabParameterList(globalVars.cabParameterActive).cabPartList.Count - 1
                         drawPart(neuposx + globalVars.cabParameterList(globalVars.cabParameterActive).partType(21).partTypeThickness, distanceT, neuposy + DD_DistBackBottom + DD_DistFrontBottom + bottomThickness, _
                                 widthElement - globalVars.cabParameterList(globalVars.cabParameterActive).partType(22).partTypeThickness - globalVars.cabParameterList(globalVars.cabParameterActive).partType(21).partTypeThickness, globalVars.cabParameterList(globalVars.cabParameterActive).partType(23).partTypeThickness, _
-                                drawerHeightMore - DD_DistBackBottom - DD_DistBackTop - (DD_DistFrontBottom + bottomThickness), 0, useLanguage.nameDrawerboxBack, "XZ", cabAreaIn.idCAprop, ID5front, 0, 0, 0, 0, 0, 0)
+                                drawerHeightMore - DD_DistBackBottom - DD_DistBackTop - (DD_DistFrontBottom + bottomThickness), 0, cabConstants.nameDrawerboxBack, "XZ", cabAreaIn.idCAprop, ID5front, 0, 0, 0, 0, 0, 0)
                         idDrawerBack = globalVars.cabParameterList(globalVars.cabParameterActive).cabPartList.Count - 1
                         drawPart(neuposx + globalVars.cabParameterList(globalVars.cabParameterActive).partType(21).partTypeThickness - distanceBottom, distanceleft, neuposy + DD_DistFrontBottom, _
                                     widthElement - globalVars.cabParameterList(globalVars.cabParameterActive).partType(22).partTypeThickness - globalVars.cabParameterList(globalVars.cabParameterActive).partType(21).partTypeThickness + distanceBottom + distanceBottom, _
-                                    drawerDepthback + offsetVR, bottomThickness, 0, useLanguage.nameDrawerboxBottom, "XY", cabAreaIn.idCAprop, ID5front, 0, 0, 0, 0, 0, 0)  ''bottom
+                                    drawerDepthback + offsetVR, bottomThickness, 0, cabConstants.nameDrawerboxBottom, "XY", cabAreaIn.idCAprop, ID5front, 0, 0, 0, 0, 0, 0)  ''bottom
 
                         idDrawerBottom = globalVars.cabParameterList(globalVars.cabParameterActive).cabPartList.Count - 1
                         drawWoodenDrawerConnectionArea(neuposx, widthElement, globalVars.cabParameterList(globalVars.cabParameterActive).cabPartList(idDrawerFront).posYprop, drawerDepthback, neuposy, drawerHeightMore, idDrawerFront, middleLeft2, middleRight2, idFrontL)
@@ -1289,9 +1289,9 @@ Partial Module cabDrawingMiddle
                         Dim offsetBackHeight As Double = 0
                         Dim drawerDepthBottom As Double
                         If drawerType = 1 Then
-                            drawPart(neuposx, distanceleft, neuposy, globalVars.cabParameterList(globalVars.cabParameterActive).partType(21).partTypeThickness, drawerDepthback, drawerHeightS, 0, useLanguage.nameDrawerboxSideLeft, "YZ", cabAreaIn.idCAprop, ID5front, 0, 0, 0, 0, 0, 0)
+                            drawPart(neuposx, distanceleft, neuposy, globalVars.cabParameterList(globalVars.cabParameterActive).partType(21).partTypeThickness, drawerDepthback, drawerHeightS, 0, cabConstants.nameDrawerboxSideLeft, "YZ", cabAreaIn.idCAprop, ID5front, 0, 0, 0, 0, 0, 0)
                             middleLeft2 = globalVars.cabParameterList(globalVars.cabParameterActive).cabPartList.Count - 1
-                            drawPart(neuposx + widthElement - globalVars.cabParameterList(globalVars.cabParameterActive).partType(22).partTypeThickness, distanceleft, neuposy, globalVars.cabParameterList(globalVars.cabParameterActive).partType(22).partTypeThickness, drawerDepthback, drawerHeightBack, 0, useLanguage.nameDrawerboxSideRight, "YZ", cabAreaIn.idCAprop, ID5front, 0, 0, 0, 0, 0, 0)
+                            drawPart(neuposx + widthElement - globalVars.cabParameterList(globalVars.cabParameterActive).partType(22).partTypeThickness, distanceleft, neuposy, globalVars.cabParameterList(globalVars.cabParameterActive).partType(22).partTypeThickness, drawerDepthback, drawerHeightBack, 0, cabConstants.nameDrawerboxSideRight, "YZ", cabAreaIn.idCAprop, ID5front, 0, 0, 0, 0, 0, 0)
                             middleRight2 = globalVars.cabParameterList(globalVars.cabParameterActive).cabPartList.Count - 1
                             ' No box front is drawn. The front part is chosen like idFrontL, and
                             ' the sides are joined to it.
@@ -1305,7 +1305,7 @@ Partial Module cabDrawingMiddle
                             End If
                             drawPart(neuposx + globalVars.cabParameterList(globalVars.cabParameterActive).partType(21).partTypeThickness, distanceT, neuposy + DD_DistBackBottom, _
                                 widthElement - globalVars.cabParameterList(globalVars.cabParameterActive).partType(22).partTypeThickness - globalVars.cabParameterList(globalVars.cabParameterActive).partType(21).partTypeThickness, globalVars.cabParameterList(globalVars.cabParameterActive).partType(23).partTypeThickness,
-                                drawerHeightMore - DD_DistBackBottom - DD_DistBackTop, 0, useLanguage.nameDrawerboxBack, "XZ", cabAreaIn.idCAprop, ID5front, 0, 0, 0, 0, 0, 0)
+                                drawerHeightMore - DD_DistBackBottom - DD_DistBackTop, 0, cabConstants.nameDrawerboxBack, "XZ", cabAreaIn.idCAprop, ID5front, 0, 0, 0, 0, 0, 0)
                             idDrawerBack = globalVars.cabParameterList(globalVars.cabParameterActive).cabPartList.Count - 1
                             Dim offsetBackBottom As Double = 0
                             ' A back raised above the bottom distance lets the bottom run under
@@ -1313,7 +1313,7 @@ Partial Module cabDrawingMiddle
                             If DD_DistBackBottom > DD_DistFrontBottom Then '' 6.10.2019
                                 offsetBackBottom = globalVars.cabParameterList(globalVars.cabParameterActive).partType(23).partTypeThickness - distanceBottom
                             End If
-                            drawPart(neuposx + globalVars.cabParameterList(globalVars.cabParameterActive).partType(21).partTypeThickness - distanceBottom, distanceleft - distanceBottom, neuposy + DD_DistFrontBottom, widthElement - globalVars.cabParameterList(globalVars.cabParameterActive).partType(22).partTypeThickness - globalVars.cabParameterList(globalVars.cabParameterActive).partType(21).partTypeThickness + distanceBottom + distanceBottom, drawerDepthback + offsetBackBottom - globalVars.cabParameterList(globalVars.cabParameterActive).partType(23).partTypeThickness + distanceBottom + distanceBottom, bottomThickness, 0, useLanguage.nameDrawerboxBottom, "XY", cabAreaIn.idCAprop, ID5front, 0, 0, 0, 0, 0, 0) '' 6.10.2019
+                            drawPart(neuposx + globalVars.cabParameterList(globalVars.cabParameterActive).partType(21).partTypeThickness - distanceBottom, distanceleft - distanceBottom, neuposy + DD_DistFrontBottom, widthElement - globalVars.cabParameterList(globalVars.cabParameterActive).partType(22).partTypeThickness - globalVars.cabParameterList(globalVars.cabParameterActive).partType(21).partTypeThickness + distanceBottom + distanceBottom, drawerDepthback + offsetBackBottom - globalVars.cabParameterList(globalVars.cabParameterActive).partType(23).partTypeThickness + distanceBottom + distanceBottom, bottomThickness, 0, cabConstants.nameDrawerboxBottom, "XY", cabAreaIn.idCAprop, ID5front, 0, 0, 0, 0, 0, 0) '' 6.10.2019
                             idDrawerBottom = globalVars.cabParameterList(globalVars.cabParameterActive).cabPartList.Count - 1
                             drawWoodenDrawerConnectionArea(globalVars.cabParameterList(globalVars.cabParameterActive).cabPartList(middleLeft2).posXprop, globalVars.cabParameterList(globalVars.cabParameterActive).cabPartList(middleLeft2).partThickness, globalVars.cabParameterList(globalVars.cabParameterActive).cabPartList(middleLeft2).posYprop, globalVars.cabParameterList(globalVars.cabParameterActive).cabPartList(middleLeft2).posYprop,
                                                            neuposy + DD_DistFrontBottomInterior, drawerHeightMore - DD_DistFrontBottomInterior - DD_DistFrontTopInterior, middleLeft2, idDrawerFront, -1, idFrontL)
@@ -1337,14 +1337,14 @@ Partial Module cabDrawingMiddle
                                 offsetFrontNegative = globalVars.cabParameterList(globalVars.cabParameterActive).partType(20).partTypeThickness - globalVars.cabParameterList(globalVars.cabParameterActive).partType(21).partTypeThickness
                             End If
                             If cabAreaIn.idSubAreaprop >= 10 Then
-                                drawPart(neuposx, distanceleft - offsetFrontNegative, neuposy, globalVars.cabParameterList(globalVars.cabParameterActive).partType(21).partTypeThickness, drawerDepthback - globalVars.cabParameterList(globalVars.cabParameterActive).partType(20).partTypeThickness + offsetFrontNegative, drawerHeightS, 0, useLanguage.nameDrawerboxSideLeft, "YZ", cabAreaIn.idCAprop, ID5front, 0, 0, 0, 0, 0, 0)
+                                drawPart(neuposx, distanceleft - offsetFrontNegative, neuposy, globalVars.cabParameterList(globalVars.cabParameterActive).partType(21).partTypeThickness, drawerDepthback - globalVars.cabParameterList(globalVars.cabParameterActive).partType(20).partTypeThickness + offsetFrontNegative, drawerHeightS, 0, cabConstants.nameDrawerboxSideLeft, "YZ", cabAreaIn.idCAprop, ID5front, 0, 0, 0, 0, 0, 0)
                                 middleLeft2 = globalVars.cabParameterList(globalVars.cabParameterActive).cabPartList.Count - 1
-                                drawPart(neuposx + widthElement - globalVars.cabParameterList(globalVars.cabParameterActive).partType(22).partTypeThickness, distanceleft - offsetFrontNegative, neuposy, globalVars.cabParameterList(globalVars.cabParameterActive).partType(22).partTypeThickness, drawerDepthback - globalVars.cabParameterList(globalVars.cabParameterActive).partType(20).partTypeThickness + offsetFrontNegative, drawerHeightBack, 0, useLanguage.nameDrawerboxSideRight, "YZ", cabAreaIn.idCAprop, ID5front, 0, 0, 0, 0, 0, 0)
+                                drawPart(neuposx + widthElement - globalVars.cabParameterList(globalVars.cabParameterActive).partType(22).partTypeThickness, distanceleft - offsetFrontNegative, neuposy, globalVars.cabParameterList(globalVars.cabParameterActive).partType(22).partTypeThickness, drawerDepthback - globalVars.cabParameterList(globalVars.cabParameterActive).partType(20).partTypeThickness + offsetFrontNegative, drawerHeightBack, 0, cabConstants.nameDrawerboxSideRight, "YZ", cabAreaIn.idCAprop, ID5front, 0, 0, 0, 0, 0, 0)
                                 middleRight2 = globalVars.cabParameterList(globalVars.cabParameterActive).cabPartList.Count - 1
                             Else
-                                drawPart(neuposx, distanceleft + globalVars.cabParameterList(globalVars.cabParameterActive).partType(20).partTypeThickness - offsetFrontNegative, neuposy, globalVars.cabParameterList(globalVars.cabParameterActive).partType(21).partTypeThickness, drawerDepthback - globalVars.cabParameterList(globalVars.cabParameterActive).partType(20).partTypeThickness + offsetFrontNegative, drawerHeightS, 0, useLanguage.nameDrawerboxSideLeft, "YZ", cabAreaIn.idCAprop, ID5front, 0, 0, 0, 0, 0, 0)
+                                drawPart(neuposx, distanceleft + globalVars.cabParameterList(globalVars.cabParameterActive).partType(20).partTypeThickness - offsetFrontNegative, neuposy, globalVars.cabParameterList(globalVars.cabParameterActive).partType(21).partTypeThickness, drawerDepthback - globalVars.cabParameterList(globalVars.cabParameterActive).partType(20).partTypeThickness + offsetFrontNegative, drawerHeightS, 0, cabConstants.nameDrawerboxSideLeft, "YZ", cabAreaIn.idCAprop, ID5front, 0, 0, 0, 0, 0, 0)
                                 middleLeft2 = globalVars.cabParameterList(globalVars.cabParameterActive).cabPartList.Count - 1
-                                drawPart(neuposx + widthElement - globalVars.cabParameterList(globalVars.cabParameterActive).partType(22).partTypeThickness, distanceleft + globalVars.cabParameterList(globalVars.cabParameterActive).partType(20).partTypeThickness - offsetFrontNegative, neuposy, globalVars.cabParameterList(globalVars.cabParameterActive).partType(22).partTypeThickness, drawerDepthback - globalVars.cabParameterList(globalVars.cabParameterActive).partType(20).partTypeThickness + offsetFrontNegative, drawerHeightBack, 0, useLanguage.nameDrawerboxSideRight, "YZ", cabAreaIn.idCAprop, ID5front, 0, 0, 0, 0, 0, 0)
+                                drawPart(neuposx + widthElement - globalVars.cabParameterList(globalVars.cabParameterActive).partType(22).partTypeThickness, distanceleft + globalVars.cabParameterList(globalVars.cabParameterActive).partType(20).partTypeThickness - offsetFrontNegative, neuposy, globalVars.cabParameterList(globalVars.cabParameterActive).partType(22).partTypeThickness, drawerDepthback - globalVars.cabParameterList(globalVars.cabParameterActive).partType(20).partTypeThickness + offsetFrontNegative, drawerHeightBack, 0, cabConstants.nameDrawerboxSideRight, "YZ", cabAreaIn.idCAprop, ID5front, 0, 0, 0, 0, 0, 0)
                                 middleRight2 = globalVars.cabParameterList(globalVars.cabParameterActive).cabPartList.Count - 1
                             End If
                             If drawerType = 2 AndAlso (globalVars.cabParameterList(globalVars.cabParameterActive).cabDrawerDistFrontEnglishInterior > 0 And globalVars.cabParameterList(globalVars.cabParameterActive).cabDrawerDistFrontEnglishInterior <= 5) AndAlso checkVersionOK(202511) Then
@@ -1353,21 +1353,21 @@ Partial Module cabDrawingMiddle
                             ' The interior front board is widened by the left and right front
                             ' distances. The grip is set only for values above 0 and up to 5.
                             drawPart(neuposx - globalVars.cabParameterList(globalVars.cabParameterActive).cabDrawerDistFrontLeftInterior, distanceTFront - offsetFrontNegative, neuposy + DD_DistFrontBottomInterior, widthElement + globalVars.cabParameterList(globalVars.cabParameterActive).cabDrawerDistFrontLeftInterior + globalVars.cabParameterList(globalVars.cabParameterActive).cabDrawerDistFrontRightInterior, globalVars.cabParameterList(globalVars.cabParameterActive).partType(20).partTypeThickness,
-                                drawerHeightMore - DD_DistFrontBottomInterior - DD_DistFrontTopInterior, 0, useLanguage.nameDrawerboxFront, "XZ", cabAreaIn.idCAprop, ID5front, 0, 0, 0, 0, 0, 0)
+                                drawerHeightMore - DD_DistFrontBottomInterior - DD_DistFrontTopInterior, 0, cabConstants.nameDrawerboxFront, "XZ", cabAreaIn.idCAprop, ID5front, 0, 0, 0, 0, 0, 0)
                             globalVars.InnenSchubGriffTyp = 0
                             idDrawerFront = globalVars.cabParameterList(globalVars.cabParameterActive).cabPartList.Count - 1
                             drawPart(neuposx + globalVars.cabParameterList(globalVars.cabParameterActive).partType(21).partTypeThickness, distanceT, neuposy + DD_DistBackBottom + offsetBackHeight, _
                                 widthElement - globalVars.cabParameterList(globalVars.cabParameterActive).partType(22).partTypeThickness - globalVars.cabParameterList(globalVars.cabParameterActive).partType(21).partTypeThickness, globalVars.cabParameterList(globalVars.cabParameterActive).partType(23).partTypeThickness,
-                                drawerHeightMore - DD_DistBackBottom - DD_DistBackTop - offsetBackHeight, 0, useLanguage.nameDrawerboxBack, "XZ", cabAreaIn.idCAprop, ID5front, 0, 0, 0, 0, 0, 0)
+                                drawerHeightMore - DD_DistBackBottom - DD_DistBackTop - offsetBackHeight, 0, cabConstants.nameDrawerboxBack, "XZ", cabAreaIn.idCAprop, ID5front, 0, 0, 0, 0, 0, 0)
                             idDrawerBack = globalVars.cabParameterList(globalVars.cabParameterActive).cabPartList.Count - 1
                             Dim offsetBackBottom_new As Double = 0
                             If DD_DistBackBottom > DD_DistFrontBottom Then '' 6.10.2019
                                 offsetBackBottom_new = globalVars.cabParameterList(globalVars.cabParameterActive).partType(23).partTypeThickness - distanceBottom
                             End If
                             If cabAreaIn.idSubAreaprop >= 10 Then
-                                drawPart(neuposx + globalVars.cabParameterList(globalVars.cabParameterActive).partType(21).partTypeThickness - distanceBottom, distanceleft + globalVars.cabParameterList(globalVars.cabParameterActive).partType(20).partTypeThickness - distanceBottom - offsetFrontNegative - offsetBackBottom_new, neuposy + DD_DistFrontBottom, widthElement - globalVars.cabParameterList(globalVars.cabParameterActive).partType(22).partTypeThickness - globalVars.cabParameterList(globalVars.cabParameterActive).partType(21).partTypeThickness + distanceBottom + distanceBottom, drawerDepthback + offsetBackBottom_new - globalVars.cabParameterList(globalVars.cabParameterActive).partType(23).partTypeThickness - globalVars.cabParameterList(globalVars.cabParameterActive).partType(20).partTypeThickness + distanceBottom + distanceBottom + offsetFrontSide + offsetFrontNegative, bottomThickness, 0, useLanguage.nameDrawerboxBottom, "XY", cabAreaIn.idCAprop, ID5front, 0, 0, 0, 0, 0, 0)
+                                drawPart(neuposx + globalVars.cabParameterList(globalVars.cabParameterActive).partType(21).partTypeThickness - distanceBottom, distanceleft + globalVars.cabParameterList(globalVars.cabParameterActive).partType(20).partTypeThickness - distanceBottom - offsetFrontNegative - offsetBackBottom_new, neuposy + DD_DistFrontBottom, widthElement - globalVars.cabParameterList(globalVars.cabParameterActive).partType(22).partTypeThickness - globalVars.cabParameterList(globalVars.cabParameterActive).partType(21).partTypeThickness + distanceBottom + distanceBottom, drawerDepthback + offsetBackBottom_new - globalVars.cabParameterList(globalVars.cabParameterActive).partType(23).partTypeThickness - globalVars.cabParameterList(globalVars.cabParameterActive).partType(20).partTypeThickness + distanceBottom + distanceBottom + offsetFrontSide + offsetFrontNegative, bottomThickness, 0, cabConstants.nameDrawerboxBottom, "XY", cabAreaIn.idCAprop, ID5front, 0, 0, 0, 0, 0, 0)
                             Else
-                                drawPart(neuposx + globalVars.cabParameterList(globalVars.cabParameterActive).partType(21).partTypeThickness - distanceBottom, distanceleft + globalVars.cabParameterList(globalVars.cabParameterActive).partType(20).partTypeThickness - distanceBottom - offsetFrontNegative, neuposy + DD_DistFrontBottom, widthElement - globalVars.cabParameterList(globalVars.cabParameterActive).partType(22).partTypeThickness - globalVars.cabParameterList(globalVars.cabParameterActive).partType(21).partTypeThickness + distanceBottom + distanceBottom, drawerDepthback + offsetBackBottom_new - globalVars.cabParameterList(globalVars.cabParameterActive).partType(23).partTypeThickness - globalVars.cabParameterList(globalVars.cabParameterActive).partType(20).partTypeThickness + distanceBottom + distanceBottom + offsetFrontSide + offsetFrontNegative, bottomThickness, 0, useLanguage.nameDrawerboxBottom, "XY", cabAreaIn.idCAprop, ID5front, 0, 0, 0, 0, 0, 0)
+                                drawPart(neuposx + globalVars.cabParameterList(globalVars.cabParameterActive).partType(21).partTypeThickness - distanceBottom, distanceleft + globalVars.cabParameterList(globalVars.cabParameterActive).partType(20).partTypeThickness - distanceBottom - offsetFrontNegative, neuposy + DD_DistFrontBottom, widthElement - globalVars.cabParameterList(globalVars.cabParameterActive).partType(22).partTypeThickness - globalVars.cabParameterList(globalVars.cabParameterActive).partType(21).partTypeThickness + distanceBottom + distanceBottom, drawerDepthback + offsetBackBottom_new - globalVars.cabParameterList(globalVars.cabParameterActive).partType(23).partTypeThickness - globalVars.cabParameterList(globalVars.cabParameterActive).partType(20).partTypeThickness + distanceBottom + distanceBottom + offsetFrontSide + offsetFrontNegative, bottomThickness, 0, cabConstants.nameDrawerboxBottom, "XY", cabAreaIn.idCAprop, ID5front, 0, 0, 0, 0, 0, 0)
                             End If
                             idDrawerBottom = globalVars.cabParameterList(globalVars.cabParameterActive).cabPartList.Count - 1
                             ' The bottom contour is drawn right after the bottom so idDrawerBottom
@@ -1397,17 +1397,17 @@ Partial Module cabDrawingMiddle
                     ElseIf WoodenDrawerType = 4 Then
 
                         ' Wooden type 4 has the same geometry as type 1 but records no joints.
-                        drawPart(neuposx, distanceleft, neuposy, globalVars.cabParameterList(globalVars.cabParameterActive).partType(21).partTypeThickness, drawerDepthback, drawerHeightS, 0, useLanguage.nameDrawerboxSideLeft, "YZ", cabAreaIn.idCAprop, ID5front, 0, 0, 0, 0, 0, 0)
+                        drawPart(neuposx, distanceleft, neuposy, globalVars.cabParameterList(globalVars.cabParameterActive).partType(21).partTypeThickness, drawerDepthback, drawerHeightS, 0, cabConstants.nameDrawerboxSideLeft, "YZ", cabAreaIn.idCAprop, ID5front, 0, 0, 0, 0, 0, 0)
                         middleLeft2 = globalVars.cabParameterList(globalVars.cabParameterActive).cabPartList.Count - 1
-                        drawPart(neuposx + widthElement - globalVars.cabParameterList(globalVars.cabParameterActive).partType(22).partTypeThickness, distanceleft, neuposy, globalVars.cabParameterList(globalVars.cabParameterActive).partType(22).partTypeThickness, drawerDepthback, drawerHeightBack, 0, useLanguage.nameDrawerboxSideRight, "YZ", cabAreaIn.idCAprop, ID5front, 0, 0, 0, 0, 0, 0)
+                        drawPart(neuposx + widthElement - globalVars.cabParameterList(globalVars.cabParameterActive).partType(22).partTypeThickness, distanceleft, neuposy, globalVars.cabParameterList(globalVars.cabParameterActive).partType(22).partTypeThickness, drawerDepthback, drawerHeightBack, 0, cabConstants.nameDrawerboxSideRight, "YZ", cabAreaIn.idCAprop, ID5front, 0, 0, 0, 0, 0, 0)
                         middleRight2 = globalVars.cabParameterList(globalVars.cabParameterActive).cabPartList.Count - 1
                         drawPart(neuposx + globalVars.cabParameterList(globalVars.cabParameterActive).partType(21).partTypeThickness, distanceTFront, neuposy + DD_DistFrontBottomInterior, _
                                widthElement - globalVars.cabParameterList(globalVars.cabParameterActive).partType(22).partTypeThickness - globalVars.cabParameterList(globalVars.cabParameterActive).partType(21).partTypeThickness, globalVars.cabParameterList(globalVars.cabParameterActive).partType(20).partTypeThickness, _
-                               drawerHeightMore - DD_DistFrontBottomInterior - DD_DistFrontTopInterior, 0, useLanguage.nameDrawerboxFront, "XZ", cabAreaIn.idCAprop, ID5front, 0, 0, 0, 0, 0, 0)
+                               drawerHeightMore - DD_DistFrontBottomInterior - DD_DistFrontTopInterior, 0, cabConstants.nameDrawerboxFront, "XZ", cabAreaIn.idCAprop, ID5front, 0, 0, 0, 0, 0, 0)
                         idDrawerFront = globalVars.cabParameterList(globalVars.cabParameterActive).cabPartList.Count - 1
                         drawPart(neuposx + globalVars.cabParameterList(globalVars.cabParameterActive).partType(21).partTypeThickness, distanceT, neuposy + DD_DistBackBottom, _
                               widthElement - globalVars.cabParameterList(globalVars.cabParameterActive).partType(22).partTypeThickness - globalVars.cabParameterList(globalVars.cabParameterActive).partType(21).partTypeThickness, globalVars.cabParameterList(globalVars.cabParameterActive).partType(23).partTypeThickness, _
-                              drawerHeightMore - DD_DistBackBottom - DD_DistBackTop, 0, useLanguage.nameDrawerboxBack, "XZ", cabAreaIn.idCAprop, ID5front, 0, 0, 0, 0, 0, 0)
+                              drawerHeightMore - DD_DistBackBottom - DD_DistBackTop, 0, cabConstants.nameDrawerboxBack, "XZ", cabAreaIn.idCAprop, ID5front, 0, 0, 0, 0, 0, 0)
                         idDrawerBack = globalVars.cabParameterList(globalVars.cabParameterActive).cabPartList.Count - 1
                         Dim offsetBackBottom4 As Double = 0
                         If DD_DistBackBottom >= DD_DistFrontBottom + bottomThickness Then
@@ -1417,12 +1417,12 @@ Partial Module cabDrawingMiddle
                             drawPart(neuposx + globalVars.cabParameterList(globalVars.cabParameterActive).partType(21).partTypeThickness - distanceBottom, distanceleft + globalVars.cabParameterList(globalVars.cabParameterActive).partType(20).partTypeThickness - distanceBottom, _
                        neuposy + DD_DistFrontBottom, widthElement - globalVars.cabParameterList(globalVars.cabParameterActive).partType(22).partTypeThickness - globalVars.cabParameterList(globalVars.cabParameterActive).partType(21).partTypeThickness + distanceBottom + distanceBottom, _
                             drawerDepthback - globalVars.cabParameterList(globalVars.cabParameterActive).partType(23).partTypeThickness - globalVars.cabParameterList(globalVars.cabParameterActive).partType(20).partTypeThickness + distanceBottom + distanceBottom + offsetBackBottom4, _
-                        bottomThickness, 0, useLanguage.nameDrawerboxBottom, "XY", cabAreaIn.idCAprop, ID5front, 0, 0, 0, 0, 0, 0)
+                        bottomThickness, 0, cabConstants.nameDrawerboxBottom, "XY", cabAreaIn.idCAprop, ID5front, 0, 0, 0, 0, 0, 0)
                         Else
                             drawPart(neuposx + globalVars.cabParameterList(globalVars.cabParameterActive).partType(21).partTypeThickness - distanceBottom, distanceleft + globalVars.cabParameterList(globalVars.cabParameterActive).partType(20).partTypeThickness - distanceBottom, _
                        neuposy + DD_DistFrontBottom, widthElement - globalVars.cabParameterList(globalVars.cabParameterActive).partType(22).partTypeThickness - globalVars.cabParameterList(globalVars.cabParameterActive).partType(21).partTypeThickness + distanceBottom + distanceBottom, _
                             drawerDepthback - globalVars.cabParameterList(globalVars.cabParameterActive).partType(23).partTypeThickness - globalVars.cabParameterList(globalVars.cabParameterActive).partType(20).partTypeThickness + distanceBottom + distanceBottom + offsetBackBottom4, _
-                        bottomThickness, 0, useLanguage.nameDrawerboxBottom, "XY", cabAreaIn.idCAprop, ID5front, 0, 0, 0, 0, 0, 0)
+                        bottomThickness, 0, cabConstants.nameDrawerboxBottom, "XY", cabAreaIn.idCAprop, ID5front, 0, 0, 0, 0, 0, 0)
                         End If
                         idDrawerBottom = globalVars.cabParameterList(globalVars.cabParameterActive).cabPartList.Count - 1
 
@@ -1452,7 +1452,7 @@ Partial Module cabDrawingMiddle
                             Dim actyWidth As Double = globalVars.cabParameterList(globalVars.cabParameterActive).cabPartList(middleRight2).posXprop - actypPosX
                             Dim actyLength As Double = globalVars.cabParameterList(globalVars.cabParameterActive).cabPartList(idDrawerBack).posYprop - actyPosY
                             For stNum As Integer = 1 To StiffenerNum
-                                drawPart(actypPosX, actyPosY, zUnterkanteBoden + stNum * zUnterkanteTop, actyWidth, actyLength, globalVars.cabParameterList(globalVars.cabParameterActive).partType(4).partTypeThickness, 0, useLanguage.nameFachBoden, "XY", cabAreaIn.idCAprop, ID5front, 0, 0, 0, 0, 0, 0)
+                                drawPart(actypPosX, actyPosY, zUnterkanteBoden + stNum * zUnterkanteTop, actyWidth, actyLength, globalVars.cabParameterList(globalVars.cabParameterActive).partType(4).partTypeThickness, 0, cabConstants.nameFachBoden, "XY", cabAreaIn.idCAprop, ID5front, 0, 0, 0, 0, 0, 0)
                             Next
                         End If
                     End If
@@ -1494,7 +1494,7 @@ Partial Module cabDrawingMiddle
                         Dim depthDist As Double = 50
                         actual_CH2 = depthDist
                         drawPart(cabAreaIn.posXprop, distanceleftM3 + offsetInteriorDrawerFront, neuposy + offsetInteriorDrawerBottom, _
-                                   Width_inner_left, heightDist, depthDist, 0, useLanguage.nameDrawerDist, "YZ", cabAreaIn.idCAprop, ID5front, 0, 0, 0, 0, 0, 0)
+                                   Width_inner_left, heightDist, depthDist, 0, cabConstants.nameDrawerDist, "YZ", cabAreaIn.idCAprop, ID5front, 0, 0, 0, 0, 0, 0)
                         middleLeft1 = globalVars.cabParameterList(globalVars.cabParameterActive).cabPartList.Count - 1
 
                         actual_CA_Left1 = middleLeft1
@@ -1522,7 +1522,7 @@ Partial Module cabDrawingMiddle
                             heightDist = offsetInteriorDrawerTop - 1000
                         End If
                         drawPart(cabAreaIn.posXprop, distanceleft + offsetInteriorDrawerFront, neuposy + offsetInteriorDrawerBottom, _
-                                 Width_inner_left, drawerDepthback - offsetInteriorDrawerFront - offsetInteriorDrawerBack, heightDist, 0, useLanguage.nameDrawerDist, "YZ", cabAreaIn.idCAprop, ID5front, 0, 0, 0, 0, 0, 0)
+                                 Width_inner_left, drawerDepthback - offsetInteriorDrawerFront - offsetInteriorDrawerBack, heightDist, 0, cabConstants.nameDrawerDist, "YZ", cabAreaIn.idCAprop, ID5front, 0, 0, 0, 0, 0, 0)
                         middleLeft1 = globalVars.cabParameterList(globalVars.cabParameterActive).cabPartList.Count - 1
                         middleLeft2 = middleLeft1
 
@@ -1564,7 +1564,7 @@ Partial Module cabDrawingMiddle
                         Dim depthDist As Double = 50
                         actual_CH2 = depthDist
                         drawPart(cabAreaIn.posXprop + cabAreaIn.widthprop - Width_inner_right, distanceleft + offsetInteriorDrawerFront, neuposy + offsetInteriorDrawerBottom, _
-                                 Width_inner_right, heightDist, depthDist, 0, useLanguage.nameDrawerDist, "YZ", cabAreaIn.idCAprop, ID5front, 0, 0, 0, 0, 0, 0)
+                                 Width_inner_right, heightDist, depthDist, 0, cabConstants.nameDrawerDist, "YZ", cabAreaIn.idCAprop, ID5front, 0, 0, 0, 0, 0, 0)
                         middleRight1 = globalVars.cabParameterList(globalVars.cabParameterActive).cabPartList.Count - 1
 
                         actual_CA_right1 = middleRight1
@@ -1586,7 +1586,7 @@ Partial Module cabDrawingMiddle
                             heightDist = offsetInteriorDrawerTop - 1000
                         End If
                         drawPart(cabAreaIn.posXprop + cabAreaIn.widthprop - Width_inner_right, distanceleft + offsetInteriorDrawerFront, neuposy + offsetInteriorDrawerBottom, _
-                                 Width_inner_right, drawerDepthback - offsetInteriorDrawerFront - offsetInteriorDrawerBack, heightDist, 0, useLanguage.nameDrawerDist, "YZ", cabAreaIn.idCAprop, ID5front, 0, 0, 0, 0, 0, 0)
+                                 Width_inner_right, drawerDepthback - offsetInteriorDrawerFront - offsetInteriorDrawerBack, heightDist, 0, cabConstants.nameDrawerDist, "YZ", cabAreaIn.idCAprop, ID5front, 0, 0, 0, 0, 0, 0)
                         middleRight1 = globalVars.cabParameterList(globalVars.cabParameterActive).cabPartList.Count - 1
                         middleRight2 = middleRight1
 
@@ -1703,7 +1703,7 @@ Partial Module cabDrawingMiddle
                             ' drawn are moved in the model by the new front's opening. Their part
                             ' list positions stay unchanged.
                             If drawerType <> 1 Then
-                                drawPart(neuposx, distanceTFront, neuposy, widthElementBack, globalVars.cabParameterList(globalVars.cabParameterActive).partType(35).partTypeThickness, drawerHeightMore, 0, useLanguage.nameSystemDrawerboxFront, "XZ", cabAreaIn.idCAprop, ID5front, 0, 0, 0, 0, 0, 0)
+                                drawPart(neuposx, distanceTFront, neuposy, widthElementBack, globalVars.cabParameterList(globalVars.cabParameterActive).partType(35).partTypeThickness, drawerHeightMore, 0, cabConstants.nameSystemDrawerboxFront, "XZ", cabAreaIn.idCAprop, ID5front, 0, 0, 0, 0, 0, 0)
                                 idPartZargen = globalVars.cabParameterList(globalVars.cabParameterActive).cabPartList.Count - 1
                                 If globalVars.cabParameterList(globalVars.cabParameterActive).cabAngleZprop = 0 Then
                                     distanceZargen = globalVars.cabParameterList(globalVars.cabParameterActive).cabPartList(idPartZargen).partFrontOpenAxis.y
@@ -1729,13 +1729,13 @@ Partial Module cabDrawingMiddle
                                 End If
                             End If
 
-                            drawPart(neuposxBack, distanceT, neuposy, widthElementBack, globalVars.cabParameterList(globalVars.cabParameterActive).partType(38).partTypeThickness, drawerHeightMore, 0, useLanguage.nameSystemDrawerboxBack, _
+                            drawPart(neuposxBack, distanceT, neuposy, widthElementBack, globalVars.cabParameterList(globalVars.cabParameterActive).partType(38).partTypeThickness, drawerHeightMore, 0, cabConstants.nameSystemDrawerboxBack, _
                                      "XZ", cabAreaIn.idCAprop, ID5front, 0, 0, 0, 0, 0, 0)
                             idDrawerBack = globalVars.cabParameterList(globalVars.cabParameterActive).cabPartList.Count - 1
                         End If
                         Dim distBottom As Double = drawerListCNC1B(drawerListCNC1B.Count - 1).drawerDistToBottomBottomSystemDrawer
                         drawPart(neuposxBottom, distanceleft, neuposy + distBottom, widthElementBottom, _
-                                drawerDepthback, globalVars.cabParameterList(globalVars.cabParameterActive).partType(39).partTypeThickness, 0, useLanguage.nameSystemDrawerboxBottom, "XY", cabAreaIn.idCAprop, ID5front, 0, 0, 0, 0, 0, 0)
+                                drawerDepthback, globalVars.cabParameterList(globalVars.cabParameterActive).partType(39).partTypeThickness, 0, cabConstants.nameSystemDrawerboxBottom, "XY", cabAreaIn.idCAprop, ID5front, 0, 0, 0, 0, 0, 0)
                         idDrawerBottom = globalVars.cabParameterList(globalVars.cabParameterActive).cabPartList.Count - 1
 
                         ' Joint between bottom and cabinet front. The bottom coordinates are first
@@ -1933,9 +1933,9 @@ Partial Module cabDrawingMiddle
                             End If
                         End If
                     ElseIf globalVars.cabParameterList(globalVars.cabParameterActive).cabSystemDrawerType = 1 Then
-                        drawPart(neuposx, distanceleft, neuposy, widthElement, drawerDepthback, drawerHeightMore, 0, useLanguage.nameDrawerBox, "XY", cabAreaIn.idCAprop, ID5front, 0, 0, 0, 0, 0, 0)
+                        drawPart(neuposx, distanceleft, neuposy, widthElement, drawerDepthback, drawerHeightMore, 0, cabConstants.nameDrawerBox, "XY", cabAreaIn.idCAprop, ID5front, 0, 0, 0, 0, 0, 0)
                     ElseIf globalVars.cabParameterList(globalVars.cabParameterActive).cabSystemDrawerType = 2 Then
-                        drawPart(neuposx, distanceleft, neuposy, widthElement, drawerDepthback, drawerHeightMore, 0, useLanguage.nameDrawerBox, "XY", cabAreaIn.idCAprop, ID5front, 0, 0, 0, 0, 0, 0)
+                        drawPart(neuposx, distanceleft, neuposy, widthElement, drawerDepthback, drawerHeightMore, 0, cabConstants.nameDrawerBox, "XY", cabAreaIn.idCAprop, ID5front, 0, 0, 0, 0, 0, 0)
                     End If
 
                     Dim offsetInteriorDrawerBottom As Double = globalVars.cabParameterList(globalVars.cabParameterActive).cabDrawerDistInteriorOffsetBottom
@@ -1957,7 +1957,7 @@ Partial Module cabDrawingMiddle
                         Dim depthDist As Double = 50
                         actual_CH2 = depthDist
                         drawPart(cabAreaIn.posXprop, distanceleft + offsetInteriorDrawerFront, neuposy + offsetInteriorDrawerBottom, _
-                               Width_inner_left, heightDist, depthDist, 0, useLanguage.nameDrawerDist, "YZ", cabAreaIn.idCAprop, ID5front, 0, 0, 0, 0, 0, 0)
+                               Width_inner_left, heightDist, depthDist, 0, cabConstants.nameDrawerDist, "YZ", cabAreaIn.idCAprop, ID5front, 0, 0, 0, 0, 0, 0)
                         middleLeft1 = globalVars.cabParameterList(globalVars.cabParameterActive).cabPartList.Count - 1
                         actual_CA_Left1 = middleLeft1
                         addHWtoPartList(globalVars.cabParameterList(globalVars.cabParameterActive).partType(61).partTypeMaterialName, "", "", 0, "DLM", True)
@@ -1976,7 +1976,7 @@ Partial Module cabDrawingMiddle
                             heightDist = offsetInteriorDrawerTop - 1000
                         End If
                         drawPart(cabAreaIn.posXprop, distanceleft + offsetInteriorDrawerFront, neuposy + offsetInteriorDrawerBottom, _
-                                 Width_inner_left, drawerDepthback - offsetInteriorDrawerFront - offsetInteriorDrawerBack, heightDist, 0, useLanguage.nameDrawerDist, "YZ", cabAreaIn.idCAprop, ID5front, 0, 0, 0, 0, 0, 0)
+                                 Width_inner_left, drawerDepthback - offsetInteriorDrawerFront - offsetInteriorDrawerBack, heightDist, 0, cabConstants.nameDrawerDist, "YZ", cabAreaIn.idCAprop, ID5front, 0, 0, 0, 0, 0, 0)
                         middleLeft1 = globalVars.cabParameterList(globalVars.cabParameterActive).cabPartList.Count - 1
                         actual_CA_Left1 = middleLeft1
 
@@ -2005,7 +2005,7 @@ Partial Module cabDrawingMiddle
                         Dim depthDist As Double = 50
                         actual_CH2 = depthDist
                         drawPart(cabAreaIn.posXprop + cabAreaIn.widthprop - Width_inner_right, distanceleft + offsetInteriorDrawerFront, neuposy + offsetInteriorDrawerBottom, _
-                                 Width_inner_right, heightDist, depthDist, 0, useLanguage.nameDrawerDist, "YZ", cabAreaIn.idCAprop, ID5front, 0, 0, 0, 0, 0, 0)
+                                 Width_inner_right, heightDist, depthDist, 0, cabConstants.nameDrawerDist, "YZ", cabAreaIn.idCAprop, ID5front, 0, 0, 0, 0, 0, 0)
                         middleRight1 = globalVars.cabParameterList(globalVars.cabParameterActive).cabPartList.Count - 1
                         actual_CA_right1 = middleRight1
                         addHWtoPartList(globalVars.cabParameterList(globalVars.cabParameterActive).partType(61).partTypeMaterialName, "", "", 0, "DLM", True)
@@ -2022,7 +2022,7 @@ Partial Module cabDrawingMiddle
                             heightDist = offsetInteriorDrawerTop - 1000
                         End If
                         drawPart(cabAreaIn.posXprop + cabAreaIn.widthprop - Width_inner_right, distanceleft + globalVars.cabParameterList(globalVars.cabParameterActive).cabDrawerDistInteriorOffsetFront, neuposy + offsetInteriorDrawerBottom, _
-                                 Width_inner_right, drawerDepthback - globalVars.cabParameterList(globalVars.cabParameterActive).cabDrawerDistInteriorOffsetFront - offsetInteriorDrawerBack, heightDist, 0, useLanguage.nameDrawerDist, "YZ", cabAreaIn.idCAprop, ID5front, 0, 0, 0, 0, 0, 0)
+                                 Width_inner_right, drawerDepthback - globalVars.cabParameterList(globalVars.cabParameterActive).cabDrawerDistInteriorOffsetFront - offsetInteriorDrawerBack, heightDist, 0, cabConstants.nameDrawerDist, "YZ", cabAreaIn.idCAprop, ID5front, 0, 0, 0, 0, 0, 0)
                         middleRight1 = globalVars.cabParameterList(globalVars.cabParameterActive).cabPartList.Count - 1
                         actual_CA_right1 = middleRight1
                     ElseIf Width_inner_right > distfronttrim And globalVars.cabParameterList(globalVars.cabParameterActive).cabDrawerDistInteriorOffsetTop <> -1 Then
@@ -2097,7 +2097,7 @@ Partial Module cabDrawingMiddle
                                 ' Drillings inside the Z band are checked, except handle patterns
                                 ' and "Hole_AP" patterns.
                                 If holeFront.drillPosZ > actual_CH And holeFront.drillPosZ < actual_CH + actual_CH2 + distCollision And _
-                             Not (holeFront.drillPatternName.Contains(useLanguage.nameHandle)) And Not (holeFront.drillPatternName.Contains("Hole_AP")) Then
+                             Not (holeFront.drillPatternName.Contains(cabConstants.nameHandle)) And Not (holeFront.drillPatternName.Contains("Hole_AP")) Then
                                     If globalVars.cabParameterList(globalVars.cabParameterActive).cabAngleZprop = 0 Then
                                         ' Unrotated cabinets compare X against the box width,
                                         ' rotated ones compare Y against the box length. A

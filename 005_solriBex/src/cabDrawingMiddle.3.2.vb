@@ -68,7 +68,7 @@ Partial Module cabDrawingMiddle
                 If cabParameterList(cabParameterActive).cabAreaList(idCAParentc).idSubAreaprop >= 10 Then areaID = cabParameterList(cabParameterActive).cabAreaList(idCAParentc).cabAreaParameters.areaIDString & "_" & cntSub + 1 & "10"
                 Dim partLabel As String = areaID & "_" & "part" & "_" & cabConstants.nameMittelSeite
                 ' Only the first saved part with this label is used.
-                Dim partCollection = (From pC In cabPartsBackupList Where pC.partLabelID = partLabel).ToList
+                Dim partCollection = (From pC In cabPartsBackupList Where pC.partIDStr = partLabel).ToList
                 If partCollection.Count > 0 Then
                     Try
                         sectionWidths.Add(partCollection(0).partMaterialPanel.panelThickness + partCollection(0).partMaterialVeneerInside.veneerThickness + partCollection(0).partMaterialVeneerOutside.veneerThickness + partCollection(0).partMaterialSurfaceInside.surfaceThickness + partCollection(0).partMaterialSurfaceOutside.surfaceThickness)
@@ -88,7 +88,7 @@ Partial Module cabDrawingMiddle
                     cntSum = cntSum + sectionWidths.Last()
                 End If
                 idCASubc = cabParameterList(cabParameterActive).cabAreaList(idCAParentc).idSubAreaprop
-                Dim cabAreaParameterCollection = From pC In cabAreaParameterBackupList Where pC.areaLabelID = areaID
+                Dim cabAreaParameterCollection = From pC In cabAreaParameterBackupList Where pC.areaIDString = areaID
                 Dim cabAreaParameterList As List(Of cabAreaParameter)
                 cabAreaParameterList = cabAreaParameterCollection.ToList
                 ' Column weights: no saved parameters or width 0 counts 1, and values up to 10 are
@@ -161,7 +161,7 @@ Partial Module cabDrawingMiddle
                     areaWidth = (areaXEnd - areaX - cntSum - areaWidthNr1) / (cntSumSub)
                 End If
                 If cabParameterList(cabParameterActive).cabAreaList(idCAParentc).idSubAreaprop >= 10 Then areaID = areaID & cabParameterList(cabParameterActive).cabAreaList(idCAParentc).idSubAreaprop.ToString
-                Dim cabAreaParameterCollection = From pC In cabAreaParameterBackupList Where pC.areaLabelID = areaID & "_area"
+                Dim cabAreaParameterCollection = From pC In cabAreaParameterBackupList Where pC.areaIDString = areaID & "_area"
                 Dim cabAreaParameterList As List(Of cabAreaParameter)
                 cabAreaParameterList = cabAreaParameterCollection.ToList
                 If cabAreaParameterList.Count <> 0 Then
@@ -282,7 +282,7 @@ Partial Module cabDrawingMiddle
                 areaID = cabParameterList(cabParameterActive).cabAreaList(idCAParentc).cabAreaParameters.areaIDString & "_" & cntSub + 1 & "i"
             End If
             Dim partLabel As String = areaID & "_" & "part" & "_" & cabConstants.nameFachBoden
-            Dim partCollection = (From pC In cabPartsBackupList Where pC.partLabelID = partLabel).ToList
+            Dim partCollection = (From pC In cabPartsBackupList Where pC.partIDStr = partLabel).ToList
             ' Only the shelves between compartments have a thickness, so the top compartment adds
             ' none.
             If cntSub <> msC Then
@@ -307,7 +307,7 @@ Partial Module cabDrawingMiddle
                 End If
                 cntSum = cntSum + sectionHeights.Last
             End If
-            Dim cabAreaParameterCollection = From pC In cabAreaParameterBackupList Where pC.areaLabelID = areaID & "_area"
+            Dim cabAreaParameterCollection = From pC In cabAreaParameterBackupList Where pC.areaIDString = areaID & "_area"
             Dim cabAreaParameterList As List(Of cabAreaParameter)
             cabAreaParameterList = cabAreaParameterCollection.ToList
             ' Compartment weights: no parameters or height 0 counts 1, and values up to 10 are
@@ -349,7 +349,7 @@ Partial Module cabDrawingMiddle
             ' Example: 720 high, two shelves of 19, one compartment fixed at 200, the other two
             ' weight 1: (720 - 38 - 200) / 2 = 241.
             areaHeight = (areaHeightLevel - areaZ - cntSum - areaHeightSub) / cntInt
-            Dim cabAreaParameterCollection = From pC In cabAreaParameterBackupList Where pC.areaLabelID = areaID & "_area"
+            Dim cabAreaParameterCollection = From pC In cabAreaParameterBackupList Where pC.areaIDString = areaID & "_area"
             Dim cabAreaParameterList As List(Of cabAreaParameter)
             cabAreaParameterList = cabAreaParameterCollection.ToList
             If cabAreaParameterList.Count <> 0 Then

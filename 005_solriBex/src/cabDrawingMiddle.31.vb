@@ -590,8 +590,8 @@ globalVars.cabParameterList(globalVars.cabParameterActive).cabPartList(cabAreaIn
             End If
         End If
 
-        ' Only user-activated hinges with this exact name; an empty list draws nothing.
-        Dim hingeUsed = globalVars.cabCNCHingesList.Where(Function(x) x.hingeName = hingeUsedIn And x.activatedByUser = True).ToList
+        ' Only hinges with this exact name; an empty list draws nothing.
+        Dim hingeUsed = globalVars.cabCNCHingesList.Where(Function(x) x.hingeName = hingeUsedIn).ToList
 
         onlayKapp = onlayKappSave
 
@@ -714,7 +714,7 @@ globalVars.cabParameterList(globalVars.cabParameterActive).cabPartList(cabAreaIn
                             ' Example: hinge at 300, area at 0, DistBottom 37 gives (300 - 53) Mod
                             ' 32 = 23, so distHoleToHole is -9 and the hinge moves to 309 = 53 +
                             ' 8*32.
-                            For Each item In globalVars.cabParameterList(globalVars.cabParameterActive).cabAreaList.Where(Function(r) r.cabAreaParameters.cabHolesDrawingActive = True)
+                            For Each item In globalVars.cabParameterList(globalVars.cabParameterActive).cabAreaList.Where(Function(r) Not r.cabAreaParameters.noHoles)
                                 If item.posZprop < holeZfirstNew + distMiddle * i And item.posZprop + item.heightprop > holeZfirstNew + distMiddle * i Then
                                     distHoleToHole = (holeZfirstNew + distMiddle * i - (item.posZprop + globalVars.cabParameterList(globalVars.cabParameterActive).cabRowOfHolesDistBottom + 16.0)) Mod 32.0
                                     If distHoleToHole = 0.0 Then

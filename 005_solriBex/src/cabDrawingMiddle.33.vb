@@ -43,11 +43,11 @@ Partial Module cabDrawingMiddle
         Dim lidHingeName As String
         Dim lidTypeSelect = 1
 
-        Dim listLid1 = globalVars.cabCNCLidList.Where(Function(x) x.partTypeID = lidOnlayName).ToList
+        Dim listLid1 = globalVars.cabCNCLidList.Where(Function(x) x.lidName = lidOnlayName).ToList
         If lidOnlayName IsNot Nothing Then
             If lidOnlayName.Contains("_(") And checkVersionOK(202212) Then
                 lidOnlayName = Mid(lidOnlayName, 1, InStr(lidOnlayName, "_(") - 1)
-                listLid1 = globalVars.cabCNCLidList.Where(Function(x) x.partTypeID = lidOnlayName).ToList
+                listLid1 = globalVars.cabCNCLidList.Where(Function(x) x.lidName = lidOnlayName).ToList
 
 
                 For Each tmp In listLid1
@@ -63,7 +63,7 @@ Partial Module cabDrawingMiddle
                 Next
 
                 ' If no range matched, the list is filtered by the bare base name.
-                listLid1 = globalVars.cabCNCLidList.Where(Function(x) x.partTypeID = lidOnlayName).ToList
+                listLid1 = globalVars.cabCNCLidList.Where(Function(x) x.lidName = lidOnlayName).ToList
 
             End If
         End If
@@ -196,7 +196,7 @@ Partial Module cabDrawingMiddle
         End If
 
         Dim frontID As Integer = cabAreaIn.cabAreaParameters.fronts.Count - 1
-        Dim listHinges = globalVars.cabCNCHingesList.Where(Function(x) x.partTypeID = lidHingeName).ToList
+        Dim listHinges = globalVars.cabCNCHingesList.Where(Function(x) x.hingeName = lidHingeName).ToList
         ' Int rounds toward negative infinity, so a span shorter than distBottom + distTop gives a
         ' negative count, and no hinges are drawn.
         Dim hingeNumbers As Integer = Int((tmpfX - globalVars.cabParameterList(globalVars.cabParameterActive).cabHingeDistBottom - globalVars.cabParameterList(globalVars.cabParameterActive).cabHingeDistTop) / globalVars.cabParameterList(globalVars.cabParameterActive).cabHingeMaxDist)
@@ -236,7 +236,7 @@ Partial Module cabDrawingMiddle
             If cabAreaIn.cabAreaParameters.fronts.Count = 2 Then
                 If cabAreaIn.cabAreaParameters.fronts(0).typeID = 30 And (cabAreaIn.cabAreaParameters.fronts(1).typeID = 30 Or cabAreaIn.cabAreaParameters.fronts(1).typeID = 4) Then
                     If cabAreaIn.idFrontprop.Count = 2 Then
-                        Dim listHingesBack = globalVars.cabCNCHingesList.Where(Function(x) x.partTypeID = lidHingeName).ToList
+                        Dim listHingesBack = globalVars.cabCNCHingesList.Where(Function(x) x.hingeName = lidHingeName).ToList
                         If listHingesBack.Count > 0 Then
                             For ihingeNumbersc = 0 To hingeNumbers + 1
                                 Dim distX As Integer = CInt(cabAreaIn.cabAreaParameters.fronts(frontID).doorHingeDistMoveZ(ihingeNumbersc))

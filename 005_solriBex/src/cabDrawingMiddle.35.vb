@@ -311,7 +311,7 @@ Partial Module cabDrawingMiddle
         End If
         ' Only covers whose join-piece thickness matches the cabinet's blind connection qualify,
         ' and only the first match is used; with none, no blind holes are drawn.
-        selectedBlind = cabCNCCoverList.Where(Function(a) a.thicknessJoinpiece = (cabParameterList(cabParameterActive).cabConnectionBlind)).ToList
+        selectedBlind = cabCNCCoverList.Where(Function(a) a.coverName = (cabParameterList(cabParameterActive).cabConnectionBlind)).ToList
         ' Counts the fittings between the bottom and top ones, truncated. Example: span 544 with
         ' max distance 500 gives 1.
         Dim hingeCount = CInt(Int((doorHeightt - heightHingeToDoorBottom - heightHingeToDoorTop) / cabParameterList(cabParameterActive).cabHingeMaxDist))

@@ -45,7 +45,7 @@ Partial Module cabDrawingMiddle
                 drawFaceFrame(0, globalVars.cabParameterList(globalVars.cabParameterActive).cabPosYprop - globalVars.cabDepth - globalVars.cabParameterList(globalVars.cabParameterActive).partType(62).partTypeThickness)
             End If
 
-            For Each ca As DC.cabArea In globalVars.cabParameterList(globalVars.cabParameterActive).cabAreaList
+            For Each ca As cabArea In globalVars.cabParameterList(globalVars.cabParameterActive).cabAreaList
 
                 ' A non-zero cabIDCI marks an interior area. The "CI"/"CA" name is passed to
                 ' drawPanel and selects which cube routine is used below.
@@ -273,7 +273,7 @@ Partial Module cabDrawingMiddle
 
             ' This is a separate pass, so inner parts are drawn only after every area's panel and
             ' idPart exist. Areas with idSubAreaprop 1 or 2 get no inner parts.
-            For Each ca As DC.cabArea In globalVars.cabParameterList(globalVars.cabParameterActive).cabAreaList
+            For Each ca As cabArea In globalVars.cabParameterList(globalVars.cabParameterActive).cabAreaList
 
 
                 If ca.idSubAreaprop <> 1 And ca.idSubAreaprop <> 2 Then
@@ -287,7 +287,7 @@ Partial Module cabDrawingMiddle
             ' "RevegoR_StellseiteLinks". A value of 2 uses the L duo and pocket patterns plus the
             ' R pocket patterns, and no Stellseite pattern. Unmatched names are skipped.
             If globalVars.cabParameterList(globalVars.cabParameterActive).typeRevegoCab <> 0 Then
-                For Each itm As DC.cncFreePattern In globalVars.cabCNCFreePatternList
+                For Each itm As cncFreePattern In globalVars.cabCNCFreePatternList
                     If itm.freePatternName = "RevegoL_StellseiteRechts" And globalVars.cabParameterList(globalVars.cabParameterActive).typeRevegoCab = -1 Then
                         drawFreePatternHoles(globalVars.cabParameterList(globalVars.cabParameterActive).cabAreaList(0), itm)
                     ElseIf itm.freePatternName = "RevegoR_StellseiteLinks" And globalVars.cabParameterList(globalVars.cabParameterActive).typeRevegoCab = 1 Then

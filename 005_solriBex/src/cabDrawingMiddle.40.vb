@@ -367,7 +367,7 @@ Partial Module cabDrawingMiddle
             ' A backup part is matched by the area id string, "_part_" and the front name. Only
             ' the first match is used.
             Dim sucheNachID2 = globalVars.cabParameterList(globalVars.cabParameterActive).cabAreaList(cabAreaidCAprop).cabAreaParameters.areaIDString & "_part_" & namefront
-            Dim partList2 = (From pp In globalVars.cabPartsBackupList Where pp.partIdString = sucheNachID2).ToList()
+            Dim partList2 = (From pp In globalVars.cabPartsBackupList Where pp.partIDStr = sucheNachID2).ToList()
             If partList2.Count > 0 Then
                 If partList2(0).partMaterialPanel IsNot Nothing Then
                     ' With a panel thickness of 0 the part type's total thickness is kept, and the

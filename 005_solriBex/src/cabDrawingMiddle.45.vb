@@ -95,7 +95,7 @@ Partial Module cabDrawingMiddle
 
             Dim vvMittelSeite As String = vv + "_part_" + cabConstants.nameMittelSeite
             Dim backupList As List(Of cabPartsParameter) =
-                                    globalVars.cabPartsBackupList.Where(Function(p) p.partArea = vvMittelSeite).ToList
+                                    globalVars.cabPartsBackupList.Where(Function(p) p.partIDStr = vvMittelSeite).ToList
             If backupList.Count > 0 Then
                 ' Missing veneer or surface objects are created so the thickness sum below can
                 ' read all four without a null check.
@@ -134,7 +134,7 @@ Partial Module cabDrawingMiddle
             ' bTR counts the shares, arAreas sums the fixed widths, and areasR counts double-share
             ' compartments.
             Dim backupList1 As List(Of cabAreaParameter) =
-                                    globalVars.cabAreaParameterBackupList.Where(Function(p) p.areaID = vv).ToList
+                                    globalVars.cabAreaParameterBackupList.Where(Function(p) p.areaIDString = vv).ToList
             If backupList1.Count = 0 Then
                 bTR = bTR + 1
                 anzAreasES = anzAreasES + 1
@@ -233,7 +233,7 @@ Partial Module cabDrawingMiddle
             End If
 
             Dim backupList1 As List(Of cabAreaParameter) =
-                                    globalVars.cabAreaParameterBackupList.Where(Function(p) p.areaID = vv).ToList
+                                    globalVars.cabAreaParameterBackupList.Where(Function(p) p.areaIDString = vv).ToList
 
             If backupList1.Count <> 0 Then
                 If backupList1(0).areaWidth = -1 Then
@@ -275,7 +275,7 @@ Partial Module cabDrawingMiddle
             ' With edge automatics and matching top and bottom division, the compartment is pulled
             ' back by the front edge thicknesses. A set edge distance is used instead when there
             ' is one. This happens only when offsetParts is smaller than that amount.
-            If lAm = 0 And globalVars.cabParameterList(globalVars.cabParameterActive).cabDetailEdgeAutomatics = True And cabParameterList(cabParameterActive).cabDivideTop() = cabParameterList(cabParameterActive).cabDivideBottom() Then
+            If lAm = 0 And globalVars.cabParameterList(globalVars.cabParameterActive).cabDetailEdgeAutomatics = True And cabParameterList(cabParameterActive).cabDivideTop = cabParameterList(cabParameterActive).cabDivideBottom Then
                 Dim ctn As Double = cabParameterList(cabParameterActive).partType(1).partTypeEdgeFront.edgeThickness
                 Dim mtb As Double = cabParameterList(cabParameterActive).partType(5).partTypeEdgeFront.edgeThickness
                 If globalVars.cabParameterList(globalVars.cabParameterActive).cabDistanceEdgeAutomatics > 0 Then
@@ -283,7 +283,7 @@ Partial Module cabDrawingMiddle
                     mtb = globalVars.cabParameterList(globalVars.cabParameterActive).cabDistanceEdgeAutomatics
                 End If
                 If cabParameterList(cabParameterActive).cabAreaList(0).cabAreaParameters.offsetParts < ctn Then
-                    If globalVars.cabParameterList(globalVars.cabParameterActive).cabDivideTop() = True And cabParameterList(cabParameterActive).cabDivideBottom() = True Then
+                    If globalVars.cabParameterList(globalVars.cabParameterActive).cabDivideTop = True And cabParameterList(cabParameterActive).cabDivideBottom = True Then
                         ctn = 0
                         mtb = 0
                     End If

@@ -12,7 +12,7 @@ Partial Module cabDrawingMiddle
     ''' cabAreaIN. mirrorInX swaps left and right and measures X from the other edge. changeMinX and
     ''' changeMaxX replace the area's X bounds; -1 leaves a bound unchanged.
     ''' </summary>
-    Public Sub drawFreePatternHoles(cabAreaIN As cabArea, pattern As cncFreePattern, mirrorInX As Boolean, Optional changeMinX As Double = -1, Optional changeMaxX As Double = -1)
+    Public Sub drawFreePatternHoles(cabAreaIN As cabArea, pattern As cncFreePattern, Optional mirrorInX As Boolean = False, Optional changeMinX As Double = -1, Optional changeMaxX As Double = -1)
 
         ' einzeichnen von freien Löchern
         If cabMath.checkVersionOK(202428) = False AndAlso cabAreaIN.idCI > 0 Then Exit Sub

@@ -920,7 +920,7 @@ Partial Module cabDrawingMiddle
             Dim backThickness As Double = globalVars.cabParameterList(globalVars.cabParameterActive).partType(9).partTypeThickness
 
             Dim rwName As String = cabAreaIn.cabAreaParameters.areaIDString & "_part_" & cabConstants.nameRW
-            Dim backPartBackupList As List(Of cabPartsParameter) = (From cabPart In globalVars.cabPartsBackupList Where cabPart.partName = rwName).ToList
+            Dim backPartBackupList As List(Of cabPartsParameter) = (From cabPart In globalVars.cabPartsBackupList Where cabPart.partIDStr = rwName).ToList
             If backPartBackupList.Count > 0 Then
                 If backPartBackupList.Item(0).partMaterialPanel IsNot Nothing Then
                     ' Missing veneer or surface objects are created on the backup entry itself so

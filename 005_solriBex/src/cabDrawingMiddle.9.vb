@@ -23,6 +23,7 @@ Partial Module cabDrawingMiddle
         'Zeichnen der vertikalen Trennwände in mehreren Längenteilen:
 
         Dim cabArea = cabAreaIn
+        dividerArea = cabArea
 
         'Dicke nach hinten:
         Dim backDicke As Double = 0
@@ -691,7 +692,7 @@ Partial Module cabDrawingMiddle
                     Dim searchName As String
                     searchName = cabArea.cabAreaParameters.areaIDString & "_part_" & partnameVerticalDivider
                     Dim findParts = (From a In cabPartsBackupList
-                                     Where a.postProcessingName = searchName).ToList
+                                     Where a.partIDStr = searchName).ToList
 
                     If findParts.Count > 0 AndAlso
                         findParts(0).partMaterialPanel IsNot Nothing Then

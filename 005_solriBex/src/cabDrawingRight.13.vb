@@ -44,7 +44,7 @@ Partial Module cabDrawingRight
                     heightInterior = interiorIn.drawerHeight
                 End If
             End If
-            Call drawDrawerMiddle(cabAreaIn, interiorIn.drawerHeight, ukInterior, 2, cabAreaIn.cabAreaParameters.areaIDString)
+            Call drawDrawerMiddle(cabAreaIn, interiorIn.drawerHeight, ukInterior, 2, cabAreaIn.cabAreaParameters.areaIDString, cabAreaIn.posYprop, interiorIn.drawerDepth)
         ElseIf interiorIn.typeID = 3 Then 'fach
             ' distBottom wins over distTop and sets the height absolutely from ukInterior. distTop
             ' only trims the available height.

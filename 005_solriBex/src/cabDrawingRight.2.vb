@@ -167,7 +167,7 @@ Partial Module cabDrawingRight
                 If cabParameterList(cabParameterActive).cabAreaList.Count > 1 And numberVertikalSeitenteile > 1 And partTypeV = numberVertikalSeitenteile Then
                     ' Right-hand areas must start exactly at this area's right edge, an exact
                     ' Double comparison. Sorting by Z lets the loop walk the divider upward.
-                    Dim cabAreaListTemp As List(Of cabArea) = (From a In cabParameterList(cabParameterActive).cabAreaList Where a.posXprop = .posXprop + .width).ToList
+                    Dim cabAreaListTemp As List(Of cabArea) = (From a In cabParameterList(cabParameterActive).cabAreaList Where a.posXprop = .posXprop + .widthprop).ToList
                     Dim cabAreaListRight As List(Of cabArea) = (From b In cabAreaListTemp Order By b.posZprop).ToList
                     If cabAreaListRight.Count > 0 Then
                         ' partPosHoehe fixes the divider's top before partPosZ starts moving up.
@@ -201,7 +201,7 @@ Partial Module cabDrawingRight
                         If idFirstPartSide = -1 Then
                             idFirstPartSide = CInt(idLastPartSide)
                         End If
-                        Dim cabAreaListTempSide As List(Of cabArea) = (From a In cabParameterList(cabParameterActive).cabAreaList Where a.posXprop = .posXprop + .width).ToList
+                        Dim cabAreaListTempSide As List(Of cabArea) = (From a In cabParameterList(cabParameterActive).cabAreaList Where a.posXprop = .posXprop + .widthprop).ToList
                         Dim cabAreaListRightSide As List(Of cabArea) = (From b In cabAreaListTempSide Order By b.posZprop).ToList
                         For Each cab As cabArea In cabAreaListRightSide
                             ' Each piece that starts at or below the top edge of a right-hand area
@@ -219,10 +219,10 @@ Partial Module cabDrawingRight
                         drawPart(.posXprop - yDiffSide, .posYprop + .depthprop + xDiffNow, .posZprop - zDiffBottomSide, .widthprop + xDiffSideBottomCompare + yDiffSide, partTypeU, .heightprop + zDiffBottomSide + zDiffSideTopCompare, .idCAprop, nameMittelSeite, "XZ", .idCAprop, "f0", 0, 0, 0, 0, 0, 0)
                     End If
                 ElseIf cabParameterList(cabParameterActive).cabAreaList.Count > 1 And partTypeV = 1 And .idLevelprop < 2 Then
-                    ' Left-hand areas are those whose X plus width, side panel thickness and
-                    ' cabDistanceMS lands exactly on this area's X. This branch also takes a
+                    ' Left-hand areas are those whose X plus width and side panel thickness
+                    ' land exactly on this area's X. This branch also takes a
                     ' single layer, since the branch above needs more than one.
-                    Dim cabAreaListTemp As List(Of cabArea) = (From a In cabParameterList(cabParameterActive).cabAreaList Where a.posXprop = .posXprop - a.widthprop - cabParameterList(cabParameterActive).partType(ptSide).partTypeThickness - cabParameterList(cabParameterActive).cabDistanceMS).ToList
+                    Dim cabAreaListTemp As List(Of cabArea) = (From a In cabParameterList(cabParameterActive).cabAreaList Where a.posXprop = .posXprop - a.widthprop - cabParameterList(cabParameterActive).partType(cabConstants.partTypeIDSide).partTypeThickness).ToList
                     Dim cabAreaListLeft As List(Of cabArea) = (From b In cabAreaListTemp Order By b.posZprop).ToList
                     If cabAreaListLeft.Count > 0 Then
                         partPosZ = .posZprop - zDiffBottomSide
@@ -247,7 +247,7 @@ Partial Module cabDrawingRight
                         If idFirstPartSide = -1 Then
                             idFirstPartSide = CInt(idLastPartSide)
                         End If
-                        Dim cabAreaListTempSide As List(Of cabArea) = (From a In cabParameterList(cabParameterActive).cabAreaList Where a.posXprop = .posXprop - a.widthprop - cabParameterList(cabParameterActive).partType(ptSide).partTypeThickness - cabParameterList(cabParameterActive).cabDistanceMS).ToList
+                        Dim cabAreaListTempSide As List(Of cabArea) = (From a In cabParameterList(cabParameterActive).cabAreaList Where a.posXprop = .posXprop - a.widthprop - cabParameterList(cabParameterActive).partType(cabConstants.partTypeIDSide).partTypeThickness).ToList
                         Dim cabAreaListLeftSide As List(Of cabArea) = (From b In cabAreaListTempSide Order By b.posZprop).ToList
                         For Each cab As cabArea In cabAreaListLeftSide
                             For rowpart As Integer = idFirstPartSide To CInt(idLastPartSide)

@@ -80,7 +80,7 @@ Partial Module cabDrawingRight
         End If
         'SET MINIMUM DEPTH PROPERTIES***************************************************************************
         currentDrawerwooden = (From p In cabCNCDrawersList
-                               Where p.drawerName = drawerName And p.drawerHeightMin <= drawerHeightMax And p.drawerHeightMax >= drawerHeightMax
+                               Where p.drawerName = drawerName And p.drawerMinHeight <= drawerHeightMax And p.drawerSystemHeight >= drawerHeightMax
                                Select p).ToList
         ' currentDrawerwooden holds entries with this name whose drawerHeightMin..drawerHeightMax
         ' range contains the usable height. Of those, the largest drawerMinDepth wins. drawerDepth
@@ -101,7 +101,7 @@ Partial Module cabDrawingRight
             ' This second filter uses drawerMinHeight/drawerMaxHeight, which are fields separate
             ' from drawerHeightMin/Max above. The entry with the largest drawerMinHeight is kept.
             drawerHeightOK = (From p In drawerOK
-                              Where p.drawerMinHeight <= drawerHeightMax And p.drawerMaxHeight >= drawerHeightMax
+                              Where p.drawerMinHeight <= drawerHeightMax And p.drawerSystemHeight >= drawerHeightMax
                               Select p).ToList
             drawerHeightMin = 0
             For Each currentDrawerOK In drawerHeightOK

@@ -447,7 +447,7 @@ Partial Module cabDrawingRight
         ' drawn (420).
         Dim cabCNCHingesListFiltered As List(Of cncHinges) = (From c In globalVars.cabCNCHingesList
                                                               Where ((c.hingeName = layerName) And
-                                                             (c.hingeIndex = hingeIndex))).ToList
+                                                             (c.hingeType = hingeIndex))).ToList
 
         ' Number of middle hinges. Example: (720 - 100 - 100) / 600 gives 0, so only top and
         ' bottom are drawn.

@@ -251,7 +251,7 @@ Module cabDrawingRight
         lengthCanc = globalVars.cabParameterList(globalVars.cabParameterActive).cabPartList.Count - 1
 
         'get hinge type  for this area
-        allHingeList = globalVars.cabCNCHingesList.Where(Function(p) p.hingeTypeArea = hingeTypeArea).ToList
+        allHingeList = globalVars.cabCNCHingesList.Where(Function(p) p.hingeType = hingeTypeArea).ToList
 
 
         'Bohrbild für Front oben

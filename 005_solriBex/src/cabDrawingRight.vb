@@ -284,7 +284,7 @@ Partial Module cabDrawingRight
 		For idRowIPc = 0 To msC
 			st = cabParameterList(cabParameterActive).cabAreaList(idCAParent).cabAreaParameters.areaIDString & "_" & CStr(idRowIPc + 1) & "i"
 			Dim partIDBP As String = st & "_part_" & cabConstants.nameFachBoden
-			Dim partsBP = (From Parts In cabPartsBackupList Where Parts.partModel3DID = partIDBP).ToList
+			Dim partsBP = (From Parts In cabPartsBackupList Where Parts.partIDStr = partIDBP).ToList
 			If partsBP.Count > 0 Then
 				' A stored shelf part sets the gap through its panel, veneer and surface
 				' thicknesses. Without one, the gap is the partType(4) thickness.

@@ -8,7 +8,7 @@ Partial Module cabMath
     ''' Reads the setting from both the current user and the local machine hive. The current user
     ''' value wins whenever it is not Nothing, and the machine value is only a fallback.
     ''' </summary>
-    Public Function readRegistry(keyName As String, expectedString As String) As String
+    Public Function readRegistry(keyName As String, Optional expectedString As String = "") As String
 
         Dim objectStringLocalUser As String = readRegistryCurrentUser(keyName:=keyName, expectedString:=expectedString)
         Dim objectStringLocalMachine As String = readRegistryLocalMachine(keyName:=keyName, expectedString:=expectedString)

@@ -13,7 +13,6 @@ Partial Module cabMath
     ''' settings and globals. Most turns pivot on the part position, so each acts on the result of
     ''' the previous one and reordering them changes the output.
     ''' </summary>
-    Private angleArc As Double
     ''' <summary>
     ''' Expects partOri.partCabinetActive to index globalVars.cabParameterList and partPolygonBottom
     ''' to hold at least two points, since both are read without checks on several paths; the

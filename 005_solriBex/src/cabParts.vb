@@ -1101,7 +1101,7 @@ Public Class cabParts
         If startPelraTo Then
             Dim noEdgeSTR As String() = Split(INI.Lesen("PelraTo", "NoEdge", iniTelteDex), ";")
             noEdge = ";" & INI.Lesen("Material", partListArray(5), m3KantenINIsStr) & ";"
-            For Each val In noEdgeSTR
+            For Each val As String In noEdgeSTR
                 If partListArray(5).ToUpper.StartsWith(val.ToUpper) And val.Length > 1 Then noEdge = ";Nixiii;"
             Next
             ' An edge missing from a non-empty list loses its name, thickness and info columns.

@@ -62,7 +62,7 @@ Partial Public Module changeVarsUI
             ' ordinal. Offsets therefore follow the order in which rows are added: if rows arrive
             ' in another order, each picks up a different row's offset.
             Dim backupKey As String = globalVars.cabParameterList(globalVars.cabParameterActive).cabPartList(idPartIN).partListArray(36) & globalVars.infoTrenner & CStr(valVar.drillFaceAngle) & globalVars.infoTrenner & "RoH"
-            Dim backupParts As List(Of cabPartsParameter) = globalVars.cabPartsBackupList.Where(Function(opt) opt.partKey = backupKey).ToList
+            Dim backupParts As List(Of cabPartsParameter) = globalVars.cabPartsBackupList.Where(Function(opt) opt.partIDStr = backupKey).ToList
             ' Only the first saved entry with this key is used.
             If backupParts.Count > 0 Then
                 ' Wall 0 parts in XZ orientation shift the row along X, and all others shift it
@@ -131,10 +131,10 @@ Partial Public Module changeVarsUI
             valVar.drillPosZ1 = vec3OrigEck.z
         End If
 
-        ' Drillings on cabConstants.nameMittelSeite parts whose pattern id and name match no entry
+        ' Drillings on cabConstants.nameMittelSeite parts whose pattern name matches no entry
         ' in cabCNCPatternList get drillType 99. They are still added.
         If globalVars.cabParameterList(globalVars.cabParameterActive).cabPartList(idPartIN).partName = cabConstants.nameMittelSeite Then
-            If CType(globalVars.cabCNCPatternList, List(Of cncPatterns)).Where(Function(opt) opt.CNCpatternId = valVar.cncPattern And opt.CNCpatternName = valVar.drillPatternName).ToList.Count = 0 Then
+            If CType(globalVars.cabCNCPatternList, List(Of cncPatterns)).Where(Function(opt) opt.patternName = valVar.drillPatternName).ToList.Count = 0 Then
                 valVar.drillType = 99
 
             End If
@@ -338,7 +338,7 @@ Partial Public Module changeVarsUI
         ' Same rule as for the active cabinet: unmatched patterns on cabConstants.nameMittelSeite
         ' parts get drillType 99.
         If globalVars.cabParameterList(cabParameterActiveIN).cabPartList(idPartIN).partName = cabConstants.nameMittelSeite Then
-            If CType(globalVars.cabCNCPatternList, List(Of cncPatterns)).Where(Function(opt) opt.CNCpatternId = valVar.cncPattern And opt.CNCpatternName = valVar.drillPatternName).ToList.Count = 0 Then
+            If CType(globalVars.cabCNCPatternList, List(Of cncPatterns)).Where(Function(opt) opt.patternName = valVar.drillPatternName).ToList.Count = 0 Then
                 valVar.drillType = 99
 
             End If

@@ -21,7 +21,7 @@ Partial Public Module changeVarsUI
     End If
     ' An override stored under the full area key takes priority. Entries matching only by the
     ' renamed list name are a fallback.
-    Dim materialPanelList As List(Of cabPartsParameter) = cabPartsBackupList.Where(Function(a) (a.part_fullName = rahmen)).ToList
+    Dim materialPanelList As List(Of cabPartsParameter) = cabPartsBackupList.Where(Function(a) (a.newPartListFullName = rahmen)).ToList
     ' The fallback list is searched by the incoming partName, before any renaming from the primary
     ' branch.
     Dim materialPanelListOld As List(Of cabPartsParameter) = cabPartsBackupList.Where(Function(a) (a.newPartListName = valVar.partName)).ToList

@@ -14,7 +14,7 @@ Public Class ClothRailDetails
     ''' Set on MouseDown and read in SelectionChanged, because the selection event carries no cursor
     ''' position.
     ''' </summary>
-    Dim mousePos As Point
+    Dim mousePos As Drawing.Point
     ''' <summary>
     ''' Index into ViewportLayout1.Entities, negative when nothing is under the cursor. redrawAll
     ''' clears and re-adds every entity, so a stored index can point at a different entity after any
@@ -825,7 +825,7 @@ Public Class ClothRailDetails
 
     End Sub
 
-    Private Sub TextBoxX7_TextChanged(sender As Object, e As EventArgs)
+    Private Sub TextBoxX7_TextChanged(sender As Object, e As EventArgs) Handles TextBoxX7.TextChanged
 
     End Sub
 

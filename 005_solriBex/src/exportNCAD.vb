@@ -14,7 +14,7 @@ Module exportNCAD
       ncadRemote1.Visible = True
       ncadRemote1.StartRemote()
       ' The document is saved right after opening.
-      Dim doku As Obdatix.NCAD.Automation.NcadDocument = ncadRemote1.OpenDocument2(inDAT)
+      Dim doku As Obdatix.NCAD.Automation.Document = ncadRemote1.OpenDocument2(inDAT)
       doku.Save()
     Catch ex As Exception
 

@@ -1910,9 +1910,6 @@ Partial Public Class language
     ''' Object, because local type inference does not apply to fields, so readers get an Object
     ''' holding the string.
     ''' </summary>
-    Public msgConnectToInternet = "Bitte mit Internet verbinden!"
-    Public msgKeineLizenz = "Keine gültige Lizenz!"
-    Public msgDateBeforeLicFile = "Datum liegt vor Datum in Lizenzdatei!"
     ''' <summary>
     ''' msgNoLicenseForV ends in a space so that a name can follow it, whereas msgLicenseIsLocked
     ''' starts directly with a word.
@@ -1925,10 +1922,6 @@ Partial Public Class language
     ''' <summary>
     ''' These fields are also typed Object, again because they have no As clause.
     ''' </summary>
-    Public msgHinweis = "Hinweis"
-    Public msgUpdateAvailable = "Ein Update ist verfügbar!"
-    Public msgYourVersion = "Ihre Version"
-    Public msgNoUpdateAvailable = "Kein Update verfügbar!"
 
     Public checkboxItem61PlatteTeilen As String = "Platte teilen"
     Public checkboxAngularSawOwnFile As String = "Winkelsäge separat"
@@ -1986,8 +1979,6 @@ Partial Public Class language
     ''' <summary>
     ''' These two fields are typed Object as well, because they have no As clause.
     ''' </summary>
-    Public SettingsVerticalText_OffsetAtVertical = "Versatz an Mittelseite"
-    Public SettingsVerticalText_OffsetAtVerticalHilfe = "Versatz von Verbindern an Mittelseite um Kollision zu vermeiden."
 
     Public LabelItem27_Dachschraege As String = "Dachschräge"
 

@@ -1,5 +1,5 @@
 Imports System.IO
-Imports cabParts
+Imports solriBex.cabParts
 
 ''' <summary>
 ''' Writes the two machining programs for the current panel, reading geometry from

@@ -35,7 +35,7 @@ Partial Public Class partDisplay
     '*************************
     'Arbeitsverzeichnis CNC Teile/Dateien Export ändern
     '*************************
-    Private Sub ButtonX6_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub ButtonX6_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ButtonX6.Click
         '###################################################################################################
         'wählen der tccnc datei für export
         'fester dateityp tccnc wird weitergeschrieben

@@ -21,7 +21,7 @@ Partial Public Class partDisplay
     ''' and bottom models, lists it, stores it on the part and updates the backup. Nothing happens
     ''' when no part is loaded.
     ''' </summary>
-    Private Sub ButtonX4_Click(sender As Object, e As EventArgs)
+    Private Sub ButtonX4_Click(sender As Object, e As EventArgs) Handles ButtonX4.Click
         Dim feature_curves As New List(Of ICurve)
         If Not partCNC Is Nothing Then
 

@@ -217,7 +217,7 @@ Partial Public Class partDisplay
             End If
         Next
     End Sub
-    Private Sub ButtonX5_Click(sender As Object, e As EventArgs)
+    Private Sub ButtonX5_Click(sender As Object, e As EventArgs) Handles ButtonX5.Click
         Dim fileToImport As String = ""
         Dim fd As OpenFileDialog = New OpenFileDialog
         ' Only .dxf files are offered in the dialog.

@@ -68,7 +68,7 @@ Partial Public Class partDisplay
                 ' The hidden-line DXF is written by DoWork before start2DDXF receives the file
                 ' name.
                 ViewportLayout1Detail.DoWork(HiddenLine)
-                start2DDXF(FileName)
+                TelteDex2017.start2DDXF(FileName)
 
                 ' Only the projection is put back. The view stays on Top after export.
                 ViewportLayout1Detail.ActiveViewport.Camera.ProjectionMode = projectionType.Perspective
@@ -154,7 +154,7 @@ Partial Public Class partDisplay
 
     End Sub
 
-    Private Sub ButtonX7_Click(sender As Object, e As EventArgs)
+    Private Sub ButtonX7_Click(sender As Object, e As EventArgs) Handles ButtonX7.Click
         If partCNC Is Nothing Then
             TextBoxX13.Text = ""
             Exit Sub
@@ -206,7 +206,7 @@ Partial Public Class partDisplay
     ''' <param name="sender"></param>
     ''' <param name="e"></param>
     ''' <remarks></remarks>
-    Private Sub ButtonX8_Click(sender As Object, e As EventArgs)
+    Private Sub ButtonX8_Click(sender As Object, e As EventArgs) Handles ButtonX8.Click
 
         ' When no editor path is set, the user may pick one. It is saved to INI section CAD, key
         ' 2DEXE, for later sessions. If the dialog is cancelled, the File.Exists check below skips
@@ -311,7 +311,7 @@ Partial Public Class partDisplay
     ''' <param name="sender"></param>
     ''' <param name="e"></param>
     ''' <remarks></remarks>
-    Private Sub partDisplay_FormClosed(sender As Object, e As FormClosedEventArgs)
+    Private Sub partDisplay_FormClosed(sender As Object, e As FormClosedEventArgs) Handles Me.FormClosed
         Dim cabPartsBackupFilteraktive As List(Of cabPartsParameter)
 
         If TextBoxX40.Enabled = True And partCNC IsNot Nothing Then
@@ -343,7 +343,7 @@ Partial Public Class partDisplay
     ''' <param name="sender"></param>
     ''' <param name="e"></param>
     ''' <remarks></remarks>
-    Private Sub CheckBoxX10_CheckedChanged(sender As Object, e As EventArgs)
+    Private Sub CheckBoxX10_CheckedChanged(sender As Object, e As EventArgs) Handles CheckBoxX10.CheckedChanged
         ' Only entities with material "MatKante" are toggled. Regen and Invalidate are both needed
         ' before the viewport shows the change.
         For Each e1 As Entity In ViewportLayout1Detail.Entities
@@ -367,37 +367,37 @@ Partial Public Class partDisplay
     ''' Each edge and material handler stores its index and redraws every preview. The ComboBoxEx4
     ''' and ComboBoxEx5 handlers do nothing, so changes there show only after another combo changes.
     ''' </summary>
-    Private Sub ComboBoxEx2_SelectedIndexChanged(sender As Object, e As EventArgs)
+    Private Sub ComboBoxEx2_SelectedIndexChanged(sender As Object, e As EventArgs) Handles ComboBoxEx2.SelectedIndexChanged
         materialSelected = ComboBoxEx2.SelectedIndex
         drawTexture()
     End Sub
 
-    Private Sub ComboBoxEx3_SelectedIndexChanged(sender As Object, e As EventArgs)
+    Private Sub ComboBoxEx3_SelectedIndexChanged(sender As Object, e As EventArgs) Handles ComboBoxEx3.SelectedIndexChanged
         veneerOutsideSelected = ComboBoxEx3.SelectedIndex
         drawTexture()
     End Sub
 
-    Private Sub ComboBoxEx6_SelectedIndexChanged(sender As Object, e As EventArgs)
+    Private Sub ComboBoxEx6_SelectedIndexChanged(sender As Object, e As EventArgs) Handles ComboBoxEx6.SelectedIndexChanged
         surfaceOutsideSelected = ComboBoxEx6.SelectedIndex
         drawTexture()
     End Sub
 
-    Private Sub ComboBoxEx8_SelectedIndexChanged(sender As Object, e As EventArgs)
+    Private Sub ComboBoxEx8_SelectedIndexChanged(sender As Object, e As EventArgs) Handles ComboBoxEx8.SelectedIndexChanged
         edgeFrontSelected = ComboBoxEx8.SelectedIndex
         drawTexture()
     End Sub
 
-    Private Sub ComboBoxEx7_SelectedIndexChanged(sender As Object, e As EventArgs)
+    Private Sub ComboBoxEx7_SelectedIndexChanged(sender As Object, e As EventArgs) Handles ComboBoxEx7.SelectedIndexChanged
         edgeBackSelected = ComboBoxEx7.SelectedIndex
         drawTexture()
     End Sub
 
-    Private Sub ComboBoxEx9_SelectedIndexChanged(sender As Object, e As EventArgs)
+    Private Sub ComboBoxEx9_SelectedIndexChanged(sender As Object, e As EventArgs) Handles ComboBoxEx9.SelectedIndexChanged
         edgeLeftSelected = ComboBoxEx9.SelectedIndex
         drawTexture()
     End Sub
 
-    Private Sub ComboBoxEx10_SelectedIndexChanged(sender As Object, e As EventArgs)
+    Private Sub ComboBoxEx10_SelectedIndexChanged(sender As Object, e As EventArgs) Handles ComboBoxEx10.SelectedIndexChanged
         edgeRightSelected = ComboBoxEx10.SelectedIndex
         drawTexture()
     End Sub
@@ -595,9 +595,9 @@ Partial Public Class partDisplay
     Private Sub ButtonItem6_Click(sender As Object, e As EventArgs)
     End Sub
 
-    Private Sub ComboBoxEx4_SelectedIndexChanged(sender As Object, e As EventArgs)
+    Private Sub ComboBoxEx4_SelectedIndexChanged(sender As Object, e As EventArgs) Handles ComboBoxEx4.SelectedIndexChanged
     End Sub
 
-    Private Sub ComboBoxEx5_SelectedIndexChanged(sender As Object, e As EventArgs)
+    Private Sub ComboBoxEx5_SelectedIndexChanged(sender As Object, e As EventArgs) Handles ComboBoxEx5.SelectedIndexChanged
     End Sub
 End Class

@@ -155,7 +155,7 @@ Partial Public Class partDisplay
     End Sub
 
     'printert drucken schritt2
-    Private Sub PrintDocument1_PrintPage(ByVal sender As Object, ByVal e As System.Drawing.Printing.PrintPageEventArgs)
+    Private Sub PrintDocument1_PrintPage(ByVal sender As Object, ByVal e As System.Drawing.Printing.PrintPageEventArgs) Handles PrintDocument1.PrintPage
 
         If printAS = 1 Then
             Dim tPageMarginsBound As RectangleF = e.MarginBounds
@@ -214,7 +214,7 @@ Partial Public Class partDisplay
     End Sub
 
 
-    Private Sub ButtonX9_Click(sender As Object, e As EventArgs)
+    Private Sub ButtonX9_Click(sender As Object, e As EventArgs) Handles ButtonX9.Click
         dxfExportCNC()
     End Sub
 
@@ -267,7 +267,7 @@ Partial Public Class partDisplay
                                                          linearUnitsType.Millimeters, lineWeightUnitsType.Inches, True)
         ViewportLayout1Detail.DoWork(hlv)
 
-        start2DDXF(myname)
+        TelteDex2017.start2DDXF(myname)
 
         ViewportLayout1Detail.ActiveViewport.Camera.ProjectionMode = devDept.Graphics.projectionType.Perspective
         ' Records 2D as the last DXF mode. The 3D export and ButtonItem5 and ButtonItem6 write
@@ -315,7 +315,7 @@ Partial Public Class partDisplay
     End Sub
 
     'Vollständige Ausschnittgebiete
-    Private Sub ComboBoxEx1_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub ComboBoxEx1_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ComboBoxEx1.SelectedIndexChanged
 
 
         ' Entries are matched by text, not by index. Items(1) shows all five fields with the
@@ -530,7 +530,7 @@ Partial Public Class partDisplay
             partEntityEnd.Clear()
             escPressed = False
             movePartX = 0
-            drawPanel3DMergeMesh(partCNC, True)
+            drawPanel3DMergeMeshSolid(partCNC, True)
 
         End If
 
@@ -548,7 +548,7 @@ Partial Public Class partDisplay
         dxfExportCNC()
     End Sub
 
-    Private Sub partDisplay_Load(sender As Object, e As EventArgs)
+    Private Sub partDisplay_Load(sender As Object, e As EventArgs) Handles Me.Load
 
         translateText()
 

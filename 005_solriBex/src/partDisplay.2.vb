@@ -3,6 +3,7 @@ Imports devDept.Eyeshot.Entities
 Imports SCG = System.Collections.Generic
 Imports System.Math
 Imports System.IO
+Imports solriBex.INI
 Imports Newtonsoft
 Imports RestSharp
 Imports Newtonsoft.Json
@@ -290,7 +291,7 @@ Partial Public Class partDisplay
                         ElseIf escPressed = False And Lesen("CNC", "AllInBlumDXF", iniTelteDex) = "1" And partsDef.Count > 1 Then
                             drawPanel3DMergeMeshBRep(partIN, False)
                         ElseIf escPressed = False Then
-                            drawPanel3DMergeMesh(partIN, False)
+                            drawPanel3DMergeMeshSolid(partIN, False)
                         Else
 
                         End If
@@ -332,7 +333,7 @@ Partial Public Class partDisplay
                     If escPressed = False And Lesen("CNC", "AllInDXF", iniTelteDex) = "1" Then
                         drawPanel2DMesh(partIN, False)
                     ElseIf escPressed = False Then
-                        drawPanel3DMergeMesh(partIN, False)
+                        drawPanel3DMergeMeshSolid(partIN, False)
                     Else
 
                     End If

@@ -426,7 +426,7 @@ Partial Public Class partDisplay
         End If
     End Sub
 
-    Private Sub CheckBoxX29_CheckedChanged(sender As Object, e As EventArgs)
+    Private Sub CheckBoxX29_CheckedChanged(sender As Object, e As EventArgs) Handles CheckBoxX29.CheckedChanged
 
 
         If formLoading = False Then

@@ -106,7 +106,7 @@ Partial Public Class partDisplay
         ' The first panel with this material supplies the sheet size. With no match the defaults
         ' 2800 x 2070 x 19 stay in place.
         Dim bpListPart As List(Of Panels) = (From part In cabPanelList
-                                             Where part.panelMaterial = bpo
+                                             Where part.panelName = bpo
                                              Select part).ToList
 
         If bpListPart.Count > 0 Then
@@ -131,7 +131,7 @@ Partial Public Class partDisplay
     End Sub
 
 
-    Private Sub Button1_Click(sender As Object, e As EventArgs)
+    Private Sub Button1_Click(sender As Object, e As EventArgs) Handles Button1.Click
         Dim openFileDialog1 As New OpenFileDialog
         openFileDialog1.InitialDirectory = iniTelteDex
         openFileDialog1.Filter = "INI (*.INI)|*.INI"
@@ -186,7 +186,7 @@ Partial Public Class partDisplay
 
     End Sub
 
-    Private Sub ButtonX14_Click(sender As Object, e As EventArgs)
+    Private Sub ButtonX14_Click(sender As Object, e As EventArgs) Handles ButtonX14.Click
         Dim writeVarsPath As String = Application.StartupPath & "\CNCVarsOben.txt"
 
         ' A failed delete is ignored and the variable list is still written to the same path.
@@ -203,12 +203,12 @@ Partial Public Class partDisplay
         ' from writeTop leaves it True.
         checkVarsOnly = True
         ListBox2.Items.Clear()
-        writeTop(writeVarsPath, "")
+        tcCNC.writeTop(writeVarsPath, "")
         checkVarsOnly = False
 
     End Sub
 
-    Private Sub ButtonX15_Click(sender As Object, e As EventArgs)
+    Private Sub ButtonX15_Click(sender As Object, e As EventArgs) Handles ButtonX15.Click
         Dim writeVarsPath As String = Application.StartupPath + "\CNCVarsUnten.txt"
         If File.Exists(writeVarsPath) Then
             Try
@@ -222,12 +222,12 @@ Partial Public Class partDisplay
         ' Same pattern as the top side: the flag is set only for the duration of writeBottom.
         checkVarsOnly = True
         ListBox2.Items.Clear()
-        writeBottom(writeVarsPath, "")
+        tcCNC.writeBottom(writeVarsPath, "")
         checkVarsOnly = False
 
     End Sub
 
-    Private Sub ButtonX16_Click(sender As Object, e As EventArgs)
+    Private Sub ButtonX16_Click(sender As Object, e As EventArgs) Handles ButtonX16.Click
         Dim writeVarsPath As String = Application.StartupPath + "\CNCVarsHdrill.txt"
         If File.Exists(writeVarsPath) Then
             Try
@@ -246,7 +246,7 @@ Partial Public Class partDisplay
 
     End Sub
 
-    Private Sub ButtonX17_Click(sender As Object, e As EventArgs)
+    Private Sub ButtonX17_Click(sender As Object, e As EventArgs) Handles ButtonX17.Click
         Dim writeVarsPath As String = Application.StartupPath + "\CNCVarsASaw.txt"
         If File.Exists(writeVarsPath) Then
             Try
@@ -266,7 +266,7 @@ Partial Public Class partDisplay
     End Sub
 
 
-    Private Sub Button2_Click(sender As Object, e As EventArgs)
+    Private Sub Button2_Click(sender As Object, e As EventArgs) Handles Button2.Click
         Dim problemCNC As String = "Problem bei Teil: " & partCNC.partListArray(36)
         ' + binds tighter than &, so the zero-based cabinet index is shown one-based; index 0
         ' prints "Schranknr.: 1".
@@ -292,8 +292,8 @@ Partial Public Class partDisplay
         ' The zip is built before the upload, because UploadFile sends fileToZip.
         TelteDex2017.addFilesToZip()
 
-        ' uploadOK is not checked, and the ticket is requested even when the upload fails.
-        Dim uploadOK As Boolean = UploadFile(fileToZip, "ftp://upload.example/archive/hotline/" & addFileToZipURL, "ftp-user", "<FTP_PASSWORD>")
+        ' The upload is not checked, and the ticket is requested even when the upload fails.
+        UploadFile(fileToZip, "ftp://upload.example/archive/hotline/" & addFileToZipURL, "ftp-user", "<FTP_PASSWORD>")
         contactIdZoho = INI.Lesen("License", "ContactIdForTickets", iniTelteDex)
 
         showTickets.ComboBox1.Visible = False

@@ -37,7 +37,7 @@ Partial Public Class partDisplay
         End If
         ' Connector settings come from the first backup entry whose idParam matches the part;
         ' without one the fields are cleared.
-        Dim cabParameters As List(Of cabPartsParameter) = globalVars.cabPartsBackupList.Where(Function(a) a.idParam = partDefIN.idPartprop).ToList()
+        Dim cabParameters As List(Of cabPartsParameter) = globalVars.cabPartsBackupList.Where(Function(a) a.partIDStr = partDefIN.idPartStr).ToList()
         If cabParameters.Count > 0 Then
             ComboBoxEx12.Text = cabParameters(0).newConnectorsLeft
             ComboBoxEx13.Text = cabParameters(0).newConnectorsRight

@@ -56,7 +56,7 @@ Partial Public Class partDisplay
 
             ' Connector settings come from the first backup entry with this part ID. Without one,
             ' the fields are cleared.
-            Dim partBackupParameterList As List(Of cabPartsParameter) = (From item In globalVars.cabPartsBackupList Where item.idPart = partDefIN.partID).ToList
+            Dim partBackupParameterList As List(Of cabPartsParameter) = (From item In globalVars.cabPartsBackupList Where item.partIDStr = partDefIN.idPartStr).ToList
             If partBackupParameterList.Count > 0 Then
                 ComboBoxEx12.Text = partBackupParameterList(0).newConnectorsLeft
                 ComboBoxEx13.Text = partBackupParameterList(0).newConnectorsRight
@@ -74,7 +74,6 @@ Partial Public Class partDisplay
 
             Dim currLine As Line
             Dim circ As Circle
-            Dim currLineSegment As LineTypeExtrude
             Dim xLine As Double
             Dim yLine As Double
             Dim zLine As Double
@@ -84,14 +83,11 @@ Partial Public Class partDisplay
             Dim vectCrv As vec3DTC
             Dim vectCrvTypeCarve As Integer = 0
             Dim splineOnequation As String = ""
-            Dim eqSpline1 As List(Of polynomial)
-            Dim eqSpline2 As List(Of polynomial)
             Dim stickoutTemp As Double
             Dim arct1 As Double
             Dim arct2 As Double
             Dim cutoutStringFilterValue() As String
 
-            Dim seqPlane As List(Of polynomial)
             Dim myProgrScrewPoint() As String
             Dim myPointXScrewProg As String = ""
             Dim myPointYScrewProg As String = ""

@@ -52,7 +52,7 @@ Partial Public Class partDisplay
             End If
             ' Connector settings come from the first backup entry matching both the part id and
             ' the parent area id; with no match the fields are cleared.
-            Dim resultListBak As List(Of cabPartsParameter) = globalVars.cabPartsBackupList.Where(Function(j) j.idPartBack = partDef.idPartprop And j.idParentAreaBack = partDef.idParentAreaprop).ToList
+            Dim resultListBak As List(Of cabPartsParameter) = globalVars.cabPartsBackupList.Where(Function(j) j.partIDStr = partDef.idPartStr).ToList
             If resultListBak.Count > 0 Then
                 ComboBoxEx12.Text = resultListBak(0).newConnectorsLeft
                 ComboBoxEx13.Text = resultListBak(0).newConnectorsRight
@@ -1145,20 +1145,20 @@ Partial Public Class partDisplay
                 ' cabinet, and rotated XZ parts take it as they lie.
                 If texturePart <> "" And resultListMat.Count <> 0 Then
                     If partDef.partListArray(73) = "1" Then
-                        Call My.Forms.TelteDex2017.psApplyMaterial(solidModel, partDef.partOrientation, partDef.partName, partDef.lengthXprop, partDef.lengthYprop, partDef.lengthZprop, texturePart, partDef.idParentAreaprop, partDef.partName, partDef.partGrainRotated, 1, 1)
+                        Call My.Forms.TelteDex2017.pmApplyMaterial(solidModel, partDef.partOrientation, partDef.partName, partDef.lengthXprop, partDef.lengthYprop, partDef.lengthZprop, texturePart, partDef.idParentAreaprop, partDef.partName, partDef.partGrainRotated, 1, 1)
 
                     ElseIf partDef.partOrientation = "XY" And globalVars.cabParameterList(globalVars.cabParameterActive).cabAngleZprop = 0 Then
-                        Call My.Forms.TelteDex2017.psApplyMaterial(solidModel, partDef.partOrientation, partDef.partName, partDef.lengthXprop, partDef.lengthYprop, partDef.lengthZprop, texturePart, partDef.idParentAreaprop, partDef.partName, partDef.partGrainRotated, 1, 1)
+                        Call My.Forms.TelteDex2017.pmApplyMaterial(solidModel, partDef.partOrientation, partDef.partName, partDef.lengthXprop, partDef.lengthYprop, partDef.lengthZprop, texturePart, partDef.idParentAreaprop, partDef.partName, partDef.partGrainRotated, 1, 1)
                     ElseIf partDef.partName = cabConstants.nameSockel And globalVars.cabParameterList(globalVars.cabParameterActive).cabAngleZprop = 0 Then
-                        Call My.Forms.TelteDex2017.psApplyMaterial(solidModel, partDef.partOrientation, partDef.partName, partDef.lengthXprop, partDef.lengthYprop, partDef.lengthZprop, texturePart, partDef.idParentAreaprop, partDef.partName, partDef.partGrainRotated, 1, 1)
+                        Call My.Forms.TelteDex2017.pmApplyMaterial(solidModel, partDef.partOrientation, partDef.partName, partDef.lengthXprop, partDef.lengthYprop, partDef.lengthZprop, texturePart, partDef.idParentAreaprop, partDef.partName, partDef.partGrainRotated, 1, 1)
                     ElseIf partDef.partOrientation = "XZ" And partCNC.rotateOnCNC = 1 Then
-                        Call My.Forms.TelteDex2017.psApplyMaterial(solidModel, partDef.partOrientation, partDef.partName, partDef.lengthXprop, partDef.lengthYprop, partDef.lengthZprop, texturePart, partDef.idParentAreaprop, partDef.partName, partDef.partGrainRotated, 1, 1)
+                        Call My.Forms.TelteDex2017.pmApplyMaterial(solidModel, partDef.partOrientation, partDef.partName, partDef.lengthXprop, partDef.lengthYprop, partDef.lengthZprop, texturePart, partDef.idParentAreaprop, partDef.partName, partDef.partGrainRotated, 1, 1)
                     Else
                         ' The solid is turned 90 degrees about Z only while the material is
                         ' applied and turned back after. The texture is laid along the other axis
                         ' while the solid ends where it was.
                         solidModel.Rotate(Math.PI / 2, New devDept.Geometry.Vector3D(0, 0, 1))
-                        Call My.Forms.TelteDex2017.psApplyMaterial(solidModel, partDef.partOrientation, partDef.partName, partDef.lengthXprop, partDef.lengthYprop, partDef.lengthZprop, texturePart, partDef.idParentAreaprop, partDef.partName, partDef.partGrainRotated, 1, 1)
+                        Call My.Forms.TelteDex2017.pmApplyMaterial(solidModel, partDef.partOrientation, partDef.partName, partDef.lengthXprop, partDef.lengthYprop, partDef.lengthZprop, texturePart, partDef.idParentAreaprop, partDef.partName, partDef.partGrainRotated, 1, 1)
                         solidModel.Rotate(-(Math.PI / 2), New devDept.Geometry.Vector3D(0, 0, 1))
                     End If
                 End If

@@ -398,7 +398,7 @@ Partial Public Class partDisplay
                 End If
             Next
             ' The material uses the values of the input part, partDefIN, not partCNC.
-            My.Forms.TelteDex2017.psApplyMaterial(partPrel, partDefIN.partOrientation, partDefIN.partName, partDefIN.lengthXprop, partDefIN.lengthYprop, partDefIN.lengthZprop, partDefIN.Texture, partDefIN.idParentAreaprop, partDefIN.partName, partDefIN.partGrainRotated, 1, 1)
+            My.Forms.TelteDex2017.pmApplyMaterial(partPrel, partDefIN.partOrientation, partDefIN.partName, partDefIN.lengthXprop, partDefIN.lengthYprop, partDefIN.lengthZprop, partDefIN.Texture, partDefIN.idParentAreaprop, partDefIN.partName, partDefIN.partGrainRotated, 1, 1)
             ViewportLayout1Detail.Entities.Add(partPrel, 0, System.Drawing.Color.LightGray)
             psPartTop = partPrel
 

@@ -152,7 +152,7 @@ Partial Public Class partDisplay
         End If
     End Sub
 
-    Private Sub CheckBoxX7_CheckedChanged(sender As Object, e As EventArgs)
+    Private Sub CheckBoxX7_CheckedChanged(sender As Object, e As EventArgs) Handles CheckBoxX7.CheckedChanged
         If checkBoxChange = False Then
             checkBoxChange = True
             CheckBoxX3.Checked = False
@@ -239,7 +239,7 @@ Partial Public Class partDisplay
         End If
     End Sub
 
-    Private Sub CheckBoxX11_CheckedChanged(sender As Object, e As EventArgs)
+    Private Sub CheckBoxX11_CheckedChanged(sender As Object, e As EventArgs) Handles CheckBoxX11.CheckedChanged
         If formLoading = False Then INI_Schreiben("CNC", "SortMaterial", CheckBoxX11.Checked, iniTelteDex, True)
     End Sub
 
@@ -340,11 +340,11 @@ Partial Public Class partDisplay
         If formLoading = False Then INI_Schreiben("CNC", "OffsetGroove", TextBoxX30.Text, iniTelteDex, True)
     End Sub
 
-    Private Sub TextBoxX41_TextChanged(sender As Object, e As EventArgs)
+    Private Sub TextBoxX41_TextChanged(sender As Object, e As EventArgs) Handles TextBoxX41.TextChanged
         If formLoading = False Then INI_Schreiben("CNC", "MinRouterGroove", TextBoxX41.Text, iniTelteDex, True)
     End Sub
 
-    Private Sub TextBoxX42_TextChanged(sender As Object, e As EventArgs)
+    Private Sub TextBoxX42_TextChanged(sender As Object, e As EventArgs) Handles TextBoxX42.TextChanged
         If formLoading = False Then INI_Schreiben("CNC", "MinPocketGroove", TextBoxX42.Text, iniTelteDex, True)
     End Sub
 
@@ -395,7 +395,7 @@ Partial Public Class partDisplay
         If formLoading = False Then INI_Schreiben("CNC", "GrooveToolMillPocket", TextBoxX34.Text, iniTelteDex, True)
     End Sub
 
-    Private Sub TextBoxX5_TextChanged(sender As Object, e As EventArgs)
+    Private Sub TextBoxX5_TextChanged(sender As Object, e As EventArgs) Handles TextBoxX5.TextChanged
         calcCuttingSize()
         If formLoading = False Then INI_Schreiben("CNC", "RebateToolMill", TextBoxX5.Text, iniTelteDex, True)
     End Sub
@@ -410,7 +410,7 @@ Partial Public Class partDisplay
         If formLoading = False Then INI_Schreiben("CNC", "UsePocketFromDiameter", TextBoxX20.Text, iniTelteDex, True)
     End Sub
 
-    Private Sub TextBoxX39_TextChanged(sender As Object, e As EventArgs)
+    Private Sub TextBoxX39_TextChanged(sender As Object, e As EventArgs) Handles TextBoxX39.TextChanged
         If formLoading = False Then INI_Schreiben("CNC", "drillDiameterOnCNC", TextBoxX39.Text, iniTelteDex, True)
     End Sub
 

@@ -764,13 +764,13 @@ Partial Module tcCNC
                         angleCenter = calcAngleOnCircle(arcp, a1)
                         angleOn = calcAngleOnCircle(arcp, h1)
                         angleOut = calcAngleOnCircle(arcp, p1)
-                        level = DetermineArcDirection(New Point(a1.x, a1.y), New Point(h1.x, h1.y), New Point(p3.x, p3.y))
+                        level = DetermineArcDirection(New System.Drawing.Point(a1.x, a1.y), New System.Drawing.Point(h1.x, h1.y), New System.Drawing.Point(p3.x, p3.y))
                     Else
                         arcp = calcMPfrom3Points(a1, h1, p2)
                         angleCenter = calcAngleOnCircle(arcp, a1)
                         angleOn = calcAngleOnCircle(arcp, h1)
                         angleOut = calcAngleOnCircle(arcp, p2)
-                        level = DetermineArcDirection(New Point(a1.x, a1.y), New Point(h1.x, h1.y), New Point(p2.x, p2.y))
+                        level = DetermineArcDirection(New System.Drawing.Point(a1.x, a1.y), New System.Drawing.Point(h1.x, h1.y), New System.Drawing.Point(p2.x, p2.y))
                     End If
                     ' The radius is read from the arc's middle point, not from its end point.
                     eVar.r = Replace(plTr(i - 1).r.ToString, ",", ".")

@@ -70,6 +70,14 @@ Partial Public Class wizzardAuszug
     Friend WithEvents ComboBoxEx18 As DevComponents.DotNetBar.Controls.ComboBoxEx
     Friend WithEvents ComboBoxEx19 As DevComponents.DotNetBar.Controls.ComboBoxEx
     Friend WithEvents ComboBoxEx20 As DevComponents.DotNetBar.Controls.ComboBoxEx
+    Friend WithEvents CheckBox1 As System.Windows.Forms.CheckBox
+    Friend WithEvents TextBox1 As System.Windows.Forms.TextBox
+    Friend WithEvents LabelX11 As DevComponents.DotNetBar.LabelX
+    Friend WithEvents LabelX12 As DevComponents.DotNetBar.LabelX
+    Friend WithEvents TextBox2 As System.Windows.Forms.TextBox
+    Friend WithEvents LabelX13 As DevComponents.DotNetBar.LabelX
+    Friend WithEvents TextBox3 As System.Windows.Forms.TextBox
+    Friend WithEvents Button1 As System.Windows.Forms.Button
 
     ''' <summary>
     ''' Rebuilds the grid from dataAuszug; the row array has seven cells, index 0 to 6, in the
@@ -362,7 +370,7 @@ Partial Public Class wizzardAuszug
     ''' Selects in ComboBoxEx1 the last item containing ComboBoxEx11's text as a substring; the loop
     ''' does not stop at the first hit.
     ''' </summary>
-    Private Sub ComboBoxEx11_SelectedIndexChanged(sender As Object, e As EventArgs)
+    Private Sub ComboBoxEx11_SelectedIndexChanged(sender As Object, e As EventArgs) Handles ComboBoxEx11.SelectedIndexChanged
         For a = 0 To ComboBoxEx1.Items.Count - 1
             If ComboBoxEx1.Items(a).Contains(ComboBoxEx11.Text) = True Then
                 ' Every string contains the empty string, so without this check an empty search
@@ -377,7 +385,7 @@ Partial Public Class wizzardAuszug
     ''' A new type resets every dependent level: items, visibility and text of combos 2 to 10,
     ''' visibility of 13 to 20, and all level ids to -1.
     ''' </summary>
-    Private Sub ComboBoxEx1_SelectedIndexChanged(sender As Object, e As EventArgs)
+    Private Sub ComboBoxEx1_SelectedIndexChanged(sender As Object, e As EventArgs) Handles ComboBoxEx1.SelectedIndexChanged
 
         ComboBoxEx2.Items.Clear()
         ComboBoxEx3.Items.Clear()
@@ -559,7 +567,7 @@ Partial Public Class wizzardAuszug
     ''' An empty combo 12 picks the first item of combo 2; otherwise the last item of combo 2
     ''' containing the text as a segment wins, since the loop does not stop at a hit.
     ''' </summary>
-    Private Sub ComboBoxEx12_SelectedIndexChanged(sender As Object, e As EventArgs)
+    Private Sub ComboBoxEx12_SelectedIndexChanged(sender As Object, e As EventArgs) Handles ComboBoxEx12.SelectedIndexChanged
 
         If ComboBoxEx12.Text = "" And ComboBoxEx2.Items.Count > 0 Then
             ComboBoxEx2.Text = ComboBoxEx2.Items(0)

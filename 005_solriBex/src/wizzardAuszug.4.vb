@@ -6,7 +6,7 @@ Partial Public Class wizzardAuszug
     ''' list N+10, which shows the second slash segment of the entry chosen in list N. A change here
     ''' must reset every lower level, lists and code lists alike.
     ''' </summary>
-    Private Sub ComboBoxEx2_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub ComboBoxEx2_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ComboBoxEx2.SelectedIndexChanged
         ' Lower lists are emptied and hidden before anything is filled, so no entry left from an
         ' earlier choice at this level stays visible or selectable.
         ComboBoxEx3.Items.Clear()
@@ -128,7 +128,7 @@ Partial Public Class wizzardAuszug
     ''' <summary>
     ''' Selects the entry in ComboBoxEx3 that carries the code set here.
     ''' </summary>
-    Private Sub ComboBoxEx13_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub ComboBoxEx13_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ComboBoxEx13.SelectedIndexChanged
 
         If ComboBoxEx13.Text <> "" Then
             ' The code is wrapped in slashes, so it matches only a whole inner segment, never the
@@ -157,7 +157,7 @@ Partial Public Class wizzardAuszug
     ''' <summary>
     ''' This is level 2; it follows the same steps as the level 1 handler, one level lower.
     ''' </summary>
-    Private Sub ComboBoxEx3_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub ComboBoxEx3_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ComboBoxEx3.SelectedIndexChanged
 
         ComboBoxEx4.Items.Clear()
         ComboBoxEx5.Items.Clear()
@@ -260,7 +260,7 @@ Partial Public Class wizzardAuszug
     ''' <summary>
     ''' Uses the same matching as ComboBoxEx13, for the level 3 list ComboBoxEx4.
     ''' </summary>
-    Private Sub ComboBoxEx14_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub ComboBoxEx14_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ComboBoxEx14.SelectedIndexChanged
         If ComboBoxEx14.Text <> "" Then
             For u = 0 To ComboBoxEx4.Items.Count - 1
                 If ComboBoxEx4.Items.Item(u).Contains("/" & ComboBoxEx14.Text & "/") = True And ComboBoxEx14.Text <> "" Then
@@ -280,7 +280,7 @@ Partial Public Class wizzardAuszug
     ''' <summary>
     ''' This is level 3; it follows the same steps and writes its code to slot 2.
     ''' </summary>
-    Private Sub ComboBoxEx4_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub ComboBoxEx4_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ComboBoxEx4.SelectedIndexChanged
         ComboBoxEx5.Items.Clear()
         ComboBoxEx6.Items.Clear()
         ComboBoxEx7.Items.Clear()
@@ -373,7 +373,7 @@ Partial Public Class wizzardAuszug
     ''' From this level down, a code list acts only while it is visible, so text set on it while
     ''' hidden leaves the level list unchanged.
     ''' </summary>
-    Private Sub ComboBoxEx15_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub ComboBoxEx15_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ComboBoxEx15.SelectedIndexChanged
 
         If ComboBoxEx15.Visible = True Then
             ' An empty code hides the next code list and blanks this level's list text. It does
@@ -395,7 +395,7 @@ Partial Public Class wizzardAuszug
     ''' <summary>
     ''' This is level 4; it writes its code to slot 4.
     ''' </summary>
-    Private Sub ComboBoxEx5_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub ComboBoxEx5_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ComboBoxEx5.SelectedIndexChanged
 
         ComboBoxEx6.Items.Clear()
         ComboBoxEx7.Items.Clear()
@@ -478,7 +478,7 @@ Partial Public Class wizzardAuszug
     ''' <summary>
     ''' Behaves as ComboBoxEx15, one level lower, for the list ComboBoxEx6.
     ''' </summary>
-    Private Sub ComboBoxEx16_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub ComboBoxEx16_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ComboBoxEx16.SelectedIndexChanged
         If ComboBoxEx16.Visible = True Then
             If ComboBoxEx16.Text = "" Then
                 ComboBoxEx17.Visible = False
@@ -498,7 +498,7 @@ Partial Public Class wizzardAuszug
     ''' <summary>
     ''' This is level 5; it writes its code to slot 6.
     ''' </summary>
-    Private Sub ComboBoxEx6_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub ComboBoxEx6_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ComboBoxEx6.SelectedIndexChanged
 
         ComboBoxEx7.Items.Clear()
         ComboBoxEx8.Items.Clear()
@@ -569,7 +569,7 @@ Partial Public Class wizzardAuszug
     ''' Behaves as ComboBoxEx15, one level lower. An empty code also blanks the texts of the two
     ''' code lists below.
     ''' </summary>
-    Private Sub ComboBoxEx17_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub ComboBoxEx17_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ComboBoxEx17.SelectedIndexChanged
         If ComboBoxEx17.Visible = True Then
             If ComboBoxEx17.Text = "" Then
                 ComboBoxEx18.Text = ""
@@ -591,7 +591,7 @@ Partial Public Class wizzardAuszug
     ''' <summary>
     ''' This is level 6; it writes its code to slot 3.
     ''' </summary>
-    Private Sub ComboBoxEx7_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub ComboBoxEx7_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ComboBoxEx7.SelectedIndexChanged
 
         ComboBoxEx8.Items.Clear()
         ComboBoxEx9.Items.Clear()
@@ -658,7 +658,7 @@ Partial Public Class wizzardAuszug
     ''' Behaves as ComboBoxEx17 for the list ComboBoxEx8. An empty code blanks and hides only
     ''' ComboBoxEx19.
     ''' </summary>
-    Private Sub ComboBoxEx18_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub ComboBoxEx18_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ComboBoxEx18.SelectedIndexChanged
         If ComboBoxEx18.Visible = True Then
             If ComboBoxEx18.Text = "" Then
                 ComboBoxEx19.Text = ""

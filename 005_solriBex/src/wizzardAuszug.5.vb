@@ -8,7 +8,7 @@ Partial Public Class wizzardAuszug
     ''' Changing this level invalidates everything below it, so lists 9 and 10 are emptied and
     ''' hidden before the refill and no stale pick survives.
     ''' </summary>
-    Private Sub ComboBoxEx8_SelectedIndexChanged(sender As Object, e As EventArgs)
+    Private Sub ComboBoxEx8_SelectedIndexChanged(sender As Object, e As EventArgs) Handles ComboBoxEx8.SelectedIndexChanged
         ComboBoxEx9.Items.Clear()
         ComboBoxEx10.Items.Clear()
         ComboBoxEx9.Visible = False
@@ -55,7 +55,7 @@ Partial Public Class wizzardAuszug
         ' The name dropdown beside level 9 is shown only while level 9 itself is visible.
         ComboBoxEx19.Visible = ComboBoxEx9.Visible
     End Sub
-    Private Sub ComboBoxEx19_SelectedIndexChanged(sender As Object, e As EventArgs)
+    Private Sub ComboBoxEx19_SelectedIndexChanged(sender As Object, e As EventArgs) Handles ComboBoxEx19.SelectedIndexChanged
         If ComboBoxEx19.Visible = True Then
             ' Clearing the name also clears the level 9 pick and hides the level 10 name list.
             If ComboBoxEx19.Text = "" Then
@@ -72,7 +72,7 @@ Partial Public Class wizzardAuszug
 
 
     End Sub
-    Private Sub ComboBoxEx9_SelectedIndexChanged(sender As Object, e As EventArgs)
+    Private Sub ComboBoxEx9_SelectedIndexChanged(sender As Object, e As EventArgs) Handles ComboBoxEx9.SelectedIndexChanged
         ComboBoxEx10.Items.Clear()
         ComboBoxEx10.Visible = False
         If useBGR = 1 Then
@@ -101,7 +101,7 @@ Partial Public Class wizzardAuszug
         End If
         ComboBoxEx20.Visible = ComboBoxEx10.Visible
     End Sub
-    Private Sub ComboBoxEx20_SelectedIndexChanged(sender As Object, e As EventArgs)
+    Private Sub ComboBoxEx20_SelectedIndexChanged(sender As Object, e As EventArgs) Handles ComboBoxEx20.SelectedIndexChanged
         ' Unlike the level 9 lookup, this match has no "/" delimiters, so any item containing the
         ' text anywhere can be chosen, and the last match wins.
         For c As Integer = 0 To ComboBoxEx10.Items.Count - 1
@@ -113,7 +113,7 @@ Partial Public Class wizzardAuszug
     ''' This is the deepest level, so only its own code and name are updated and nothing below is
     ''' cleared.
     ''' </summary>
-    Private Sub ComboBoxEx10_SelectedIndexChanged(sender As Object, e As EventArgs)
+    Private Sub ComboBoxEx10_SelectedIndexChanged(sender As Object, e As EventArgs) Handles ComboBoxEx10.SelectedIndexChanged
         If useBGR = 1 Then
             fillComboBoxBGR(9, Val(ComboBoxEx10.Text))
             Dim splitDrawerID() As String = Split(ComboBoxEx10.Text, "/")
@@ -143,7 +143,7 @@ Partial Public Class wizzardAuszug
     ''' example, ComboBoxEx1 "K", ComboBoxEx2 "a/b/c/d" and all others empty give name "K - b" and
     ''' codes "K;a/c/d;-1;-1;-1;-1;-1;-1;-1;".
     ''' </summary>
-    Private Sub Button1_Click(sender As Object, e As EventArgs)
+    Private Sub Button1_Click(sender As Object, e As EventArgs) Handles Button1.Click
         Dim drawerNameComplete As String = "Zargen"
         Dim name As String = "Zargen"
         Dim nameArray() As String = Split(ComboBoxEx1.Text, "/")
@@ -247,7 +247,7 @@ Partial Public Class wizzardAuszug
         Close()
     End Sub
 
-    Private Sub ComboBoxEx2_TextChanged(sender As Object, e As EventArgs)
+    Private Sub ComboBoxEx2_TextChanged(sender As Object, e As EventArgs) Handles ComboBoxEx2.TextChanged
         If ComboBoxEx2.Text = "" Then
             useCheckStr = useCheckStr
         End If

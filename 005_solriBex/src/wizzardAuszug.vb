@@ -6,7 +6,7 @@ Imports devDept.Graphics
 Partial Public Class wizzardAuszug
     Inherits System.Windows.Forms.Form
 
-    Private Sub wizzardAuszug_Load(sender As Object, e As EventArgs)
+    Private Sub wizzardAuszug_Load(sender As Object, e As EventArgs) Handles Me.Load
 
         DataGridViewX1.AutoSizeColumnsMode = DataGridViewAutoSizeColumnsMode.AllCells
 

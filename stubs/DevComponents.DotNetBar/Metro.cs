@@ -57,7 +57,8 @@ namespace DevComponents.DotNetBar.Metro
 
 namespace DevComponents.DotNetBar.Metro.ColorTables
 {
-    public class MetroColorGeneratorParameters
+    /// <summary>A value: code may declare one and set its colours without New.</summary>
+    public struct MetroColorGeneratorParameters
     {
         public MetroColorGeneratorParameters(Color canvasColor, Color baseColor) { CanvasColor = canvasColor; BaseColor = baseColor; }
         public Color CanvasColor { get; set; }

@@ -106,7 +106,6 @@ namespace devDept.Eyeshot.Entities
             if (pts == null || pts.Count == 0) { boxMin = Point3D.Origin; boxMax = Point3D.Origin; return; }
             Utility.BoundingBox(pts, out boxMin, out boxMax);
         }
-        public void UpdateBoundingBox(TraversalParams data) => UpdateBox();
 
         public virtual Point3D[] EstimateBoundingBox(BlockKeyedCollection blocks, LayerKeyedCollection layers)
         {
@@ -157,12 +156,23 @@ namespace devDept.Eyeshot.Entities
         {
             if (facets.Count > 0)
             {
+                // Feature edges only: an edge between two triangles of the same plane is left out.
+                string Key(Point3D p) => Math.Round(p.X, 4) + ";" + Math.Round(p.Y, 4) + ";" + Math.Round(p.Z, 4);
+                var edges = new Dictionary<string, (Point3D a, Point3D b, List<Vector3D> normals)>();
                 foreach (var t in facets)
                 {
-                    yield return new[] { _vertices[t.V1], _vertices[t.V2] };
-                    yield return new[] { _vertices[t.V2], _vertices[t.V3] };
-                    yield return new[] { _vertices[t.V3], _vertices[t.V1] };
+                    var n = Vector3D.Cross(_vertices[t.V2] - _vertices[t.V1], _vertices[t.V3] - _vertices[t.V1]).AsNormalized;
+                    foreach (var (a, b) in new[] { (t.V1, t.V2), (t.V2, t.V3), (t.V3, t.V1) })
+                    {
+                        string ka = Key(_vertices[a]), kb = Key(_vertices[b]);
+                        string k = string.CompareOrdinal(ka, kb) < 0 ? ka + "|" + kb : kb + "|" + ka;
+                        if (!edges.TryGetValue(k, out var e)) edges[k] = e = (_vertices[a], _vertices[b], new List<Vector3D>());
+                        e.normals.Add(n);
+                    }
                 }
+                foreach (var e in edges.Values)
+                    if (e.normals.Count != 2 || Vector3D.Dot(e.normals[0], e.normals[1]) < 0.9998)
+                        yield return new[] { e.a, e.b };
             }
             else if (_vertices != null)
                 for (int i = 0; i + 1 < _vertices.Length; i++) yield return new[] { _vertices[i], _vertices[i + 1] };
@@ -758,11 +768,9 @@ namespace devDept.Eyeshot.Entities
     [Serializable]
     public class Text : Entity
     {
-        public enum alignmentType { BaselineLeft, BaselineCenter, BaselineRight, TopLeft, TopCenter, TopRight, MiddleLeft, MiddleCenter, MiddleRight, BottomLeft, BottomCenter, BottomRight }
         public string TextString;
         public double Height;
         public Plane Plane;
-        public alignmentType Alignment = alignmentType.BaselineLeft;
         public string StyleName;
         public Text(Plane plane, Point3D insertionPoint, string text, double height)
             : base(entityNatureType.Text)
@@ -771,8 +779,6 @@ namespace devDept.Eyeshot.Entities
         }
         public Text(Point3D insertionPoint, string text, double height) : this(Plane.XY, insertionPoint, text, height) { }
         public Text(double x, double y, double z, string text, double height) : this(new Point3D(x, y, z), text, height) { }
-        public Text(Plane plane, Point3D insertionPoint, string text, double height, alignmentType alignment) : this(plane, insertionPoint, text, height) { Alignment = alignment; }
-        public Text(Point3D insertionPoint, string text, double height, alignmentType alignment) : this(Plane.XY, insertionPoint, text, height) { Alignment = alignment; }
         public Point3D InsertionPoint { get => Plane.Origin; set { Plane.Origin = (Point3D)value.Clone(); Rebuild(); } }
         /// <summary>Box corners of the text, taking 0.6 * height per character.</summary>
         void Rebuild()

@@ -44,7 +44,6 @@ namespace devDept.Eyeshot
         public RegenParams(double chordalErr) { ChordalErr = chordalErr; }
     }
     public class CompileParams { public RenderContextBase RenderContext = new RenderContextBase(); }
-    public class TraversalParams { }
     public class DrawParams
     {
         public RenderContextBase RenderContext = new RenderContextBase();
@@ -134,7 +133,6 @@ namespace devDept.Eyeshot
         public void Regen(RegenParams data) { foreach (var e in this) e.Regen(data); }
         public void ClearSelection() { foreach (var e in this) e.Selected = false; }
         public IList<Entity> Selected => this.Where(e => e.Selected).ToList();
-        public void SetCurrent(BlockReference br) { }
         /// <summary>Box over the visible entities.</summary>
         internal bool Box(out Point3D min, out Point3D max)
         {
@@ -143,7 +141,6 @@ namespace devDept.Eyeshot
             Utility.BoundingBox(pts, out min, out max); return true;
         }
     }
-    public class BlockReference : Entity { public string BlockName; public BlockReference(string blockName) { BlockName = blockName; } }
 
     /// <summary>Camera of a viewport: target, view direction, up direction and scale (pixels per unit).</summary>
     public class Camera
@@ -517,8 +514,25 @@ namespace devDept.Eyeshot
         }
         public Bitmap RenderToBitmap(double scale) => RenderToBitmap(new Size((int)(Width * scale), (int)(Height * scale)));
 
-        public void PrintPreview(Size size, bool landscape = false) { }
-        public void Print() { }
+        /// <summary>Shows a print preview of the current view (the picture of RenderToBitmap fitted to the page margins).</summary>
+        public void PrintPreview(Size size, bool landscape = false)
+        {
+            using (var doc = new System.Drawing.Printing.PrintDocument())
+            using (var dlg = new PrintPreviewDialog { Document = doc, Size = size })
+            {
+                doc.DefaultPageSettings.Landscape = landscape;
+                doc.PrintPage += (s, e) =>
+                {
+                    var m = e.MarginBounds;
+                    using (var bmp = RenderToBitmap(new Size(Math.Max(1, Width), Math.Max(1, Height))))
+                    {
+                        float k = Math.Min((float)m.Width / bmp.Width, (float)m.Height / bmp.Height);
+                        e.Graphics.DrawImage(bmp, m.Left, m.Top, bmp.Width * k, bmp.Height * k);
+                    }
+                };
+                dlg.ShowDialog(FindForm());
+            }
+        }
 
         protected virtual void OnSelectionChanged(SelectionChangedEventArgs e) => SelectionChanged?.Invoke(this, e);
 
@@ -563,7 +577,8 @@ namespace devDept.Eyeshot
         protected HiddenLinesViewSettings Settings;
         public List<Point3D[]> Segments = new List<Point3D[]>();
         protected HiddenLinesView(HiddenLinesViewSettings settings) { Settings = settings; }
-        public override void DoWork()
+        public override void DoWork() => Project();
+        protected void Project()
         {
             var env = Settings.Environment; var cam = env.ActiveViewport.Camera;
             Segments.Clear();
@@ -591,7 +606,7 @@ namespace devDept.Eyeshot
                                          (float)(PrintRect.Left + (s[1].X - min.X) * k), (float)(PrintRect.Bottom - (s[1].Y - min.Y) * k));
         }
     }
-    /// <summary>Writes the projected view as a DXF file of lines.</summary>
+    /// <summary>Writes the projected view as a picture file of lines (Enhanced Metafile; ".emf" is added to a name without extension).</summary>
     public class HiddenLinesViewOnFile : HiddenLinesView
     {
         protected string FileName;
@@ -599,13 +614,66 @@ namespace devDept.Eyeshot
         public override void DoWork()
         {
             base.DoWork();
-            Translators.DxfText.WriteLines(FileName, Segments);
+            string name = System.IO.Path.HasExtension(FileName) ? FileName : FileName + ".emf";
+            Emf.WriteLines(name, Segments);
         }
     }
+    /// <summary>Writes the projected view as a DXF file of lines.</summary>
     public class HiddenLinesViewOnFileAutodesk : HiddenLinesViewOnFile
     {
         public HiddenLinesViewOnFileAutodesk(HiddenLinesViewSettings settings, string fileName, Translators.WriteAutodesk.versionType version, double scale,
             linearUnitsType units, lineWeightUnitsType lineWeightUnits, bool exportFullWorld) : base(settings, fileName) { }
+        public override void DoWork()
+        {
+            Project();
+            Translators.DxfText.WriteLines(FileName, Segments);
+        }
+    }
+
+    /// <summary>Minimal Enhanced Metafile writer: header, a move-to and line-to per segment, end of file.</summary>
+    internal static class Emf
+    {
+        internal static void WriteLines(string fileName, List<Point3D[]> segments)
+        {
+            const int size = 1000;
+            double minX = 0, minY = 0, k = 1;
+            if (segments.Count > 0)
+            {
+                Utility.BoundingBox(segments.SelectMany(x => x).ToList(), out var min, out var max);
+                minX = min.X; minY = min.Y;
+                double span = Math.Max(max.X - min.X, max.Y - min.Y);
+                k = span > 0 ? (size - 1) / span : 1;
+            }
+            short PX(Point3D p) => (short)Math.Round((p.X - minX) * k);
+            short PY(Point3D p) => (short)Math.Round(size - 1 - (p.Y - minY) * k);
+            var body = new System.IO.MemoryStream(); var w = new System.IO.BinaryWriter(body);
+            int records = 0;
+            foreach (var sgm in segments)
+            {
+                // EMR_MOVETOEX then EMR_LINETO, drawn with the default (black) pen.
+                w.Write(27); w.Write(16); w.Write((int)PX(sgm[0])); w.Write((int)PY(sgm[0]));
+                w.Write(54); w.Write(16); w.Write((int)PX(sgm[1])); w.Write((int)PY(sgm[1]));
+                records += 2;
+            }
+            // EMR_EOF.
+            w.Write(14); w.Write(20); w.Write(0); w.Write(16); w.Write(20); records++;
+            w.Flush();
+            using (var fs = System.IO.File.Create(fileName))
+            using (var h = new System.IO.BinaryWriter(fs))
+            {
+                int header = 88;
+                h.Write(1); h.Write(header);
+                h.Write(0); h.Write(0); h.Write(size - 1); h.Write(size - 1);            // bounds (pixels)
+                h.Write(0); h.Write(0); h.Write(size * 100 / 4); h.Write(size * 100 / 4); // frame (0.01 mm at 4 px per mm)
+                h.Write(0x464D4520); h.Write(0x00010000);
+                h.Write(header + (int)body.Length); h.Write(records + 1);
+                h.Write((short)1); h.Write((short)0);
+                h.Write(0); h.Write(0); h.Write(0);
+                h.Write(1024); h.Write(768);   // reference device in pixels
+                h.Write(256); h.Write(192);    // and in millimetres
+                h.Write(body.ToArray());
+            }
+        }
     }
 }
 

@@ -385,18 +385,6 @@ namespace devDept.Geometry
         public Scaling(Point3D center, double sx, double sy, double sz) { Scaling(center, sx, sy, sz); }
     }
 
-    /// <summary>Maps one plane onto another.</summary>
-    [Serializable]
-    public class Align3D : Transformation
-    {
-        public Align3D(Plane from, Plane to)
-        {
-            var a = new Transformation(from.Origin, from.AxisX, from.AxisY, from.AxisZ); a.Invert();
-            var b = new Transformation(to.Origin, to.AxisX, to.AxisY, to.AxisZ);
-            Matrix = (b * a).Matrix;
-        }
-    }
-
     public static class Utility
     {
         public const double Epsilon = 1e-12;

@@ -140,20 +140,14 @@ namespace devDept.Eyeshot.Translators
         }
     }
 
-    public class WriteParams
+    public class WriteAutodeskParams
     {
         public IList<Entity> Entities; public LayerKeyedCollection Layers;
-        public WriteParams(IList<Entity> entities, LayerKeyedCollection layers) { Entities = entities; Layers = layers; }
-    }
-
-    public class WriteAutodeskParams : WriteParams
-    {
         public WriteAutodesk.versionType Version = WriteAutodesk.versionType.R2013;
         public linearUnitsType Units = linearUnitsType.Millimeters;
         public WriteAutodeskParams(IList<Entity> entities, LayerKeyedCollection layers, object blocks, object lineTypes, object textStyles, object dimStyles,
             linearUnitsType units, bool explodeViews = false, object hatchPatterns = null, bool selectedOnly = false, double scale = 1, object materials = null)
-            : base(entities, layers) { Units = units; }
-        public WriteAutodeskParams(Environment environment) : base(environment.Entities, environment.Layers) { }
+        { Entities = entities; Layers = layers; Units = units; }
     }
 
     /// <summary>Writes the visible entities as an ASCII DXF (HEADER, TABLES with the layers, ENTITIES).</summary>
