@@ -5,7 +5,6 @@ using System.Drawing;
 using SharpGL.SceneGraph;
 using SharpGL.SceneGraph.Effects;
 using SharpGL.SceneGraph.Lighting;
-using SharpGL.SceneGraph.Meshes;
 using SharpGL.SceneGraph.Quadrics;
 using SharpGL.SceneGraph.Shaders;
 using SharpGL.SceneGraph.Primitives;
@@ -19,20 +18,14 @@ using DevComponents.DotNetBar.Controls;
 using System.ComponentModel;
 using Newtonsoft.Json;
 using NLog;
-using PelvaTor.Classes;
-using PelvaTor.Extensions;
 using Newtonsoft.Json.Linq;
-using PelvaTor.Classes.ClassPanels;
 using SharpGL.SceneGraph.Core;
 using System.Dynamic;
 using System.Xml.Serialization;
 using System.Runtime.Serialization.Formatters.Binary;
-using PelvaTor.Internal;
-using SharpGL.Serialization.Wavefront;
 using SharpGL.Serialization;
 using NumericUpDown = DevComponents.Editors.IntegerInput;
 using ListBox = DevComponents.DotNetBar.Controls.ListBoxAdv;
-using UtilitiesLibrary;
 
 namespace PelvaTor
 {

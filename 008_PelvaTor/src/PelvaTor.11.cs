@@ -800,7 +800,7 @@ namespace PelvaTor
                     {
                         // Only the last path segment is listed; the full path is rebuilt from
                         // _defaultTexturePath when a category is chosen.
-                        comboBoxTextureCategories.Items.Add(directory.Substring(directory.LastIndexOf("\\", StringComparison.Ordinal) + 1));
+                        comboBoxTextureCategories.Items.Add(System.IO.Path.GetFileName(directory));
                     }
                 }
 

@@ -1,9 +1,7 @@
 using CoreExtension;
-using CoreExtension.AnimationExtension;
 using CoreExtension.AssetsExtension;
 using CoreExtension.ParserExtension;
 using CoreExtension.PrimitivesExtension;
-using CoreExtension.Scripting;
 using DevComponents.DotNetBar;
 using DevComponents.DotNetBar.Controls;
 using DevComponents.DotNetBar.Rendering;
@@ -23,7 +21,6 @@ using System.Management;
 using System.Runtime.Remoting.Channels;
 using System.Windows;
 using System.Windows.Forms;
-using PelvaTor.Polygons;
 
 namespace PelvaTor
 {

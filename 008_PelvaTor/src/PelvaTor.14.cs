@@ -11,7 +11,6 @@ using MultiLang;
 using Newtonsoft.Json;
 using SceneControlExtension;
 using SharpGL.Serialization;
-using SharpGL.WinForms;
 using PelvaTor.Forms;
 using MessageBox = System.Windows.Forms.MessageBox;
 using Keys = System.Windows.Forms.Keys;

@@ -9,11 +9,9 @@ using System.Windows.Forms;
 using System.Xml.Serialization;
 using CoreExtension;
 using CoreExtension.LightingExtension;
-using CoreExtension.SceneElementExtension;
 using DevComponents.DotNetBar;
 using DevComponents.Editors;
 using DevComponents.Editors.Double;
-using DevComponents.Editors.IntegerInput;
 using DevComponents.Schedule.Model;
 using Newtonsoft.Json;
 using NLog;
@@ -23,8 +21,6 @@ using SharpGL.Enumerations;
 using SharpGL.SceneGraph;
 using SharpGL.SceneGraph.Core;
 using SharpGL.SceneGraph.Primitives;
-using SharpGL.Serialization.Primitives;
-using PelvaTor.LocalResources;
 using Timer = System.Windows.Forms.Timer;
 
 namespace PelvaTor

@@ -10,9 +10,7 @@ using SharpGL.Enumerations;
 using Point = System.Drawing.Point;
 using Level = NLog.LogLevel;
 using DevComponents.DotNetBar;
-using CoreExtension.NormalsMath;
 using DevComponents.Editors;
-using Setup;
 
 using SharpGL.SceneGraph;
 using CoreExtension.CoreExtension;

@@ -10,8 +10,6 @@ using SharpGL.SceneGraph.Cameras;
 using SharpGL.SceneGraph.Effects;
 using SharpGL.SceneGraph.Lighting;
 using SharpGL.SceneGraph.Primitives;
-using PelvaTor.Nodes;
-using PelvaTor.ScriptSystem;
 using SharpGL.SceneGraph.Core;
 using System.Linq.Expressions;
 using System.Net.Mail;
@@ -20,8 +18,6 @@ using Newtonsoft.Json;
 using SceneControlExtension;
 using static System.String;
 using System.Text;
-using CIE15Interpreter;
-using Status = SceneControlExtension.Status;
 
 namespace PelvaTor
 {

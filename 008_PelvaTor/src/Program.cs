@@ -26,22 +26,22 @@ namespace PelvaTor
             if (File.Exists("file.log"))
                 File.WriteAllText("file.log", string.Empty);
             else
-                File.Create("file.log");
+                File.Create("file.log").Close();
 
             if (File.Exists("debug.log"))
                 File.WriteAllText("debug.log", string.Empty);
             else
-                File.Create("debug.log");
+                File.Create("debug.log").Close();
 
             if (File.Exists("error.log"))
                 File.WriteAllText("error.log", string.Empty);
             else
-                File.Create("error.log");
+                File.Create("error.log").Close();
 
             if (File.Exists("info.log"))
                 File.WriteAllText("info.log", string.Empty);
             else
-                File.Create("info.log");
+                File.Create("info.log").Close();
 
             logger.Info("Logs are created");
 

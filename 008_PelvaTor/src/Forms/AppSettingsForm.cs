@@ -11,7 +11,6 @@ using System.Windows.Forms;
 using DevComponents.DotNetBar;
 using DevComponents.DotNetBar.Controls;
 using Microsoft.Win32;
-using MultiLanguageExtension;
 using NLog;
 
 #endregion
