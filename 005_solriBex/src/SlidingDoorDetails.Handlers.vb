@@ -57,6 +57,13 @@ Partial Public Class SlidingDoorDetails
         If drawID = 12 Then redrawAll()
     End Sub
 
+    ''' <summary>
+    ''' The preview places the door parts by the part type in ComboBoxEx2, so a typed type redraws it too.
+    ''' </summary>
+    Private Sub ComboBoxEx2_TextChanged(sender As Object, e As EventArgs) Handles ComboBoxEx2.TextChanged
+        If drawID = 12 And Not ignoreTextChanged Then redrawAll()
+    End Sub
+
     Private Sub CheckBoxX2_CheckedChanged(sender As Object, e As EventArgs) Handles CheckBoxX2.CheckedChanged
         redrawAll()
     End Sub

@@ -1,4 +1,4 @@
-''' <summary>
+﻿''' <summary>
 ''' Angles and part-type indices named by the drawing modules. The part-type indices are the
 ''' name*ID numbers above; the enums give the codes stored in cabParameter's end, trim and plinth
 ''' type fields.
@@ -35,11 +35,16 @@ Partial Module cabConstants
     Public Const partArrayListIDrwList1B As Integer = 42
     Public Const partArrayListIDrwList1C As Integer = 43
 
+    ''' <summary>
+    ''' Form at the end of the cabinet row (cabEndLeft/cabEndRight, SettingsEndOfCabinet help texts:
+    ''' 1 - Gerade, 5 - L-Form, 6 - Diagonal; a new cabinet has 0, straight as well). The L-form is the
+    ''' angled end with its leg (end length, DrawcabAreasLeft/Right), the diagonal the free one.
+    ''' </summary>
     Public Enum enumCabEnd
-        enumCabEndFreeLeft = 0
-        enumCabEndFreeRight = 0
-        enumCabEndAngleLeft = 1
-        enumCabEndAngleRight = 1
+        enumCabEndAngleLeft = 5
+        enumCabEndAngleRight = 5
+        enumCabEndFreeLeft = 6
+        enumCabEndFreeRight = 6
     End Enum
 
     Public Enum EndType

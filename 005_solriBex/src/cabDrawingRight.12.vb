@@ -10,7 +10,7 @@ Imports System
 Imports devDept.Eyeshot.Control
 Imports System.Data.SqlClient
 Imports DevComponents.DotNetBar
-Module cabDrawingRight
+Partial Module cabDrawingRight
 
     'updated 2014-12-06
     'hsizeHandleDepth: tiefe bei türgriffart = 0, griffhöhe bei türgriffart = 1,2 / tiefe bei türgriffart = 1

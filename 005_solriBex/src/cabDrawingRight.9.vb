@@ -3,7 +3,7 @@ Imports devDept.Geometry
 Imports devDept.Graphics
 Imports Newtonsoft.Json
 
-Module cabDrawingRight
+Partial Module cabDrawingRight
 
     ''' <summary>
     ''' Drills the holes of one door hinge on the parts of an area and counts the hinge as hardware.

@@ -161,7 +161,7 @@ Sub showLicViewer()
 
         ' Each routine creates and quits its own instance. PrepareAdvanced with sLicPath and
         ' sReadKey has to run before any GetVal or SetVal.
-        lp = CType(Activator.CreateInstance(System.Runtime.InteropServices.Marshal.GetTypeFromCLSID(New System.Guid("DD72B942-27D2-4A3C-9353-FA0441FBABA0"))), LicProtector.LicProtectorEXE510)
+        lp = New LicProtector.LicProtectorEXE510
 
         lp.PrepareAdvanced(sLicPath, sReadKey)
 
@@ -201,7 +201,7 @@ Sub showLicViewer()
         Dim lp As LicProtector.LicProtectorEXE510 = Nothing
         lp = Nothing
 
-        lp = CType(Activator.CreateInstance(System.Runtime.InteropServices.Marshal.GetTypeFromCLSID(New System.Guid("DD72B942-27D2-4A3C-9353-FA0441FBABA0"))), LicProtector.LicProtectorEXE510)
+        lp = New LicProtector.LicProtectorEXE510
 
         lp.PrepareAdvanced(sLicPath, sReadKey)
 
@@ -257,7 +257,7 @@ Sub showLicViewer()
             Dim lp As LicProtector.LicProtectorEXE510 = Nothing
             lp = Nothing
 
-            lp = CType(Activator.CreateInstance(System.Runtime.InteropServices.Marshal.GetTypeFromCLSID(New Guid("DD72B942-27D2-4A3C-9353-FA0441FBABA0"))), LicProtector.LicProtectorEXE510)
+            lp = New LicProtector.LicProtectorEXE510
 
             lng = lp.PrepareAdvanced(sLicPath, sReadKey)
 
@@ -290,7 +290,7 @@ Sub showLicViewer()
         Dim lp As LicProtector.LicProtectorEXE510 = Nothing
         lp = Nothing
 
-        lp = CType(Activator.CreateInstance(System.Runtime.InteropServices.Marshal.GetTypeFromCLSID(New System.Guid("DD72B942-27D2-4A3C-9353-FA0441FBABA0"))), LicProtector.LicProtectorEXE510)
+        lp = New LicProtector.LicProtectorEXE510
 
         lng = lp.PrepareAdvanced(sLicPath, sReadKey)
 
