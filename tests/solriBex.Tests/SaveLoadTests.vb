@@ -1,0 +1,59 @@
+Imports System.IO
+Imports System.Windows.Forms
+Imports Xunit
+Imports solriBex
+
+''' <summary>
+''' Job 1 of issue 5, behind the licence check: a project saved through changeVarsUI.saveTC3D opens
+''' again through changeVarsUI.loadTC3D with its cabinet's values.
+''' </summary>
+<Collection("solriBex")>
+Public Class SaveLoadTests
+
+    <Fact>
+    Public Sub SavedProjectOpensAgainWithItsCabinetValues()
+        If TestRun.RunInOwnProcess(Me) Then Return
+        TestRun.StartBehindLicenceCheck()
+
+        ' One cabinet, added the way the start adds its first one (TelteDex2017.28.vb OnLoad:
+        ' addCabinetParameters(1000, 2000, 500, 0, 0, False, ...)), here with other sizes.
+        globalVars.cabParameterList.Clear()
+        cabDrawing.addCabinetParameters("800", "1800", "560", "1", "2", True, 0)
+        Assert.True(globalVars.cabParameterList.Count = 1, "cabinets after adding one: " & globalVars.cabParameterList.Count)
+        Dim cab As cabParameter = globalVars.cabParameterList(0)
+        Dim partTypes As Integer = cab.partType.Count
+        cab.cabName = "Test cabinet"
+        cab.cabGapLeftprop = 3
+
+        ' saveStandard 3 writes the project to temp.tc3d in the program folder, no dialog.
+        Dim file As String = Application.StartupPath & "\temp.tc3d"
+        If IO.File.Exists(file) Then IO.File.Delete(file)
+        changeVarsUI.saveTC3D(-1, 3)
+        Assert.True(IO.File.Exists(file), "saveTC3D wrote no " & file)
+        Assert.Contains("Test cabinet", IO.File.ReadAllText(file))
+
+        ' The cabinet in memory changes after saving; opening the file must bring back the saved one.
+        cab.cabParaWidthprop = 1234
+        cab.cabName = "changed"
+        globalVars.cabParameterList.Add(New cabParameter(400, 400, 400, 0, 0, False, 0))
+        ' With no check string recorded the load asks nothing (as right after the start).
+        globalVars.lastCabCheckStr = ""
+
+        changeVarsUI.loadTC3D(file)
+
+        Assert.True(globalVars.cabParameterList.Count = 1, "cabinets after loading: " & globalVars.cabParameterList.Count)
+        Dim loaded As cabParameter = globalVars.cabParameterList(0)
+        Assert.NotSame(cab, loaded)
+        Assert.Equal("Test cabinet", loaded.cabName)
+        Assert.Equal(800.0, loaded.cabParaWidthprop)
+        Assert.Equal(1800.0, loaded.cabParaHeightprop)
+        Assert.Equal(560.0, loaded.cabParaDepthprop)
+        Assert.Equal(3.0, loaded.cabGapLeftprop)
+        Assert.Equal(1, loaded.cabParaNoVDprop)
+        Assert.Equal(2, loaded.cabParaNoHDprop)
+        Assert.True(loaded.cabParaHFirstprop)
+        Assert.Equal(partTypes, loaded.partType.Count)
+        Assert.Equal(file, globalVars.lastFileFileNametc3D)
+    End Sub
+
+End Class

@@ -1,0 +1,101 @@
+Imports System.Diagnostics
+Imports System.IO
+Imports System.Reflection
+Imports System.Runtime.CompilerServices
+Imports System.Text
+Imports System.Windows.Forms
+
+''' <summary>
+''' solriBex keeps its settings and working files beside the program that runs it
+''' (Application.StartupPath: TelteDex20XX.ini, temp.tc3d, TCProtokoll.log). In the test host that is
+''' the SDK's test host folder, so each test runs again as solriBex.Tests.exe in the test output
+''' folder, beside solriBex.exe, its stand-ins and its native INI library.
+''' </summary>
+Public Module TestRun
+
+    ''' <summary>True inside solriBex.Tests.exe, where a test runs beside solriBex's files.</summary>
+    Public IsOwnProcess As Boolean
+
+    Public ReadOnly Property OutputFolder As String
+        Get
+            Return AppDomain.CurrentDomain.BaseDirectory
+        End Get
+    End Property
+
+    ''' <summary>
+    ''' In the test host: runs the calling test as solriBex.Tests.exe under mono, waits for it, throws
+    ''' with its output if it failed, and returns True (the test is done). In solriBex.Tests.exe:
+    ''' returns False and the test goes on.
+    ''' </summary>
+    Public Function RunInOwnProcess(test As Object, <CallerMemberName> Optional method As String = Nothing) As Boolean
+        If IsOwnProcess Then Return False
+        Dim psi As New ProcessStartInfo("mono") With {
+            .Arguments = "--debug """ & Path.Combine(OutputFolder, "solriBex.Tests.exe") & """ " & test.GetType().FullName & " " & method,
+            .WorkingDirectory = OutputFolder,
+            .UseShellExecute = False,
+            .RedirectStandardOutput = True,
+            .RedirectStandardError = True
+        }
+        psi.EnvironmentVariables("MONO_IOMAP") = "all"
+        Dim output As New StringBuilder()
+        Using p As Process = Process.Start(psi)
+            AddHandler p.OutputDataReceived, Sub(s, e) Append(output, e.Data)
+            AddHandler p.ErrorDataReceived, Sub(s, e) Append(output, e.Data)
+            p.BeginOutputReadLine()
+            p.BeginErrorReadLine()
+            If Not p.WaitForExit(300000) Then
+                p.Kill()
+                Throw New TimeoutException(method & " did not end: " & output.ToString())
+            End If
+            p.WaitForExit()
+            If p.ExitCode <> 0 Then Throw New Exception(method & " failed:" & vbLf & output.ToString())
+        End Using
+        Return True
+    End Function
+
+    Private Sub Append(output As StringBuilder, line As String)
+        SyncLock output
+            output.AppendLine(line)
+        End SyncLock
+    End Sub
+
+    ''' <summary>Entry of solriBex.Tests.exe: runs one test method (type, method) on this thread.</summary>
+    <STAThread>
+    Public Function Main(args As String()) As Integer
+        IsOwnProcess = True
+        Try
+            Dim type As Type = GetType(TestRun).Assembly.GetType(args(0))
+            type.GetMethod(args(1)).Invoke(Activator.CreateInstance(type), Nothing)
+            Console.WriteLine("passed")
+            Return 0
+        Catch e As TargetInvocationException
+            Console.WriteLine(e.InnerException)
+            Return 1
+        End Try
+    End Function
+
+    ''' <summary>
+    ''' The state the start leaves behind the licence check, made the way OnLoad makes it
+    ''' (TelteDex2017.28.vb): the INI beside the program (BaseColor2024 answered, 0 = the classic
+    ''' design, so the constructor asks nothing), the catalogue file names and folders (Session.Load
+    ''' tells a project from a catalogue by them), the language file (its texts name the parts the
+    ''' drawing code compares), and justStarting off as at the end of OnLoad.
+    ''' </summary>
+    Public Sub StartBehindLicenceCheck()
+        File.WriteAllText(Path.Combine(Application.StartupPath, "TelteDex20XX.ini"), "[Display]" & vbCrLf & "BaseColor2024=0" & vbCrLf)
+        globalVars.hardwarePathName = Application.StartupPath
+        globalVars.materialPathName = Application.StartupPath
+        globalVars.hardwareFileName = "tcHardware.tcHW"
+        globalVars.materialFileName = "tcMaterial.tcMAT"
+        MainForm.languageUsed.Load(Application.StartupPath & "\de-DE.tcLang")
+        MainForm.justStarting = False
+    End Sub
+
+    ''' <summary>The main form, as the program's modules reach it (My.Forms default instance).</summary>
+    Public ReadOnly Property MainForm As TelteDex2017
+        Get
+            Return Global.solriBex.My.MyProject.Forms.TelteDex2017
+        End Get
+    End Property
+
+End Module
