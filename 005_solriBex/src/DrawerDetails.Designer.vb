@@ -331,6 +331,7 @@ Partial Class DrawerDetails
         Me.ClientSize = New System.Drawing.Size(1000, 700)
         Me.Name = "DrawerDetails"
         Me.Text = "DrawerDetails"
+        Me.ViewportLayout1.SendToBack()
         Me.ResumeLayout(False)
         Me.PerformLayout()
     End Sub

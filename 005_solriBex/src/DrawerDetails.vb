@@ -136,10 +136,9 @@ Partial Public Class DrawerDetails
     Dim entSelected As Integer
     Dim lastPartSelected As Integer
     ''' <summary>
-    ''' This list starts as Nothing, so a new List must be assigned before calling Add or reading
-    ''' Count, or a NullReferenceException is raised.
+    ''' Entity indices of the arrows drawn for the picked hole, in the order they were added.
     ''' </summary>
-    Dim listArrows As List(Of Integer)
+    Dim listArrows As New List(Of Integer)
     Dim drawID As Integer
     Dim arrowName As String
     ''' <summary>
@@ -154,10 +153,9 @@ Partial Public Class DrawerDetails
     Dim markerPosY As Double
     Dim markerPosZ As Double
     ''' <summary>
-    ''' Like listArrows, this list of cncHoles is Nothing until a list is assigned, so reading it
-    ''' too early throws.
+    ''' The working list of holes of the drawer being edited (empty for a new drawer).
     ''' </summary>
-    Dim currentDrawer As List(Of cncHoles)
+    Dim currentDrawer As New List(Of cncHoles)
     Dim holeSelected As Integer
     Dim detailIDrawerB As Integer
     Dim idTextbox As Integer

@@ -311,6 +311,7 @@ Partial Class FreePattern
         Me.ClientSize = New System.Drawing.Size(1000, 700)
         Me.Name = "FreePattern"
         Me.Text = "FreePattern"
+        Me.ViewportLayout1.SendToBack()
         Me.ResumeLayout(False)
         Me.PerformLayout()
     End Sub

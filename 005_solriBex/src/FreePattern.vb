@@ -121,10 +121,9 @@ Partial Public Class FreePattern
     Dim entSelected As Integer
     Dim lastPartSelected As Integer
     ''' <summary>
-    ''' This starts as Nothing. Any Add or Count on it before a List is assigned throws a
-    ''' NullReferenceException.
+    ''' Entity indices of the arrows drawn for the picked hole, in the order they were added.
     ''' </summary>
-    Dim listArrows As List(Of Integer)
+    Dim listArrows As New List(Of Integer)
     Dim drawID As Integer
     Dim arrowName As String
     Dim firstDraw As Boolean
@@ -133,9 +132,9 @@ Partial Public Class FreePattern
     ''' </summary>
     Dim markerPosX, markerPosY, markerPosZ As Double
     ''' <summary>
-    ''' Like listArrows, this starts as Nothing and needs a new List before it is used.
+    ''' The working list of holes of the pattern being edited (empty for a new pattern).
     ''' </summary>
-    Dim currentHinge As List(Of cncHoles)
+    Dim currentHinge As New List(Of cncHoles)
     ''' <summary>
     ''' These Integer fields start at 0. That is also the first valid index of a list or combo box,
     ''' so the default cannot show that nothing is selected.

@@ -44,11 +44,11 @@ Partial Public Class ImportHardware
                     ' one applies to every ticked row. If several boxes are checked, the
                     ' lowest-numbered one wins and the rest are ignored.
                     If CheckBoxX1.Checked = True Then
-                        ' Rows are matched by the name in grid column 3. Only the first catalogue
+                        ' Rows are matched by the name in grid column 2. Only the first catalogue
                         ' entry with that name is copied, and a row with no match is skipped
                         ' without notice. There is no check against names already in the local
                         ' list, so importing the same row twice adds a second entry.
-                        Dim detailsToCopy = DataNew.cabHingesListDM.Where(Function(x) x.hingeName = DataGridView1(3, i).Value).ToList
+                        Dim detailsToCopy = DataNew.cabHingesListDM.Where(Function(x) x.hingeName = DataGridView1(2, i).Value).ToList
                         If detailsToCopy.Count > 0 Then
                             ' The new entry is appended empty and then filled through Last.
                             ' Nothing may add to this list between the Add and the last
@@ -67,7 +67,7 @@ Partial Public Class ImportHardware
                         ' Drawer entries carry separate distances and lengths for back-system,
                         ' bottom-system and wooden drawers. All of them are copied so any drawer
                         ' make can be machined from the imported entry.
-                        Dim detailsToCopy = DataNew.cabDrawersListDM.Where(Function(x) x.drawerName = DataGridView1(3, i).Value).ToList
+                        Dim detailsToCopy = DataNew.cabDrawersListDM.Where(Function(x) x.drawerName = DataGridView1(2, i).Value).ToList
                         If detailsToCopy.Count > 0 Then
                             globalVars.cabCNCDrawersList.Add(New cncDrawers)
                             globalVars.cabCNCDrawersList.Last.drawerDistToElementBelow = detailsToCopy(0).drawerDistToElementBelow
@@ -95,7 +95,7 @@ Partial Public Class ImportHardware
 
                         End If
                     ElseIf CheckBoxX3.Checked = True Then  'IMPORTO I PIEDI
-                        Dim detailsToCopy = DataNew.cabPlinthLegListDM.Where(Function(x) x.legName = DataGridView1(3, i).Value).ToList
+                        Dim detailsToCopy = DataNew.cabPlinthLegListDM.Where(Function(x) x.legName = DataGridView1(2, i).Value).ToList
                         If detailsToCopy.Count > 0 Then
                             globalVars.cabCNCPlinthLegList.Add(New cncPlinthLeg)
 
@@ -110,7 +110,7 @@ Partial Public Class ImportHardware
 
                         End If
                     ElseIf CheckBoxX4.Checked = True Then  'IMPORTO LA COVER
-                        Dim detailsToCopy = DataNew.cabCoverListDM.Where(Function(x) x.coverName = DataGridView1(3, i).Value).ToList
+                        Dim detailsToCopy = DataNew.cabCoverListDM.Where(Function(x) x.coverName = DataGridView1(2, i).Value).ToList
                         If detailsToCopy.Count > 0 Then
                             globalVars.cabCNCCoverList.Add(New cncCover)
                             globalVars.cabCNCCoverList.Last.coverMinHeight = detailsToCopy(0).coverMinHeight
@@ -119,7 +119,7 @@ Partial Public Class ImportHardware
                             globalVars.cabCNCCoverList.Last.coverHoles = detailsToCopy(0).coverHoles
                         End If
                     ElseIf CheckBoxX5.Checked = True Then  'IMPORTO LA LID
-                        Dim detailsToCopy = DataNew.cabLidListDM.Where(Function(x) x.lidName = DataGridView1(3, i).Value).ToList
+                        Dim detailsToCopy = DataNew.cabLidListDM.Where(Function(x) x.lidName = DataGridView1(2, i).Value).ToList
                         If detailsToCopy.Count > 0 Then
                             globalVars.cabCNCLidList.Add(New cncLid)
 
@@ -132,7 +132,7 @@ Partial Public Class ImportHardware
                             globalVars.cabCNCLidList.Last.patternHoles = detailsToCopy(0).patternHoles
                         End If
                     ElseIf CheckBoxX6.Checked = True Then  'IMPORTO i PATTERN
-                        Dim detailsToCopy = DataNew.cabPatternListDM.Where(Function(x) x.patternName = DataGridView1(3, i).Value).ToList
+                        Dim detailsToCopy = DataNew.cabPatternListDM.Where(Function(x) x.patternName = DataGridView1(2, i).Value).ToList
                         If detailsToCopy.Count > 0 Then
                             globalVars.cabCNCPatternList.Add(New cncPatterns)
 
@@ -146,7 +146,7 @@ Partial Public Class ImportHardware
                             globalVars.cabCNCPatternList.Last.patternType = detailsToCopy(0).patternType
                         End If
                     ElseIf CheckBoxX7.Checked = True Then  'IMPORTO I CONNECTIONS
-                        Dim detailsToCopy = DataNew.cabConnectionsListDM.Where(Function(x) x.connectionName = DataGridView1(3, i).Value).ToList
+                        Dim detailsToCopy = DataNew.cabConnectionsListDM.Where(Function(x) x.connectionName = DataGridView1(2, i).Value).ToList
                         If detailsToCopy.Count > 0 Then
                             globalVars.cabCNCConnectionList.Add(New cncConnections)
 
@@ -160,7 +160,7 @@ Partial Public Class ImportHardware
                             globalVars.cabCNCConnectionList.Last.connectionValidFrom = detailsToCopy(0).connectionValidFrom
                         End If
                     ElseIf CheckBoxX8.Checked = True Then  'IMPORTO I FREE PATTERN
-                        Dim detailsToCopy = DataNew.cabFreePatternListDM.Where(Function(x) x.freePatternName = DataGridView1(3, i).Value).ToList
+                        Dim detailsToCopy = DataNew.cabFreePatternListDM.Where(Function(x) x.freePatternName = DataGridView1(2, i).Value).ToList
                         If detailsToCopy.Count > 0 Then
                             globalVars.cabCNCFreePatternList.Add(New cncFreePattern)
 
@@ -174,7 +174,7 @@ Partial Public Class ImportHardware
                             globalVars.cabCNCFreePatternList.Last.freePatternType = detailsToCopy(0).freePatternType
                         End If
                     ElseIf CheckBoxX9.Checked = True Then  'IMPORTO I SLIDING DOOR
-                        Dim detailsToCopy = DataNew.cabSlidingDoorsListDM.Where(Function(x) x.slidingDoorName = DataGridView1(3, i).Value).ToList
+                        Dim detailsToCopy = DataNew.cabSlidingDoorsListDM.Where(Function(x) x.slidingDoorName = DataGridView1(2, i).Value).ToList
                         If detailsToCopy.Count > 0 Then
                             globalVars.cabCNCSlidingDoorsList.Add(New cncSlidingDoor)
 
@@ -198,7 +198,7 @@ Partial Public Class ImportHardware
                             globalVars.cabCNCSlidingDoorsList.Last.slidingDoorWidthOfGrooveBottom = detailsToCopy(0).slidingDoorWidthOfGrooveBottom
                         End If
                     ElseIf CheckBoxX10.Checked = True Then  'IMPORTO IL RAIL
-                        Dim detailsToCopy = DataNew.cabClothRailListDM.Where(Function(x) x.clothRailName = DataGridView1(3, i).Value).ToList
+                        Dim detailsToCopy = DataNew.cabClothRailListDM.Where(Function(x) x.clothRailName = DataGridView1(2, i).Value).ToList
                         If detailsToCopy.Count > 0 Then
                             globalVars.cabCNCClothRailList.Add(New cncClothRail)
 

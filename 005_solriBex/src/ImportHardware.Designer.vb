@@ -37,8 +37,8 @@ Partial Class ImportHardware
         Me.ButtonX1 = New DevComponents.DotNetBar.ButtonX()
         Me.SuspendLayout()
         Me.DataGridView1.Name = "DataGridView1"
-        Me.DataGridView1.Location = New System.Drawing.Point(10, 10)
-        Me.DataGridView1.Size = New System.Drawing.Size(140, 24)
+        Me.DataGridView1.Location = New System.Drawing.Point(10, 130)
+        Me.DataGridView1.Size = New System.Drawing.Size(980, 560)
         Me.Controls.Add(Me.DataGridView1)
         Me.CheckBoxX1.Text = "CheckBoxX1"
         Me.CheckBoxX1.Name = "CheckBoxX1"

@@ -66,11 +66,13 @@ Partial Class SettingsArea
         Me.Panel2.Controls.Add(Me.ExpandableSplitter1)
         Me.Panel1.Name = "Panel1"
         Me.Panel1.Location = New System.Drawing.Point(610, 210)
-        Me.Panel1.Size = New System.Drawing.Size(300, 200)
+        Me.Panel1.Size = New System.Drawing.Size(420, 200)
+        Me.Panel1.Dock = System.Windows.Forms.DockStyle.Left
         Me.Controls.Add(Me.Panel1)
         Me.DataGridView1.Name = "DataGridView1"
         Me.DataGridView1.Location = New System.Drawing.Point(10, 10)
         Me.DataGridView1.Size = New System.Drawing.Size(140, 24)
+        Me.DataGridView1.Dock = System.Windows.Forms.DockStyle.Fill
         Me.Panel1.Controls.Add(Me.DataGridView1)
         Me.ListBox1.Name = "ListBox1"
         Me.ListBox1.Location = New System.Drawing.Point(160, 10)

@@ -62,6 +62,7 @@ Partial Class SettingsFront
         Me.ClientSize = New System.Drawing.Size(1000, 700)
         Me.Name = "SettingsFront"
         Me.Text = "SettingsFront"
+        Me.ViewportLayout1.SendToBack()
         Me.ResumeLayout(False)
         Me.PerformLayout()
     End Sub

@@ -336,6 +336,7 @@ Partial Class SlidingDoorDetails
         Me.ClientSize = New System.Drawing.Size(1000, 700)
         Me.Name = "SlidingDoorDetails"
         Me.Text = "SlidingDoorDetails"
+        Me.ViewportLayout1.SendToBack()
         Me.ResumeLayout(False)
         Me.PerformLayout()
     End Sub

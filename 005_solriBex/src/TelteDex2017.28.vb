@@ -143,6 +143,11 @@ Partial Public Class TelteDex2017
             texturePathName = INI.Lesen("Path", "Texture", iniTelteDex)
             If texturePathName.EndsWith("\") Then texturePathName = Strings.Mid(texturePathName, 1, Len(texturePathName) - 1)
         End If
+        ' The texture files are read by Image.FromFile, which takes the path as it stands (no Mono path mapping).
+        texturPath = texturePathName.Replace("\"c, Path.DirectorySeparatorChar)
+        texturPathAhorn1 = Path.Combine(texturPath, "Ahorn1.jpg")
+        texturPathcreme = Path.Combine(texturPath, "creme.jpg")
+        texturPathWarning = Path.Combine(texturPath, "warning.jpg")
 
         If Directory.Exists(INI.Lesen("Path", "tcCNC", iniTelteDex)) And INI.Lesen("Path", "tcCNC", iniTelteDex) <> "" Then
             tcCNCPathName = INI.Lesen("Path", "tcCNC", iniTelteDex)

@@ -699,6 +699,10 @@ Partial Public Class TelteDex2017
         Dim partlistADD As Integer = 1
         addPartToModel(pm, panelName, panelNameUsed, panelAreaID, partListHeight, partListWidth, partListPX, partListPY, partListPZ,
                        idEdgeV, idEdgeH, idEdgeL, idEdgeR, partThickness, panelLX, partlistADD, useOriWall, panelTexture)
+        If partlistADD = 1 And partRow Is Nothing Then
+            cabDrawing.addDrawnPartToPartList(vertexCurveListBottom, vertexCurveListTop, panelID, panelAreaID, panelLX, panelLY, panelLZ, posX, posY, posZ,
+                                              angleL, angleR, angleF, angleB, partOrientation, panelName, partTyp, partSubType, partThickness, partLength, partWidth, grainIsRotated, panelTexture)
+        End If
     End Sub
 
     ''' <summary>
@@ -899,7 +903,7 @@ Partial Public Class TelteDex2017
     Private Function partListParts() As List(Of cabParts)
         Dim parts As New List(Of cabParts)
         For Each cab As cabParameter In globalVars.cabParameterList
-            parts.AddRange(cab.cabPartList.Where(Function(p) p.partListArray(1) IsNot Nothing AndAlso p.partListArray(1) <> ""))
+            parts.AddRange(cab.cabPartList.Where(Function(p) p.partListArray(1) IsNot Nothing AndAlso p.partListArray(1) <> "" AndAlso p.partName <> "CA" AndAlso p.partName <> "CI"))
         Next
         Return parts
     End Function
@@ -1081,15 +1085,17 @@ Partial Public Class TelteDex2017
     ' ---- library ----
 
     ''' <summary>
-    ''' The hinge and drawer drop-downs of the ribbon are filled from the hardware catalogue before
-    ''' the library folder is listed.
+    ''' With the library switched to hinges or drawers, their library (cabCNCHingesList /
+    ''' cabCNCDrawersList) is read from the hardware catalogue before the library folder is listed.
+    ''' loadHardware leaves the lists and the ribbon's drop-downs as they are when there is no
+    ''' catalogue file.
     ''' </summary>
     Public Sub fillLibraryHinges()
-        changeVarsUI.fillComboHardware()
+        changeVarsUI.loadHardware()
     End Sub
 
     Public Sub fillLibraryDrawers()
-        changeVarsUI.fillComboHardware()
+        changeVarsUI.loadHardware()
     End Sub
 
 End Class

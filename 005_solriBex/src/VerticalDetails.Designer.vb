@@ -301,6 +301,7 @@ Partial Class VerticalDetails
         Me.ClientSize = New System.Drawing.Size(1000, 700)
         Me.Name = "VerticalDetails"
         Me.Text = "VerticalDetails"
+        Me.ViewportLayout1.SendToBack()
         Me.ResumeLayout(False)
         Me.PerformLayout()
     End Sub

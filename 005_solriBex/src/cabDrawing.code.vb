@@ -9,6 +9,9 @@ Partial Module cabDrawing
     ''' </summary>
     Public Sub calcCabinetCall()
         Dim cab As cabParameter = cabParameterList(cabParameterActive)
+        ' The areas are built anew (calcCabinet numbers them from 0); their settings come back
+        ' from cabAreaParameterBackupList.
+        cab.cabAreaList.Clear()
         calcCabinet(cab.cabParaWidthprop, cab.cabParaHeightprop, cab.cabParaDepthprop, cab.cabParaNoVDprop, CStr(cab.cabParaNoHDprop),
                     cab.cabParaHFirstprop, cabDimensions.slSZ, cabDimensions.slA)
     End Sub
@@ -88,21 +91,63 @@ Partial Module cabDrawing
     End Sub
 
     ''' <summary>
-    ''' Draws a board of the given size (Eyeshot mesh with its partDetails tag, as DrawPanelMesh
-    ''' does), tags it with its part type and turns it by rotAngle (degrees) about the axis
+    ''' Draws a board of the given size as a box outline through drawPart3DMergeMesh (part type by
+    ''' name, texture, tag, model, part list) and turns it by rotAngle (degrees) about the axis
     ''' (rotAxisX, rotAxisY, rotAxisZ) through its corner.
     ''' </summary>
     Public Sub drawPanelRegion(posX As Double, posY As Double, posZ As Double, panelLX As Double, panelLY As Double, panelLZ As Double, panelID As Integer,
                                panelName As String, partOrientation As String, partTyp As Integer, partSubType As Integer, panelAreaID As Integer,
                                rotAngle As Double, rotAxisX As Double, rotAxisY As Double, rotAxisZ As Double)
         Dim countBefore As Integer = TelteDex2017.Model1.Entities.Count
-        DrawPanelMesh(posX, posY, posZ, panelLX, panelLY, panelLZ, panelID, panelName, panelAreaID)
+        ' Length, width and thickness of the board by the plane it lies in.
+        Dim sizes As Double() = If(partOrientation = "YZ", {panelLZ, panelLY, panelLX}, If(partOrientation = "XZ", {panelLX, panelLZ, panelLY}, {panelLX, panelLY, panelLZ}))
+        drawPart3DMergeMesh(boxFace(posX, posY, posZ, panelLX, panelLY, panelLZ, partOrientation, False), boxFace(posX, posY, posZ, panelLX, panelLY, panelLZ, partOrientation, True),
+                            partOrientation, sizes(0), sizes(1), sizes(2), 0, 0, 0, 0, posX, posY, posZ, panelLX, panelLY, panelLZ, panelID, panelName, partTyp, partSubType, panelAreaID)
         If TelteDex2017.Model1.Entities.Count = countBefore Then Exit Sub
         Dim ent As Entity = TelteDex2017.Model1.Entities(TelteDex2017.Model1.Entities.Count - 1)
-        If TypeOf ent.EntityData Is partDetails Then CType(ent.EntityData, partDetails).partTypeID = partTyp
         If rotAngle <> 0 And (rotAxisX <> 0 Or rotAxisY <> 0 Or rotAxisZ <> 0) Then
             ent.Rotate(rotAngle * Math.PI / 180, New Vector3D(rotAxisX, rotAxisY, rotAxisZ), New Point3D(posX, posY, posZ))
         End If
+    End Sub
+
+    ''' <summary>
+    ''' Closed outline (5 points) of the lower (top = False) or upper face of a box board across the
+    ''' plane it lies in: XY faces lie at z, YZ at x, XZ at y.
+    ''' </summary>
+    Private Function boxFace(posX As Double, posY As Double, posZ As Double, lx As Double, ly As Double, lz As Double, partOrientation As String, top As Boolean) As List(Of vec3DTC)
+        Dim f As New List(Of vec3DTC)
+        For Each c As Integer() In {({0, 0}), ({1, 0}), ({1, 1}), ({0, 1}), ({0, 0})}
+            If partOrientation = "YZ" Then
+                f.Add(New vec3DTC(posX + If(top, lx, 0), posY + c(0) * ly, posZ + c(1) * lz))
+            ElseIf partOrientation = "XZ" Then
+                f.Add(New vec3DTC(posX + c(0) * lx, posY + If(top, ly, 0), posZ + c(1) * lz))
+            Else
+                f.Add(New vec3DTC(posX + c(0) * lx, posY + c(1) * ly, posZ + If(top, lz, 0)))
+            End If
+        Next
+        Return f
+    End Function
+
+    ''' <summary>
+    ''' Lists a board just added to the model (the last entity) in the active cabinet's part list through
+    ''' cabParameterList_cabPartList_Add (saved overrides, part-list row, part count); its material is
+    ''' its part type's, its texture the one it was drawn with.
+    ''' </summary>
+    Public Sub addDrawnPartToPartList(bottom As List(Of vec3DTC), top As List(Of vec3DTC), panelID As Integer, panelAreaID As Integer,
+                                      panelLX As Double, panelLY As Double, panelLZ As Double, posX As Double, posY As Double, posZ As Double,
+                                      angleL As Double, angleR As Double, angleF As Double, angleB As Double, partOrientation As String, panelName As String,
+                                      partTyp As Integer, partSubType As Integer, partThickness As Double, partLength As Double, partWidth As Double, grainRotated As Boolean,
+                                      texture As String)
+        Dim cab As cabParameter = cabParameterList(cabParameterActive)
+        Dim material As String = If(partTyp >= 0 And partTyp < cab.partType.Count, If(cab.partType(partTyp).partTypeMaterialName, ""), "")
+        Dim part As New cabParts(bottom, top, panelID, panelAreaID, panelLX, panelLY, panelLZ, posX, posY, posZ, 0, 0, 0, material, If(texture, ""),
+                                 "", "", "", "", "", "", "", "", "", "", "", "", angleL, angleR, angleF, angleB, partOrientation, panelName, partTyp, partSubType,
+                                 TelteDex2017.Model1.Entities.Count - 1, partThickness, partLength, partWidth)
+        part.partGrainRotated = grainRotated
+        changeVarsUI.cabParameterList_cabPartList_Add(part, panelName, grainRotated)
+        ' The board's entity knows its part-list row ("cab_row", column 36), as the 2D drawings read it.
+        Dim tag As Object = TelteDex2017.Model1.Entities(TelteDex2017.Model1.Entities.Count - 1).EntityData
+        If cab.cabPartList.Contains(part) AndAlso TypeOf tag Is partDetails Then CType(tag, partDetails).partIDPartlistStr = part.partListArray(36)
     End Sub
 
     ''' <summary>

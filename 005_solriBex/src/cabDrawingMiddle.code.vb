@@ -1,13 +1,9 @@
-''' <summary>
+﻿''' <summary>
 ''' Parts of the main (middle) section that are built the same way as in the side sections: the
 ''' routines of cabDrawingLeft work on any area of the active cabinet, so the middle section uses
 ''' them.
 ''' </summary>
 Partial Module cabDrawingMiddle
-
-    Public Sub drawcabBottompanelMiddle(cabAreaIn As cabArea)
-        cabDrawingLeft.drawcabBottompanelLeft(cabAreaIn)
-    End Sub
 
     ''' <summary>
     ''' A front (door, drawer front, flap ...) of an area; panelHeight is the height already taken

@@ -243,7 +243,7 @@ Module exportHHPDE
         TelteDex2017.writeLogFile("HHPDE open")
         openHHPDE()
         TelteDex2017.writeLogFile("HHPDE opened")
-        If oODBCCommand Is Nothing Then
+        If oODBCConnection.State <> ConnectionState.Open Then
             TelteDex2017.writeLogFile("is Nothing")
             Exit Sub
         End If

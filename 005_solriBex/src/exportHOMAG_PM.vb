@@ -23,7 +23,7 @@ Module exportHOMAG_PM
             Kill(saveFile)
         End If
 
-        Dim newStr() As String = Split(saveFile, "\")
+        Dim newStr() As String = Split(Replace(saveFile, "/", "\"), "\")
 
         ' A path without a backslash opens no writer, so every later write needs a path that
         ' contains a folder.

@@ -120,6 +120,8 @@ Module exportPelvaTor
             ' The position is all zeros because drawTRShape writes vertices already moved into
             ' scene coordinates.
             wo.WriteLine("<CabinetPosition X=""0"" Y=""0"" Z=""0"" W=""0"" CabinetID=""" & j & """ ResultsShadow=""0""/>")
+            ' A cabinet never set against a wall has no wall origin yet; drawTRShape reads it.
+            If cabParameterList(j).cabWallOrigin Is Nothing Then cabParameterList(j).cabWallOrigin = New vec3DTC(0, 0, 0, "")
             For Each part As cabParts In cabParameterList(j).cabPartList
                 ' A part is skipped when it has no bottom polygon, fewer than three bottom
                 ' vertices, or bottom and top vertex counts that differ.
@@ -151,9 +153,10 @@ Module exportPelvaTor
         Dim hP As Integer = 600
         Dim vP As Integer = 400
         Try
-            ' The arguments are -o, the quoted scene path, then width 600 and height 400.
+            ' The arguments are -o, the quoted scene path, then width 600 and height 400; both paths with
+            ' the system's separator (the started program's folder is taken from the path as given).
             ' Process.Start does not wait for the render to finish.
-            Process.Start(RAYPfad, " -o """ & XMLPfad & """ " & hP & " " & vP)
+            Process.Start(RAYPfad.Replace("\"c, IO.Path.DirectorySeparatorChar), " -o """ & XMLPfad.Replace("\"c, IO.Path.DirectorySeparatorChar) & """ " & hP & " " & vP)
         Catch ex As Exception
 
         End Try

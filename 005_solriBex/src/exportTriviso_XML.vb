@@ -28,7 +28,7 @@ Module exportTriviso_XML
   Public Sub openXMLFile(ByVal saveFile As String)
     If File.Exists(saveFile) Then Kill(saveFile)
 
-    Dim allFileStr() As String = Split(saveFile, "\")
+    Dim allFileStr() As String = Split(Replace(saveFile, "/", "\"), "\")
     ' A path without a backslash creates no folder and opens no writer.
     If allFileStr.Length > 1 Then
       dirStr = allFileStr(0)
@@ -306,7 +306,7 @@ Module exportTriviso_XML
 
     ' Renders at four times the reduced size, e.g. 256 x 192 gives 1024 x 768. The target folder
     ' dirStr was created by openXMLFile.
-    TelteDex2017.Model1.RenderToBitmap(New System.Drawing.Size(TelteDex2017.Model1.Width * 4, TelteDex2017.Model1.Height * 4)).Save(dirStr & "\" & screenFileName, ImageFormat.Jpeg)
+    TelteDex2017.Model1.RenderToBitmap(New System.Drawing.Size(TelteDex2017.Model1.Width * 4, TelteDex2017.Model1.Height * 4)).Save((dirStr & "\" & screenFileName).Replace("\"c, Path.DirectorySeparatorChar), ImageFormat.Jpeg)
 
     ' The saved JPEG is read back so it can be embedded as base64 in the project header.
     Dim imageArray As Byte() = IO.File.ReadAllBytes(dirStr & "\" & screenFileName)

@@ -30,7 +30,7 @@ Partial Public Class partDisplay
         tempMatFurnier.Density = 0.0008
         ViewportLayout1Detail.Materials.Add(tempMatFurnier)
 
-        Dim tempMatKante As New Material("MatKante", Color.FromArgb(255, 0, 0), Color.White, 1F, Image.FromFile(tempTexturePath & "\rot.jpg", True))
+        Dim tempMatKante As New Material("MatKante", Color.FromArgb(255, 0, 0), Color.White, 1F, Image.FromFile(Path.Combine(TelteDex2017.texturPath, "rot.jpg"), True))
 
 
         tempMatKante.Density = 0.0008

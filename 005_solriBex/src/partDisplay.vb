@@ -299,10 +299,10 @@ Partial Public Class partDisplay
     Private materialSelected As Integer, veneerOutsideSelected As Integer, veneerInsideSelected As Integer, surfaceOutsideSelected As Integer, surfaceInsideSelected As Integer
     Private edgeFrontSelected As Integer, edgeRightSelected As Integer, edgeBackSelected As Integer, edgeLeftSelected As Integer
     ''' <summary>
-    ''' Both lists are Nothing until created. Neither is kept in step with the other by its
+    ''' Both lists start empty. Neither is kept in step with the other by its
     ''' declaration, so any pairing of their entries depends on the code that fills them.
     ''' </summary>
-    Private partEntityStart As List(Of Integer), partEntityEnd As List(Of Integer)
+    Private partEntityStart As New List(Of Integer), partEntityEnd As New List(Of Integer)
     Private partMax As Integer, partCurrent As Integer
 
     ''' <summary>

@@ -27,6 +27,11 @@ Public Class DrawingTests
 
         Dim plain As Integer = Draw("600", "720", "560", "0", "0", 0, 0)
         Assert.True(plain > 0, "nothing drawn")
+        ' The boards of a plain cabinet are in its part list: both sides and the bottom.
+        Dim names As List(Of String) = globalVars.cabParameterList(0).cabPartList.Select(Function(p) p.partName).ToList()
+        Assert.Contains(cabConstants.nameSeiteLinks, names)
+        Assert.Contains(cabConstants.nameSeiteRechts, names)
+        Assert.Contains(cabConstants.nameBodenUnten, names)
         Dim divided As Integer = Draw("1200", "2000", "560", "2", "3", 1, 1)
         Assert.True(divided > plain, "dividers add no parts: " & divided & " <= " & plain)
         Assert.True(Draw("1200", "2000", "560", "1", "2", 5, 5) > 0, "L-form")

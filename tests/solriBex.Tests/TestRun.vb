@@ -77,7 +77,7 @@ Public Module TestRun
     ''' <summary>
     ''' The state the start leaves behind the licence check, made the way OnLoad makes it
     ''' (TelteDex2017.28.vb): the INI beside the program (BaseColor2024 answered, 0 = the classic
-    ''' design, so the constructor asks nothing), the catalogue file names and folders (Session.Load
+    ''' design, so the constructor asks nothing), the catalogue file names and folders and the texture files (Session.Load
     ''' tells a project from a catalogue by them), the language file (its texts name the parts the
     ''' drawing code compares), and justStarting off as at the end of OnLoad.
     ''' </summary>
@@ -87,6 +87,11 @@ Public Module TestRun
         globalVars.materialPathName = Application.StartupPath
         globalVars.hardwareFileName = "tcHardware.tcHW"
         globalVars.materialFileName = "tcMaterial.tcMAT"
+        globalVars.texturePathName = Application.StartupPath & "\Textur"
+        MainForm.texturPath = globalVars.texturePathName.Replace("\"c, Path.DirectorySeparatorChar)
+        MainForm.texturPathAhorn1 = Path.Combine(MainForm.texturPath, "Ahorn1.jpg")
+        MainForm.texturPathcreme = Path.Combine(MainForm.texturPath, "creme.jpg")
+        MainForm.texturPathWarning = Path.Combine(MainForm.texturPath, "warning.jpg")
         MainForm.languageUsed.Load(Application.StartupPath & "\de-DE.tcLang")
         MainForm.justStarting = False
     End Sub

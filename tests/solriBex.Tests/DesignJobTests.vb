@@ -1,0 +1,123 @@
+Imports System.IO
+Imports System.Windows.Forms
+Imports Xunit
+Imports solriBex
+
+''' <summary>
+''' Jobs 4 to 6 of issue 5 (JOBS.md), behind the licence check: design in 3D (drawCabinetLocal
+''' rebuilding a cabinet), editing parameters in the Settings dialogs and keeping a pattern in the
+''' hardware library through its dialog.
+''' </summary>
+<Collection("solriBex")>
+Public Class DesignJobTests
+
+    ''' <summary>One drawn cabinet of 800 x 720 x 560 with one vertical and two horizontal dividers.</summary>
+    Private Shared Function DrawDividedCabinet() As cabParameter
+        globalVars.cabParameterList.Clear()
+        globalVars.cabAreaParameterBackupList.Clear()
+        globalVars.cabParameterActive = 0
+        cabDrawing.addCabinetParameters("800", "720", "560", "1", "2", False, 0)
+        MainForm.drawCabinetLocal(0)
+        Return globalVars.cabParameterList(0)
+    End Function
+
+    ''' <summary>The grid row of a Settings dialog whose description is name.</summary>
+    Private Shared Function GridRow(grid As DataGridView, name As String) As DataGridViewRow
+        Return grid.Rows.Cast(Of DataGridViewRow)().First(Function(r) CStr(r.Cells(0).Value) = name)
+    End Function
+
+    <Fact>
+    Public Sub RedrawBuildsTheAreasOfAResizedCabinetAnew()
+        If TestRun.RunInOwnProcess(Me) Then Return
+        TestRun.StartBehindLicenceCheck()
+
+        Dim cab As cabParameter = DrawDividedCabinet()
+        Dim areas As Integer = cab.cabAreaList.Count
+        Dim width As Double = cab.cabAreaList(0).widthprop
+
+        cab.cabParaWidthprop = 1000
+        MainForm.drawCabinetLocal(0)
+
+        Assert.Equal(areas, cab.cabAreaList.Count)
+        Assert.Equal(width + 200, cab.cabAreaList(0).widthprop, 3)
+        Assert.True(MainForm.Model1.Entities.Count > 0)
+        ' The area tree is filled again by the rebuild (drawCabinetLocal empties it).
+        Assert.NotEmpty(MainForm.TreeView1.Nodes.Find("1_1", True))
+    End Sub
+
+    <Fact>
+    Public Sub CabinetSettingsSaveTheEditedWidthAndRedraw()
+        If TestRun.RunInOwnProcess(Me) Then Return
+        TestRun.StartBehindLicenceCheck()
+        Dim cab As cabParameter = DrawDividedCabinet()
+        Dim width As Double = cab.cabAreaList(0).widthprop
+
+        Dim dialog As SettingsCabinet = Global.solriBex.My.MyProject.Forms.SettingsCabinet
+        dialog.Show()
+        Application.DoEvents()
+        GridRow(dialog.DataGridView1, cabConstants.SettingsCabinetText_BreiteConst).Cells(1).Value = "950"
+        dialog.ButtonX1.PerformClick()
+
+        Assert.False(dialog.Visible)
+        Assert.Equal(950.0, globalVars.cabParameterList(0).cabParaWidthprop)
+        Assert.Equal(width + 150, globalVars.cabParameterList(0).cabAreaList(0).widthprop, 3)
+    End Sub
+
+    <Fact>
+    Public Sub AreaSettingsSurviveTheRebuildOfTheCabinet()
+        If TestRun.RunInOwnProcess(Me) Then Return
+        TestRun.StartBehindLicenceCheck()
+        Dim cab As cabParameter = DrawDividedCabinet()
+        Dim before As cabArea = cab.cabAreaList.First(Function(a) a.cabAreaParameters.areaIDString = "1_1")
+
+        ' The area the user picked: its tree node and hotspot.
+        MainForm.TreeView1.SelectedNode = MainForm.TreeView1.Nodes.Find("1_1", True)(0)
+        globalVars.hotspotAreaSelected = 1
+        globalVars.hotspotSelected = "cubeArea1"
+        Dim dialog As SettingsArea = Global.solriBex.My.MyProject.Forms.SettingsArea
+        dialog.Show()
+        Application.DoEvents()
+        GridRow(dialog.DataGridView1, cabConstants.SettingsAreaText_AnzahlZBConst).Cells(1).Value = "1"
+        dialog.ButtonX1.PerformClick()
+
+        ' The areas were built anew; the shelf divider of area 1_1 came back from the backup.
+        Dim area As cabArea = globalVars.cabParameterList(0).cabAreaList.First(Function(a) a.cabAreaParameters.areaIDString = "1_1")
+        Assert.NotSame(before, area)
+        Assert.Equal(1, area.cabAreaParameters.noHDivider)
+    End Sub
+
+    <Fact>
+    Public Sub FreePatternDialogKeepsANewPatternInTheHardwareLibrary()
+        If TestRun.RunInOwnProcess(Me) Then Return
+        TestRun.StartBehindLicenceCheck()
+        DrawDividedCabinet()
+        Dim library As String = Path.Combine(Application.StartupPath, "tcHardware.tcHW")
+        If File.Exists(library) Then File.Delete(library)
+        globalVars.cabCNCFreePatternList.Clear()
+
+        ' A new pattern on an empty library: one hole 5 deep, 8 wide.
+        Dim dialog As FreePattern = Global.solriBex.My.MyProject.Forms.FreePattern
+        dialog.fillFreePatterns()
+        dialog.Show()
+        Application.DoEvents()
+        dialog.ComboBoxEx3.Text = "Test pattern"
+        dialog.TextBoxX2.Text = "37"
+        dialog.TextBoxX3.Text = "0"
+        dialog.TextBoxX4.Text = "100"
+        dialog.TextBoxX5.Text = "5"
+        dialog.TextBoxX6.Text = "8"
+        dialog.ButtonX3.PerformClick()
+        dialog.ButtonX5.PerformClick()
+        dialog.Close()
+
+        Assert.True(File.Exists(library))
+        globalVars.cabCNCFreePatternList.Clear()
+        changeVarsUI.loadHardware()
+        Dim pattern As cncFreePattern = Assert.Single(globalVars.cabCNCFreePatternList)
+        Assert.Equal("Test pattern", pattern.freePatternName)
+        Dim hole As cncHoles = Assert.Single(pattern.freePatternHoles)
+        Assert.Equal(5.0, hole.holeDepth)
+        Assert.Equal(8.0, hole.holeDiameter)
+    End Sub
+
+End Class
