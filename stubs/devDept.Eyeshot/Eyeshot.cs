@@ -429,9 +429,10 @@ namespace devDept.Eyeshot
             return new Point3D(Width / 2.0 + Vector3D.Dot(d, cam.Right) * cam.Scale, Height / 2.0 - Vector3D.Dot(d, cam.Up) * cam.Scale, 0);
         }
 
-        /// <summary>Intersects the view ray through the mouse position with the plane.</summary>
+        /// <summary>Intersects the view ray through the mouse position with the plane; no plane gives no point.</summary>
         public bool ScreenToPlane(Point mousePos, Plane plane, out Point3D point)
         {
+            if (plane == null) { point = null; return false; }
             var cam = ActiveViewport.Camera;
             var origin = cam.Target + cam.Right * ((mousePos.X - Width / 2.0) / cam.Scale) + cam.Up * ((Height / 2.0 - mousePos.Y) / cam.Scale);
             double denom = Vector3D.Dot(cam.ViewDirection, plane.AxisZ);
