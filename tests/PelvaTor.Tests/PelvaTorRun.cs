@@ -146,6 +146,8 @@ namespace PelvaTor.Tests
                 RedirectStandardError = true
             };
             psi.EnvironmentVariables["MONO_IOMAP"] = "all";
+            // Its own HOME: nothing from another test or an earlier run (Mono's ~/.mono files) reaches it.
+            psi.EnvironmentVariables["HOME"] = folder;
             var output = new System.Text.StringBuilder();
             try
             {
@@ -204,7 +206,9 @@ namespace PelvaTor.Tests
                 var dialog = Application.OpenForms.Cast<Form>().FirstOrDefault(f => f.GetType().Name == "DialogForm");
                 if (dialog == null || next.Count == 0) return;
                 dialog.Controls.OfType<ComboBox>().First(c => c.GetType() == typeof(ComboBox) && c.DropDownStyle == ComboBoxStyle.DropDown).Text = next.Dequeue();
-                dialog.Controls.OfType<Button>().First(b => b.Text == "Open" || b.Text == "Save").PerformClick();
+                // Pressed after Tick returns, so a box the dialog opens can be answered meanwhile.
+                var button = dialog.Controls.OfType<Button>().First(b => b.Text == "Open" || b.Text == "Save");
+                dialog.BeginInvoke(new Action(button.PerformClick));
                 if (next.Count == 0) timer.Stop();
             };
             timer.Start();

@@ -51,15 +51,19 @@ Public Class ExportJobTests
         answerTimer = New Timer With {.Interval = 200}
         AddHandler answerTimer.Tick,
             Sub()
-                For Each f As Form In Application.OpenForms.Cast(Of Form).ToList()
-                    If f.GetType().Name = "DialogForm" Then
+                Dim forms As List(Of Form) = Application.OpenForms.Cast(Of Form).ToList()
+                For Each f As Form In forms
+                    If f.GetType().Name = "DialogForm" AndAlso Not forms.Any(Function(o) o.GetType().Name = "MessageBoxForm") Then
                         Dim all As List(Of Control) = Descendants(f)
                         all.OfType(Of ComboBox).First(Function(c) c.DropDownStyle <> ComboBoxStyle.DropDownList).Text = fileName
-                        all.OfType(Of Button).First(Function(b) b.Text.Contains("Save") Or b.Text.Contains("Open")).PerformClick()
+                        ' Pressed after Tick returns, so a box the dialog opens is answered by the next Tick.
+                        Dim save As Button = all.OfType(Of Button).First(Function(b) b.Text.Contains("Save") Or b.Text.Contains("Open"))
+                        f.BeginInvoke(New Action(AddressOf save.PerformClick))
                     ElseIf f.GetType().Name = "MessageBoxForm" Then
                         Dim flags As BindingFlags = BindingFlags.Instance Or BindingFlags.NonPublic
                         Messages.Add(CStr(f.GetType().GetField("msgbox_text", flags).GetValue(f)))
-                        CType(f.GetType().GetField("buttons", flags).GetValue(f), Button()).Last(Function(b) b IsNot Nothing).PerformClick()
+                        Dim ok As Button = CType(f.GetType().GetField("buttons", flags).GetValue(f), Button()).Last(Function(b) b IsNot Nothing)
+                        f.BeginInvoke(New Action(AddressOf ok.PerformClick))
                     End If
                 Next
             End Sub

@@ -37,6 +37,10 @@ Public Module TestRun
             .RedirectStandardError = True
         }
         psi.EnvironmentVariables("MONO_IOMAP") = "all"
+        ' Its own HOME: nothing from another test or an earlier run (Mono's ~/.mono files) reaches it.
+        Dim home As String = Path.Combine(Path.GetTempPath(), "solriBex-home-" & Guid.NewGuid().ToString("N"))
+        Directory.CreateDirectory(home)
+        psi.EnvironmentVariables("HOME") = home
         Dim output As New StringBuilder()
         Using p As Process = Process.Start(psi)
             AddHandler p.OutputDataReceived, Sub(s, e) Append(output, e.Data)
@@ -50,6 +54,7 @@ Public Module TestRun
             p.WaitForExit()
             If p.ExitCode <> 0 Then Throw New Exception(method & " failed:" & vbLf & output.ToString())
         End Using
+        Directory.Delete(home, True)
         Return True
     End Function
 
