@@ -125,8 +125,6 @@ Partial Public Class DrawerDetails
                     TextBoxX11.Text = eDrawer.drawerLengthWoodenDrawer
                 End If
 
-                TextBoxX9.Text = eDrawer.drawerDistToSideBackSystemDrawer
-                TextBoxX11.Text = eDrawer.drawerLengthBottomSystemDrawer
                 TextBoxX12.Text = eDrawer.drawerHeightBackSystemDrawer
                 TextBoxX13.Text = eDrawer.drawerSafetyDistBottom
 
@@ -502,7 +500,6 @@ Partial Public Class DrawerDetails
     Private Sub ButtonX9_Click(sender As Object, e As EventArgs) Handles ButtonX9.Click
         If Me.TextBoxX1.Text.EndsWith(".dwg") Then
             Call importDWG(TextBoxX1.Text)
-            Call redrawAll()
         ElseIf Me.TextBoxX1.Text.EndsWith(".ixm") Then
             Call importICM(TextBoxX1.Text)
             Call redrawAll()

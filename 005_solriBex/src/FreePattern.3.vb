@@ -507,8 +507,7 @@ Partial Public Class FreePattern
             Next
             If temp4 = -1 Then
                 ' A new name creates a new entry whose hole list is cleared and then filled one
-                ' hole at a time from currentHinge. The type is stored exactly as ComboBoxEx4
-                ' shows it.
+                ' hole at a time from currentHinge.
                 cabCNCFreePatternList.Add(New cncFreePattern(ComboBoxEx3.Text))
                 cabCNCFreePatternList.Last.freePatternHoles.Clear()
                 For i As Integer = 0 To currentHinge.Count - 1
@@ -517,19 +516,20 @@ Partial Public Class FreePattern
                 cabCNCFreePatternList.Last.freePatternType = ComboBoxEx4.Text
                 cabCNCFreePatternList.Last.freePatternPartList = CheckBoxX2.Checked
                 cabCNCFreePatternList.Last.freePatternAmountInPartList = TextBoxX8.Text
+                temp4 = cabCNCFreePatternList.Count - 1
             Else
                 cabCNCFreePatternList(temp4).freePatternType = ComboBoxEx4.Text
                 cabCNCFreePatternList(temp4).freePatternHoles = currentHinge
                 cabCNCFreePatternList(temp4).freePatternPartList = CheckBoxX2.Checked
                 cabCNCFreePatternList(temp4).freePatternAmountInPartList = TextBoxX8.Text
-                ' For an existing entry, the two built-in localized labels are stored as the fixed
-                ' keys "Haengeschrankbeschlag" and "Schloss" instead of the shown text. Any other
-                ' type is stored as entered.
-                If ComboBoxEx4.Text = useLanguage.nameHaengeschrankLanguage Then
-                    cabCNCFreePatternList(temp4).freePatternType = "Haengeschrankbeschlag"
-                ElseIf ComboBoxEx4.Text = useLanguage.nameSchlossLanguage Then
-                    cabCNCFreePatternList(temp4).freePatternType = "Schloss"
-                End If
+            End If
+            ' The two built-in localized labels are stored as the fixed keys
+            ' "Haengeschrankbeschlag" and "Schloss" instead of the shown text. Any other type is
+            ' stored as entered.
+            If ComboBoxEx4.Text = useLanguage.nameHaengeschrankLanguage Then
+                cabCNCFreePatternList(temp4).freePatternType = "Haengeschrankbeschlag"
+            ElseIf ComboBoxEx4.Text = useLanguage.nameSchlossLanguage Then
+                cabCNCFreePatternList(temp4).freePatternType = "Schloss"
             End If
             ' Save comes before load so that the reload reads back the entry just written.
             ' fillFreePatterns then rebuilds the lists from the reloaded data.

@@ -86,7 +86,7 @@ Partial Public Class FreePattern
                     End If
 
                     'Create holes of current inner or outer hinge
-                    currentHinge = elem.freePatternHoles
+                    currentHinge = New List(Of cncHoles)(elem.freePatternHoles)
 
                     ' For an empty hole list, the hole fields keep the previous pattern's values
                     ' and holeSelected is left unchanged.

@@ -12,9 +12,8 @@ Partial Public Class ImportHardware
     ''' any other id shows boxes 1 to 3 together.
     ''' </summary>
     Private Sub checkboxVisible(idIN As Integer)
-        ' These states are read before the boxes are hidden so that the fallback branch can put
-        ' them back. Ids 1 to 10 only hide the other boxes and leave their checked state
-        ' unchanged.
+        ' These states are read before the boxes are hidden and unticked so that the fallback
+        ' branch can put them back. Ids 1 to 10 leave only their own box ticked.
         Dim minSW As Boolean = CheckBoxX1.Checked
         Dim maxSW As Boolean = CheckBoxX2.Checked
         Dim besSW As Boolean = CheckBoxX3.Checked
@@ -32,6 +31,7 @@ Partial Public Class ImportHardware
         CheckBoxX9.Visible = False
         CheckBoxX10.Visible = False
         CheckBox2.Visible = False
+        For Each box In {CheckBoxX1, CheckBoxX2, CheckBoxX3, CheckBoxX4, CheckBoxX5, CheckBoxX6, CheckBoxX7, CheckBoxX8, CheckBoxX9, CheckBoxX10} : box.Checked = False : Next
         If idIN = 1 Then
             CheckBoxX1.Visible = True
             CheckBoxX1.Checked = True

@@ -999,7 +999,7 @@ Public Class LidDetails
                 markerPosX = 19
                 markerPosY = 0
                 markerPosZ = 245
-            ElseIf ComboBoxEx2.Text = ComboBoxEx2.Items.Item(6) Then
+            ElseIf ComboBoxEx2.Items.Count > 6 AndAlso ComboBoxEx2.Text = ComboBoxEx2.Items.Item(6) Then
                 markerPosX = 10
                 markerPosY = 0
                 markerPosZ = 490

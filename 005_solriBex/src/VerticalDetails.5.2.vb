@@ -14,7 +14,7 @@ Partial Public Class VerticalDetails
             ' keeps its previous holes.
             For Each cabDrawers In globalVars.cabCNCDrawersList
                 If cabDrawers.drawerName = ComboBoxEx5.Text And cabDrawers.drawerMinDepth = Val(TextBoxX8.Text) And cabDrawers.drawerMinHeight = Val(TextBoxX7.Text) Then
-                    createDrawer = cabDrawers.drawerHoles
+                    createDrawer = New List(Of cncHoles)(cabDrawers.drawerHoles)
                 End If
             Next
             redrawAll()
@@ -23,7 +23,7 @@ Partial Public Class VerticalDetails
                 If cabHinges.hingeName = ComboBoxEx5.Text Then
                     ' hingeType is 1-based, so type 1 selects item 0 of ComboBoxEx4.
                     ComboBoxEx4.Text = CStr(ComboBoxEx4.Items.Item(cabHinges.hingeType - 1))
-                    createHinge = cabHinges.hingeHoles
+                    createHinge = New List(Of cncHoles)(cabHinges.hingeHoles)
                 End If
             Next
             redrawAll()

@@ -282,6 +282,7 @@ Partial Class VerticalDetails
         Me.Controls.Add(Me.CheckBoxX2)
         Me.ButtonItem12.Text = "ButtonItem12"
         Me.ButtonItem12.Name = "ButtonItem12"
+        Me.ButtonX2.SubItems.AddRange(New DevComponents.DotNetBar.BaseItem() {Me.ButtonItem1, Me.ButtonItem2, Me.ButtonItem3, Me.ButtonItem4, Me.ButtonItem5, Me.ButtonItem6, Me.ButtonItem7, Me.ButtonItem8, Me.ButtonItem9, Me.ButtonItem10, Me.ButtonItem11, Me.ButtonItem12})
         Me.ComboBoxEx5.Name = "ComboBoxEx5"
         Me.ComboBoxEx5.Location = New System.Drawing.Point(460, 160)
         Me.ComboBoxEx5.Size = New System.Drawing.Size(140, 24)

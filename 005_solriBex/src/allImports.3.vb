@@ -37,10 +37,10 @@ Partial Module allImports
         Dim kantenR As String = ""
 
         ' A leftover backup is removed before copying, and a failed delete is ignored.
-        If File.Exists(materialPathName & "\" & Replace(materialFileName, ".tcMat", "_bak.tcMat")) Then
+        If File.Exists(materialPathName & "\" & Replace(materialFileName, ".tcMAT", "_bak.tcMAT")) Then
             Try
 
-                Kill(materialPathName & "\" & Replace(materialFileName, ".tcMat", "_bak.tcMat"))
+                Kill(materialPathName & "\" & Replace(materialFileName, ".tcMAT", "_bak.tcMAT"))
 
 
             Catch ex As Exception
@@ -50,7 +50,7 @@ Partial Module allImports
 
 
         ' The current material file is copied aside before the lists are rebuilt and saved.
-        FileCopy(materialPathName & "\" & materialFileName, materialPathName & "\" & Replace(materialFileName, ".tcMat", "_bak.tcMat"))
+        FileCopy(materialPathName & "\" & materialFileName, materialPathName & "\" & Replace(materialFileName, ".tcMAT", "_bak.tcMAT"))
 
         objStreamReader = New StreamReader(Application.StartupPath + "\Valmetra\Objekte.csv", System.Text.Encoding.Default)
 

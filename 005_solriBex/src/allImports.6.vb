@@ -49,6 +49,7 @@ Partial Module allImports
             posNameMaterial = Val(INI.Lesen("ImportPanelCSV", "posNameMaterial", iniTelteDex))
         Else
             INI.Schreiben("ImportPanelCSV", "posNameMaterial", "0", iniTelteDex)
+            posNameMaterial = 0
         End If
         ' The extra name columns 1 to 5 get no default and stay -1 unless set. The first one still
         ' at -1 ends the compound name.
@@ -67,18 +68,19 @@ Partial Module allImports
         If Val(INI.Lesen("ImportPanelCSV", "posNameMaterial5", iniTelteDex)) <> 0 Or (INI.Lesen("ImportPanelCSV", "posNameMaterial5", iniTelteDex) = "0") Then
             posNameMaterial5 = Val(INI.Lesen("ImportPanelCSV", "posNameMaterial5", iniTelteDex))
         End If
-        ' From here on, a setting of 0 or a missing key leaves the column at -1 (not imported). A
-        ' missing key is written with its default, but that default only takes effect on the next
-        ' run. For example, posDescriptionMaterial is written as "2" yet stays -1 now.
+        ' From here on, a setting of 0 leaves the column at -1 (not imported). A missing key is
+        ' written with its default, which takes effect at once, so a default of 0 also leaves -1.
         If Val(INI.Lesen("ImportPanelCSV", "posDescriptionMaterial", iniTelteDex)) <> 0 Then
             posDescriptionMaterial = Val(INI.Lesen("ImportPanelCSV", "posDescriptionMaterial", iniTelteDex))
         Else
             INI.Schreiben("ImportPanelCSV", "posDescriptionMaterial", "2", iniTelteDex)
+            posDescriptionMaterial = 2
         End If
         If Val(INI.Lesen("ImportPanelCSV", "posThicknessMaterial", iniTelteDex)) <> 0 Then
             posThicknessMaterial = Val(INI.Lesen("ImportPanelCSV", "posThicknessMaterial", iniTelteDex))
         Else
             INI.Schreiben("ImportPanelCSV", "posThicknessMaterial", "23", iniTelteDex)
+            posThicknessMaterial = 23
         End If
 
         If Val(INI.Lesen("ImportPanelCSV", "posPriceMaterial", iniTelteDex)) <> 0 Then
@@ -103,18 +105,21 @@ Partial Module allImports
             posRawLengthMaterial = Val(INI.Lesen("ImportPanelCSV", "posRawLengthMaterial", iniTelteDex))
         Else
             INI.Schreiben("ImportPanelCSV", "posRawLengthMaterial", "19", iniTelteDex)
+            posRawLengthMaterial = 19
         End If
 
         If Val(INI.Lesen("ImportPanelCSV", "posRawWidthMaterial", iniTelteDex)) <> 0 Then
             posRawWidthMaterial = Val(INI.Lesen("ImportPanelCSV", "posRawWidthMaterial", iniTelteDex))
         Else
             INI.Schreiben("ImportPanelCSV", "posRawWidthMaterial", "21", iniTelteDex)
+            posRawWidthMaterial = 21
         End If
 
         If Val(INI.Lesen("ImportPanelCSV", "posTextur", iniTelteDex)) <> 0 Then
             posTextur = Val(INI.Lesen("ImportPanelCSV", "posTextur", iniTelteDex))
         Else
             INI.Schreiben("ImportPanelCSV", "posTextur", "18", iniTelteDex)
+            posTextur = 18
         End If
         If Val(INI.Lesen("ImportPanelCSV", "posRGB", iniTelteDex)) <> 0 Then
             posRGB = Val(INI.Lesen("ImportPanelCSV", "posRGB", iniTelteDex))

@@ -142,7 +142,7 @@ Partial Module allImports
             temp = Trim(sr.ReadLine)
             temp1 = Split(temp, ";")
             Dim cnt As Integer = 0
-            While Not (sr.EndOfStream)
+            While Not (temp = "" And sr.EndOfStream)
                 If temp1(0) = tempCompare Then
                     ' This strips the "key=" prefix. Without an "=", InStr returns 0 and Mid keeps
                     ' the whole field.
@@ -192,7 +192,7 @@ Partial Module allImports
                     temp = Trim(sr.ReadLine)
                     temp1 = Split(temp, ";")
                     cnt += 1
-                    Do While Not (sr.EndOfStream Or temp1(0) = tempCompare)
+                    Do While Not ((temp = "" And sr.EndOfStream) Or temp1(0) = tempCompare)
                         If temp1(0) = tempCompare1 Then
                             ' Hole lines are attached to whichever entry is last in
                             ' cabCNCDrawersList.

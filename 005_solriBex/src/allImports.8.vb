@@ -63,7 +63,7 @@ Partial Module allImports
             autoColumns = Split(autoLine, spStr)
             Dim readlineCount As Integer = 0
             Dim additionalString As String = ""
-            While Not textFileReader.EndOfStream
+            While Not (autoLine = "" And textFileReader.EndOfStream)
                 ' Header rows are told apart from hole rows by a first column longer than one
                 ' character. Hole rows start with a single digit.
                 If autoColumns(0).Length > 1 And autoColumns.Length > 6 Then
@@ -135,7 +135,7 @@ Partial Module allImports
                         ' Stops at the next header row, whose first column is longer than one
                         ' character. That row stays in autoColumns so the outer loop handles it
                         ' without another read.
-                        While Not (textFileReader.EndOfStream = True Or autoColumns(0).Length > 1)
+                        While Not ((autoLine = "" And textFileReader.EndOfStream) Or autoColumns(0).Length > 1)
                             '--------------------------------------------------------
                             If autoColumns(0) = "1" Or autoColumns(0) = "2" Or autoColumns(0) = "3" Or autoColumns(0) = "4" Then
                                 ' In hole rows, columns 1 to 3 are X, Y and Z, column 4 is the

@@ -1,0 +1,279 @@
+Imports System.IO
+Imports System.Reflection
+Imports System.Windows.Forms
+Imports Xunit
+Imports solriBex
+
+''' <summary>
+''' Issue 16, behind the licence check: the hardware and material libraries (tcHardware.tcHW,
+''' tcMaterial.tcMAT) through their windows and imports, each on a library of the test's own.
+''' </summary>
+<Collection("solriBex")>
+Public Class LibraryImportTests
+
+    ''' <summary>Texts of the messages answered.</summary>
+    Private Shared Messages As New List(Of String)
+
+    ''' <summary>
+    ''' The state behind the licence check with one cabinet, and the libraries in an empty folder of
+    ''' the test's own, which it returns.
+    ''' </summary>
+    Private Shared Function Start(<Runtime.CompilerServices.CallerMemberName> Optional test As String = Nothing) As String
+        TestRun.StartBehindLicenceCheck()
+        globalVars.cabParameterList.Clear()
+        cabDrawing.addCabinetParameters("600", "720", "560", "0", "0", False, 0)
+        Dim folder As String = Path.Combine(Application.StartupPath, "issue16", test)
+        If Directory.Exists(folder) Then Directory.Delete(folder, True)
+        Directory.CreateDirectory(folder)
+        globalVars.hardwarePathName = folder
+        globalVars.materialPathName = folder
+        Return folder
+    End Function
+
+    ''' <summary>
+    ''' Answers the program's message windows (MsgForm, its first button) and message boxes (the
+    ''' button whose text holds answer) as they open, after the timer's tick has returned.
+    ''' </summary>
+    Private Shared Sub AnswerMessages(Optional answer As String = "No")
+        Dim t As New Timer With {.Interval = 100}
+        AddHandler t.Tick,
+            Sub()
+                For Each f As Form In Application.OpenForms.Cast(Of Form).ToList()
+                    If Not f.Visible Then Continue For
+                    Dim press As Button = Nothing
+                    If TypeOf f Is MsgForm Then
+                        Messages.Add(CType(f, MsgForm).Label1.Text)
+                        press = CType(f, MsgForm).Button1
+                    ElseIf f.GetType().Name = "MessageBoxForm" Then
+                        Dim flags As BindingFlags = BindingFlags.Instance Or BindingFlags.NonPublic
+                        Messages.Add(CStr(f.GetType().GetField("msgbox_text", flags).GetValue(f)))
+                        press = CType(f.GetType().GetField("buttons", flags).GetValue(f), Button()).First(Function(b) b IsNot Nothing AndAlso b.Text.Contains(answer))
+                    End If
+                    If press IsNot Nothing Then f.BeginInvoke(New Action(AddressOf press.PerformClick))
+                Next
+            End Sub
+        t.Start()
+    End Sub
+
+    ''' <summary>Writes the hardware lists as the catalogue file name and empties the library.</summary>
+    Private Shared Function SaveAsCatalogue(folder As String) As String
+        changeVarsUI.saveHardware()
+        Dim catalogue As String = Path.Combine(folder, "catalogue.tcHW")
+        File.Move(Path.Combine(folder, "tcHardware.tcHW"), catalogue)
+        globalVars.cabCNCPlinthLegList.Clear()
+        globalVars.cabCNCDrawersList.Clear()
+        changeVarsUI.saveHardware()
+        Return catalogue
+    End Function
+
+    ''' <summary>A window's import button with the file in its path box; the entry named is ticked and imported.</summary>
+    Private Shared Sub ImportTicked(window As Form, pathBox As TextBox, importButton As Button, file As String, name As String)
+        window.Show()
+        pathBox.Text = file
+        importButton.PerformClick()
+        Dim import As ImportHardware = Global.solriBex.My.MyProject.Forms.ImportHardware
+        import.DataGridView1.Rows.Cast(Of DataGridViewRow).Single(Function(r) CStr(r.Cells(2).Value) = name).Cells(0).Value = True
+        import.ButtonX1.PerformClick()
+    End Sub
+
+    <Fact>
+    Public Sub ValmetraImportKeepsTheMaterialLibraryAndItsBackup()
+        If TestRun.RunInOwnProcess(Me) Then Return
+        Dim folder As String = Start()
+        globalVars.cabPanelList.Add(New Panels("Old 16", 16, "", 7))
+        changeVarsUI.saveMaterial()
+        ' The material program's export: a panel row of 31 fields (type at 9, name 8, description
+        ' 12, thickness 29, price 26, rotatable 30).
+        Dim fields As String() = Enumerable.Repeat("", 31).ToArray()
+        fields(9) = "P" : fields(8) = "Oak 19" : fields(12) = "Oak" : fields(29) = "19" : fields(26) = "42,5" : fields(30) = "1"
+        Dim valmetra As String = Path.Combine(Application.StartupPath, "Valmetra")
+        Directory.CreateDirectory(valmetra)
+        File.WriteAllText(Path.Combine(valmetra, "Objekte.csv"), String.Join(";", fields) & vbCrLf)
+        File.Delete(Path.Combine(valmetra, "material_new.3db"))
+
+        allImports.importValmetraCSV()
+
+        ' The library holds the imported panel; the backup beside it holds the library as it was.
+        globalVars.cabPanelList.Clear()
+        changeVarsUI.loadMaterial()
+        Assert.Equal(42.5, globalVars.cabPanelList.Single(Function(p) p.panelName = "Oak 19").panelPriceSQM)
+        Assert.Contains("Old 16", File.ReadAllText(Path.Combine(folder, "tcMaterial_bak.tcMAT")))
+    End Sub
+
+    <Fact>
+    Public Sub ASecondHardwareImportTakesItsOwnKind()
+        If TestRun.RunInOwnProcess(Me) Then Return
+        Dim folder As String = Start()
+        AnswerMessages()
+        globalVars.cabCNCPlinthLegList.Add(New cncPlinthLeg With {.legName = "Leg 100", .legFamilyName = "Legs"})
+        globalVars.cabCNCDrawersList.Add(New cncDrawers With {.drawerName = "Box 450", .drawerFamilyName = "Box", .drawerType = 2})
+        Dim catalogue As String = SaveAsCatalogue(folder)
+
+        ' A drawer first, then a plinth leg, in one session.
+        Dim drawers As DrawerDetails = Global.solriBex.My.MyProject.Forms.DrawerDetails
+        ImportTicked(drawers, drawers.TextBoxX1, drawers.ButtonX9, catalogue, "Box 450")
+        Dim legs As PlinthLegDetails = Global.solriBex.My.MyProject.Forms.PlinthLegDetails
+        ImportTicked(legs, legs.TextBoxX1, legs.ButtonX9, catalogue, "Leg 100")
+
+        globalVars.cabCNCPlinthLegList.Clear()
+        globalVars.cabCNCDrawersList.Clear()
+        changeVarsUI.loadHardware()
+        Assert.Equal("Leg 100", globalVars.cabCNCPlinthLegList.Single().legName)
+        Assert.Equal("Box 450", globalVars.cabCNCDrawersList.Single().drawerName)
+    End Sub
+
+    <Fact>
+    Public Sub FreePatternsKeepTheirOwnHolesAndTheWallCabinetType()
+        If TestRun.RunInOwnProcess(Me) Then Return
+        Start()
+        AnswerMessages()
+        Dim form As FreePattern = Global.solriBex.My.MyProject.Forms.FreePattern
+        form.fillFreePatterns()
+        form.Show()
+        Dim addHole = Sub(x As String)
+                          form.ComboBoxEx1.Text = "y-"
+                          form.TextBoxX2.Text = x : form.TextBoxX3.Text = "0" : form.TextBoxX4.Text = "500"
+                          form.TextBoxX5.Text = "12" : form.TextBoxX6.Text = "8"
+                          form.ButtonX3.PerformClick()
+                      End Sub
+        ' "Lock C", a wall-cabinet fitting with one hole, is saved; "Lock D" is the same with a
+        ' second hole.
+        form.ComboBoxEx3.Text = "Lock C"
+        form.ComboBoxEx4.Text = globalVars.useLanguage.nameHaengeschrankLanguage
+        addHole("30")
+        form.ButtonX5.PerformClick()
+        addHole("60")
+        form.ComboBoxEx3.Text = "Lock D"
+        form.ButtonX5.PerformClick()
+
+        globalVars.cabCNCFreePatternList.Clear()
+        changeVarsUI.loadHardware()
+        Dim lockC As cncFreePattern = globalVars.cabCNCFreePatternList.Single(Function(p) p.freePatternName = "Lock C")
+        Assert.Equal({30.0}, lockC.freePatternHoles.Select(Function(h) h.holePosX))
+        Assert.Equal("Haengeschrankbeschlag", lockC.freePatternType)
+        Assert.Equal({30.0, 60.0}, globalVars.cabCNCFreePatternList.Single(Function(p) p.freePatternName = "Lock D").freePatternHoles.Select(Function(h) h.holePosX))
+    End Sub
+
+    <Fact>
+    Public Sub PickingADrawerFamilyShowsAWoodenDrawersOwnValues()
+        If TestRun.RunInOwnProcess(Me) Then Return
+        Start()
+        globalVars.cabCNCDrawersList.Add(New cncDrawers With {.drawerName = "Wood 430", .drawerFamilyName = "Wood", .drawerMake = 1, .drawerType = 1,
+                                         .drawerDistToSideWoodenDrawer = 8, .drawerLengthWoodenDrawer = 430, .drawerDistToElementBelow = 5})
+        Dim form As DrawerDetails = Global.solriBex.My.MyProject.Forms.DrawerDetails
+        form.fillDrawer()
+        form.Show()
+
+        form.ComboBoxEx3.SelectedItem = "Wood"
+
+        Assert.Equal({"8", "5", "430"}, {form.TextBoxX9.Text, form.TextBoxX10.Text, form.TextBoxX11.Text})
+    End Sub
+
+    <Fact>
+    Public Sub RunnerCsvImportsKeepTheLastLine()
+        If TestRun.RunInOwnProcess(Me) Then Return
+        Dim folder As String = Start()
+        AnswerMessages()
+        Dim form As DrawerDetails = Global.solriBex.My.MyProject.Forms.DrawerDetails
+        form.Show()
+        ' The partner's runner list: a runner and its holes, the last hole on the file's last line.
+        Dim csv As String = Path.Combine(folder, "runners.csv")
+        File.WriteAllLines(csv, {"Tandem;T550;13;0;12;550;80;500;0;0;0;0;0;0", "1;37;0;32;5;13", "2;261;0;32;5;13"})
+        form.TextBoxX1.Text = csv
+        form.ButtonX9.PerformClick()
+        Assert.Equal({37.0, 261.0}, globalVars.cabCNCDrawersList.Single().drawerHoles.Select(Function(h) h.holePosX))
+
+        ' The same in the other partner's format, read when the program runs for it.
+        globalVars.cabCNCDrawersList.Clear()
+        globalVars.startPelraTo = True
+        Dim bea As String = ";a;b;c;Ref=B01;Dir=x-;T=13;D=5;X={0};Y=0;Z=32;Sp=0"
+        File.WriteAllLines(csv, {"[OBJ];Typ=Schubkasten;Bauart=Zargensystem;Art=Frontauszug;Familie=Box;H=90;Last=30;x=1;Farbe=grau;Open=TIP;Fix=S;a;b;Preis=10;MinH=90;c;MinT=450",
+                                 "[BEA]" & String.Format(bea, 37), "[BEA]" & String.Format(bea, 261)})
+        form.ButtonX9.PerformClick()
+        Assert.Equal({37.0, 261.0}, globalVars.cabCNCDrawersList.Single().drawerHoles.Select(Function(h) h.holePosX))
+    End Sub
+
+    <Fact>
+    Public Sub ADwgImportedInTheDrawerWindowStaysInItsView()
+        If TestRun.RunInOwnProcess(Me) Then Return
+        Dim folder As String = Start()
+        Dim form As DrawerDetails = Global.solriBex.My.MyProject.Forms.DrawerDetails
+        form.Show()
+        Dim dwg As String = Path.Combine(folder, "runner.dwg")
+        File.WriteAllText(dwg, "0\nSECTION\n2\nENTITIES\n0\nLINE\n8\nRunner\n10\n0\n20\n0\n30\n0\n11\n450\n21\n0\n31\n0\n0\nENDSEC\n0\nEOF\n".Replace("\n", vbLf))
+
+        form.TextBoxX1.Text = dwg
+        form.ButtonX9.PerformClick()
+
+        Assert.Equal("Runner", form.ViewportLayout1.Entities.OfType(Of devDept.Eyeshot.Entities.Line)().Single().LayerName)
+    End Sub
+
+    <Fact>
+    Public Sub PanelCsvImportTakesTheDefaultColumnsOnItsFirstRun()
+        If TestRun.RunInOwnProcess(Me) Then Return
+        Dim folder As String = Start()
+        AnswerMessages()
+        changeVarsUI.saveMaterial()
+        ' The default columns: name 0, description 2, texture 18, raw length 19, raw width 21,
+        ' thickness 23.
+        Dim fields As String() = Enumerable.Repeat("", 30).ToArray()
+        fields(0) = "Oak 19" : fields(2) = "Oak" : fields(19) = "2800" : fields(21) = "2070" : fields(23) = "19"
+        Dim csv As String = Path.Combine(folder, "Artikel.csv")
+        File.WriteAllText(csv, String.Join(";", fields) & vbCrLf)
+        INI.Schreiben("ImportPanelCSV", "fileToImport", csv, globalVars.iniTelteDex)
+
+        allImports.importPanelsCSV()
+
+        globalVars.cabPanelList.Clear()
+        changeVarsUI.loadMaterial()
+        Dim oak As Panels = globalVars.cabPanelList.Single(Function(p) p.panelName = "Oak 19")
+        Assert.Equal({"Oak", "19", "2800", "2070"}, {oak.panelDescription, CStr(oak.panelThickness), CStr(oak.panelRawLength), CStr(oak.panelRawWidth)})
+    End Sub
+
+    <Fact>
+    Public Sub LidReferencesSideAndFrontCanBeChosen()
+        If TestRun.RunInOwnProcess(Me) Then Return
+        Start()
+        Dim form As LidDetails = Global.solriBex.My.MyProject.Forms.LidDetails
+        form.fillLids()
+        form.Show()
+        ' Without the bottom-left entry (version before 202147) the list has six references.
+        Assert.Equal(6, form.ComboBoxEx2.Items.Count)
+
+        form.ComboBoxEx2.SelectedIndex = 1
+        form.ComboBoxEx2.SelectedIndex = 0
+
+        Assert.Equal(globalVars.useLanguage.nameSeiteLanguage, form.ComboBoxEx2.Text)
+    End Sub
+
+    <Fact>
+    Public Sub HingePageShowsTheHingeTypeAndSavesAnAddedHole()
+        If TestRun.RunInOwnProcess(Me) Then Return
+        Start()
+        globalVars.cabCNCDrawersList.Add(New cncDrawers With {.drawerName = "Box", .drawerFamilyName = "Box", .drawerMinDepth = 450, .drawerMinHeight = 90})
+        globalVars.cabCNCHingesList.Add(New cncHinges("Clip 110", "Clip", 1))
+        globalVars.cabCNCHingesList(0).hingeHoles.Add(New cncHoles(0, 22.5, 0, 13, 35, New vec3DTC(0, -1, 0), 2, 0, 1))
+        changeVarsUI.saveHardware()
+        Dim form As VerticalDetails = Global.solriBex.My.MyProject.Forms.VerticalDetails
+        form.Show()
+        ' The drawer page, then the hinge page, as chosen in ButtonX2's menu.
+        For Each page As String In {"ButtonItem11_Click", "ButtonItem12_Click"}
+            GetType(VerticalDetails).GetMethod(page, BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(form, {form, EventArgs.Empty})
+        Next
+
+        form.ComboBoxEx5.SelectedItem = "Clip 110"
+        Assert.Equal(form.ComboItem19.Text, form.ComboBoxEx4.Text)
+
+        ' A second hole on the front, 32 below the first, added and saved.
+        form.TextBoxX2.Text = "0" : form.TextBoxX3.Text = "22,5" : form.TextBoxX4.Text = "-32"
+        form.TextBoxX5.Text = "2" : form.TextBoxX6.Text = "8" : form.ComboBoxEx1.Text = "y-" : form.ComboBoxEx2.Text = "front"
+        form.ButtonX3.PerformClick()
+        form.ButtonX5.PerformClick()
+
+        globalVars.cabCNCHingesList.Clear()
+        changeVarsUI.loadHardware()
+        Dim added As cncHoles = globalVars.cabCNCHingesList.Single().hingeHoles(1)
+        Assert.Equal({-32.0, 8.0, -1.0, 1.0}, {added.holePosZ, added.holeDiameter, added.holeDirection.y, CDbl(added.holeReferenceID)})
+    End Sub
+
+End Class
