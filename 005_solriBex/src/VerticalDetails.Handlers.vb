@@ -1,7 +1,9 @@
 Imports DevComponents.DotNetBar
 
 ' The handlers of VerticalDetails' controls that the form declares and no code handled yet: the drawer and hinge
-' pages (drawDrawerDetails, drawID 11; drawHingeDetails, drawID 12), set up like the other pages of ButtonItem1-10.
+' pages (drawDrawerDetails, drawID 11; drawHingeDetails, drawID 12), set up like the other pages of ButtonItem1-10,
+' and the buttons ButtonX1 and ButtonX3 to ButtonX7, as DrawerDetails' buttons of the same names and the pages'
+' visible buttons call for.
 Partial Public Class VerticalDetails
     Inherits System.Windows.Forms.Form
 
@@ -65,10 +67,14 @@ Partial Public Class VerticalDetails
     End Sub
 
     ''' <summary>
-    ''' Fills the hole fields' lists: the directions, as prepareConnectors lists them, and the
+    ''' Shows the hole editors, the page's lists and its buttons, as prepareConnectors does, and
+    ''' fills the hole fields' lists: the directions, as prepareConnectors lists them, and the
     ''' page's references.
     ''' </summary>
     Private Sub holeFields(references As String())
+        For Each c As Control In {TextBoxX2, TextBoxX3, TextBoxX4, TextBoxX5, TextBoxX6, ComboBoxEx1, ComboBoxEx2, ComboBoxEx4, ComboBoxEx5, ButtonX3, ButtonX4, ButtonX5} : c.Visible = True : Next
+        ButtonX6.Visible = False
+        ButtonX7.Visible = False
         ComboBoxEx1.Items.Clear()
         ComboBoxEx1.Items.AddRange({"x+", "x-", "y+", "y-", "z+", "z-"})
         ComboBoxEx2.Items.Clear()
