@@ -1098,4 +1098,160 @@ Partial Public Class TelteDex2017
         changeVarsUI.loadHardware()
     End Sub
 
+    ' ---- items of the ribbon and the radial menus ----
+
+    ''' <summary>
+    ''' File menu: new project, open a project, load a cabinet into the project, save the project,
+    ''' save the active cabinet, save the start layout (tcStart.tc3d).
+    ''' </summary>
+    Private Sub ButtonNew_Click(sender As Object, e As EventArgs) Handles ButtonNew.Click
+        allImports.newProject()
+    End Sub
+
+    Private Sub ButtonItem9_Click(sender As Object, e As EventArgs) Handles ButtonItem9.Click
+        changeVarsUI.loadTC3D()
+    End Sub
+
+    ''' <summary>
+    ''' LoadCabinet only adds the cabinet to the list and makes it active, so it is drawn here.
+    ''' </summary>
+    Private Sub ButtonItem157_Click(sender As Object, e As EventArgs) Handles ButtonItem157.Click
+        changeVarsUI.loadTC3Dcabinet()
+        drawCabinetLocal(0)
+    End Sub
+
+    Private Sub ButtonItem47_Click(sender As Object, e As EventArgs) Handles ButtonItem47.Click
+        changeVarsUI.saveTC3D()
+    End Sub
+
+    Private Sub ButtonItem99_Click(sender As Object, e As EventArgs) Handles ButtonItem99.Click
+        changeVarsUI.saveTC3D(globalVars.cabParameterActive)
+    End Sub
+
+    Private Sub ButtonItem198_Click(sender As Object, e As EventArgs) Handles ButtonItem198.Click
+        changeVarsUI.saveTC3D(-1, 1)
+    End Sub
+
+    ''' <summary>
+    ''' Undo and redo; the session switches the two items on and off as its stacks fill and empty.
+    ''' </summary>
+    Private Sub ButtonItem116_Click(sender As Object, e As EventArgs) Handles ButtonItem116.Click
+        session.Undo()
+    End Sub
+
+    Private Sub ButtonItem48_Click(sender As Object, e As EventArgs) Handles ButtonItem48.Click
+        session.Redo()
+    End Sub
+
+    ''' <summary>
+    ''' The settings buttons of the ribbon groups and the details items of the radial menus. The
+    ''' Settings dialogs fill their grid on Load from the active cabinet (and the picked area or
+    ''' front); the wooden drawer dialog is told first that it edits the interior drawer.
+    ''' </summary>
+    Private Sub ButtonItem84_Click(sender As Object, e As EventArgs) Handles ButtonItem84.Click, RadialMenuCabDetails.Click
+        SettingsCabinet.Show()
+    End Sub
+
+    Private Sub RadialMenuAreaDetails_Click(sender As Object, e As EventArgs) Handles RadialMenuAreaDetails.Click
+        SettingsArea.Show()
+    End Sub
+
+    Private Sub RadialMenuFrontDetails_Click(sender As Object, e As EventArgs) Handles RadialMenuFrontDetails.Click
+        SettingsFront.Show()
+    End Sub
+
+    Private Sub ButtonItem113_Click(sender As Object, e As EventArgs) Handles ButtonItem113.Click, RadialMenuBackDetails.Click
+        SettingsBack.Show()
+    End Sub
+
+    Private Sub RadialMenuEndDetails_Click(sender As Object, e As EventArgs) Handles RadialMenuEndDetails.Click
+        SettingsEndOfCabinet.Show()
+    End Sub
+
+    Private Sub ButtonItem114_Click(sender As Object, e As EventArgs) Handles ButtonItem114.Click
+        SettingsPlinth.Show()
+    End Sub
+
+    Private Sub ButtonItem112_Click(sender As Object, e As EventArgs) Handles ButtonItem112.Click
+        SettingsTrim.Show()
+    End Sub
+
+    Private Sub ButtonItem96_Click(sender As Object, e As EventArgs) Handles ButtonItem96.Click
+        SettingsRoH.Show()
+    End Sub
+
+    Private Sub ButtonItem97_Click(sender As Object, e As EventArgs) Handles ButtonItem97.Click
+        settingsWoodenDrawer.drawerTypeInterior = True
+        settingsWoodenDrawer.Show()
+    End Sub
+
+    ''' <summary>
+    ''' The details window of the construction: the corner item shows the cabinet's corners, the
+    ''' middle-side item and the middle-side group's button the middle side. Drawing a view sets
+    ''' the window's view; redrawAll adds the arrows of the corner view.
+    ''' </summary>
+    Private Sub RadialMenuCornerDetails1_Click(sender As Object, e As EventArgs) Handles RadialMenuCornerDetails1.Click
+        VerticalDetails.Show()
+        VerticalDetails.drawCabinetDetails()
+        VerticalDetails.redrawAll()
+    End Sub
+
+    Private Sub ButtonItem106_Click(sender As Object, e As EventArgs) Handles ButtonItem106.Click, RadialMenuVerticalDetails.Click
+        VerticalDetails.Show()
+        VerticalDetails.drawMiddlesideDetails()
+    End Sub
+
+    ''' <summary>
+    ''' The hardware buttons beside the hardware drop-downs: drawers, interior drawers, cloth
+    ''' rails, lids, sliding doors, plinth legs and the free patterns (drillings, wall-cabinet
+    ''' fittings, locks). Each window is filled from the hardware library after it is shown.
+    ''' </summary>
+    Private Sub ButtonItem133_Click(sender As Object, e As EventArgs) Handles ButtonItem133.Click
+        DrawerDetails.Show()
+        DrawerDetails.fillDrawer()
+    End Sub
+
+    Private Sub ButtonItem129_Click(sender As Object, e As EventArgs) Handles ButtonItem129.Click
+        DrawerDetails.Show()
+        DrawerDetails.fillInteriorDrawer()
+    End Sub
+
+    Private Sub ButtonItem130_Click(sender As Object, e As EventArgs) Handles ButtonItem130.Click
+        clothRailDetails.Show()
+        clothRailDetails.fillClothRail()
+    End Sub
+
+    Private Sub ButtonItem201_Click(sender As Object, e As EventArgs) Handles ButtonItem201.Click
+        LidDetails.Show()
+        LidDetails.fillLids()
+    End Sub
+
+    Private Sub ButtonItem175_Click(sender As Object, e As EventArgs) Handles ButtonItem175.Click
+        SlidingDoorDetails.Show()
+        SlidingDoorDetails.fillSlidingDoors()
+    End Sub
+
+    Private Sub ButtonItem231_Click(sender As Object, e As EventArgs) Handles ButtonItem231.Click
+        PlinthLegDetails.Show()
+        PlinthLegDetails.fillPlinthLeg()
+    End Sub
+
+    Private Sub ButtonItem242_Click(sender As Object, e As EventArgs) Handles ButtonItem242.Click, ButtonItem241.Click, ButtonItem243.Click
+        FreePattern.Show()
+        FreePattern.fillFreePatterns()
+    End Sub
+
+    ''' <summary>
+    ''' The part-list button beside the model opens the part-list panel that OnLoad closes (Panel3,
+    ''' width 0) and redraws, which fills its grid; pressed again it closes the panel.
+    ''' </summary>
+    Private Sub ButtonX2_Click(sender As Object, e As EventArgs) Handles ButtonX2.Click
+        If Panel3.Width > 100 Then
+            Panel3.Width = 0
+        Else
+            Panel3.Width = 400
+            drawCabinetLocal(0)
+        End If
+    End Sub
+
 End Class

@@ -285,7 +285,7 @@ Partial Public Class language
         TelteDex2017.ButtonItem123.Text = newLanguage.ButtonItem123_Platte
         TelteDex2017.TextBoxItem21.Caption = newLanguage.TextboxItem21_Hoehe
         TelteDex2017.TextBoxItem23.Caption = newLanguage.TextboxItem23_Ruecksprung
-        TelteDex2017.ButtonItem14.Text = newLanguage.ButtonItem84_Settings
+        TelteDex2017.ButtonItem114.Text = newLanguage.ButtonItem84_Settings
         TelteDex2017.LabelItem11.Text = newLanguage.LabelItem8_Verbinder
         TelteDex2017.ButtonItem153.Text = newLanguage.ButtonItem84_Settings
         ' CheckBoxItem28 and LabelItem46 share the plinth-feet text.
@@ -390,8 +390,6 @@ Partial Public Class language
         TelteDex2017.LabelItem14.Text = newLanguage.AufteilungMaxAbstand
         TelteDex2017.LabelItem15.Text = newLanguage.AufteilungMinHoehe
         TelteDex2017.ButtonItem240.Text = newLanguage.ButtonItem240_Bohrungen
-        ' ButtonItem14 was given the settings text in the plinth group above; this line overwrites
-        ' it with the help text, which is the one that remains.
         TelteDex2017.ButtonItem14.Text = newLanguage.ButtonItem102_Hilfe
         ' Single and double middle side, the carcass option, and the three ways a middle side can
         ' pass through top, bottom or bottom and plinth.

@@ -1,0 +1,230 @@
+Imports System.IO
+Imports System.Reflection
+Imports System.Windows.Forms
+Imports Xunit
+Imports solriBex
+
+''' <summary>
+''' Issue 12: the main form's ribbon and radial-menu items reach their jobs. Each test clicks the
+''' item (its Click event, as the user's click raises it), not the form's code: file menu,
+''' undo and redo, settings, hardware windows, part list.
+''' </summary>
+<Collection("solriBex")>
+Public Class MainFormItemTests
+
+    Private Shared answerTimer As Timer
+
+    ''' <summary>A click on a ribbon or radial-menu item, as its view raises it.</summary>
+    Private Shared Sub Click(item As DevComponents.DotNetBar.BaseItem)
+        GetType(DevComponents.DotNetBar.BaseItem).GetMethod("RaiseClick", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(item, Nothing)
+        Application.DoEvents()
+    End Sub
+
+    ''' <summary>A click on a plain button of the main form.</summary>
+    Private Shared Sub Click(button As Control)
+        GetType(Control).GetMethod("OnClick", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(button, {EventArgs.Empty})
+        Application.DoEvents()
+    End Sub
+
+    ''' <summary>One cabinet of 800 x 720 x 560 with one vertical and two horizontal dividers, drawn.</summary>
+    Private Shared Sub StartWithDrawnCabinet()
+        TestRun.StartBehindLicenceCheck()
+        globalVars.cabParameterList.Clear()
+        globalVars.cabAreaParameterBackupList.Clear()
+        globalVars.cabParameterActive = 0
+        cabDrawing.addCabinetParameters("800", "720", "560", "1", "2", False, 0)
+        MainForm.drawCabinetLocal(0)
+    End Sub
+
+    ''' <summary>A folder of its own for a test's files, empty.</summary>
+    Private Shared Function EmptyFolder(name As String) As String
+        Dim dir As String = Path.Combine(Application.StartupPath, name)
+        If Directory.Exists(dir) Then Directory.Delete(dir, True)
+        Directory.CreateDirectory(dir)
+        Return dir
+    End Function
+
+    ''' <summary>
+    ''' Answers the file dialogs that open from now on as a user does (types fileName, presses
+    ''' Save/Open); message boxes get their last button. The timer returns from Tick before it
+    ''' presses, since Mono's file dialog may open a message box of its own.
+    ''' </summary>
+    Private Shared Sub AnswerDialogsWith(fileName As String)
+        If answerTimer IsNot Nothing Then answerTimer.Stop()
+        answerTimer = New Timer With {.Interval = 200}
+        AddHandler answerTimer.Tick,
+            Sub()
+                For Each f As Form In Application.OpenForms.Cast(Of Form).ToList()
+                    If f.GetType().Name = "DialogForm" Then
+                        Dim all As List(Of Control) = Descendants(f)
+                        all.OfType(Of ComboBox).First(Function(c) c.DropDownStyle <> ComboBoxStyle.DropDownList).Text = fileName
+                        Dim press As Button = all.OfType(Of Button).First(Function(b) b.Text.Contains("Save") Or b.Text.Contains("Open"))
+                        f.BeginInvoke(New Action(Sub() press.PerformClick()))
+                    ElseIf f.GetType().Name = "MessageBoxForm" Then
+                        Dim press As Button = CType(f.GetType().GetField("buttons", BindingFlags.Instance Or BindingFlags.NonPublic).GetValue(f), Button()).Last(Function(b) b IsNot Nothing)
+                        f.BeginInvoke(New Action(Sub() press.PerformClick()))
+                    End If
+                Next
+            End Sub
+        answerTimer.Start()
+    End Sub
+
+    Private Shared Function Descendants(c As Control) As List(Of Control)
+        Dim l As New List(Of Control)
+        For Each child As Control In c.Controls
+            l.Add(child)
+            l.AddRange(Descendants(child))
+        Next
+        Return l
+    End Function
+
+    ''' <summary>The open window of the given type, or Nothing.</summary>
+    Private Shared Function OpenWindow(Of T As Form)() As T
+        Return Application.OpenForms.OfType(Of T).FirstOrDefault(Function(f) f.Visible)
+    End Function
+
+    <Fact>
+    Public Sub FileMenuSavesANewAndOpensAProjectAndLoadsACabinet()
+        If TestRun.RunInOwnProcess(Me) Then Return
+        TestRun.StartBehindLicenceCheck()
+        globalVars.cabParameterList.Clear()
+        cabDrawing.addCabinetParameters("600", "720", "560", "0", "0", False, 0)
+        cabDrawing.addCabinetParameters("450", "900", "400", "0", "0", False, 0)
+        globalVars.cabParameterList(0).cabName = "Left"
+        globalVars.cabParameterList(1).cabName = "Right"
+        Dim file As String = Path.Combine(EmptyFolder("filemenu"), "kitchen.tc3d")
+        AnswerDialogsWith(file)
+
+        Click(MainForm.ButtonItem47)
+        Assert.True(IO.File.Exists(file), "the project was not saved")
+
+        ' New: one cabinet of the ribbon's sizes; nothing changed since saving, so it asks nothing.
+        MainForm.TextBoxItem1.Text = "640"
+        Click(MainForm.ButtonNew)
+        Assert.Equal(640.0, globalVars.cabParameterList.Single().cabParaWidthprop)
+
+        Click(MainForm.ButtonItem9)
+        Assert.Equal({"Left", "Right"}, globalVars.cabParameterList.Select(Function(c) c.cabName))
+        Assert.Equal(450.0, globalVars.cabParameterList(1).cabParaWidthprop)
+
+        ' A cabinet from a file joins the project: the file's first cabinet, drawn.
+        Click(MainForm.ButtonItem157)
+        Assert.Equal({"Left", "Right", "Left"}, globalVars.cabParameterList.Select(Function(c) c.cabName))
+        Assert.True(globalVars.cabParameterList(2).cabLastPartID > globalVars.cabParameterList(2).cabFirstPartID, "the loaded cabinet was not drawn")
+    End Sub
+
+    <Fact>
+    Public Sub UndoAndRedoItemsStepThroughTheDrawnStates()
+        If TestRun.RunInOwnProcess(Me) Then Return
+        TestRun.StartBehindLicenceCheck()
+        MainForm.session = New Session(New DataModel(False))
+        MainForm.stopUndoRedo = False
+        MainForm.ButtonItem48.Enabled = False
+        globalVars.cabParameterList.Clear()
+        cabDrawing.addCabinetParameters("800", "700", "500", "0", "0", False, 0)
+        ' drawCabinetLocal records a state when the last one is older than a few seconds.
+        globalVars.lastUndoWritten = Date.MinValue
+        MainForm.drawCabinetLocal(0)
+        globalVars.cabParameterList(0).cabParaWidthprop = 900
+        globalVars.lastUndoWritten = Date.MinValue
+        MainForm.drawCabinetLocal(0)
+
+        ' Nothing was undone yet: redo is off and its click does nothing.
+        Click(MainForm.ButtonItem48)
+        Assert.Equal(900.0, globalVars.cabParameterList(0).cabParaWidthprop)
+
+        Click(MainForm.ButtonItem116)
+        Assert.Equal(800.0, globalVars.cabParameterList(0).cabParaWidthprop)
+        Assert.True(MainForm.ButtonItem48.Enabled)
+        Click(MainForm.ButtonItem48)
+        Assert.Equal(900.0, globalVars.cabParameterList(0).cabParaWidthprop)
+    End Sub
+
+    <Fact>
+    Public Sub SettingsItemsOpenTheirDialogsFilledAndTheSavedValueIsDrawn()
+        If TestRun.RunInOwnProcess(Me) Then Return
+        StartWithDrawnCabinet()
+        Dim width As Double = globalVars.cabParameterList(0).cabAreaList(0).widthprop
+
+        Click(MainForm.ButtonItem84)
+        Dim dialog As SettingsCabinet = OpenWindow(Of SettingsCabinet)()
+        Assert.NotNull(dialog)
+        Dim row As DataGridViewRow = dialog.DataGridView1.Rows.Cast(Of DataGridViewRow).First(Function(r) CStr(r.Cells(0).Value) = cabConstants.SettingsCabinetText_BreiteConst)
+        Assert.Equal("800", CStr(row.Cells(1).Value))
+        row.Cells(1).Value = "950"
+        dialog.ButtonX1.PerformClick()
+        Assert.Equal(950.0, globalVars.cabParameterList(0).cabParaWidthprop)
+        Assert.Equal(width + 150, globalVars.cabParameterList(0).cabAreaList(0).widthprop, 3)
+
+        ' The other groups' buttons and the radial menus' details items, each to its own dialog.
+        Dim items As New List(Of Tuple(Of DevComponents.DotNetBar.BaseItem, Type)) From {
+            Tuple.Create(CType(MainForm.RadialMenuCabDetails, DevComponents.DotNetBar.BaseItem), GetType(SettingsCabinet)),
+            Tuple.Create(CType(MainForm.ButtonItem114, DevComponents.DotNetBar.BaseItem), GetType(SettingsPlinth)),
+            Tuple.Create(CType(MainForm.ButtonItem96, DevComponents.DotNetBar.BaseItem), GetType(SettingsRoH)),
+            Tuple.Create(CType(MainForm.ButtonItem97, DevComponents.DotNetBar.BaseItem), GetType(settingsWoodenDrawer)),
+            Tuple.Create(CType(MainForm.RadialMenuEndDetails, DevComponents.DotNetBar.BaseItem), GetType(SettingsEndOfCabinet))}
+        For Each item In items
+            Click(item.Item1)
+            Dim opened As Form = Application.OpenForms.Cast(Of Form).Single(Function(f) f.Visible And f.GetType() Is item.Item2)
+            Assert.True(CType(opened.Controls.Find("DataGridView1", True).Single(), DataGridView).Rows.Count > 0, item.Item2.Name & " is empty")
+            ' The wooden drawer settings of the interior group are those of the interior drawer.
+            If TypeOf opened Is settingsWoodenDrawer Then Assert.True(CType(opened, settingsWoodenDrawer).drawerTypeInterior)
+            opened.Close()
+        Next
+    End Sub
+
+    <Fact>
+    Public Sub HardwareButtonsOpenTheirWindowsFilledFromTheLibrary()
+        If TestRun.RunInOwnProcess(Me) Then Return
+        StartWithDrawnCabinet()
+        globalVars.cabCNCDrawersList.Add(New cncDrawers With {.drawerName = "Tandem 500", .drawerFamilyName = "Tandem", .drawerType = 1})
+        globalVars.cabCNCClothRailList.Add(New cncClothRail With {.clothRailName = "Rail oval"})
+        globalVars.cabCNCLidList.Add(New cncLid With {.lidName = "Lift up"})
+        globalVars.cabCNCSlidingDoorsList.Add(New cncSlidingDoor With {.slidingDoorName = "Slide 2"})
+        globalVars.cabCNCPlinthLegList.Add(New cncPlinthLeg With {.legFamilyName = "Legs", .legName = "Leg 100"})
+        globalVars.cabCNCFreePatternList.Add(New cncFreePattern With {.freePatternName = "Hanger"})
+
+        Dim items As New List(Of Tuple(Of DevComponents.DotNetBar.BaseItem, Type, String)) From {
+            Tuple.Create(CType(MainForm.ButtonItem133, DevComponents.DotNetBar.BaseItem), GetType(DrawerDetails), "Tandem"),
+            Tuple.Create(CType(MainForm.ButtonItem129, DevComponents.DotNetBar.BaseItem), GetType(DrawerDetails), "Tandem 500"),
+            Tuple.Create(CType(MainForm.ButtonItem130, DevComponents.DotNetBar.BaseItem), GetType(clothRailDetails), "Rail oval"),
+            Tuple.Create(CType(MainForm.ButtonItem201, DevComponents.DotNetBar.BaseItem), GetType(LidDetails), "Lift up"),
+            Tuple.Create(CType(MainForm.ButtonItem175, DevComponents.DotNetBar.BaseItem), GetType(SlidingDoorDetails), "Slide 2"),
+            Tuple.Create(CType(MainForm.ButtonItem231, DevComponents.DotNetBar.BaseItem), GetType(PlinthLegDetails), "Legs"),
+            Tuple.Create(CType(MainForm.ButtonItem243, DevComponents.DotNetBar.BaseItem), GetType(FreePattern), "Hanger")}
+        For Each item In items
+            Click(item.Item1)
+            Dim opened As Form = Application.OpenForms.Cast(Of Form).Single(Function(f) f.Visible And f.GetType() Is item.Item2)
+            Dim lists As IEnumerable(Of ComboBox) = Descendants(opened).OfType(Of ComboBox)
+            Assert.True(lists.Any(Function(c) c.Items.Cast(Of Object).Any(Function(o) o.ToString() = item.Item3)), item.Item2.Name & " does not list " & item.Item3)
+            opened.Close()
+        Next
+
+        ' The corner item opens the construction details on the cabinet's corners.
+        Click(MainForm.RadialMenuCornerDetails1)
+        Dim details As VerticalDetails = OpenWindow(Of VerticalDetails)()
+        Assert.NotNull(details)
+        Assert.NotEmpty(details.ViewportLayout1.Entities)
+    End Sub
+
+    <Fact>
+    Public Sub PartListButtonOpensThePanelAndTheExportListsTheDrawnBoards()
+        If TestRun.RunInOwnProcess(Me) Then Return
+        ' OnLoad closes the part-list panel; a drawing then leaves the grid empty.
+        MainForm.Panel3.Width = 0
+        StartWithDrawnCabinet()
+        Assert.Equal(0, MainForm.DataGridView1.Rows.Cast(Of DataGridViewRow).Count(Function(r) Not r.IsNewRow))
+
+        Click(MainForm.ButtonX2)
+        Dim boards As List(Of String) = globalVars.cabParameterList(0).cabPartList.Where(Function(p) p.partName <> "CA" And p.partName <> "CI").Select(Function(p) p.partName).ToList()
+        Assert.Equal(boards.Count, MainForm.DataGridView1.Rows.Cast(Of DataGridViewRow).Count(Function(r) Not r.IsNewRow))
+
+        Dim file As String = Path.Combine(EmptyFolder("partlistpanel"), "kitchen.csv")
+        AnswerDialogsWith(file)
+        Click(MainForm.Button3)
+        Dim rows As String() = IO.File.ReadAllLines(file).Skip(1).ToArray()
+        Assert.Equal(boards.Count, rows.Length)
+        Assert.Contains(rows, Function(r) r.Contains(";" & cabConstants.nameSeiteLinks & ";"))
+    End Sub
+
+End Class
