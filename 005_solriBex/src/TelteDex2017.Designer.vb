@@ -1103,6 +1103,7 @@ Partial Class TelteDex2017
         Me.TextBoxX8.Name = "TextBoxX8"
         Me.TextBoxX8.Location = New System.Drawing.Point(10, 10)
         Me.TextBoxX8.Size = New System.Drawing.Size(140, 24)
+        Me.TextBoxX8.Visible = False
         Me.DockSite8.Controls.Add(Me.TextBoxX8)
         Me.ItemContainer1.Name = "ItemContainer1"
         Me.ItemPanel1.Items.Add(Me.ItemContainer1)
@@ -1339,6 +1340,7 @@ Partial Class TelteDex2017
         Me.LabelX4.Name = "LabelX4"
         Me.LabelX4.Location = New System.Drawing.Point(10, 40)
         Me.LabelX4.Size = New System.Drawing.Size(140, 24)
+        Me.LabelX4.Visible = False
         Me.MetroTabPanel4.Controls.Add(Me.LabelX4)
         Me.ButtonNew.Text = "ButtonNew"
         Me.ButtonNew.Name = "ButtonNew"
