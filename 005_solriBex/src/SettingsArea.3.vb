@@ -7,6 +7,7 @@ Partial Public Class SettingsArea
 
     'Changed cell / selected
     Private Sub DataGridView1_CellEnter(sender As Object, e As DataGridViewCellEventArgs) Handles DataGridView1.CellEnter
+        If DataGridView1(0, e.RowIndex).Value Is Nothing Then Exit Sub ' Mono enters a row before its values are set (handle creation, Rows.Add): Settings_Load enters it once filled
         ' The area index is the first "_" part of hotspotSelected after "cubeArea" is removed,
         ' e.g. "cubeArea3_x" gives "3_x" and area 3; Val yields 0 for a non-numeric part, so area
         ' 0 is used then.
@@ -124,6 +125,7 @@ Partial Public Class SettingsArea
         DataGridView1.AllowUserToAddRows = False
         DataGridView1.AllowUserToDeleteRows = False
         DataGridView1.AllowUserToOrderColumns = False
+        If DataGridView1.CurrentCell IsNot Nothing Then DataGridView1_CellEnter(DataGridView1, New DataGridViewCellEventArgs(DataGridView1.CurrentCell.ColumnIndex, DataGridView1.CurrentCell.RowIndex))
     End Sub
 
     Private Sub ButtonX2_Click(sender As Object, e As EventArgs) Handles ButtonX2.Click

@@ -125,6 +125,18 @@ Public Class SettingsBack
         Dim cabFront As cabOneFront = cabParameterList(cabParameterActive).cabAreaList(CInt(splitValues(1))).cabAreaParameters.fronts(CInt(splitValues(2)))
 
         listSettings.Clear()
+        ' Entries 0 to 10 in the order drawCabinet previews them.
+        listSettings.Add(New dataSettings(SettingsFrontText_HeightConst, My.Resources.flag_germany, SettingsFrontText_HeightHilfe1Const, If((cabFront.heightRatio = 0.0 Or cabFront.heightRatio = 1.0) And cabFront.heightFix > 10, cabFront.heightFix, cabFront.heightRatio)))
+        listSettings.Add(New dataSettings(SettingsFrontText_InOnlayConst, My.Resources.flag_germany, SettingsFrontText_InOnlayHilfe0Const & vbNewLine & SettingsFrontText_InOnlayHilfe1Const, CStr(cabParameterList(cabParameterActive).cabAreaList(CInt(splitValues(1))).cabAreaParameters.Fronttype)))
+        listSettings.Add(New dataSettings(SettingsFrontText_HandleConst, My.Resources.flag_germany, SettingsFrontText_HandleHilfe0Const & vbNewLine & SettingsFrontText_HandleHilfe1Const & vbNewLine & SettingsFrontText_HandleHilfe2Const & vbNewLine & SettingsFrontText_HandleHilfe3Const & vbNewLine & SettingsFrontText_HandleHilfe4Const, CStr(cabFront.handleType)))
+        listSettings.Add(New dataSettings(SettingsFrontText_HandleSizeConst, My.Resources.flag_germany, SettingsFrontText_HandleSizeHilfe1Const, CStr(cabFront.distHoles)))
+        listSettings.Add(New dataSettings(SettingsFrontText_HandleDistHorizontalConst, My.Resources.flag_germany, SettingsFrontText_HandleDistHorizontalHilfe1Const, CStr(cabFront.distHandleHorizontal)))
+        listSettings.Add(New dataSettings(SettingsFrontText_HandleDistVerticalConst, My.Resources.flag_germany, SettingsFrontText_HandleDistVerticalHilfe1Const, CStr(cabFront.distHandleVertical)))
+        listSettings.Add(New dataSettings(SettingsFrontText_HingeDistBottomConst, My.Resources.flag_germany, SettingsFrontText_HingeDistBottomHilfe1Const, CStr(cabParameterList(cabParameterActive).cabHingeDistBottom)))
+        listSettings.Add(New dataSettings(SettingsFrontText_HingeDistTopConst, My.Resources.flag_germany, SettingsFrontText_HingeDistTopHilfe1Const, CStr(cabParameterList(cabParameterActive).cabHingeDistTop)))
+        listSettings.Add(New dataSettings(SettingsFrontText_HingeMaxDistConst, My.Resources.flag_germany, SettingsFrontText_HingeMaxDistHilfe1Const, CStr(cabParameterList(cabParameterActive).cabHingeMaxDist)))
+        listSettings.Add(New dataSettings(SettingsFrontText_HingeAddedWidthConst, My.Resources.flag_germany, SettingsFrontText_HingeAddedWidthHilfe1Const, CStr(cabParameterList(cabParameterActive).cabHingeMaxWidth)))
+        listSettings.Add(New dataSettings(SettingsFrontText_DrawerWoodTypeConst, My.Resources.flag_germany, SettingsFrontText_DrawerWoodTypeHilfe0Const & vbNewLine & SettingsFrontText_DrawerWoodTypeHilfe1Const & vbNewLine & SettingsFrontText_DrawerWoodTypeHilfe2Const & vbNewLine & SettingsFrontText_DrawerWoodTypeHilfe3Const & vbNewLine & SettingsFrontText_DrawerWoodTypeHilfe4Const, CStr(cabParameterList(cabParameterActive).cabWoodenDrawerType)))
         maxRows = listSettings.Count
         minCabinetRow = 1
 
@@ -164,8 +176,9 @@ Public Class SettingsBack
     End Sub
     ''' <summary>
     ''' Runs when Save is pressed, just before the dialog closes. It walks the grid rows, selecting
-    ''' each in turn, then calls TelteDex2017.drawCabinetLocal(0) so the main view is redrawn from
-    ''' whatever cabParameterList now holds, including drawer types written during the preview.
+    ''' each in turn and writing its value, matched by name, into the front, its area or the
+    ''' cabinet as fillList read it, then backs the area up and calls TelteDex2017.drawCabinetLocal(0)
+    ''' so the main view is redrawn from what cabParameterList now holds.
     ''' </summary>
     Private Sub fillParameter()
 
@@ -185,12 +198,37 @@ Public Class SettingsBack
             DataGridView1.ClearSelection()
             DataGridView1.Rows(j).Selected = True
 
-            ' Needs listSettings to hold at least one entry whenever the grid has rows.
-            If DataGridView1.Item(0, j).Value = listSettings(0).nameSetting Then
-                ' Sicherheits Rückwand
+            ' A comma becomes a dot for Val, so "12,5" gives 12.5.
+            Dim v As Double = Val(Replace(DataGridView1.Item(1, j).Value, ",", "."))
+            If DataGridView1.Item(0, j).Value = listSettings(0).nameSetting Then 'height: above 10 fixed, else a ratio
+                cabFront.heightFix = If(v > 10, v, 0)
+                cabFront.heightRatio = If(v > 10, 0, If(v = 0, 1, v))
+                cabFront.height = v
+            ElseIf DataGridView1.Item(0, j).Value = listSettings(1).nameSetting Then
+                cab.cabAreaParameters.Fronttype = v
+            ElseIf DataGridView1.Item(0, j).Value = listSettings(2).nameSetting Then
+                cabFront.handleType = v
+            ElseIf DataGridView1.Item(0, j).Value = listSettings(3).nameSetting Then
+                cabFront.distHoles = v
+            ElseIf DataGridView1.Item(0, j).Value = listSettings(4).nameSetting Then
+                cabFront.distHandleHorizontal = v
+            ElseIf DataGridView1.Item(0, j).Value = listSettings(5).nameSetting Then
+                cabFront.distHandleVertical = v
+            ElseIf DataGridView1.Item(0, j).Value = listSettings(6).nameSetting Then
+                cabParameterList(cabParameterActive).cabHingeDistBottom = v
+            ElseIf DataGridView1.Item(0, j).Value = listSettings(7).nameSetting Then
+                cabParameterList(cabParameterActive).cabHingeDistTop = v
+            ElseIf DataGridView1.Item(0, j).Value = listSettings(8).nameSetting Then
+                cabParameterList(cabParameterActive).cabHingeMaxDist = v
+            ElseIf DataGridView1.Item(0, j).Value = listSettings(9).nameSetting Then
+                cabParameterList(cabParameterActive).cabHingeMaxWidth = v
+            ElseIf DataGridView1.Item(0, j).Value = listSettings(10).nameSetting Then
+                cabParameterList(cabParameterActive).cabWoodenDrawerType = v
             End If
         Next
 
+        ' The redraw builds the areas anew from the backup, so the edits go there first.
+        cabDrawing.cabParameterBackup(cab.idCAprop, cab.idColumnprop, cab.idRowprop, cab.idCI, cab.idSubAreaprop, cab.idLevelprop, cab.cabAreaParameters.areaIDString)
         TelteDex2017.drawCabinetLocal(0)
     End Sub
     Private Sub DataGridView1_CellValueChanged(sender As Object, e As DataGridViewCellEventArgs) Handles DataGridView1.CellValueChanged
@@ -201,6 +239,7 @@ Public Class SettingsBack
     ''' Every move into a cell rebuilds the whole preview; nothing is kept between redraws.
     ''' </summary>
     Private Sub DataGridView1_CellEnter(sender As Object, e As DataGridViewCellEventArgs) Handles DataGridView1.CellEnter
+        If DataGridView1(0, e.RowIndex).Value Is Nothing Then Exit Sub ' Mono enters a row before its values are set (handle creation, Rows.Add): Settings_Load enters it once filled
         drawCabinet()
     End Sub
 
@@ -214,6 +253,7 @@ Public Class SettingsBack
         DataGridView1.AllowUserToAddRows = False
         DataGridView1.AllowUserToDeleteRows = False
         DataGridView1.AllowUserToOrderColumns = False
+        If DataGridView1.CurrentCell IsNot Nothing Then DataGridView1_CellEnter(DataGridView1, New DataGridViewCellEventArgs(DataGridView1.CurrentCell.ColumnIndex, DataGridView1.CurrentCell.RowIndex))
     End Sub
 
     ''' <summary>

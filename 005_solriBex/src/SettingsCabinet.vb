@@ -534,6 +534,7 @@ Public Class SettingsCabinet
     ''' drawCabinet again after a committed keystroke.
     ''' </summary>
     Private Sub DataGridView1_CellEnter(ByVal sender As Object, ByVal e As DataGridViewCellEventArgs) Handles DataGridView1.CellEnter
+        If DataGridView1(0, e.RowIndex).Value Is Nothing Then Exit Sub ' Mono enters a row before its values are set (handle creation, Rows.Add): Settings_Load enters it once filled
         drawCabinet()
     End Sub
 
@@ -548,6 +549,7 @@ Public Class SettingsCabinet
         DataGridView1.AllowUserToDeleteRows = False
         DataGridView1.AllowUserToOrderColumns = False
 
+        If DataGridView1.CurrentCell IsNot Nothing Then DataGridView1_CellEnter(DataGridView1, New DataGridViewCellEventArgs(DataGridView1.CurrentCell.ColumnIndex, DataGridView1.CurrentCell.RowIndex))
     End Sub
 
     ''' <summary>

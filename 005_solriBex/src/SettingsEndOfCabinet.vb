@@ -280,6 +280,7 @@ Public Class SettingsEndOfCabinet
     ''' Moving to another row switches the preview and help text to that row's setting.
     ''' </summary>
     Private Sub DataGridView1_CellEnter(sender As Object, e As DataGridViewCellEventArgs) Handles DataGridView1.CellEnter
+        If DataGridView1(0, e.RowIndex).Value Is Nothing Then Exit Sub ' Mono enters a row before its values are set (handle creation, Rows.Add): Settings_Load enters it once filled
         ' show details of diffrent boxes
         drawCabinet()
     End Sub
@@ -296,6 +297,7 @@ Public Class SettingsEndOfCabinet
         DataGridView1.AllowUserToAddRows = False
         DataGridView1.AllowUserToDeleteRows = False
         DataGridView1.AllowUserToOrderColumns = False
+        If DataGridView1.CurrentCell IsNot Nothing Then DataGridView1_CellEnter(DataGridView1, New DataGridViewCellEventArgs(DataGridView1.CurrentCell.ColumnIndex, DataGridView1.CurrentCell.RowIndex))
     End Sub
 
     ''' <summary>

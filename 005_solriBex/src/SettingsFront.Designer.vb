@@ -1,5 +1,5 @@
 ' Plain designer part of SettingsFront: creates the form's declared controls, sets what the code reads, lays them out
-' simply (controls in a grid inside the container declared before them, items in the item host declared before them).
+' simply, as the other settings dialogs, with no control over another.
 <Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()>
 Partial Class SettingsFront
 
@@ -28,41 +28,51 @@ Partial Class SettingsFront
         Me.Description = New DataGridViewTextBoxColumn()
         Me.Value = New DataGridViewTextBoxColumn()
         Me.SuspendLayout()
-        Me.ViewportLayout1.Name = "ViewportLayout1"
-        Me.ViewportLayout1.Dock = System.Windows.Forms.DockStyle.Fill
-        Me.Controls.Add(Me.ViewportLayout1)
+        ' The grid on the left, the preview above the help text on the right, the buttons under the help text; ListBox1
+        ' takes the help text's place when a row calls for it (DataGridView1_CellEnter). The grid must show its rows:
+        ' Mono's DataGridView cannot move the current cell in a grid that shows none.
         Me.DataGridView1.Name = "DataGridView1"
-        Me.DataGridView1.Location = New System.Drawing.Point(10, 10)
-        Me.DataGridView1.Size = New System.Drawing.Size(140, 24)
-        Me.Controls.Add(Me.DataGridView1)
-        Me.RichTextBox1.Name = "RichTextBox1"
-        Me.RichTextBox1.Location = New System.Drawing.Point(160, 10)
-        Me.RichTextBox1.Size = New System.Drawing.Size(140, 24)
-        Me.Controls.Add(Me.RichTextBox1)
-        Me.ButtonX2.Text = "ButtonX2"
-        Me.ButtonX2.Name = "ButtonX2"
-        Me.ButtonX2.Location = New System.Drawing.Point(310, 10)
-        Me.ButtonX2.Size = New System.Drawing.Size(140, 24)
-        Me.Controls.Add(Me.ButtonX2)
-        Me.ButtonX1.Text = "ButtonX1"
-        Me.ButtonX1.Name = "ButtonX1"
-        Me.ButtonX1.Location = New System.Drawing.Point(460, 10)
-        Me.ButtonX1.Size = New System.Drawing.Size(140, 24)
-        Me.Controls.Add(Me.ButtonX1)
-        Me.ListBox1.Name = "ListBox1"
-        Me.ListBox1.Location = New System.Drawing.Point(610, 10)
-        Me.ListBox1.Size = New System.Drawing.Size(140, 24)
-        Me.Controls.Add(Me.ListBox1)
+        Me.DataGridView1.Dock = System.Windows.Forms.DockStyle.Left
+        Me.DataGridView1.Size = New System.Drawing.Size(360, 599)
         Me.Description.Name = "Description"
         Me.Description.HeaderText = "Description"
         Me.DataGridView1.Columns.Add(Me.Description)
         Me.Value.Name = "Value"
         Me.Value.HeaderText = "Value"
         Me.DataGridView1.Columns.Add(Me.Value)
-        Me.ClientSize = New System.Drawing.Size(1000, 700)
+        Me.DataGridView1.AutoSizeColumnsMode = System.Windows.Forms.DataGridViewAutoSizeColumnsMode.AllCells
+        Me.ViewportLayout1.Name = "ViewportLayout1"
+        Me.ViewportLayout1.Location = New System.Drawing.Point(366, 0)
+        Me.ViewportLayout1.Size = New System.Drawing.Size(543, 400)
+        Me.ViewportLayout1.Anchor = System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Bottom Or System.Windows.Forms.AnchorStyles.Left Or System.Windows.Forms.AnchorStyles.Right
+        Me.RichTextBox1.Name = "RichTextBox1"
+        Me.RichTextBox1.Location = New System.Drawing.Point(366, 406)
+        Me.RichTextBox1.Size = New System.Drawing.Size(543, 156)
+        Me.RichTextBox1.Anchor = System.Windows.Forms.AnchorStyles.Bottom Or System.Windows.Forms.AnchorStyles.Left Or System.Windows.Forms.AnchorStyles.Right
+        Me.ListBox1.Name = "ListBox1"
+        Me.ListBox1.Location = Me.RichTextBox1.Location
+        Me.ListBox1.Size = Me.RichTextBox1.Size
+        Me.ListBox1.Anchor = Me.RichTextBox1.Anchor
+        Me.ListBox1.Visible = False
+        Me.ButtonX2.Text = "ButtonX2"
+        Me.ButtonX2.Name = "ButtonX2"
+        Me.ButtonX2.Location = New System.Drawing.Point(723, 568)
+        Me.ButtonX2.Size = New System.Drawing.Size(85, 24)
+        Me.ButtonX2.Anchor = System.Windows.Forms.AnchorStyles.Bottom Or System.Windows.Forms.AnchorStyles.Right
+        Me.ButtonX1.Text = "ButtonX1"
+        Me.ButtonX1.Name = "ButtonX1"
+        Me.ButtonX1.Location = New System.Drawing.Point(814, 568)
+        Me.ButtonX1.Size = New System.Drawing.Size(85, 24)
+        Me.ButtonX1.Anchor = System.Windows.Forms.AnchorStyles.Bottom Or System.Windows.Forms.AnchorStyles.Right
+        Me.ClientSize = New System.Drawing.Size(909, 599)
+        Me.Controls.Add(Me.RichTextBox1)
+        Me.Controls.Add(Me.ListBox1)
+        Me.Controls.Add(Me.ButtonX2)
+        Me.Controls.Add(Me.ButtonX1)
+        Me.Controls.Add(Me.ViewportLayout1)
+        Me.Controls.Add(Me.DataGridView1)
         Me.Name = "SettingsFront"
         Me.Text = "SettingsFront"
-        Me.ViewportLayout1.SendToBack()
         Me.ResumeLayout(False)
         Me.PerformLayout()
     End Sub

@@ -357,6 +357,7 @@ Public Class SettingsTrim
     ''' help text and the connection list, then redraws the preview for the entered row.
     ''' </summary>
     Private Sub DataGridView1_CellEnter(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewCellEventArgs) Handles DataGridView1.CellEnter
+        If DataGridView1(0, e.RowIndex).Value Is Nothing Then Exit Sub ' Mono enters a row before its values are set (handle creation, Rows.Add): Settings_Load enters it once filled
 
         If checkVersionOK(202147) Then
 
@@ -413,6 +414,7 @@ Public Class SettingsTrim
         DataGridView1.AllowUserToDeleteRows = False
         DataGridView1.AllowUserToOrderColumns = False
 
+        If DataGridView1.CurrentCell IsNot Nothing Then DataGridView1_CellEnter(DataGridView1, New DataGridViewCellEventArgs(DataGridView1.CurrentCell.ColumnIndex, DataGridView1.CurrentCell.RowIndex))
     End Sub
 
     ''' <summary>

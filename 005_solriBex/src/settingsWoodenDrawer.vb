@@ -444,6 +444,7 @@ Public Class SettingsWoodenDrawer
     ''' rebuilt for that row.
     ''' </summary>
     Private Sub DataGridView1_CellEnter(sender As Object, e As DataGridViewCellEventArgs) Handles DataGridView1.CellEnter
+        If DataGridView1(0, e.RowIndex).Value Is Nothing Then Exit Sub ' Mono enters a row before its values are set (handle creation, Rows.Add): Settings_Load enters it once filled
 
 
         drawCabinet()
@@ -459,6 +460,7 @@ Public Class SettingsWoodenDrawer
         DataGridView1.AllowUserToAddRows = False
         DataGridView1.AllowUserToDeleteRows = False
         DataGridView1.AllowUserToOrderColumns = False
+        If DataGridView1.CurrentCell IsNot Nothing Then DataGridView1_CellEnter(DataGridView1, New DataGridViewCellEventArgs(DataGridView1.CurrentCell.ColumnIndex, DataGridView1.CurrentCell.RowIndex))
     End Sub
 
     ''' <summary>

@@ -1,0 +1,126 @@
+Imports System.Reflection
+Imports System.Windows.Forms
+Imports Xunit
+Imports solriBex
+
+''' <summary>
+''' Issue 13, the settings dialogs behind the licence check: the grid dialogs fill on their first show under Mono and
+''' draw the chosen row, SettingsBack fills and saves, SettingsFront's numeric cells refuse letters.
+''' </summary>
+<Collection("solriBex")>
+Public Class SettingsDialogTests
+
+    ''' <summary>A drawn cabinet of two columns (areas 1, 1_1, 1_2) with a drawer front in area 1_2, picked in the tree.</summary>
+    Private Shared Function DrawCabinetWithFront() As cabParameter
+        globalVars.cabParameterList.Clear()
+        globalVars.cabAreaParameterBackupList.Clear()
+        globalVars.cabParameterActive = 0
+        cabDrawing.addCabinetParameters("800", "720", "560", "1", "0", False, 0)
+        MainForm.drawCabinetLocal(0)
+        Dim cab As cabParameter = globalVars.cabParameterList(0)
+        cab.cabAreaList(2).cabAreaParameters.fronts.Add(New cabAreaParameter.front(5))
+        MainForm.TreeView1.SelectedNode = MainForm.TreeView1.Nodes.Find("1_1", True)(0)
+        globalVars.hotspotAreaSelected = 1
+        Return cab
+    End Function
+
+    Private Shared Function Grid(dialog As Form) As DataGridView
+        Return CType(dialog.Controls.Find("DataGridView1", True)(0), DataGridView)
+    End Function
+
+    Private Shared Function Row(dialog As Form, name As String) As DataGridViewRow
+        Return Grid(dialog).Rows.Cast(Of DataGridViewRow)().First(Function(r) CStr(r.Cells(0).Value) = name)
+    End Function
+
+    ''' <summary>Shows a dialog as the main form does, for the part the hotspot names.</summary>
+    Private Shared Function Open(Of T As Form)(dialog As T, hotspot As String) As T
+        globalVars.hotspotSelected = hotspot
+        dialog.Show()
+        Application.DoEvents()
+        Return dialog
+    End Function
+
+    <Fact>
+    Public Sub GridDialogsFillOnFirstShowAndDrawTheChosenRow()
+        If TestRun.RunInOwnProcess(Me) Then Return
+        TestRun.StartBehindLicenceCheck()
+        DrawCabinetWithFront()
+        Dim errors As New List(Of String)
+        AddHandler Application.ThreadException, Sub(s, e) errors.Add(e.Exception.Message)
+        Dim forms = Global.solriBex.My.MyProject.Forms
+
+        Dim check = Sub(dialog As Form)
+                        Dim settings As List(Of dataSettings) = CallByName(dialog, "listSettings", CallType.Get)
+                        Assert.True(errors.Count = 0, dialog.Name & ": " & String.Join("; ", errors))
+                        Assert.Equal(settings.Where(Function(s) s.nameSetting <> "").Count(), Grid(dialog).Rows.Count)
+                        Dim viewport As devDept.Eyeshot.ViewportLayout = dialog.Controls.Find("ViewportLayout1", True)(0)
+                        Assert.True(viewport.Entities.Count > 0, dialog.Name & " draws nothing for its first row")
+                        dialog.Close()
+                    End Sub
+        check(Open(forms.SettingsCabinet, ""))
+        check(Open(forms.SettingsArea, "cubeArea1"))
+        check(Open(forms.SettingsBack, "x_2_0"))
+        check(Open(forms.SettingsEndOfCabinet, "cubeMLV"))
+        check(Open(forms.SettingsPlinth, ""))
+        check(Open(forms.SettingsTrim, ""))
+        check(Open(forms.settingsWoodenDrawer, "x_2_0"))
+
+        ' SettingsBack draws the row the user picks: the drawer type's preview holds a drawer bottom, the height's not.
+        Dim back As SettingsBack = Open(forms.SettingsBack, "x_2_0")
+        Dim names = Function() back.ViewportLayout1.Entities.Select(Function(en) TryCast(en.EntityData, partDetails)?.partNameprop).ToList()
+        Assert.DoesNotContain("drawerbottom", names())
+        back.DataGridView1.CurrentCell = Row(back, back.listSettings(10).nameSetting).Cells(1)
+        Assert.Contains("drawerbottom", names())
+        Assert.Equal(back.listSettings(10).textSetting, back.RichTextBox1.Text)
+        Assert.Empty(errors)
+    End Sub
+
+    <Fact>
+    Public Sub BackSettingsSaveIntoTheNextDrawing()
+        If TestRun.RunInOwnProcess(Me) Then Return
+        TestRun.StartBehindLicenceCheck()
+        DrawCabinetWithFront()
+        Dim back As SettingsBack = Open(Global.solriBex.My.MyProject.Forms.SettingsBack, "x_2_0")
+        Assert.Equal(11, back.DataGridView1.Rows.Count)
+        Row(back, cabConstants.SettingsFrontText_HeightConst).Cells(1).Value = "250"
+        Row(back, cabConstants.SettingsFrontText_InOnlayConst).Cells(1).Value = "1"
+        Row(back, cabConstants.SettingsFrontText_HingeDistBottomConst).Cells(1).Value = "70"
+        back.ButtonX1.PerformClick()
+
+        ' The redraw built the areas anew; the front's height and the area's front type came back with them.
+        Dim area As cabArea = globalVars.cabParameterList(0).cabAreaList(2)
+        Assert.Equal(1, area.cabAreaParameters.Fronttype)
+        Assert.Equal(250.0, area.cabAreaParameters.fronts(0).heightFix)
+        Assert.Equal(70.0, globalVars.cabParameterList(0).cabHingeDistBottom)
+        ' Opened again, the dialog shows what was saved.
+        back = Open(Global.solriBex.My.MyProject.Forms.SettingsBack, "x_2_0")
+        Assert.Equal("250", CStr(Row(back, cabConstants.SettingsFrontText_HeightConst).Cells(1).Value))
+    End Sub
+
+    ''' <summary>Types text into the value cell of a row as the keyboard does (WM_CHAR to the grid's editing box).</summary>
+    Private Shared Function Type(dialog As SettingsFront, name As String, text As String) As String
+        dialog.DataGridView1.CurrentCell = Row(dialog, name).Cells(1)
+        dialog.DataGridView1.BeginEdit(True)
+        Dim box As Control = dialog.DataGridView1.EditingControl
+        Dim wndProc As MethodInfo = GetType(Control).GetMethod("WndProc", BindingFlags.NonPublic Or BindingFlags.Instance)
+        For Each c As Char In text
+            wndProc.Invoke(box, New Object() {Message.Create(box.Handle, &H102, New IntPtr(AscW(c)), IntPtr.Zero)})
+        Next
+        Type = box.Text
+        dialog.DataGridView1.EndEdit()
+    End Function
+
+    <Fact>
+    Public Sub FrontSettingsNumericCellsRefuseLetters()
+        If TestRun.RunInOwnProcess(Me) Then Return
+        TestRun.StartBehindLicenceCheck()
+        DrawCabinetWithFront()
+        Dim front As SettingsFront = Open(Global.solriBex.My.MyProject.Forms.SettingsFront, "x_2_0")
+
+        Assert.Equal("7", Type(front, cabConstants.SettingsFrontText_HandleSizeConst, "a7b"))
+        Assert.Equal("-1/2,5", Type(front, cabConstants.SettingsFrontText_GapBottomConst, "-1/2,5x"))
+        ' The hinge's name takes text.
+        Assert.Equal("Hinge", Type(front, front.listSettings(48).nameSetting, "Hinge"))
+    End Sub
+
+End Class
