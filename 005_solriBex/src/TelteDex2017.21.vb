@@ -374,5 +374,66 @@ Partial Public Class TelteDex2017
         PrintDocument1.Print()
     End Sub
 
+    ''' <summary>
+    ''' Prints a page of the jobs Button10 sends. mRow = -1: the model as it is shown, fitted into
+    ''' the margins, on one page. Else the part list (DataGridView1) from row mRow on: a new page
+    ''' (newpage) starts with the column headers, then as many rows as fit, each column at its width
+    ''' as far as the page reaches; the next page goes on at row mRow.
+    ''' </summary>
+    Private Sub PrintDocument1_PrintPage(ByVal sender As Object, ByVal e As System.Drawing.Printing.PrintPageEventArgs) Handles PrintDocument1.PrintPage
+
+        If mRow = -1 Then
+            Dim img As Image = Model1.RenderToBitmap(New Size(Model1.Width * 4, Model1.Height * 4))
+            Dim adjustedPageSize As New SizeF((CSng(e.MarginBounds.Width)), (CSng(e.MarginBounds.Height)))
+            Dim imageSize As SizeF = img.Size
+            Dim ImageToPageRatio As Single = img.Width / img.Height
+            While imageSize.Width > adjustedPageSize.Width
+                imageSize.Width = imageSize.Width - 1
+                imageSize.Height = imageSize.Width / ImageToPageRatio
+            End While
+            While imageSize.Height > adjustedPageSize.Height
+                imageSize.Height = imageSize.Height - 1
+                imageSize.Width = imageSize.Height * ImageToPageRatio
+            End While
+            e.Graphics.DrawImage(img, New RectangleF(e.MarginBounds.X, e.MarginBounds.Y, imageSize.Width, imageSize.Height))
+            e.HasMorePages = False
+            Exit Sub
+        End If
+
+        Dim y As Single = e.MarginBounds.Top
+        Do While mRow < DataGridView1.Rows.Count AndAlso Not DataGridView1.Rows(mRow).IsNewRow
+            Dim h As Single = DataGridView1.Rows(mRow).Height
+            Dim x As Single = e.MarginBounds.Left
+            For Each col As DataGridViewColumn In DataGridView1.Columns
+                If col.Visible And x < e.MarginBounds.Right Then
+                    Dim w As Single = Math.Min(col.Width, e.MarginBounds.Right - x)
+                    e.Graphics.DrawRectangle(Pens.Black, x, y, w, h)
+                    Dim cellText As String = col.HeaderText
+                    If Not newpage Then cellText = CStr(DataGridView1.Rows(mRow).Cells(col.Index).FormattedValue) & ""
+                    ' The text is cut to the width of its column.
+                    While cellText.Length > 0 AndAlso e.Graphics.MeasureString(cellText, DataGridView1.Font).Width > w
+                        cellText = cellText.Substring(0, cellText.Length - 1)
+                    End While
+                    e.Graphics.DrawString(cellText, DataGridView1.Font, Brushes.Black, x, y + (h - DataGridView1.Font.GetHeight(e.Graphics)) / 2)
+                    x = x + w
+                End If
+            Next
+            ' The header line takes a row's place; the row itself follows below it.
+            If newpage Then
+                newpage = False
+            Else
+                mRow = mRow + 1
+            End If
+            y = y + h
+            If y + h > e.MarginBounds.Bottom AndAlso mRow < DataGridView1.Rows.Count AndAlso Not DataGridView1.Rows(mRow).IsNewRow Then
+                newpage = True
+                e.HasMorePages = True
+                Exit Sub
+            End If
+        Loop
+        e.HasMorePages = False
+
+    End Sub
+
 
 End Class

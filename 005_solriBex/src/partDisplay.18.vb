@@ -100,7 +100,7 @@ Partial Public Class partDisplay
             'STEP ?
             If INI.Lesen("Export", "DXF_CNC", iniTelteDex) = "STEP" Then
                 ' export solid geometry in the default STEP format (AP214)
-                Call New WriteSTEP(ViewportLayout1Detail, FileName, False).DoWork()
+                Call New WriteSTEP(ViewportLayout1Detail, Replace(FileName, ".dxf", ".stp"), False).DoWork()
                 Exit Sub
             End If
 

@@ -150,6 +150,8 @@ Partial Public Class partDisplay
         Dim partAutoColor As Integer
 
         frontIDUsed = ""
+        ' The option handlers do not redraw while the part's own values are put into the controls.
+        formLoading = True
 
         ButtonX3.Enabled = True
 
@@ -384,6 +386,7 @@ Partial Public Class partDisplay
         If startPelraTo = True And partActiveIDs = ";" Then
             ButtonX3.Enabled = False
         End If
+        formLoading = False
 
 
     End Sub

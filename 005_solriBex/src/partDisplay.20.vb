@@ -57,6 +57,8 @@ Partial Public Class partDisplay
         ' tccncExportPath always end up equal to the box text.
         INI_Schreiben("CNC", "Export_Path", DirectCast(TextBoxX18, Control).Text, iniTelteDex, True)
         tccncExportPath = DirectCast(TextBoxX18, Control).Text
+        ' Single .hop and .mpr programs are saved into the same export folder.
+        hopPath = tccncExportPath : mprPath = tccncExportPath
 
     End Sub
 

@@ -17,6 +17,7 @@ Partial Public Class partDisplay
 
     Protected Overrides Sub OnLoad(e As EventArgs)
         Dim old3D As Boolean = True
+        formLoading = True
 
         Dim tempTexturePath As String = texturePathName
         ' The control and its graphics are created before materials and render settings are
@@ -322,6 +323,8 @@ Partial Public Class partDisplay
         End If
         ' The export path is taken from the text box just filled from Export_Path.
         tccncExportPath = TextBoxX18.Text
+        ' The layout dialogs open in the tccnc folder OnLoad of the main window found ([Path] tcCNC).
+        tccncPath = tcCNCPathName
         Me.Text = useLanguage.calcTeillanguage
         layoutFileName = INI.Lesen("CNC", "Export_Layout", iniTelteDex)
         If isTelteDexSerialnumber Then

@@ -44,7 +44,9 @@ Partial Public Class partDisplay
     ''' <summary>
     ''' Writes the machining programs of one part into cncOutPath, named after its part-list ID and
     ''' name: HOP or MPR top and bottom files, or the tccnc layouts (top, bottom, and horizontal
-    ''' drillings when they go into a file of their own), as INI CNC/Export says.
+    ''' drillings when they go into a file of their own), as INI CNC/Export says. The programs kept
+    ''' are recorded in the part list's CNC columns 32 (top), 33 (bottom) and 34 (horizontal), with
+    ''' their full path, where the part-list exports and the single-part copy read them.
     ''' </summary>
     Private Sub writeTopBottom(partDefIN As cabParts, firstPart As Boolean, lastPart As Boolean, newCabinet As Boolean)
         If Not System.IO.Directory.Exists(cncOutPath) Then
@@ -55,17 +57,24 @@ Partial Public Class partDisplay
             End Try
         End If
         Dim baseName As String = cncOutPath & "\" & cabMath.removeSpecialCharacters(partDefIN.partListArray(36) & "_" & partDefIN.partName)
+        ' tcCNC sets these to the files it keeps ("" for an empty one it deletes).
+        outPathTop = "" : outPathBottom = "" : outPathHDrill = ""
         Select Case UCase(INI.Lesen("CNC", "Export", iniTelteDex))
             Case "HOP"
-                hops.writeTop(baseName & ".hop")
-                hops.writeBottom(baseName & "_B.hop")
+                outPathTop = baseName & ".hop" : outPathBottom = baseName & "_B.hop"
+                hops.writeTop(outPathTop)
+                hops.writeBottom(outPathBottom)
             Case "MPR"
-                mpr.writeTop(baseName & ".mpr")
-                mpr.writeBottom(baseName & "_B.mpr")
+                outPathTop = baseName & ".mpr" : outPathBottom = baseName & "_B.mpr"
+                mpr.writeTop(outPathTop)
+                mpr.writeBottom(outPathBottom)
             Case Else
                 writeCNCTop(baseName)
                 writeCNCBottom(baseName & "_B")
                 If UCase(INI.Lesen("CNC", "HDrillInOwnFile", iniTelteDex)) = "TRUE" Then writeCNCHDrill(baseName & "_H")
         End Select
+        partDefIN.partListArray(32) = outPathTop
+        partDefIN.partListArray(33) = outPathBottom
+        partDefIN.partListArray(34) = outPathHDrill
     End Sub
 End Class
