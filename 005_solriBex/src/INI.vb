@@ -9,7 +9,7 @@ Public Class INI
    Private Declare Function WritePrivateProfileString Lib "kernel32" Alias "WritePrivateProfileStringA" (
                                                             ByVal lpApplicationName As String,
                                                             ByVal lpKeyName As String,
-                                                            ByVal lpString As String,
+                                                            <MarshalAs(UnmanagedType.LPStr)> ByVal lpString As String,
                                                             ByVal lpFileName As String) As Int32
 
    <DllImport("kernel32", EntryPoint:="GetPrivateProfileString")>

@@ -117,7 +117,7 @@ Partial Public Class TelteDex2017
                     Dim path As String = texturPath & "\" & texturName
                     ' This collapses a "\.\" left by joining. For example, "C:\Tex" & "\" &
                     ' ".\a.jpg" gives "C:\Tex\.\a.jpg", which becomes "C:\Tex\a.jpg".
-                    path = Replace(path, "\.\", "\")
+                    path = Replace(path, "\.\", "\").Replace("\"c, IO.Path.DirectorySeparatorChar)
                     ' A missing texture falls back to the warning texture file. If that is missing
                     ' too, the red "warning" material below is used.
                     If Not File.Exists(path) Then
@@ -209,7 +209,7 @@ Partial Public Class TelteDex2017
                     Dim mat2 As devDept.Graphics.Material
 
                     If IO.File.Exists(texturPath & "\" & texturmat) = True Then
-                        mat2 = New devDept.Graphics.Material("MatHolz", Color.FromArgb(100, 100, 100), Color.White, 1.0, CType(Image.FromFile(texturPath & "\" & texturmat, True), Bitmap))
+                        mat2 = New devDept.Graphics.Material("MatHolz", Color.FromArgb(100, 100, 100), Color.White, 1.0, CType(Image.FromFile((texturPath & "\" & texturmat).Replace("\"c, Path.DirectorySeparatorChar), True), Bitmap))
                         mat2.Density = 0.0008
                         If getMatByName(vp, "MatHolz").Count = 0 Then modelMaterialAdd(vp, mat2)
                     End If
@@ -219,7 +219,7 @@ Partial Public Class TelteDex2017
                     ' skipped.
                     For Each fInfo As FileInfo In pathImage.GetFiles
 
-                        Dim pic As String = Application.StartupPath & "\Box\" & fInfo.Name
+                        Dim pic As String = (Application.StartupPath & "\Box\" & fInfo.Name).Replace("\"c, Path.DirectorySeparatorChar)
                         mat = New devDept.Graphics.Material(fInfo.Name, Color.FromArgb(100, 100, 100), Color.White, 1.0, CType(Image.FromFile(pic, True), Bitmap))
                         mat.Density = 0.0008
 
@@ -245,7 +245,7 @@ Partial Public Class TelteDex2017
 
             ' Each fixed material has its own Try, so one missing file does not stop the others.
             Try
-                Dim mat3 As New devDept.Graphics.Material("MatRot", Color.FromArgb(100, 100, 100), Color.White, 1.0, CType(Image.FromFile(texturPath & "\" & "rot.jpg", True), Bitmap))
+                Dim mat3 As New devDept.Graphics.Material("MatRot", Color.FromArgb(100, 100, 100), Color.White, 1.0, CType(Image.FromFile((texturPath & "\" & "rot.jpg").Replace("\"c, Path.DirectorySeparatorChar), True), Bitmap))
                 mat3.Density = 0.0008
                 If getMatByName(vp, "MatRot").Count = 0 Then modelMaterialAdd(vp, mat3)
             Catch ex As Exception
@@ -253,21 +253,21 @@ Partial Public Class TelteDex2017
             End Try
 
             Try
-                Dim mat4 As New devDept.Graphics.Material("MatCA", Color.FromArgb(100, 100, 100), Color.White, 1.0, CType(Image.FromFile(texturPath & "\" & "creme.jpg", True), Bitmap))
+                Dim mat4 As New devDept.Graphics.Material("MatCA", Color.FromArgb(100, 100, 100), Color.White, 1.0, CType(Image.FromFile((texturPath & "\" & "creme.jpg").Replace("\"c, Path.DirectorySeparatorChar), True), Bitmap))
                 mat4.Density = 0.0008
                 If getMatByName(vp, "MatCA").Count = 0 Then modelMaterialAdd(vp, mat4)
             Catch ex As Exception
                 MessageBox.Show(New Form With {.TopMost = True}, texturPath & "\" & "creme.jpg" & msgNichtGefunden)
             End Try
             Try
-                Dim mat2 As New devDept.Graphics.Material("MatWall", Color.FromArgb(100, 100, 100), Color.White, 1.0, CType(Image.FromFile(texturPath & "\" & "Backstein_weiss.jpg", True), Bitmap))
+                Dim mat2 As New devDept.Graphics.Material("MatWall", Color.FromArgb(100, 100, 100), Color.White, 1.0, CType(Image.FromFile((texturPath & "\" & "Backstein_weiss.jpg").Replace("\"c, Path.DirectorySeparatorChar), True), Bitmap))
                 mat2.Density = 0.0008
                 If getMatByName(vp, "MatWall").Count = 0 Then modelMaterialAdd(vp, mat2)
             Catch ex As Exception
                 MessageBox.Show(New Form With {.TopMost = True}, texturPath & "\Kuechen\" & "Backstein_weiss.jpg" & msgNichtGefunden)
             End Try
             Try
-                Dim mat5 As New devDept.Graphics.Material("MatOfen", Color.FromArgb(100, 100, 100), Color.White, 1.0, CType(Image.FromFile(texturPath & "\Kuechen\" & "ofen.jpg", True), Bitmap))
+                Dim mat5 As New devDept.Graphics.Material("MatOfen", Color.FromArgb(100, 100, 100), Color.White, 1.0, CType(Image.FromFile((texturPath & "\Kuechen\" & "ofen.jpg").Replace("\"c, Path.DirectorySeparatorChar), True), Bitmap))
                 mat5.Density = 0.0008
                 If getMatByName(vp, "MatOfen").Count = 0 Then modelMaterialAdd(vp, mat5)
             Catch ex As Exception
@@ -275,7 +275,7 @@ Partial Public Class TelteDex2017
             End Try
 
             Try
-                Dim mat6 As New devDept.Graphics.Material("MatMikrowelle", Color.FromArgb(100, 100, 100), Color.White, 1.0, CType(Image.FromFile(texturPath & "\Kuechen\" & "mikro.jpg", True), Bitmap))
+                Dim mat6 As New devDept.Graphics.Material("MatMikrowelle", Color.FromArgb(100, 100, 100), Color.White, 1.0, CType(Image.FromFile((texturPath & "\Kuechen\" & "mikro.jpg").Replace("\"c, Path.DirectorySeparatorChar), True), Bitmap))
                 mat6.Density = 0.0008
                 If getMatByName(vp, "MatMikrowelle").Count = 0 Then modelMaterialAdd(vp, mat6)
             Catch ex As Exception
@@ -285,12 +285,12 @@ Partial Public Class TelteDex2017
             Try
                 ' The umlaut spelling is tried first, then the ASCII spelling. The message appears
                 ' only when both fail.
-                Dim mat7 As New devDept.Graphics.Material("MatSpuehlmaschine", Color.FromArgb(100, 100, 100), Color.White, 1.0, CType(Image.FromFile(texturPath & "\Kuechen\" & "Spülmaschine.jpg", True), Bitmap))
+                Dim mat7 As New devDept.Graphics.Material("MatSpuehlmaschine", Color.FromArgb(100, 100, 100), Color.White, 1.0, CType(Image.FromFile((texturPath & "\Kuechen\" & "Spülmaschine.jpg").Replace("\"c, Path.DirectorySeparatorChar), True), Bitmap))
                 mat7.Density = 0.0008
                 If getMatByName(vp, "MatSpuehlmaschine").Count = 0 Then modelMaterialAdd(vp, mat7)
             Catch ex As Exception
                 Try
-                    Dim mat7 As New devDept.Graphics.Material("MatSpuehlmaschine", Color.FromArgb(100, 100, 100), Color.White, 1.0, CType(Image.FromFile(texturPath & "\Kuechen\" & "Spuelmaschine.jpg", True), Bitmap))
+                    Dim mat7 As New devDept.Graphics.Material("MatSpuehlmaschine", Color.FromArgb(100, 100, 100), Color.White, 1.0, CType(Image.FromFile((texturPath & "\Kuechen\" & "Spuelmaschine.jpg").Replace("\"c, Path.DirectorySeparatorChar), True), Bitmap))
                     mat7.Density = 0.0008
                     If getMatByName(vp, "MatSpuehlmaschine").Count = 0 Then modelMaterialAdd(vp, mat7)
                 Catch ex2 As Exception
@@ -300,12 +300,12 @@ Partial Public Class TelteDex2017
             Try
                 ' As with the dishwasher, the umlaut file name is tried first, then
                 ' "Kuehlschrank.jpg".
-                Dim mat8 As New devDept.Graphics.Material("MatKuehlschrank", Color.FromArgb(100, 100, 100), Color.White, 1.0, CType(Image.FromFile(texturPath & "\Kuechen\" & "Kühlschrank.jpg", True), Bitmap))
+                Dim mat8 As New devDept.Graphics.Material("MatKuehlschrank", Color.FromArgb(100, 100, 100), Color.White, 1.0, CType(Image.FromFile((texturPath & "\Kuechen\" & "Kühlschrank.jpg").Replace("\"c, Path.DirectorySeparatorChar), True), Bitmap))
                 mat8.Density = 0.0008
                 If getMatByName(vp, "MatKuehlschrank").Count = 0 Then modelMaterialAdd(vp, mat8)
             Catch ex As Exception
                 Try
-                    Dim mat8 As New devDept.Graphics.Material("MatKuehlschrank", Color.FromArgb(100, 100, 100), Color.White, 1.0, CType(Image.FromFile(texturPath & "\Kuechen\" & "Kuehlschrank.jpg", True), Bitmap))
+                    Dim mat8 As New devDept.Graphics.Material("MatKuehlschrank", Color.FromArgb(100, 100, 100), Color.White, 1.0, CType(Image.FromFile((texturPath & "\Kuechen\" & "Kuehlschrank.jpg").Replace("\"c, Path.DirectorySeparatorChar), True), Bitmap))
                     mat8.Density = 0.0008
                     If getMatByName(vp, "MatKuehlschrank").Count = 0 Then modelMaterialAdd(vp, mat8)
                 Catch ex2 As Exception
@@ -313,7 +313,7 @@ Partial Public Class TelteDex2017
                 End Try
             End Try
             Try
-                Dim mat9 As New devDept.Graphics.Material("MatHerd", Color.FromArgb(100, 100, 100), Color.White, 1.0, CType(Image.FromFile(texturPath & "\Kuechen\" & "ceran08.jpg", True), Bitmap))
+                Dim mat9 As New devDept.Graphics.Material("MatHerd", Color.FromArgb(100, 100, 100), Color.White, 1.0, CType(Image.FromFile((texturPath & "\Kuechen\" & "ceran08.jpg").Replace("\"c, Path.DirectorySeparatorChar), True), Bitmap))
                 mat9.Density = 0.0008
                 If getMatByName(vp, "MatHerd").Count = 0 Then modelMaterialAdd(vp, mat9)
             Catch ex As Exception
@@ -321,7 +321,7 @@ Partial Public Class TelteDex2017
             End Try
 
             Try
-                Dim mat2 As New devDept.Graphics.Material("MatSpuele", Color.FromArgb(100, 100, 100), Color.White, 1.0, CType(Image.FromFile(texturPath & "\Kuechen\" & "spuele01.jpg", True), Bitmap))
+                Dim mat2 As New devDept.Graphics.Material("MatSpuele", Color.FromArgb(100, 100, 100), Color.White, 1.0, CType(Image.FromFile((texturPath & "\Kuechen\" & "spuele01.jpg").Replace("\"c, Path.DirectorySeparatorChar), True), Bitmap))
                 mat2.Density = 0.0008
                 If getMatByName(vp, "MatSpuele").Count = 0 Then modelMaterialAdd(vp, mat2)
             Catch ex As Exception

@@ -239,7 +239,7 @@ Partial Public Class TelteDex2017
             Dim thumbnailfilename As String = idTimerStr & ".jpg"
             ' Rendered at four times the control size, e.g. 800×600 becomes 3200×2400.
             Dim MyThumbnailBitMap As Bitmap = Model1.RenderToBitmap(New Size(Model1.Width * 4, Model1.Height * 4))
-            MyThumbnailBitMap.Save(Application.StartupPath & "\" & thumbnailfilename, ImageFormat.Jpeg)
+            MyThumbnailBitMap.Save((Application.StartupPath & "\" & thumbnailfilename).Replace("\"c, Path.DirectorySeparatorChar), ImageFormat.Jpeg)
 
             ' For "C:\out\job.pmxml" this writes "C:\out\job.xml", and the CSV goes to
             ' "C:\out\job\Partlist.csv", a folder that must exist when the stream opens.

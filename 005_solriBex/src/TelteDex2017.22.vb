@@ -424,7 +424,7 @@ Partial Public Class TelteDex2017
         ' a 3200×2400 image.
         Dim bitmap = Model1.RenderToBitmap(New System.Drawing.Size(Model1.Width * 4, Model1.Height * 4))
         ' The preview takes the DXF name with .jpg in place of .dxf.
-        bitmap.Save(Replace(fileName, ".dxf", ".jpg"), System.Drawing.Imaging.ImageFormat.Jpeg)
+        bitmap.Save(Replace(fileName, ".dxf", ".jpg").Replace("\"c, IO.Path.DirectorySeparatorChar), System.Drawing.Imaging.ImageFormat.Jpeg)
         Model1.ActiveViewport.Background.TopColor = Color.LightGray
         Model1.ActiveViewport.Background.BottomColor = Color.DarkGray
         start2DDXF(fileName)

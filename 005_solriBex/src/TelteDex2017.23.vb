@@ -336,7 +336,7 @@ Partial Public Class TelteDex2017
 
             ' Renders at four times the viewport size; an 800×600 view gives a 3200×2400 image.
             img = Model1.RenderToBitmap(New Size(Model1.Width * 4, Model1.Height * 4))
-            img.Save(Replace(newProjection, ".dxf", ".jpg"), System.Drawing.Imaging.ImageFormat.Jpeg)
+            img.Save(Replace(newProjection, ".dxf", ".jpg").Replace("\"c, Path.DirectorySeparatorChar), System.Drawing.Imaging.ImageFormat.Jpeg)
 
             Model1.ActiveViewport.Background.TopColor = Color.LightGray
             Model1.ActiveViewport.Background.BottomColor = Color.DarkGray

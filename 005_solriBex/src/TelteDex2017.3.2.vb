@@ -153,7 +153,7 @@ Partial Class TelteDex2017
                 Dim sourceFile As String = texturPath & "\" & text
                 ' Removes the "\.\" left by names starting with ".\", e.g. texturPath &
                 ' "\.\Dummy.jpg" becomes texturPath & "\Dummy.jpg".
-                sourceFile = Replace(sourceFile, "\.\", "\", 1, -1, CompareMethod.Binary)
+                sourceFile = Replace(sourceFile, "\.\", "\", 1, -1, CompareMethod.Binary).Replace("\"c, Path.DirectorySeparatorChar)
                 ' A missing texture falls back to the warning image. Only if that is missing too
                 ' does the red "warning" material below apply.
                 If Not File.Exists(sourceFile) Then
@@ -233,7 +233,7 @@ Partial Class TelteDex2017
             ' becomes a material named after its file. Otherwise MatHolz uses texturPathAhorn1.
             If startBox And File.Exists(texturPath & "\" & boxMaterial) Then
                 If File.Exists(texturPath & "\" & boxMaterial) Then
-                    Dim MatHolz As Material = New Material("MatHolz", Color.FromArgb(100, 100, 100), Color.White, 1.0F, CType(Bitmap.FromFile(texturPath & "\" & boxMaterial, True), System.Drawing.Bitmap))
+                    Dim MatHolz As Material = New Material("MatHolz", Color.FromArgb(100, 100, 100), Color.White, 1.0F, CType(Bitmap.FromFile((texturPath & "\" & boxMaterial).Replace("\"c, Path.DirectorySeparatorChar), True), System.Drawing.Bitmap))
                     MatHolz.Density = 0.0008 '0,8kg/dm^3
                     If getMatByName(vp, "MatHolz").Count = 0 Then modelMaterialAdd(vp, MatHolz)
                 End If
@@ -244,7 +244,7 @@ Partial Class TelteDex2017
                 For Each riFile As IO.FileInfo In riFiles
                     ' The upper-case compare accepts ".jpg" in any case; ".jpeg" does not match.
                     If riFile.Name.ToUpper.EndsWith(".JPG") Or riFile.Name.ToUpper.EndsWith(".BMP") Then
-                        Dim boxMaterialFile As String = Application.StartupPath & "\Box\" & riFile.Name
+                        Dim boxMaterialFile As String = (Application.StartupPath & "\Box\" & riFile.Name).Replace("\"c, Path.DirectorySeparatorChar)
                         mat = New Material(riFile.Name, Color.FromArgb(100, 100, 100), Color.White, 1.0F, CType(Bitmap.FromFile(boxMaterialFile, True), System.Drawing.Bitmap))
                         mat.Density = 0.0008 '0,8kg/dm^3
                         If getMatByName(vp, riFile.Name).Count = 0 Then modelMaterialAdd(vp, mat)
@@ -269,14 +269,14 @@ Partial Class TelteDex2017
             End If
         End Try
         Try
-            Dim MatRot As Material = New Material("MatRot", Color.FromArgb(100, 100, 100), Color.White, 1.0F, CType(Bitmap.FromFile(texturPath & "\rot.jpg", True), System.Drawing.Bitmap))
+            Dim MatRot As Material = New Material("MatRot", Color.FromArgb(100, 100, 100), Color.White, 1.0F, CType(Bitmap.FromFile((texturPath & "\rot.jpg").Replace("\"c, Path.DirectorySeparatorChar), True), System.Drawing.Bitmap))
             MatRot.Density = 0.0008 '0,8kg/dm^3
             If getMatByName(vp, "MatRot").Count = 0 Then modelMaterialAdd(vp, MatRot)
         Catch ex As Exception
             MessageBox.Show(New Form With {.TopMost = True}, texturPath & "\rot.jpg" & cabConstants.msgNichtGefunden)
         End Try
         Try
-            Dim MatCA As Material = New Material("MatCA", Color.FromArgb(100, 100, 100), Color.White, 1.0F, CType(Bitmap.FromFile(texturPath & "\creme.jpg", True), System.Drawing.Bitmap))
+            Dim MatCA As Material = New Material("MatCA", Color.FromArgb(100, 100, 100), Color.White, 1.0F, CType(Bitmap.FromFile((texturPath & "\creme.jpg").Replace("\"c, Path.DirectorySeparatorChar), True), System.Drawing.Bitmap))
             MatCA.Density = 0.0008 '0,8kg/dm^3
             If getMatByName(vp, "MatCA").Count = 0 Then modelMaterialAdd(vp, MatCA)
         Catch ex As Exception
@@ -286,21 +286,21 @@ Partial Class TelteDex2017
 
         'Kücheneinrichtung
         Try
-            Dim MatWall As Material = New Material("MatWall", Color.FromArgb(100, 100, 100), Color.White, 1.0F, CType(Bitmap.FromFile(texturPath & "\Backstein_weiss.jpg", True), System.Drawing.Bitmap))
+            Dim MatWall As Material = New Material("MatWall", Color.FromArgb(100, 100, 100), Color.White, 1.0F, CType(Bitmap.FromFile((texturPath & "\Backstein_weiss.jpg").Replace("\"c, Path.DirectorySeparatorChar), True), System.Drawing.Bitmap))
             MatWall.Density = 0.0008 '0,8kg/dm^3
             If getMatByName(vp, "MatWall").Count = 0 Then modelMaterialAdd(vp, MatWall)
         Catch ex As Exception
             MessageBox.Show(New Form With {.TopMost = True}, texturPath & "\Kuechen\Backstein_weiss.jpg" & cabConstants.msgNichtGefunden)
         End Try
         Try
-            Dim MatOfen As Material = New Material("MatOfen", Color.FromArgb(100, 100, 100), Color.White, 1.0F, CType(Bitmap.FromFile(texturPath & "\Kuechen\ofen.jpg", True), System.Drawing.Bitmap))
+            Dim MatOfen As Material = New Material("MatOfen", Color.FromArgb(100, 100, 100), Color.White, 1.0F, CType(Bitmap.FromFile((texturPath & "\Kuechen\ofen.jpg").Replace("\"c, Path.DirectorySeparatorChar), True), System.Drawing.Bitmap))
             MatOfen.Density = 0.0008 '0,8kg/dm^3
             If getMatByName(vp, "MatOfen").Count = 0 Then modelMaterialAdd(vp, MatOfen)
         Catch ex As Exception
             MessageBox.Show(New Form With {.TopMost = True}, texturPath & "\Kuechen\ofen.jpg" & cabConstants.msgNichtGefunden)
         End Try
         Try
-            Dim MatMikrowelle As Material = New Material("MatMikrowelle", Color.FromArgb(100, 100, 100), Color.White, 1.0F, CType(Bitmap.FromFile(texturPath & "\Kuechen\mikro.jpg", True), System.Drawing.Bitmap))
+            Dim MatMikrowelle As Material = New Material("MatMikrowelle", Color.FromArgb(100, 100, 100), Color.White, 1.0F, CType(Bitmap.FromFile((texturPath & "\Kuechen\mikro.jpg").Replace("\"c, Path.DirectorySeparatorChar), True), System.Drawing.Bitmap))
             MatMikrowelle.Density = 0.0008 '0,8kg/dm^3
             If getMatByName(vp, "MatMikrowelle").Count = 0 Then modelMaterialAdd(vp, MatMikrowelle)
         Catch ex As Exception
@@ -309,12 +309,12 @@ Partial Class TelteDex2017
         Try
             ' The file name with umlaut is tried first, then the "ue" spelling. The message names
             ' only the second path.
-            Dim MatSpuehlmaschine As Material = New Material("MatSpuehlmaschine", Color.FromArgb(100, 100, 100), Color.White, 1.0F, CType(Bitmap.FromFile(texturPath & "\Kuechen\Spülmaschine.jpg", True), System.Drawing.Bitmap))
+            Dim MatSpuehlmaschine As Material = New Material("MatSpuehlmaschine", Color.FromArgb(100, 100, 100), Color.White, 1.0F, CType(Bitmap.FromFile((texturPath & "\Kuechen\Spülmaschine.jpg").Replace("\"c, Path.DirectorySeparatorChar), True), System.Drawing.Bitmap))
             MatSpuehlmaschine.Density = 0.0008 '0,8kg/dm^3
             If getMatByName(vp, "MatSpuehlmaschine").Count = 0 Then modelMaterialAdd(vp, MatSpuehlmaschine)
         Catch ex As Exception
             Try
-                Dim MatSpuehlmaschine As Material = New Material("MatSpuehlmaschine", Color.FromArgb(100, 100, 100), Color.White, 1.0F, CType(Bitmap.FromFile(texturPath & "\Kuechen\Spuelmaschine.jpg", True), System.Drawing.Bitmap))
+                Dim MatSpuehlmaschine As Material = New Material("MatSpuehlmaschine", Color.FromArgb(100, 100, 100), Color.White, 1.0F, CType(Bitmap.FromFile((texturPath & "\Kuechen\Spuelmaschine.jpg").Replace("\"c, Path.DirectorySeparatorChar), True), System.Drawing.Bitmap))
                 MatSpuehlmaschine.Density = 0.0008 '0,8kg/dm^3
                 If getMatByName(vp, "MatSpuehlmaschine").Count = 0 Then modelMaterialAdd(vp, MatSpuehlmaschine)
             Catch exx As Exception
@@ -322,12 +322,12 @@ Partial Class TelteDex2017
             End Try
         End Try
         Try
-            Dim MatKuehlschrank As Material = New Material("MatKuehlschrank", Color.FromArgb(100, 100, 100), Color.White, 1.0F, CType(Bitmap.FromFile(texturPath & "\Kuechen\Kühlschrank.jpg", True), System.Drawing.Bitmap))
+            Dim MatKuehlschrank As Material = New Material("MatKuehlschrank", Color.FromArgb(100, 100, 100), Color.White, 1.0F, CType(Bitmap.FromFile((texturPath & "\Kuechen\Kühlschrank.jpg").Replace("\"c, Path.DirectorySeparatorChar), True), System.Drawing.Bitmap))
             MatKuehlschrank.Density = 0.0008 '0,8kg/dm^3
             If getMatByName(vp, "MatKuehlschrank").Count = 0 Then modelMaterialAdd(vp, MatKuehlschrank)
         Catch ex As Exception
             Try
-                Dim MatKuehlschrank As Material = New Material("MatKuehlschrank", Color.FromArgb(100, 100, 100), Color.White, 1.0F, CType(Bitmap.FromFile(texturPath & "\Kuechen\Kuehlschrank.jpg", True), System.Drawing.Bitmap))
+                Dim MatKuehlschrank As Material = New Material("MatKuehlschrank", Color.FromArgb(100, 100, 100), Color.White, 1.0F, CType(Bitmap.FromFile((texturPath & "\Kuechen\Kuehlschrank.jpg").Replace("\"c, Path.DirectorySeparatorChar), True), System.Drawing.Bitmap))
                 MatKuehlschrank.Density = 0.0008 '0,8kg/dm^3
                 If getMatByName(vp, "MatKuehlschrank").Count = 0 Then modelMaterialAdd(vp, MatKuehlschrank)
             Catch exx As Exception
@@ -335,14 +335,14 @@ Partial Class TelteDex2017
             End Try
         End Try
         Try
-            Dim MatHerd As Material = New Material("MatHerd", Color.FromArgb(100, 100, 100), Color.White, 1.0F, CType(Bitmap.FromFile(texturPath & "\Kuechen\ceran08.jpg", True), System.Drawing.Bitmap))
+            Dim MatHerd As Material = New Material("MatHerd", Color.FromArgb(100, 100, 100), Color.White, 1.0F, CType(Bitmap.FromFile((texturPath & "\Kuechen\ceran08.jpg").Replace("\"c, Path.DirectorySeparatorChar), True), System.Drawing.Bitmap))
             MatHerd.Density = 0.0008 '0,8kg/dm^3
             If getMatByName(vp, "MatHerd").Count = 0 Then modelMaterialAdd(vp, MatHerd)
         Catch ex As Exception
             MessageBox.Show(New Form With {.TopMost = True}, texturPath & "\Kuechen\ceran08.jpg" & cabConstants.msgNichtGefunden)
         End Try
         Try
-            Dim MatSpuele As Material = New Material("MatSpuele", Color.FromArgb(100, 100, 100), Color.White, 1.0F, CType(Bitmap.FromFile(texturPath & "\Kuechen\spuele01.jpg", True), System.Drawing.Bitmap))
+            Dim MatSpuele As Material = New Material("MatSpuele", Color.FromArgb(100, 100, 100), Color.White, 1.0F, CType(Bitmap.FromFile((texturPath & "\Kuechen\spuele01.jpg").Replace("\"c, Path.DirectorySeparatorChar), True), System.Drawing.Bitmap))
             MatSpuele.Density = 0.0008 '0,8kg/dm^3
             If getMatByName(vp, "MatSpuele").Count = 0 Then modelMaterialAdd(vp, MatSpuele)
         Catch ex As Exception

@@ -14,7 +14,7 @@ Partial Public Module changeVarsUI
 
         Dim fileNamePredefinedSplit1() As String
 
-        fileNamePredefinedSplit1 = Split(fileNameStr, "\")
+        fileNamePredefinedSplit1 = Split(fileNameStr.Replace(Path.DirectorySeparatorChar, "\"c), "\")
 
         If fileNamePredefinedSplit1.Count > 0 Then
             If startPelraTo Then
@@ -28,7 +28,7 @@ Partial Public Module changeVarsUI
                 End If
             Else
                 nameProjectStr = Replace(fileNamePredefinedSplit1.Last, ".tc3d", "")
-                nameProjectStr = Replace(fileNamePredefinedSplit1.Last, ".tc3D", "")
+                nameProjectStr = Replace(nameProjectStr, ".tc3D", "")
             End If
         End If
 
@@ -69,7 +69,7 @@ Partial Public Module changeVarsUI
             INI.Schreiben("lastProjects", "Project1", fileNameStr, iniTelteDex)
         End If
 
-        INI.Schreiben("lastProjects", "lastDir", Replace(fileNameStr, "\" & nameProjectStr, ""), iniTelteDex)
+        INI.Schreiben("lastProjects", "lastDir", Replace(fileNameStr, Path.DirectorySeparatorChar & fileNamePredefinedSplit1.Last, ""), iniTelteDex)
     End Sub
 
     ''' <summary>

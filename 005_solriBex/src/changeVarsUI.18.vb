@@ -403,7 +403,7 @@ Partial Public Module changeVarsUI
                 ' Files under \checkFiles\ also get a check file.
                 lastCabCheckStr = TelteDex2017.createCheckStr
                 changeLastOpenedFile(SaveStr)
-                If SaveStr.Contains("\checkFiles\") Then
+                If SaveStr.Replace(Path.DirectorySeparatorChar, "\"c).Contains("\checkFiles\") Then
                     writeCheckFile(SaveStr, 1)
                 End If
             ElseIf SaveStr.ToUpper.StartsWith(TelteDex2017.bibBasePath.ToUpper) And Len(TelteDex2017.bibBasePath) > 3 Then

@@ -88,7 +88,7 @@ Partial Public Module changeVarsUI
                 writeCheckFileStream = New System.IO.FileStream(Application.StartupPath & "\checkFiles\checkFiles.tc3d", System.IO.FileMode.Append, System.IO.FileAccess.Write)
                 writeCheckFileStreamSW = New System.IO.StreamWriter(writeCheckFileStream, System.Text.Encoding.Default)
                 Dim str() As String
-                str = Split(save3DPath, "\")
+                str = Split(save3DPath.Replace(IO.Path.DirectorySeparatorChar, "\"c), "\")
                 ' The leading CrLf leaves blank lines in the list. checkFiles skips them, because
                 ' File.Exists is false for the bare folder path they produce. Only the file name
                 ' is stored, so checkFiles looks for the model in the checkFiles folder under the

@@ -436,7 +436,7 @@ Module exportHOMAG_PM
         'a das bild erzeugen
         Dim img As Image = TelteDex2017.Model1.RenderToBitmap(New Size(TelteDex2017.Model1.Width * 4, TelteDex2017.Model1.Height * 4))
         ' It is saved into dirStr so that the zip step picks it up.
-        img.Save(dirStr & "\" & screenFileName, Imaging.ImageFormat.Jpeg)
+        img.Save((dirStr & "\" & screenFileName).Replace("\"c, Path.DirectorySeparatorChar), Imaging.ImageFormat.Jpeg)
 
         ' When fronts are open, they are closed and redrawn before writeCNC. They are restored
         ' only after the zip is written.

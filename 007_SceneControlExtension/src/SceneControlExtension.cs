@@ -453,7 +453,7 @@ namespace SceneControlExtension
             {
                 // A missing or unreadable file returns silently without caching anything, so the
                 // next UpdateTextures call tries the path again.
-                image = Image.FromFile(material.TexturePath, true);
+                image = Image.FromFile(material.TexturePath.Replace('\\', Path.DirectorySeparatorChar), true);
             }
             catch (Exception)
             {
@@ -676,7 +676,7 @@ namespace SceneControlExtension
             // check if file exists and stop creating thread otherwise
             try
             {
-                image = Image.FromFile(material.TexturePath, true);
+                image = Image.FromFile(material.TexturePath.Replace('\\', Path.DirectorySeparatorChar), true);
             }
             catch (Exception)
             {

@@ -312,9 +312,9 @@ namespace PelvaTor
     {
       var f = new FolderBrowserDialog();
       if (f.ShowDialog(this) == DialogResult.OK) {
-        // A trailing backslash is added because output paths are built by plain string
+        // A trailing separator is added because output paths are built by plain string
         // concatenation.
-        AppSettings.RayTracingImageFolder = f.SelectedPath + @"\";
+        AppSettings.RayTracingImageFolder = f.SelectedPath + System.IO.Path.DirectorySeparatorChar;
         SceneControlExtension.SceneSettings.RayTracingImage = AppSettings.RayTracingImageFolder +
                                                               textBoxFilename.Text + "." + AppSettings.RayTracingImageFormat;
       }

@@ -70,11 +70,11 @@ namespace PelvaTor.Forms
 
             //ray tracing
             //filename
-            var pathAndName = _appSettings.RayTracingImage.Split('\\');
+            var pathAndName = _appSettings.RayTracingImage.Split('\\', Path.DirectorySeparatorChar);
             _folder = "";
             foreach (var s in pathAndName.Where(s => s != pathAndName.Last()))
             {
-                _folder = _folder + s + @"\";
+                _folder = _folder + s + Path.DirectorySeparatorChar;
             }
             textBoxSettingsDefaultApplicationPath.Text = _folder;
             // Keeps only the text before the first dot, so "scene.v2.png" shows "scene". Save
@@ -378,8 +378,8 @@ namespace PelvaTor.Forms
                 SelectedPath = @"C:\"
             };
             if (browser.ShowDialog(this) != DialogResult.OK) return;
-            // A backslash is appended so the image name can be concatenated directly on save.
-            _folder = browser.SelectedPath + @"\";
+            // A separator is appended so the image name can be concatenated directly on save.
+            _folder = browser.SelectedPath + Path.DirectorySeparatorChar;
             textBoxSettingsDefaultApplicationPath.Text = _folder;
         }
 
