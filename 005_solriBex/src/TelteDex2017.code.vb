@@ -37,12 +37,18 @@ Partial Public Class TelteDex2017
     End Sub
 
     ''' <summary>
-    ''' A fingerprint of the whole layout (all cabinets as JSON, hashed). Two equal strings mean
-    ''' nothing changed in between, so loading or closing need not ask to save.
+    ''' A fingerprint of the whole layout (all cabinets as JSON, hashed), without what each drawing
+    ''' makes anew from it: the part list (its rows carry the project name of the moment) and the
+    ''' numbers of the dimension entities (dim*). Two equal strings mean nothing changed in between,
+    ''' also across saving and opening again, so loading or closing need not ask to save.
     ''' </summary>
     Public Function createCheckStr() As String
-        Dim json As String = JsonConvert.SerializeObject(globalVars.cabParameterList, Formatting.None,
-                                                         New JsonSerializerSettings With {.ReferenceLoopHandling = ReferenceLoopHandling.Ignore})
+        Dim cabs As Newtonsoft.Json.Linq.JArray = Newtonsoft.Json.Linq.JArray.FromObject(globalVars.cabParameterList,
+                                                         JsonSerializer.Create(New JsonSerializerSettings With {.ReferenceLoopHandling = ReferenceLoopHandling.Ignore}))
+        For Each derived As Newtonsoft.Json.Linq.JProperty In cabs.Children(Of Newtonsoft.Json.Linq.JObject).SelectMany(Function(c) c.Properties()).Where(Function(p) p.Name = "cabPartList" Or p.Name.StartsWith("dim")).ToList()
+            derived.Remove()
+        Next
+        Dim json As String = cabs.ToString(Formatting.None)
         Using md5 As System.Security.Cryptography.MD5 = System.Security.Cryptography.MD5.Create()
             Return BitConverter.ToString(md5.ComputeHash(System.Text.Encoding.UTF8.GetBytes(json))).Replace("-", "")
         End Using

@@ -904,7 +904,7 @@ Public Class cabParts
         partListArray(95) = nameProjectStr
         If nameProjectStr = "" And lastOpenedFile <> "" Then
             If File.Exists(lastOpenedFile) Then
-                Dim fileSplit() As String = Split(lastOpenedFile, "\")
+                Dim fileSplit() As String = Split(lastOpenedFile.Replace(Path.DirectorySeparatorChar, "\"c), "\")
                 If fileSplit.Count > 0 And startPelraTo = False Then
                     nameProjectStr = Replace(fileSplit.Last, ".tc3d", "")
                     nameProjectStr = Replace(nameProjectStr, ".tc3D", "")
