@@ -701,6 +701,24 @@ namespace PelvaTor
 
         private void createGroupsForm_FormClosed(object sender, FormClosedEventArgs e)
         {
+            // The queue is drained fully. Only PolygonContainer entries are re-textured; other
+            // dequeued elements are discarded.
+            while (ChangedSceneElements.Count > 0)
+            {
+                ChangedSceneElements.TryDequeue(out var polyOrSphere);
+
+                if (polyOrSphere != null)
+                {
+                    if (polyOrSphere is PolygonContainer)
+                    {
+                        // UpdateTexture reads the text boxes and slider, so the container is
+                        // chosen first and keeps its own values.
+                        comboBoxSceneElements.SelectedItem = polyOrSphere.Name;
+                        UpdateTexture(false, (PolygonContainer)polyOrSphere);
+                    }
+                }
+            }
+
             // The group list is rebuilt from scratch, so removed groups disappear and no name is
             // listed twice.
             comboBoxItemTextureGroups.Items.Clear();
@@ -726,23 +744,6 @@ namespace PelvaTor
                 {
                     var firstGroupItem = TextureGroups[comboBoxItemTextureGroups.SelectedItem.ToString()].First();
                     comboBoxSceneElements.SelectedItem = firstGroupItem.Name;
-                }
-            }
-
-            // The queue is drained fully. Only PolygonContainer entries are re-textured; other
-            // dequeued elements are discarded.
-            while (ChangedSceneElements.Count > 0)
-            {
-                ChangedSceneElements.TryDequeue(out var polyOrSphere);
-
-                if (polyOrSphere != null)
-                {
-                    if (polyOrSphere is PolygonContainer)
-                    {
-                        // UpdateTexture reads the current text boxes and slider, so every queued
-                        // container receives the same values.
-                        UpdateTexture(false, (PolygonContainer)polyOrSphere);
-                    }
                 }
             }
         }

@@ -513,7 +513,9 @@ namespace PelvaTor
         private void sliderItemTextureBackgroundRemoveAccuracy_ValueChanged(object sender, EventArgs e)
         {
             labelItemSliderRemoveBackground.Text = MultiLang.ml.ml_string(510, "Accuracy  |  ") + sliderItemTextureBackgroundRemoveAccuracy.Value;
-            // Each committed slider value runs the removal again with the new accuracy.
+            // Each committed slider value runs the removal again with the new accuracy; a value
+            // shown for a newly chosen element does not.
+            if (_comboBoxSelectedIndexHasChanged) return;
             buttonItemRemoveTextureBackground_Click(sender, e);
         }
 

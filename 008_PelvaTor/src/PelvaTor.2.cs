@@ -80,7 +80,7 @@ namespace PelvaTor
         // file che watcher for detecting changes on current file
         private readonly string _observedFile = "";
         // file access wait time
-        private int _fileUnlockWaitTime = 10000;
+        private int _fileUnlockWaitTime = 10;
         // prevent file change check on first run
         private bool _observerFirstRun = true;
 
@@ -468,7 +468,12 @@ namespace PelvaTor
             else if (AppSettings.RayTracingImageWidth == 3840 && AppSettings.RayTracingImageHeight == 2160)
                 comboBoxRenderResolution.SelectedIndex = 8;
             else
+            {
+                // Index 0 may be selected already, which raises no change event, so the sizes it
+                // stands for are set here.
                 comboBoxRenderResolution.SelectedIndex = 0;
+                SwitchScreenFormat();
+            }
 
             // update global ambient intensity slider
             sliderAmbientLightIntensity.Value = AppSettings.AmbientIntensity;

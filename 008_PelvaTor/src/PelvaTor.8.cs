@@ -343,9 +343,9 @@ namespace PelvaTor
 
         private void timerUpdateRayTracingProgress_Tick(object sender, EventArgs e)
         {
-            // The footer stays up while either rendering or image combining is running. The timer
-            // switches itself off once both have finished.
-            if (SceneControlExtension.SceneRenderingIsRunning || _combiningLeftAndRightImages) return;
+            // The footer stays up while rendering, image combining or a benchmark is running (the
+            // footer timer ends the benchmark). The timer switches itself off once all have finished.
+            if (SceneControlExtension.SceneRenderingIsRunning || _combiningLeftAndRightImages || _benchmarkIsRunning) return;
 
             InvisibleFooterPanel();
             timerUpdateRayTracingProgress.Enabled = false;

@@ -91,13 +91,14 @@ namespace PelvaTor
 							{
 								SetHitElementOutline(polygon);
 							}
+							this.switchButtonSceneElementVisibility.Value = objPolygonGroup.IsEnabled;
 						}
 
 						// The flag guards the texture controls' change handlers while the fields
 						// are reset, so filling them does not write back to the material. It is
 						// set and cleared for every group of every ObjContainer, matching or not,
-						// so the fields end up reset and the visibility switch ends up showing the
-						// last group visited.
+						// so the fields end up reset; the visibility switch shows the matching
+						// group.
 						_comboBoxSelectedIndexHasChanged = true;
 
 						this.textBoxTextureOffsetX.Text = "";
@@ -109,7 +110,6 @@ namespace PelvaTor
 						this.sliderTextureAlpha.Value = 100;
 						this.sliderTextureAlpha.Text = "";
 						this.sliderTextureAlpha.Enabled = false;
-						this.switchButtonSceneElementVisibility.Value = objPolygonGroup.IsEnabled;
 						this.sliderItemTextureBackgroundRemoveAccuracy.Value = 0;
 
 						_comboBoxSelectedIndexHasChanged = false;

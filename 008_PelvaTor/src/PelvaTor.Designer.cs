@@ -1014,6 +1014,7 @@
                 this.buttonViewerViewModeLines.Name = "buttonViewerViewModeLines";
                 resources.ApplyResources(this.buttonViewerViewModeLines, "buttonViewerViewModeLines");
                 this.buttonViewerViewModeLines.SubItemsExpandWidth = 14;
+                this.buttonViewerViewModeLines.Click += new System.EventHandler(this.buttonSetModeWireframe_Click);
                 // 
                 // buttonViewerViewModeShaded
                 // 
@@ -1024,6 +1025,7 @@
                 resources.ApplyResources(this.buttonViewerViewModeShaded, "buttonViewerViewModeShaded");
                 this.buttonViewerViewModeShaded.Stretch = true;
                 this.buttonViewerViewModeShaded.SubItemsExpandWidth = 14;
+                this.buttonViewerViewModeShaded.Click += new System.EventHandler(this.buttonItemSetModeShaded_Click);
                 // 
                 // buttonViewerViewModeLinesGlassy
                 // 
@@ -1033,6 +1035,7 @@
                 this.buttonViewerViewModeLinesGlassy.Name = "buttonViewerViewModeLinesGlassy";
                 resources.ApplyResources(this.buttonViewerViewModeLinesGlassy, "buttonViewerViewModeLinesGlassy");
                 this.buttonViewerViewModeLinesGlassy.SubItemsExpandWidth = 14;
+                this.buttonViewerViewModeLinesGlassy.Click += new System.EventHandler(this.buttonItemSetModeGlassy_Click);
                 // 
                 // labelItem23
                 // 

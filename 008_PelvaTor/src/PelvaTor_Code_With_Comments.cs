@@ -305,11 +305,11 @@ namespace PelvaTor
                     // disable rendering of bounding volumes until mouse is hover or click event occurs
                     SceneControlExtension.SceneControl.Scene.RenderBoundingVolumes = false;
 
-                    // clear scene content
-                    SceneControlExtension.SceneControl.Scene.SceneContainer.Children.Clear();
-
                     // get parent scene container from object before incorporating
                     scene.SceneContainer.ParentScene = SceneControlExtension.SceneControl.Scene;
+
+                    // clear scene content
+                    SceneControlExtension.SceneControl.Scene.SceneContainer.Children.Clear();
 
                     // get openGL content for all content
                     scene.OpenGL = SceneControlExtension.SceneControl.Scene.OpenGL;
@@ -598,10 +598,13 @@ namespace PelvaTor
             comboBoxCabinets.Items.Clear();
             comboBoxLights.Items.Clear();
 
-            // comboBoxViewerCameras is never cleared here, although camera items are added to it
-            // whenever comboBoxCameras is rebuilt, so it can collect duplicates across loads.
+            // comboBoxViewerCameras is cleared together with comboBoxCameras, since camera items
+            // are added to both whenever comboBoxCameras is rebuilt.
             if (_observerInitialized == false || _observerFirstRun)
+            {
                 comboBoxCameras.Items.Clear();
+                comboBoxViewerCameras.Items.Clear();
+            }
 
             // traverse every single child from scene and map it into window element
             foreach (var sceneElement in allNodes)
@@ -610,8 +613,8 @@ namespace PelvaTor
                 // the element list.
                 if (sceneElement is BoundingContainer)
                 {
-                    // Nodes with "Cabinet" in the name and a trailing "0" are excluded. Example:
-                    // "Cabinet10" is skipped, while "Cabinet11" is listed.
+                    // Nodes with "Cabinet" in the name are listed, except "Cabinet0". Example:
+                    // "Cabinet10" and "Cabinet11" are listed.
                     ComboItem newSceneElement = new ComboItem((sceneElement as BoundingContainer).Name)
                     { Text = (sceneElement as BoundingContainer).Name };
 
@@ -619,7 +622,7 @@ namespace PelvaTor
                         newSceneElement.BackColor = System.Drawing.Color.OrangeRed;
 
                     // populate cabinet buttons that contain the term "Cabinets"
-                    if ((sceneElement as BoundingContainer).Name.Contains("Cabinet") && !(sceneElement as BoundingContainer).Name.EndsWith("0"))
+                    if ((sceneElement as BoundingContainer).Name.Contains("Cabinet") && (sceneElement as BoundingContainer).Name != "Cabinet0")
                         comboBoxCabinets.Items.Add(newSceneElement);
                 }
 
@@ -634,7 +637,7 @@ namespace PelvaTor
                         newSceneElement.BackColor = System.Drawing.Color.OrangeRed;
 
                     // populate cabinet buttons that contain the term "Cabinets"
-                    if ((sceneElement as ComplexBoundingContainer).Name.Contains("Cabinet") && !(sceneElement as ComplexBoundingContainer).Name.EndsWith("0"))
+                    if ((sceneElement as ComplexBoundingContainer).Name.Contains("Cabinet") && (sceneElement as ComplexBoundingContainer).Name != "Cabinet0")
                         comboBoxCabinets.Items.Add(newSceneElement);
                 }
 
@@ -873,7 +876,7 @@ namespace PelvaTor
                     }
 
                     // populate cabinet buttons that contain the term "Cabinet"
-                    if ((sceneElement as BoundingContainer).Name.Contains("Cabinet") && !(sceneElement as BoundingContainer).Name.EndsWith("0"))
+                    if ((sceneElement as BoundingContainer).Name.Contains("Cabinet") && (sceneElement as BoundingContainer).Name != "Cabinet0")
                         comboBoxCabinets.Items.Add(newSceneElement);
                 }
 
@@ -889,7 +892,7 @@ namespace PelvaTor
                     }
 
                     // populate cabinet buttons that contain the term "Cabinet"
-                    if ((sceneElement as ComplexBoundingContainer).Name.Contains("Cabinet") && !(sceneElement as ComplexBoundingContainer).Name.EndsWith("0"))
+                    if ((sceneElement as ComplexBoundingContainer).Name.Contains("Cabinet") && (sceneElement as ComplexBoundingContainer).Name != "Cabinet0")
                         comboBoxCabinets.Items.Add(newSceneElement);
                 }
             }
@@ -913,12 +916,8 @@ namespace PelvaTor
             // traverse every single child from scene and map it into window element
             foreach (var sceneElement in allNodes)
             {
-                // Every OBJ container's own IsEnabled flag is set here, whether or not one of its
-                // groups matches.
                 if (sceneElement is ObjContainer)
                 {
-                    (sceneElement as ObjContainer).IsEnabled = switchButtonSceneElementVisibility.Value;
-
                     foreach (var objPolygonGroup in (sceneElement as ObjContainer).ObjPolygonGroups)
                     {
                         // A matching group and all of its polygons take on the new visibility.

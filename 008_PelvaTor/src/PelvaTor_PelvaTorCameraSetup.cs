@@ -290,7 +290,7 @@ namespace PelvaTor
             // here.
             foreach (var cam in SceneControlExtension.SceneControl.Scene.SceneContainer.Traverse<Camera>())
             {
-                if (cam is LookAtCamera && cam.Name == comboBoxCameras.SelectedItem.ToString())
+                if (cam is LookAtCamera && cam.Name == ((ComboBoxItem)sender).SelectedItem.ToString())
                 {
                     var checkCam = cam as LookAtCamera;
                     // Scene units are shown multiplied by 100, and ChangeCurrentCameraValues
@@ -337,8 +337,7 @@ namespace PelvaTor
         /// <param name="e"></param>
         private void comboBoxViewerCameras_SelectedIndexChanged(object sender, EventArgs e)
         {
-            // Both combo boxes share one handler. The lookup always reads
-            // comboBoxCameras.SelectedItem, not the sender.
+            // Both combo boxes share one handler. The lookup reads the sender's SelectedItem.
             comboBoxCameras_SelectedIndexChanged(sender, e);
         }
 

@@ -372,9 +372,9 @@ namespace PelvaTor
         }
       } else {
         // Both text fields are checked here, before the worker starts, because the worker parses
-        // them and would throw on bad input. The gap is later parsed as an integer, which is a
-        // stricter check than a float test.
-        if (!FloatInputIsValid(textBoxOutputStereoscopicCameraGap.Text)) {
+        // them and would throw on bad input. The gap is later parsed as an integer (Int16), so it
+        // is checked as one.
+        if (!short.TryParse(textBoxOutputStereoscopicCameraGap.Text, out _)) {
           ProcessInfoMessageOnFooterPanel(MultiLang.ml.ml_string(595, "Cardboard camera gap is invalid"));
           return;
         }
