@@ -11,15 +11,14 @@ Partial Public Class TelteDex2017
     Inherits DevComponents.DotNetBar.Metro.MetroForm
 
     ''' <summary>
-    ''' Cut size of a board: its saw length and width go to columns 46 and 47; returns its cut area
-    ''' in square metres.
+    ''' Problem-Funktion
     ''' </summary>
     ''' <param name="cabPart"></param>
     ''' <returns></returns>
     Private Function calcCutSize(cabPart As cabParts) As Double
         ' 	Schneidemass berechnen
         Dim cabPartTemp As cabParts = cabPart
-        Dim patifix, tempaddLength, tempaddWidth, tempSawLength, tempSawWidth As Double
+        Dim fWert, patifix, tempaddLength, tempaddWidth, tempSawLength, tempSawWidth As Double
         Dim noDecimal, cutMinX, cutRest, cutRestTemp, cutMinY As Integer
 
         ' Val reads only up to the first character it cannot parse and accepts only "." as the
@@ -446,7 +445,7 @@ Partial Public Class TelteDex2017
             End If
         End If
 
-        Return tempSawLength / 1000 * tempSawWidth / 1000
+        Return fWert
     End Function
 
 End Class
