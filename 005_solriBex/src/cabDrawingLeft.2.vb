@@ -29,20 +29,21 @@ Partial Module cabDrawingLeft
         distTop = 0
         ' Int(x / 4) = x / 4 tests whether x is a multiple of 4, so the four branches cycle the
         ' cube orientation through levels 0–3. The branches are checked in order, so level 4 takes
-        ' the first branch and level 5 the second.
+        ' the first branch and level 5 the second. The cube's last argument is an integer division
+        ' (level \ 4): Int(level / 4) there makes Mono 6.8's JIT abort on this method.
         If (cabArea.idLevelprop = 0) Or (Int(cabArea.idLevelprop / 4) = cabArea.idLevelprop / 4) Then
             ' calculate 4 area-cube positions on front plane
-            TelteDex2017.drawCubeTCArea(cabArea.posXprop + cabArea.widthprop + offsetPart, cabArea.posYprop + distSide, cabArea.posZprop + distTop + (cabArea.heightprop - distTop - distTop) - lenCube / 2, lenCube, 0, -Math.PI / 2, 0, "cubeArea", cabArea.idCAprop, lenCube * Int(cabArea.idLevelprop / 4), 0)
+            TelteDex2017.drawCubeTCArea(cabArea.posXprop + cabArea.widthprop + offsetPart, cabArea.posYprop + distSide, cabArea.posZprop + distTop + (cabArea.heightprop - distTop - distTop) - lenCube / 2, lenCube, 0, -Math.PI / 2, 0, "cubeArea", cabArea.idCAprop, lenCube * (cabArea.idLevelprop \ 4), 0)
 
         ElseIf (cabArea.idLevelprop = 1) Or (Int((cabArea.idLevelprop - 1) / 4) = (cabArea.idLevelprop - 1) / 4) Then
             ' calculate 4 area-cube positions on bottom plane
-            TelteDex2017.drawCubeTCArea(cabArea.posXprop + cabArea.widthprop + offsetPart, cabArea.posYprop + distSide, cabArea.posZprop + distTop + (cabArea.heightprop - distTop - distTop) - lenCube / 2, lenCube, 0, -Math.PI / 2, -Math.PI / 2, "cubeArea", cabArea.idCAprop, lenCube * Int(cabArea.idLevelprop / 4), 0)
+            TelteDex2017.drawCubeTCArea(cabArea.posXprop + cabArea.widthprop + offsetPart, cabArea.posYprop + distSide, cabArea.posZprop + distTop + (cabArea.heightprop - distTop - distTop) - lenCube / 2, lenCube, 0, -Math.PI / 2, -Math.PI / 2, "cubeArea", cabArea.idCAprop, lenCube * (cabArea.idLevelprop \ 4), 0)
         ElseIf (cabArea.idLevelprop = 2) Or (Int((cabArea.idLevelprop - 2) / 4) = (cabArea.idLevelprop - 2) / 4) Then
             ' calculate 4 area-cube positions on back plane
-            TelteDex2017.drawCubeTCArea(cabArea.posXprop + cabArea.widthprop + offsetPart, cabArea.posYprop + distSide, cabArea.posZprop + distTop + (cabArea.heightprop - distTop - distTop) - lenCube / 2, lenCube, Math.PI, -Math.PI / 2, 0, "cubeArea", cabArea.idCAprop, lenCube * Int(cabArea.idLevelprop / 4), 0)
+            TelteDex2017.drawCubeTCArea(cabArea.posXprop + cabArea.widthprop + offsetPart, cabArea.posYprop + distSide, cabArea.posZprop + distTop + (cabArea.heightprop - distTop - distTop) - lenCube / 2, lenCube, Math.PI, -Math.PI / 2, 0, "cubeArea", cabArea.idCAprop, lenCube * (cabArea.idLevelprop \ 4), 0)
         ElseIf (cabArea.idLevelprop = 3) Or (Int((cabArea.idLevelprop - 3) / 4) = (cabArea.idLevelprop - 3) / 4) Then
             ' calculate 4 area-cube positions on top plane
-            TelteDex2017.drawCubeTCArea(cabArea.posXprop + cabArea.widthprop + offsetPart, cabArea.posYprop + distSide, cabArea.posZprop + distTop + (cabArea.heightprop - distTop - distTop) - lenCube / 2, lenCube, Math.PI, Math.PI / 2, 0, "cubeArea", cabArea.idCAprop, lenCube * Int(cabArea.idLevelprop / 4), 0)
+            TelteDex2017.drawCubeTCArea(cabArea.posXprop + cabArea.widthprop + offsetPart, cabArea.posYprop + distSide, cabArea.posZprop + distTop + (cabArea.heightprop - distTop - distTop) - lenCube / 2, lenCube, Math.PI, Math.PI / 2, 0, "cubeArea", cabArea.idCAprop, lenCube * (cabArea.idLevelprop \ 4), 0)
         End If
 
 
@@ -68,7 +69,7 @@ Partial Module cabDrawingLeft
         Else
             ' The cube is placed 2 * lenCube (100) in front of the back edge of the area. The last
             ' argument is 1 here and 0 for area cubes.
-            TelteDex2017.drawCubeTCArea(cabArea.posXprop + cabArea.widthprop + offsetPart, cabArea.posYprop + cabArea.depthprop - 2 * lenCube, cabArea.posZprop + distTop + (cabArea.heightprop - distTop - distTop) - lenCube / 2, lenCube, 0, -Math.PI / 2, 0, "cubeArea", cabArea.idCAprop, lenCube * Int(cabArea.idLevelprop / 4), 1)
+            TelteDex2017.drawCubeTCArea(cabArea.posXprop + cabArea.widthprop + offsetPart, cabArea.posYprop + cabArea.depthprop - 2 * lenCube, cabArea.posZprop + distTop + (cabArea.heightprop - distTop - distTop) - lenCube / 2, lenCube, 0, -Math.PI / 2, 0, "cubeArea", cabArea.idCAprop, lenCube * (cabArea.idLevelprop \ 4), 1)
         End If
     End Sub
 

@@ -62,18 +62,19 @@ Partial Module cabDrawingMiddle
         ' The four branches cycle with the level modulo 4, where Int(x/4) = x/4 tests
         ' divisibility. Level 5 fails the first test and passes (5-1)/4 = 1, so it takes the
         ' second branch. The branches differ only in their three angle arguments. The
-        ' next-to-last argument, dZ * Int(level/4), grows by 50 every four levels: level 6
-        ' gives 50.
+        ' next-to-last argument, dZ * (level \ 4), grows by 50 every four levels: level 6
+        ' gives 50. It is an integer division: Int(level / 4) there makes Mono 6.8's JIT abort
+        ' on this method ("wrong maximal instruction length ... fconv_to_r8_x").
         If cabArea.idLevelprop = 0 Or Int(cabArea.idLevelprop / 4) = (cabArea.idLevelprop / 4) Then
             ' Y is area 0's posY plus dY, not this area's own posY, so all area cubes of one
             ' level share one depth plane.
-            TelteDex2017.drawCubeTCArea(cabArea.posXprop + distSide, globalVars.cabParameterList(globalVars.cabParameterActive).cabAreaList(0).posYprop + dY, cabArea.posZprop + distTop + ((cabArea.heightprop) - (distTop) - (distTop)) - dZ / 2, dZ, 0, -Math.PI / 2, 0, "cubeArea", cabArea.idCAprop, dZ * Int(cabArea.idLevelprop / 4), 0)
+            TelteDex2017.drawCubeTCArea(cabArea.posXprop + distSide, globalVars.cabParameterList(globalVars.cabParameterActive).cabAreaList(0).posYprop + dY, cabArea.posZprop + distTop + ((cabArea.heightprop) - (distTop) - (distTop)) - dZ / 2, dZ, 0, -Math.PI / 2, 0, "cubeArea", cabArea.idCAprop, dZ * (cabArea.idLevelprop \ 4), 0)
         ElseIf cabArea.idLevelprop = 1 Or Int((cabArea.idLevelprop - 1) / 4) = ((cabArea.idLevelprop - 1) / 4) Then
-            TelteDex2017.drawCubeTCArea(cabArea.posXprop + distSide, globalVars.cabParameterList(globalVars.cabParameterActive).cabAreaList(0).posYprop + dY, cabArea.posZprop + distTop + ((cabArea.heightprop) - (distTop) - (distTop)) - dZ / 2, dZ, 0, -Math.PI / 2, -Math.PI / 2, "cubeArea", cabArea.idCAprop, dZ * Int(cabArea.idLevelprop / 4), 0)
+            TelteDex2017.drawCubeTCArea(cabArea.posXprop + distSide, globalVars.cabParameterList(globalVars.cabParameterActive).cabAreaList(0).posYprop + dY, cabArea.posZprop + distTop + ((cabArea.heightprop) - (distTop) - (distTop)) - dZ / 2, dZ, 0, -Math.PI / 2, -Math.PI / 2, "cubeArea", cabArea.idCAprop, dZ * (cabArea.idLevelprop \ 4), 0)
         ElseIf cabArea.idLevelprop = 2 Or Int((cabArea.idLevelprop - 2) / 4) = ((cabArea.idLevelprop - 2) / 4) Then
-            TelteDex2017.drawCubeTCArea(cabArea.posXprop + distSide, globalVars.cabParameterList(globalVars.cabParameterActive).cabAreaList(0).posYprop + dY, cabArea.posZprop + distTop + ((cabArea.heightprop) - (distTop) - (distTop)) - dZ / 2, dZ, Math.PI, -Math.PI / 2, 0, "cubeArea", cabArea.idCAprop, dZ * Int(cabArea.idLevelprop / 4), 0)
+            TelteDex2017.drawCubeTCArea(cabArea.posXprop + distSide, globalVars.cabParameterList(globalVars.cabParameterActive).cabAreaList(0).posYprop + dY, cabArea.posZprop + distTop + ((cabArea.heightprop) - (distTop) - (distTop)) - dZ / 2, dZ, Math.PI, -Math.PI / 2, 0, "cubeArea", cabArea.idCAprop, dZ * (cabArea.idLevelprop \ 4), 0)
         ElseIf cabArea.idLevelprop = 3 Or Int((cabArea.idLevelprop - 3) / 4) = ((cabArea.idLevelprop - 3) / 4) Then
-            TelteDex2017.drawCubeTCArea(cabArea.posXprop + distSide, globalVars.cabParameterList(globalVars.cabParameterActive).cabAreaList(0).posYprop + dY, cabArea.posZprop + distTop + ((cabArea.heightprop) - (distTop) - (distTop)) - dZ / 2, dZ, Math.PI, Math.PI / 2, 0, "cubeArea", cabArea.idCAprop, dZ * Int(cabArea.idLevelprop / 4), 0)
+            TelteDex2017.drawCubeTCArea(cabArea.posXprop + distSide, globalVars.cabParameterList(globalVars.cabParameterActive).cabAreaList(0).posYprop + dY, cabArea.posZprop + distTop + ((cabArea.heightprop) - (distTop) - (distTop)) - dZ / 2, dZ, Math.PI, Math.PI / 2, 0, "cubeArea", cabArea.idCAprop, dZ * (cabArea.idLevelprop \ 4), 0)
         End If
 
 
@@ -111,11 +112,11 @@ Partial Module cabDrawingMiddle
             If cabArea.idSubAreaprop >= 10 Then
                 ' X = posX + width - 100: an area at posX 0 with width 600 places the cube at
                 ' 500. Y starts at this area's back face.
-                TelteDex2017.drawCubeTCArea(cabArea.posXprop + cabArea.widthprop - (2 * dZ), cabArea.posYprop + cabArea.depthprop + dY, cabArea.posZprop + distTop + ((cabArea.heightprop) - (distTop) - (distTop)) - dZ / 2, dZ, 0, -Math.PI / 2, 0, "cubeArea", cabArea.idCAprop, dZ * Int(cabArea.idLevelprop / 4), 1)
+                TelteDex2017.drawCubeTCArea(cabArea.posXprop + cabArea.widthprop - (2 * dZ), cabArea.posYprop + cabArea.depthprop + dY, cabArea.posZprop + distTop + ((cabArea.heightprop) - (distTop) - (distTop)) - dZ / 2, dZ, 0, -Math.PI / 2, 0, "cubeArea", cabArea.idCAprop, dZ * (cabArea.idLevelprop \ 4), 1)
             Else
                 ' Front areas measure from their own front posY, so the cube follows the area
                 ' rather than area 0.
-                TelteDex2017.drawCubeTCArea(cabArea.posXprop + cabArea.widthprop - (2 * dZ), cabArea.posYprop + dY, cabArea.posZprop + distTop + ((cabArea.heightprop) - (distTop) - (distTop)) - dZ / 2, dZ, 0, -Math.PI / 2, 0, "cubeArea", cabArea.idCAprop, dZ * Int(cabArea.idLevelprop / 4), 1)
+                TelteDex2017.drawCubeTCArea(cabArea.posXprop + cabArea.widthprop - (2 * dZ), cabArea.posYprop + dY, cabArea.posZprop + distTop + ((cabArea.heightprop) - (distTop) - (distTop)) - dZ / 2, dZ, 0, -Math.PI / 2, 0, "cubeArea", cabArea.idCAprop, dZ * (cabArea.idLevelprop \ 4), 1)
             End If
         End If
 

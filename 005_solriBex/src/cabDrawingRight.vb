@@ -502,19 +502,20 @@ Partial Module cabDrawingRight
 		distTop = 0
 		' The rotation repeats every four levels, and the Int(x / 4) = x / 4 checks test
 		' divisibility by 4. The cube's last size argument grows by Sb for every 4 levels. For
-		' example, level 5 gives 50.
+		' example, level 5 gives 50. That argument is an integer division: Int(level / 4) there
+		' makes Mono 6.8's JIT abort on this method.
 		If cabArea.idLevelprop = 0 Or Int(cabArea.idLevelprop / 4) = cabArea.idLevelprop / 4 Then
 
 			' The cube is placed half its size below the top of the area.
-			TelteDex2017.drawCubeTCArea((cabArea.posXprop + cabArea.widthprop + Sc), cabArea.posYprop + distSide, cabArea.posZprop + distTop + (cabArea.heightprop - distTop - distTop) - Sb / 2, Sb, 0, -PI / 2, 0, "cubeArea", cabArea.idCAprop, Sb * Int(cabArea.idLevelprop / 4), 0)
+			TelteDex2017.drawCubeTCArea((cabArea.posXprop + cabArea.widthprop + Sc), cabArea.posYprop + distSide, cabArea.posZprop + distTop + (cabArea.heightprop - distTop - distTop) - Sb / 2, Sb, 0, -PI / 2, 0, "cubeArea", cabArea.idCAprop, Sb * (cabArea.idLevelprop \ 4), 0)
 		ElseIf cabArea.idLevelprop = 1 Or Int((cabArea.idLevelprop - 1) / 4) = (cabArea.idLevelprop - 1) / 4 Then
 
-			TelteDex2017.drawCubeTCArea((cabArea.posXprop + cabArea.widthprop + Sc), cabArea.posYprop + distSide, cabArea.posZprop + distTop + (cabArea.heightprop - distTop - distTop) - Sb / 2, Sb, 0, -PI / 2, -PI / 2, "cubeArea", cabArea.idCAprop, Sb * Int(cabArea.idLevelprop / 4), 0)
+			TelteDex2017.drawCubeTCArea((cabArea.posXprop + cabArea.widthprop + Sc), cabArea.posYprop + distSide, cabArea.posZprop + distTop + (cabArea.heightprop - distTop - distTop) - Sb / 2, Sb, 0, -PI / 2, -PI / 2, "cubeArea", cabArea.idCAprop, Sb * (cabArea.idLevelprop \ 4), 0)
 		ElseIf cabArea.idLevelprop = 2 Or Int((cabArea.idLevelprop - 2) / 4) = (cabArea.idLevelprop - 2) / 4 Then
-			TelteDex2017.drawCubeTCArea((cabArea.posXprop + cabArea.widthprop + Sc), cabArea.posYprop + distSide, cabArea.posZprop + distTop + (cabArea.heightprop - distTop - distTop) - Sb / 2, Sb, PI, -PI / 2, 0, "cubeArea", cabArea.idCAprop, Sb * Int(cabArea.idLevelprop / 4), 0)
+			TelteDex2017.drawCubeTCArea((cabArea.posXprop + cabArea.widthprop + Sc), cabArea.posYprop + distSide, cabArea.posZprop + distTop + (cabArea.heightprop - distTop - distTop) - Sb / 2, Sb, PI, -PI / 2, 0, "cubeArea", cabArea.idCAprop, Sb * (cabArea.idLevelprop \ 4), 0)
 		ElseIf cabArea.idLevelprop = 3 Or Int((cabArea.idLevelprop - 3) / 4) = (cabArea.idLevelprop - 3) / 4 Then
 
-			TelteDex2017.drawCubeTCArea((cabArea.posXprop + cabArea.widthprop + Sc), cabArea.posYprop + distSide, cabArea.posZprop + distTop + (cabArea.heightprop - distTop - distTop) - Sb / 2, Sb, PI, PI / 2, 0, "cubeArea", cabArea.idCAprop, Sb * Int(cabArea.idLevelprop / 4), 0)
+			TelteDex2017.drawCubeTCArea((cabArea.posXprop + cabArea.widthprop + Sc), cabArea.posYprop + distSide, cabArea.posZprop + distTop + (cabArea.heightprop - distTop - distTop) - Sb / 2, Sb, PI, PI / 2, 0, "cubeArea", cabArea.idCAprop, Sb * (cabArea.idLevelprop \ 4), 0)
 		End If
 
 

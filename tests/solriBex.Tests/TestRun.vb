@@ -84,7 +84,9 @@ Public Module TestRun
     ''' (TelteDex2017.28.vb): the INI beside the program (BaseColor2024 answered, 0 = the classic
     ''' design, so the constructor asks nothing), the catalogue file names and folders and the texture files (Session.Load
     ''' tells a project from a catalogue by them), the language file (its texts name the parts the
-    ''' drawing code compares), and justStarting off as at the end of OnLoad.
+    ''' drawing code compares), what OnLoad sets before the licence check (drawingDepth 100, the
+    ''' plane to move in, the visible* flags on, no entity, cabinet, label or vertex selected), and
+    ''' justStarting off as at the end of OnLoad.
     ''' </summary>
     Public Sub StartBehindLicenceCheck()
         File.WriteAllText(Path.Combine(Application.StartupPath, "TelteDex20XX.ini"), "[Display]" & vbCrLf & "BaseColor2024=0" & vbCrLf)
@@ -98,6 +100,24 @@ Public Module TestRun
         MainForm.texturPathcreme = Path.Combine(MainForm.texturPath, "creme.jpg")
         MainForm.texturPathWarning = Path.Combine(MainForm.texturPath, "warning.jpg")
         MainForm.languageUsed.Load(Application.StartupPath & "\de-DE.tcLang")
+        globalVars.movePlane = devDept.Geometry.Plane.XZ
+        globalVars.drawingDepth = 100
+        globalVars.cabVerticesSelected = False
+        globalVars.entityIndex = -1
+        globalVars.entityIndexLast = -1
+        For Each name As String In {"entSelectedFix", "entCabinetNew", "entCabinetNewRange", "entCabinetNewStart", "entCabinetNewEnd", "labelIDEntity", "labelIDVertex1", "labelIDVertex2"}
+            Dim field As FieldInfo = GetType(TelteDex2017).GetField(name, BindingFlags.NonPublic Or BindingFlags.Instance)
+            field.SetValue(MainForm, Convert.ChangeType(-1, field.FieldType))
+        Next
+        globalVars.visibleTCCube = True
+        globalVars.visibleTCCubeArea = True
+        globalVars.visibleArrow = True
+        globalVars.visibleDim = True
+        globalVars.visibleDimArea = True
+        globalVars.visibleDimRoom = True
+        globalVars.visibleFront = True
+        globalVars.visibleFrontDoorsOnly = True
+        globalVars.visibleInterior = True
         MainForm.justStarting = False
     End Sub
 
