@@ -571,7 +571,7 @@ Partial Public Class TelteDex2017
     ''' </summary>
     Public Sub useVarMaterial(cabID As Integer)
         Dim cab As cabParameter = globalVars.cabParameterList(cabID)
-        For Each p In cab.partType.Where(Function(a) a.partTypePanel IsNot Nothing AndAlso a.partTypePanel.panelName IsNot Nothing AndAlso a.partTypePanel.panelName.StartsWith("$") And a.partTypePanel.panelName.EndsWith("$")).ToList
+        For Each p In cab.partType.Where(Function(a) a.partTypePanel IsNot Nothing AndAlso a.partTypePanel.panelName IsNot Nothing AndAlso a.partTypePanel.panelName.StartsWith("$") AndAlso a.partTypePanel.panelName.EndsWith("$")).ToList
             Dim varID As Integer = CInt(Val(Mid(p.partTypePanel.panelName, 3)))
             If varID < 0 Or varID >= cab.varMatThickness.Length Then Continue For
             If cab.varMatThickness(varID) > 0 Then
@@ -694,6 +694,10 @@ Partial Public Class TelteDex2017
         If partRow IsNot Nothing Then
             partIDStrUsed = partRow.idPartStr
             grainIsRotated = partRow.partGrainRotated
+        Else
+            ' A new board's id is the row it takes in the part list (the connection areas read the
+            ' row by it).
+            panelID = rows.Count
         End If
         findPanelTexture(pm, panelName, panelNameUsed, panelTexture, partOrientation, panelLX, panelLY, panelLZ, panelAreaID, grainIsRotated,
                          panelSubTypeUsed, partTyp, partSubType, partThickness)
@@ -709,6 +713,8 @@ Partial Public Class TelteDex2017
             cabDrawing.addDrawnPartToPartList(vertexCurveListBottom, vertexCurveListTop, panelID, panelAreaID, panelLX, panelLY, panelLZ, posX, posY, posZ,
                                               angleL, angleR, angleF, angleB, partOrientation, panelName, partTyp, partSubType, partThickness, partLength, partWidth, grainIsRotated, panelTexture)
         End If
+        ' drawPart numbers the next board lastDrawnPartID + 1, the next row.
+        globalVars.lastDrawnPartID = rows.Count - 1
     End Sub
 
     ''' <summary>

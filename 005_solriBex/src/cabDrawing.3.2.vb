@@ -451,10 +451,21 @@ Partial Module cabDrawing
         addToTimeStr(DateDiff("S", Now, timerstart0).ToString & "  : Areas")
         'NOTE 1/1 Areas Unterteilung  
         'Unterteilung Vertikal in 2 Teile bei Mittelsegment und geteiltes Top
-        If hFirst = True And startBox = False Then GoTo Realendlabel
+        If hFirst = True And startBox = False Then
+            ' Horizontals first: the main area is split into rows across the whole width, then each
+            ' row (or the main area, when there are no rows) into the columns.
+            cabParameterList(cabParameterActive).cabAreaList(0).cabAreaParameters.noHDivider = cabParameterList(cabParameterActive).cabParaNoHDprop
+            CalccabAreasMainHorizontalsMiddle(0, cabParameterList(cabParameterActive).cabParaNoHDprop)
+            tmpList = (From m As cabArea In cabParameterList(cabParameterActive).cabAreaList Where m.idParentCAprop = 0 And m.idLevelprop = 1).ToList
+            If tmpList.Count = 0 Then tmpList.Add(cabParameterList(cabParameterActive).cabAreaList(0))
+            For Each row As cabArea In tmpList
+                CalccabAreasMainVerticals1Middle(row.idCAprop, msC)
+            Next
+            GoTo Realendlabel
+        End If
 
-        ' This is reached only when hFirst is False or startBox is True. Otherwise the jump skips
-        ' all middle subdivision, but front adjustment and both corner areas still run.
+        ' This is reached only when hFirst is False or startBox is True. Otherwise the block above
+        ' splits the middle and jumps on, but front adjustment and both corner areas still run.
         startMiddles = idCAc
         cabParameterList(cabParameterActive).lastAreaIDMiddle = 0
         CalccabAreasMainVerticalsMiddle(startMiddles, msC, zbDivision)
@@ -480,12 +491,13 @@ Partial Module cabDrawing
             cabParameterList(cabParameterActive).cabAreaList(0).cabAreaParameters.noHDivider = cabParameterList(cabParameterActive).cabParaNoHDprop
         End If
 
-        ' Only top-level areas (parent 0, sub-area ID below 10) are split horizontally here, and
-        ' only when the cabinet has no vertical dividers. One level is counted if any split ran.
+        ' Only top-level areas (parent 0, sub-area ID below 10) are split horizontally here: the
+        ' main area when the cabinet has no vertical dividers, else each column by its own
+        ' horizontal divider count. One level is counted if any split ran.
         For i = 0 To cabParameterList(cabParameterActive).cabAreaList.Count - 1
             'Areas: Horizontale Unterteilung der Haupt CA
             If cabParameterList(cabParameterActive).cabAreaList(i).idParentCAprop = 0 And
-                        cabParameterList(cabParameterActive).cabAreaList(i).idSubAreaprop < 10 And cabParameterList(cabParameterActive).cabParaNoVDprop = 0 Then
+                        cabParameterList(cabParameterActive).cabAreaList(i).idSubAreaprop < 10 And (cabParameterList(cabParameterActive).cabParaNoVDprop = 0 Or cabParameterList(cabParameterActive).cabAreaList(i).idLevelprop = 1) Then
                 startMiddles = cabParameterList(cabParameterActive).cabAreaList(i).idCAprop
                 CalccabAreasMainHorizontalsMiddle(startMiddles, cabParameterList(cabParameterActive).cabAreaList(i).cabAreaParameters.noHDivider)
                 layerMainCATeiler = layerMainCATeiler + 1

@@ -10,9 +10,10 @@ Partial Module cabDrawing
     Public Sub calcCabinetCall()
         Dim cab As cabParameter = cabParameterList(cabParameterActive)
         ' The areas are built anew (calcCabinet numbers them from 0); their settings come back
-        ' from cabAreaParameterBackupList.
+        ' from cabAreaParameterBackupList. The cabinet's horizontal division holds for every column
+        ' (a count ending in "+" repeats for all of them).
         cab.cabAreaList.Clear()
-        calcCabinet(cab.cabParaWidthprop, cab.cabParaHeightprop, cab.cabParaDepthprop, cab.cabParaNoVDprop, CStr(cab.cabParaNoHDprop),
+        calcCabinet(cab.cabParaWidthprop, cab.cabParaHeightprop, cab.cabParaDepthprop, cab.cabParaNoVDprop, CStr(cab.cabParaNoHDprop) & "+",
                     cab.cabParaHFirstprop, cabDimensions.slSZ, cabDimensions.slA)
     End Sub
 

@@ -483,9 +483,9 @@ Partial Module cabDrawingMiddle
                                                                                                   End Function).ToList
                     Dim isLevelTwoBottom As Boolean = False
 
-                    ' Only the first match decides. If it sits on level 0 or 1, nothing is drawn
-                    ' for this area.
-                    If AreasOnthisLevel.Count > 0 AndAlso AreasOnthisLevel(0).idLevelprop < 2 Then
+                    ' Only the first match decides. If it sits on level 2 or deeper, nothing is
+                    ' drawn for this area.
+                    If AreasOnthisLevel.Count > 0 AndAlso AreasOnthisLevel(0).idLevelprop >= 2 Then
                         isLevelTwoBottom = True
                     End If
                     If Not isLevelTwoBottom Then

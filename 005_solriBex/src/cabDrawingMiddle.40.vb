@@ -345,24 +345,25 @@ Partial Module cabDrawingMiddle
                 End If
             End If
             ' Each edge's name, thickness and texture start from the part type. A backup part
-            ' below can replace them edge by edge.
-            Dim drawNameMid As String = globalVars.cabParameterList(globalVars.cabParameterActive).partType(partTypeII).partTypePanel.panelName
+            ' below can replace them edge by edge. A part type without a panel or edge (no
+            ' material library) gives an empty name and 0.
+            Dim drawNameMid As String = If(globalVars.cabParameterList(globalVars.cabParameterActive).partType(partTypeII).partTypePanel?.panelName, "")
             Dim drawThicknessMid As Double = globalVars.cabParameterList(globalVars.cabParameterActive).partType(partTypeII).partTypeThicknessGes
-            Dim drawNameMat As String = globalVars.cabParameterList(globalVars.cabParameterActive).partType(partTypeII).partTypeEdgeRight.edgeName
-            Dim drawThicknessMat As Double = globalVars.cabParameterList(globalVars.cabParameterActive).partType(partTypeII).partTypeEdgeRight.edgeThickness
-            Dim drawTextureMat As String = globalVars.cabParameterList(globalVars.cabParameterActive).partType(partTypeII).partTypeEdgeRight.edgeTexture
+            Dim drawNameMat As String = If(globalVars.cabParameterList(globalVars.cabParameterActive).partType(partTypeII).partTypeEdgeRight?.edgeName, "")
+            Dim drawThicknessMat As Double = If(globalVars.cabParameterList(globalVars.cabParameterActive).partType(partTypeII).partTypeEdgeRight?.edgeThickness, 0)
+            Dim drawTextureMat As String = If(globalVars.cabParameterList(globalVars.cabParameterActive).partType(partTypeII).partTypeEdgeRight?.edgeTexture, "")
 
-            Dim drawNameHand As String = globalVars.cabParameterList(globalVars.cabParameterActive).partType(partTypeII).partTypeEdgeLeft.edgeName
-            Dim drawThicknessHand As Double = globalVars.cabParameterList(globalVars.cabParameterActive).partType(partTypeII).partTypeEdgeLeft.edgeThickness
-            Dim drawTextureHand As String = globalVars.cabParameterList(globalVars.cabParameterActive).partType(partTypeII).partTypeEdgeLeft.edgeTexture
+            Dim drawNameHand As String = If(globalVars.cabParameterList(globalVars.cabParameterActive).partType(partTypeII).partTypeEdgeLeft?.edgeName, "")
+            Dim drawThicknessHand As Double = If(globalVars.cabParameterList(globalVars.cabParameterActive).partType(partTypeII).partTypeEdgeLeft?.edgeThickness, 0)
+            Dim drawTextureHand As String = If(globalVars.cabParameterList(globalVars.cabParameterActive).partType(partTypeII).partTypeEdgeLeft?.edgeTexture, "")
 
-            Dim drawNameBlen As String = globalVars.cabParameterList(globalVars.cabParameterActive).partType(partTypeII).partTypeEdgeFront.edgeName
-            Dim drawThicknessBlen As Double = globalVars.cabParameterList(globalVars.cabParameterActive).partType(partTypeII).partTypeEdgeFront.edgeThickness
-            Dim drawTextureBlen As String = globalVars.cabParameterList(globalVars.cabParameterActive).partType(partTypeII).partTypeEdgeFront.edgeTexture
+            Dim drawNameBlen As String = If(globalVars.cabParameterList(globalVars.cabParameterActive).partType(partTypeII).partTypeEdgeFront?.edgeName, "")
+            Dim drawThicknessBlen As Double = If(globalVars.cabParameterList(globalVars.cabParameterActive).partType(partTypeII).partTypeEdgeFront?.edgeThickness, 0)
+            Dim drawTextureBlen As String = If(globalVars.cabParameterList(globalVars.cabParameterActive).partType(partTypeII).partTypeEdgeFront?.edgeTexture, "")
 
-            Dim drawNameEinb As String = globalVars.cabParameterList(globalVars.cabParameterActive).partType(partTypeII).partTypeEdgeBack.edgeName
-            Dim drawThicknessEinb As Double = globalVars.cabParameterList(globalVars.cabParameterActive).partType(partTypeII).partTypeEdgeBack.edgeThickness
-            Dim drawTextureEinb As String = globalVars.cabParameterList(globalVars.cabParameterActive).partType(partTypeII).partTypeEdgeBack.edgeTexture
+            Dim drawNameEinb As String = If(globalVars.cabParameterList(globalVars.cabParameterActive).partType(partTypeII).partTypeEdgeBack?.edgeName, "")
+            Dim drawThicknessEinb As Double = If(globalVars.cabParameterList(globalVars.cabParameterActive).partType(partTypeII).partTypeEdgeBack?.edgeThickness, 0)
+            Dim drawTextureEinb As String = If(globalVars.cabParameterList(globalVars.cabParameterActive).partType(partTypeII).partTypeEdgeBack?.edgeTexture, "")
 
             ' A backup part is matched by the area id string, "_part_" and the front name. Only
             ' the first match is used.

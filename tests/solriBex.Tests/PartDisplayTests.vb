@@ -182,8 +182,8 @@ Public Class PartDisplayTests
         AnswerDialogs()
         DrawTwoCabinets()
         Dim rows As List(Of DataGridViewRow) = MainForm.DataGridView1.Rows.Cast(Of DataGridViewRow).Where(Function(r) Not r.IsNewRow).ToList()
-        Assert.Equal(10, rows.Count)
-        ' Rows made higher in the grid: nine fit on the first page, the last goes on a second.
+        Assert.Equal(13, rows.Count)
+        ' Rows made higher in the grid: nine fit on the first page, the rest go on a second.
         For Each r As DataGridViewRow In rows
             r.Height = 60
         Next
