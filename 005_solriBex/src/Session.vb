@@ -727,10 +727,10 @@ Public Class Session
     Public Sub LoadCabinet(path As String)
         If path = "" Then Return
 
-        ' Adds a placeholder cabinet before the file is checked; RemoveAt below drops the last
-        ' entry in its place. If the file is missing or yields Nothing, the placeholder stays.
-        cabDrawing.addCabinetParameters(1000, 1000, 1000, "", "", False, 1)
         If System.IO.File.Exists(path) Then
+            ' Adds a placeholder cabinet (its part types are the defaults kept below); RemoveAt
+            ' below drops the last entry in its place. If the file yields Nothing, it stays.
+            cabDrawing.addCabinetParameters(1000, 1000, 1000, "", "", False, 1)
             Dim loadedDataModel = JsonConvert.DeserializeObject(Of DataModel)(File.ReadAllText(path))
             If Not loadedDataModel Is Nothing Then
 

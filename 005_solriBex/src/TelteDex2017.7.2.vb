@@ -11,14 +11,15 @@ Partial Public Class TelteDex2017
     Inherits DevComponents.DotNetBar.Metro.MetroForm
 
     ''' <summary>
-    ''' Problem-Funktion
+    ''' Cut size of a board: its saw length and width go to columns 46 and 47; returns its cut area
+    ''' in square metres.
     ''' </summary>
     ''' <param name="cabPart"></param>
     ''' <returns></returns>
     Private Function calcCutSize(cabPart As cabParts) As Double
         ' 	Schneidemass berechnen
         Dim cabPartTemp As cabParts = cabPart
-        Dim fWert, patifix, tempaddLength, tempaddWidth, tempSawLength, tempSawWidth As Double
+        Dim patifix, tempaddLength, tempaddWidth, tempSawLength, tempSawWidth As Double
         Dim noDecimal, cutMinX, cutRest, cutRestTemp, cutMinY As Integer
 
         ' Val reads only up to the first character it cannot parse and accepts only "." as the
@@ -445,7 +446,7 @@ Partial Public Class TelteDex2017
             End If
         End If
 
-        Return fWert
+        Return tempSawLength / 1000 * tempSawWidth / 1000
     End Function
 
 End Class

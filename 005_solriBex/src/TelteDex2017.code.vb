@@ -668,7 +668,7 @@ Partial Public Class TelteDex2017
     ''' <summary>
     ''' Draws one board of the cabinet: a box of its size at its place, then the texture of its part
     ''' type (findPanelTexture), its tag (addPartDetails) and the model with front, interior and
-    ''' area handling (addPartToModel).
+    ''' area handling (addPartToModel); boards join the part list, area boxes ("CA", "CI") do not.
     ''' </summary>
     Public Sub drawPanel3DMergeMesh(vertexCurveListBottom As List(Of vec3DTC), vertexCurveListTop As List(Of vec3DTC), partOrientation As String,
                                     partLength As Double, partWidth As Double, partThickness As Double,
@@ -705,7 +705,7 @@ Partial Public Class TelteDex2017
         Dim partlistADD As Integer = 1
         addPartToModel(pm, panelName, panelNameUsed, panelAreaID, partListHeight, partListWidth, partListPX, partListPY, partListPZ,
                        idEdgeV, idEdgeH, idEdgeL, idEdgeR, partThickness, panelLX, partlistADD, useOriWall, panelTexture)
-        If partlistADD = 1 And partRow Is Nothing Then
+        If partlistADD = 1 And partRow Is Nothing And panelName <> "CA" And panelName <> "CI" Then
             cabDrawing.addDrawnPartToPartList(vertexCurveListBottom, vertexCurveListTop, panelID, panelAreaID, panelLX, panelLY, panelLZ, posX, posY, posZ,
                                               angleL, angleR, angleF, angleB, partOrientation, panelName, partTyp, partSubType, partThickness, partLength, partWidth, grainIsRotated, panelTexture)
         End If
@@ -916,8 +916,10 @@ Partial Public Class TelteDex2017
 
     ''' <summary>
     ''' Shows the part list in DataGridView1 with the columns of a layout (see partListValue); the
-    ''' headers come from partListHeader. idsInGrid keeps each row's part ID ("cabinet_part") and
-    ''' partCountExport the number of rows.
+    ''' headers come from partListHeader. A fourth layout flag of 1 ("columns/a/b/c/1") puts a
+    ''' cabinet row, its number alone, before the parts of each cabinet (the Valmetra P rows).
+    ''' idsInGrid keeps each row's part ID ("cabinet_part", "" for a cabinet row) and
+    ''' partCountExport the number of part rows.
     ''' </summary>
     Public Sub fillPartListInGrid(layoutStr As String)
         Dim tokens As String() = partListTokens(layoutStr)
@@ -932,7 +934,15 @@ Partial Public Class TelteDex2017
             End If
             DataGridView1.Columns.Add("col" & i, header)
         Next
+        Dim cabinetRows As Boolean = Split(layoutStr & "////", "/")(4) = "1"
+        Dim lastCabinet As Integer = -1
         For Each p As cabParts In partListParts()
+            Dim cabinet As Integer = globalVars.cabParameterList.FindIndex(Function(c) c.cabPartList.Contains(p))
+            If cabinetRows And cabinet <> lastCabinet Then
+                DataGridView1.Rows.Add((cabinet + 1).ToString)
+                idsInGrid.Add("")
+                lastCabinet = cabinet
+            End If
             Dim values(tokens.Length - 1) As Object
             For i As Integer = 0 To tokens.Length - 1
                 values(i) = partListValue(p.partListArray, tokens(i))
@@ -940,7 +950,7 @@ Partial Public Class TelteDex2017
             DataGridView1.Rows.Add(values)
             idsInGrid.Add(p.partListArray(36))
         Next
-        globalVars.partCountExport = idsInGrid.Count
+        globalVars.partCountExport = idsInGrid.Where(Function(id) id <> "").Count
     End Sub
 
     ''' <summary>

@@ -176,7 +176,7 @@ Module exportHHPDE
             returnIDpart = Val(oODBCReader("idpart"))
         Loop
 
-        sendSQL("Select * from job order by cast(idjob as int) desc")
+        sendSQLParams("Select * from job where strNumber=? order by cast(idjob as int) desc", jobID)
         oODBCReader = (oODBCCommand.ExecuteReader())
 
         Dim returnIDJob As Long = 0
@@ -188,8 +188,8 @@ Module exportHHPDE
         ' strOPTI_PARTNR 12 + 10000 * 3 = 30012. A value with no "_" throws on arrComment(1).
         Dim arrComment() As String = Split(partCNC.partListArray(36), "_")
 
-        ' The detail row links to the highest part id and job id present at the moment of the
-        ' call.
+        ' The detail row links to the highest part id present at the moment of the call and to
+        ' the job with the number jobID.
         sendSQLParams("Insert into jobdetail (idJob, idPart, nAMOUNT_TODO, nOPTI_PARTID, strOPTI_PARTNR, strOPTI_POSNR, nOPTI_PARTSTATUS) Values (" & returnIDJob & "," & returnIDpart & "," & 1 & "," & valFromString(arrComment(1)) & "," & (valFromString(arrComment(1)) + 10000 * valFromString(arrComment(0))).ToString & ",?," & 4 & ")", partCNC.partListArray(31))
 
         closeHHPDE()
@@ -222,8 +222,8 @@ Module exportHHPDE
         Dim pLength As Double = valFromString(partCNC.partListArray(2))
         Dim pWidth As Double = valFromString(partCNC.partListArray(3))
         Dim pHeight As Double = valFromString(partCNC.partListArray(4))
-        Dim pRawLength As Double = valFromString(partCNC.partListArray(70))
-        Dim pRawWidth As Double = valFromString(partCNC.partListArray(70))
+        Dim pRawLength As Double = valFromString(partCNC.partListArray(46))
+        Dim pRawWidth As Double = valFromString(partCNC.partListArray(47))
         Dim coatM_O As String = ""
         Dim coatM_I As String = ""
         coatM_O = partCNC.partListArray(18)

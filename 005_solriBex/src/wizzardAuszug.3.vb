@@ -7,10 +7,11 @@ Partial Public Class wizzardAuszug
     Inherits System.Windows.Forms.Form
 
     ''' <summary>
-    ''' A value of 1 makes a type change fill the combos through fillComboBoxBGR; any other value
-    ''' runs selectList and refreshes the grid.
+    ''' 1 in partner mode (startPelraTo, whose start reads the partner catalogue, readBGRMDrei): a
+    ''' type change fills the combos through fillComboBoxBGR; any other value runs selectList and
+    ''' refreshes the grid.
     ''' </summary>
-    Dim useBGR As Integer
+    Dim useBGR As Integer = If(startPelraTo, 1, 0)
     ''' <summary>
     ''' The ComboBoxEx1 handler sets all of these ids to -1 on every type change.
     ''' </summary>
@@ -36,7 +37,7 @@ Partial Public Class wizzardAuszug
     Dim strFarbe As String
     Dim strOpenClose As String
     Dim strFrontbefestigung As String
-    Dim checkStrDrawerIDs() As String
+    Dim checkStrDrawerIDs(9) As String
     Dim customerView As Boolean
 
     Friend WithEvents DataGridViewX1 As DevComponents.DotNetBar.Controls.DataGridViewX
@@ -441,9 +442,7 @@ Partial Public Class wizzardAuszug
             Dim words As String() = Split(ComboBoxEx1.Text, "/")
             If words.Length > 0 Then
 
-                ' checkStrDrawerIDs is declared without bounds, so it must be sized before this
-                ' handler runs. Entry 0 takes the part before the first slash, e.g. "12/Name"
-                ' gives "12".
+                ' Entry 0 takes the part before the first slash, e.g. "12/Name" gives "12".
                 checkStrDrawerIDs(0) = words(0)
                 ComboBoxEx11.Text = words(0)
                 ' ComboBoxEx12 is shown only in customer view.

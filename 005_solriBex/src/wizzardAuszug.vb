@@ -331,6 +331,7 @@ Partial Public Class wizzardAuszug
 
             ' Seven columns keyed "n1" to "n7". Code that reads cells by these keys depends on
             ' this order.
+            DataGridViewX1.Columns.Clear()
             DataGridViewX1.Columns.Add("n1", strNameZargensystem)
             DataGridViewX1.Columns.Add("n2", strSystemhoehe)
             DataGridViewX1.Columns.Add("n3", strBelastbarkeit)
