@@ -13,11 +13,11 @@ Imports solriBex
 Public Class ExportJobTests
 
     ''' <summary>Texts of the message boxes the dialog answerer confirmed.</summary>
-    Private Shared Messages As New List(Of String)
+    Friend Shared Messages As New List(Of String)
     Private Shared answerTimer As Timer
 
     ''' <summary>One cabinet as the start adds it, drawn, so its boards are in the part list.</summary>
-    Private Shared Sub StartWithDrawnCabinet()
+    Friend Shared Sub StartWithDrawnCabinet()
         globalVars.cabParameterList.Clear()
         cabDrawing.addCabinetParameters("800", "720", "560", "1", "1", False, 0)
         MainForm.Model1.Entities.Clear()
@@ -30,7 +30,7 @@ Public Class ExportJobTests
     End Function
 
     ''' <summary>A folder of its own for a test's files, empty.</summary>
-    Private Shared Function EmptyFolder(name As String) As String
+    Friend Shared Function EmptyFolder(name As String) As String
         Dim dir As String = Path.Combine(Application.StartupPath, name)
         If Directory.Exists(dir) Then Directory.Delete(dir, True)
         Directory.CreateDirectory(dir)
@@ -38,7 +38,7 @@ Public Class ExportJobTests
     End Function
 
     ''' <summary>Calls a handler of the main form as its button does.</summary>
-    Private Shared Sub Click(handler As String)
+    Friend Shared Sub Click(handler As String)
         GetType(TelteDex2017).GetMethod(handler, BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(MainForm, {MainForm, EventArgs.Empty})
     End Sub
 
@@ -46,7 +46,7 @@ Public Class ExportJobTests
     ''' Answers the file dialogs that open from now on as a user does (types fileName, presses
     ''' Save/Open); message boxes are answered with their last button (OK, or No).
     ''' </summary>
-    Private Shared Sub AnswerDialogsWith(fileName As String)
+    Friend Shared Sub AnswerDialogsWith(fileName As String)
         If answerTimer IsNot Nothing Then answerTimer.Stop()
         answerTimer = New Timer With {.Interval = 200}
         AddHandler answerTimer.Tick,
@@ -95,7 +95,7 @@ Public Class ExportJobTests
     End Function
 
     ''' <summary>Waits up to 20 s for a process the program started; ends it (by id) once seen.</summary>
-    Private Shared Function SawAndEndedProcess(ParamArray parts As String()) As Boolean
+    Friend Shared Function SawAndEndedProcess(ParamArray parts As String()) As Boolean
         Dim ids As List(Of Integer) = ProcessesWith(parts)
         Dim watch As Stopwatch = Stopwatch.StartNew()
         While ids.Count = 0 And watch.ElapsedMilliseconds < 20000

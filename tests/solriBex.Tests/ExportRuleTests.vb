@@ -1,0 +1,82 @@
+Imports System.Data.Odbc
+Imports System.IO
+Imports System.Windows.Forms
+Imports Xunit
+Imports solriBex
+
+''' <summary>
+''' Rules of the exports (issue 16): the production database's raw sizes and job, area boxes in the
+''' board exports, the position rows of the .c2h.
+''' </summary>
+<Collection("solriBex")>
+Public Class ExportRuleTests
+
+    Private Const HHPDEConnection As String = "Driver={PostgreSQL Unicode};Server=localhost;Port=5432;Database=hhpde;UID=hhpde;PWD=hhpde"
+
+    <Fact>
+    Public Sub ProductionDatabaseGetsTheRawSizesAndTheJobOfTheGivenNumber()
+        If TestRun.RunInOwnProcess(Me) Then Return
+        TestRun.StartBehindLicenceCheck()
+        ExportJobTests.StartWithDrawnCabinet()
+        INI.Schreiben("HHPDE", "Connection", HHPDEConnection, globalVars.iniTelteDex)
+        Dim side As cabParts = globalVars.cabParameterList(0).cabPartList.First(Function(p) p.partName = cabConstants.nameSeiteLinks)
+        ' Job numbers of this run only: other rows of the database are left alone.
+        Dim jobA As String = "A-" & Guid.NewGuid().ToString("N")
+        Dim jobB As String = "B-" & Guid.NewGuid().ToString("N")
+
+        exportHHPDE.checkCreateJob(jobA)
+        exportHHPDE.checkCreateJob(jobB)
+        exportHHPDE.writeHHPDEPart(side)
+        exportHHPDE.writeHHPDEJobDetail(jobA, side)
+
+        Using c As New OdbcConnection(HHPDEConnection)
+            c.Open()
+            ' The detail joins job A, although job B is newer; its part has the cut length and width.
+            Dim cmd As New OdbcCommand("SELECT p.nrawlength || '/' || p.nrawwidth FROM jobdetail d JOIN job j ON j.idjob = d.idjob JOIN parts p ON p.idpart = d.idpart WHERE j.strnumber = ?", c)
+            cmd.Parameters.AddWithValue("?", jobA)
+            Assert.Equal(side.partListArray(46) & "/" & side.partListArray(47), CStr(cmd.ExecuteScalar()))
+        End Using
+        Assert.NotEqual(side.partListArray(46), side.partListArray(47))
+    End Sub
+
+    <Fact>
+    Public Sub AreaBoxesAreNoBoardsOfTheBoardExportsAndTheRenderScene()
+        If TestRun.RunInOwnProcess(Me) Then Return
+        TestRun.StartBehindLicenceCheck()
+        ExportJobTests.StartWithDrawnCabinet()
+        Dim dir As String = ExportJobTests.EmptyFolder("areaboxes")
+
+        exportOSD.exportAllCabParts(Path.Combine(dir, "osd.stk"))
+        exportARDIS.exportAllCabParts(Path.Combine(dir, "ardis.stk"))
+        exportPelvaTor.nt()
+        Dim scene As String = Path.Combine(Application.StartupPath, "PelvaTor", "OGL.xml")
+        ExportJobTests.SawAndEndedProcess("PelvaTor.exe", "-o", scene)
+
+        Dim osd As String = File.ReadAllText(Path.Combine(dir, "osd.stk")).Replace(vbCrLf, vbLf)
+        Assert.Contains("#teilebez" & vbLf & cabConstants.nameSeiteLinks & vbLf, osd)
+        Assert.DoesNotContain("#teilebez" & vbLf & "CA" & vbLf, osd)
+        Dim ardis As String = File.ReadAllText(Path.Combine(dir, "ardis.stk"))
+        Assert.Contains("REF=" & cabConstants.nameSeiteLinks, ardis)
+        Assert.DoesNotContain("REF=CA", ardis)
+        Dim xml As String = File.ReadAllText(scene)
+        Assert.Contains("<Element Name=""" & cabConstants.nameSeiteLinks, xml)
+        Assert.DoesNotContain("<Element Name=""CA", xml)
+    End Sub
+
+    <Fact>
+    Public Sub ValmetraListStartsEachCabinetWithItsPositionRow()
+        If TestRun.RunInOwnProcess(Me) Then Return
+        TestRun.StartBehindLicenceCheck()
+        ExportJobTests.StartWithDrawnCabinet()
+        Dim file As String = Path.Combine(ExportJobTests.EmptyFolder("valmetra"), "kitchen.c2h")
+
+        ExportJobTests.AnswerDialogsWith(file)
+        ExportJobTests.Click("Button3_Click")
+
+        Dim lines As String() = IO.File.ReadAllLines(file)
+        Assert.StartsWith("""P"",""1"",", lines(0))
+        Assert.Single(lines, Function(l) l.StartsWith("""P"""))
+        Assert.Contains(lines, Function(l) l.Contains(""",""" & cabConstants.nameSeiteLinks & """,""") And l.StartsWith("""T"""))
+    End Sub
+
+End Class
