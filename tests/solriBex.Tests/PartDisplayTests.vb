@@ -147,6 +147,11 @@ Public Class PartDisplayTests
         INI.Schreiben("CNC", "Export", "test.tccnc", globalVars.iniTelteDex)
         INI.Schreiben("CNC", "Export_Layout", layout, globalVars.iniTelteDex)
         fileAnswer = Path.Combine(dir, "side.txt")
+        ' The program is first written beside solriBex.exe; one left there by an earlier run would
+        ' make it take the next free name ("...a.txt").
+        For Each old As String In Directory.GetFiles(Application.StartupPath, "*_SeiteLinks*.txt")
+            File.Delete(old)
+        Next
         Click(PartWindow, "ButtonItem1_Click_1")
         Assert.Matches("_SeiteLinks(_[0-9]+)?[.]txt$", side.partListArray(32))
         Assert.True(File.Exists(side.partListArray(32)), side.partListArray(32))
