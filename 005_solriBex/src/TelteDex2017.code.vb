@@ -709,7 +709,7 @@ Partial Public Class TelteDex2017
         Dim partlistADD As Integer = 1
         addPartToModel(pm, panelName, panelNameUsed, panelAreaID, partListHeight, partListWidth, partListPX, partListPY, partListPZ,
                        idEdgeV, idEdgeH, idEdgeL, idEdgeR, partThickness, panelLX, partlistADD, useOriWall, panelTexture)
-        If partlistADD = 1 And partRow Is Nothing And panelName <> "CA" And panelName <> "CI" Then
+        If partRow Is Nothing And panelName <> "CA" And panelName <> "CI" Then
             cabDrawing.addDrawnPartToPartList(vertexCurveListBottom, vertexCurveListTop, panelID, panelAreaID, panelLX, panelLY, panelLZ, posX, posY, posZ,
                                               angleL, angleR, angleF, angleB, partOrientation, panelName, partTyp, partSubType, partThickness, partLength, partWidth, grainIsRotated, panelTexture)
         End If
