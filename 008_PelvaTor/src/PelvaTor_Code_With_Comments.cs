@@ -302,6 +302,9 @@ namespace PelvaTor
                     // load serialized scene
                     var scene = SerializationEngine.Instance.LoadScene(ofd.FileName);
 
+                    // LoadScene gives null for a file it cannot read (file.log tells why); the shown scene then stays
+                    if (scene != null)
+                    {
                     // disable rendering of bounding volumes until mouse is hover or click event occurs
                     SceneControlExtension.SceneControl.Scene.RenderBoundingVolumes = false;
 
@@ -500,6 +503,7 @@ namespace PelvaTor
 
                     // close and clear file stream and explorer window - return
                     ofd.Dispose();
+                    }
                 }
                 catch (Exception ex)
                 {

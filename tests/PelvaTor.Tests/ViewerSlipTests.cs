@@ -97,28 +97,40 @@ namespace PelvaTor.Tests
             }
         }
 
+        /// <summary>
+        /// Issue 24: the viewer with a scene, then a broken .xml, .TRayX and .json: each load asks
+        /// about the file log and opens no crash report (whose Close would end the program).
+        /// </summary>
         [Fact]
-        public void ABrokenSceneChosenForLoadingLeavesTheShownSceneInPlace()
+        public void ABrokenSceneChosenForLoadingLeavesTheViewerRunningWithTheShownScene()
         {
             if (PelvaTorRun.RunInOwnProcess(this)) return;
-            var form = Open(out var folder);
+            var folder = PelvaTorRun.NewSceneFolder();
+            var broken = new[] { "kaputt.xml", "kaputt.TRayX", "kaputt.json" }.Select(n => Path.Combine(folder, n)).ToArray();
+            File.WriteAllText(broken[0], "<Session><Kamera X=\"2000\"");
+            File.WriteAllText(broken[1], "<TRayScene><Tree>");
+            File.WriteAllText(broken[2], "{\"TRayScene\": {\"Tree\": ");
+            var viewer = new global::PelvaTor.PelvaTor(true);
+            viewer.Show();
             try
             {
-                var broken = Path.Combine(folder, "kaputt.xml");
-                File.WriteAllText(broken, "<Session><Kamera X=\"2000\"");
-                PelvaTorRun.AnswerMessageBoxes(DialogResult.No);
-                AnswerFileDialog(broken);
-                PelvaTorRun.Call(form, "buttonItemLoad_Click", null, EventArgs.Empty);
+                Environment.SetEnvironmentVariable("XDG_DESKTOP_DIR", folder);
+                PelvaTorRun.AnswerFileDialogs(new[] { Path.Combine(folder, "OGL.xml") }.Concat(broken).ToArray());
+                var questions = PelvaTorRun.AnswerMessageBoxes(DialogResult.No);
+                for (var i = 0; i < 4; i++)
+                    PelvaTorRun.Call(viewer, "buttonItemLoad_Click", null, EventArgs.Empty);
 
-                Assert.Single(Application.OpenForms.OfType<Forms.SendCrashReport>());
-                Assert.Equal(new[] { "Boden3", "Deckel4", "Seite links1", "Seite rechts2" }, PartNames(form));
-                Assert.Equal("PelvaTor - " + Path.Combine(folder, "OGL.xml"), form.Text);
+                Assert.Equal(new[] { "File reading error", "File reading error", "File reading error" }, questions);
+                Assert.Empty(Application.OpenForms.OfType<Forms.SendCrashReport>());
+                Assert.True(viewer.Visible);
+                Assert.Equal(new[] { "Boden3", "Deckel4", "Seite links1", "Seite rechts2" }, PartNames(viewer));
+                Assert.Equal("PelvaTor - " + Path.Combine(folder, "OGL.xml"), viewer.Text);
             }
             finally
             {
                 foreach (var report in Application.OpenForms.OfType<Forms.SendCrashReport>().ToList())
                     report.Dispose();
-                form.Dispose();
+                viewer.Dispose();
             }
         }
 
