@@ -353,18 +353,6 @@ Partial Public Class DrawerDetails
                 ElseIf currentDrawer(holeSelected).holeReferenceID = 6 Or currentDrawer(holeSelected).holeReferenceID = 16 Or currentDrawer(holeSelected).holeReferenceID = 26 Then
                     ComboBoxEx2.Text = cabConstants.nameHandle
                 End If
-
-                ' The tens range picks the face. For example, 23 means UntenLinks on the Hinten
-                ' face.
-                If currentDrawer(holeSelected).holeReferenceID < 10 Then
-                    ComboBoxEx5.Text = globalVars.useLanguage.SettingsFreePattern_Vorn
-                ElseIf currentDrawer(holeSelected).holeReferenceID < 20 Then
-                    ComboBoxEx5.Text = globalVars.useLanguage.SettingsFreePattern_RWInnen
-                ElseIf currentDrawer(holeSelected).holeReferenceID < 30 Then
-                    ComboBoxEx5.Text = globalVars.useLanguage.SettingsFreePattern_Hinten
-                ElseIf currentDrawer(holeSelected).holeReferenceID < 40 Then
-                    ComboBoxEx5.Text = globalVars.useLanguage.SettingsFreePattern_RWAussen
-                End If
             End If
             listBoxChangeAcctive = False
 

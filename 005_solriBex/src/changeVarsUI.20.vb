@@ -121,10 +121,12 @@ Partial Public Module changeVarsUI
             ' remain.
             checkFileNameResultStream = New System.IO.FileStream(checkFileNameResult, System.IO.FileMode.Create, System.IO.FileAccess.Write)
             checkFileNameResultStreamSW = New System.IO.StreamWriter(checkFileNameResultStream, System.Text.Encoding.Default)
-            ' The user's current hardware and material file names are kept here and restored after
-            ' the run.
+            ' The user's current hardware and material file names and folders are kept here and
+            ' restored after the run.
             Dim hardwareSpeed As String = globalVars.hardwareFileName
             Dim materialSpeed As String = globalVars.materialFileName
+            Dim hardwarePathSpeed As String = globalVars.hardwarePathName
+            Dim materialPathSpeed As String = globalVars.materialPathName
             Do Until readChkFileStream.EndOfStream
                 singChkFileTrim = Trim(readChkFileStream.ReadLine)
                 singChkFile = pathName & singChkFileTrim
@@ -133,8 +135,10 @@ Partial Public Module changeVarsUI
                     loadTC3D(singChkFile)
                     ' Point hardware and material at the copies saved with the model, so the check
                     ' uses the same catalogue data as the reference.
-                    globalVars.hardwareFileName = Replace(singChkFile, ".tc3d", ".tcHW")
-                    globalVars.materialFileName = Replace(singChkFile, ".tc3d", ".tcMAT")
+                    globalVars.hardwarePathName = Application.StartupPath & "\checkFiles"
+                    globalVars.materialPathName = Application.StartupPath & "\checkFiles"
+                    globalVars.hardwareFileName = Replace(singChkFileTrim, ".tc3d", ".tcHW")
+                    globalVars.materialFileName = Replace(singChkFileTrim, ".tc3d", ".tcMAT")
                     loadHardware()
                     loadMaterial()
                     ' A copyMat of 0 means nothing is copied or registered. Because the .tcLOG
@@ -188,6 +192,8 @@ Partial Public Module changeVarsUI
             ' replaced both.
             globalVars.hardwareFileName = hardwareSpeed
             globalVars.materialFileName = materialSpeed
+            globalVars.hardwarePathName = hardwarePathSpeed
+            globalVars.materialPathName = materialPathSpeed
             loadHardware()
             loadMaterial()
         End If

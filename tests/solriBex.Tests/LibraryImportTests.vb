@@ -170,6 +170,28 @@ Public Class LibraryImportTests
     End Sub
 
     <Fact>
+    Public Sub PickingAHoleKeepsTheDrawersName()
+        If TestRun.RunInOwnProcess(Me) Then Return
+        Dim folder As String = Start()
+        AnswerMessages("Yes")
+        Dim box As New cncDrawers With {.drawerName = "Box 450", .drawerFamilyName = "Box", .drawerMake = 2, .drawerType = 2, .drawerMinDepth = 450, .drawerMinHeight = 90}
+        box.drawerHoles.Add(New cncHoles(37, 0, 32, 13, 5, New vec3DTC(0, -1, 0), 2, 0, 23))
+        globalVars.cabCNCDrawersList.Add(box)
+        Dim form As DrawerDetails = Global.solriBex.My.MyProject.Forms.DrawerDetails
+        form.fillDrawer()
+        form.Show()
+        form.ComboBoxEx3.SelectedItem = "Box"
+        form.ComboBoxEx5.SelectedItem = "Box 450"
+
+        ' The hole picked in the list, then the drawer saved (overwrite: Yes).
+        form.ListBox1.SelectedIndex = 0
+        form.ButtonX5.PerformClick()
+
+        Assert.Equal({"Box 450"}, globalVars.cabCNCDrawersList.Select(Function(d) d.drawerName))
+        Directory.Delete(folder, True)
+    End Sub
+
+    <Fact>
     Public Sub RunnerCsvImportsKeepTheLastLine()
         If TestRun.RunInOwnProcess(Me) Then Return
         Dim folder As String = Start()
