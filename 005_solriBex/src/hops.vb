@@ -17,7 +17,7 @@ Module hops
         ' schreiben von Inhalten...
         writeHeader(u)
 
-        If partDisplay.CheckBoxX2.Checked Then writeContour(u, 0) 'Außenkontur
+        If UCase(INI.Lesen("CNC", "Format", iniTelteDex)) = "TRUE" Then writeContour(u, 0) 'Außenkontur
 
         ' The drill-head dialog is written even when no drillings follow.
         u.WriteLine("WZB (501,_VE,_V,_VA,_SD,_ANF)") ' Dialog für Bohrköpfe
@@ -57,7 +57,7 @@ Module hops
         writeHeader(u)
 
         ' kontur, bohrungen und nuten auf Tisch
-        If partDisplay.CheckBoxX2.Checked Then writeContour(u, 1)
+        If UCase(INI.Lesen("CNC", "Format", iniTelteDex)) = "TRUE" Then writeContour(u, 1)
 
         u.WriteLine("WZB (501,_VE,_V,_VA,_SD,_ANF)") ' Dialog für Bohrköpfe
 

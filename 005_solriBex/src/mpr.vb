@@ -17,7 +17,7 @@ Module mpr
         writeHeader(s)
 
         'This pices has a bottom contour: write it
-        If partDisplay.CheckBoxX2.Checked = True Then
+        If UCase(INI.Lesen("CNC", "Format", iniTelteDex)) = "TRUE" Then
             writeContour(s, 0)
         End If
 
@@ -74,7 +74,7 @@ Module mpr
         writeHeader(s)
 
         'This pices has a bottom contour: write it
-        If partDisplay.CheckBoxX2.Checked = True Then
+        If UCase(INI.Lesen("CNC", "Format", iniTelteDex)) = "TRUE" Then
             writeContour(s, 1)
         End If
 

@@ -6,7 +6,7 @@ Imports solriBex
 
 ''' <summary>
 ''' Rules of the exports (issue 16): the production database's raw sizes and job, area boxes in the
-''' board exports, the position rows of the .c2h.
+''' board exports, the position rows of the .c2h; the contour of CNC for all parts (issue 23).
 ''' </summary>
 <Collection("solriBex")>
 Public Class ExportRuleTests
@@ -77,6 +77,31 @@ Public Class ExportRuleTests
         Assert.StartsWith("""P"",""1"",", lines(0))
         Assert.Single(lines, Function(l) l.StartsWith("""P"""))
         Assert.Contains(lines, Function(l) l.Contains(""",""" & cabConstants.nameSeiteLinks & """,""") And l.StartsWith("""T"""))
+    End Sub
+
+    <Fact>
+    Public Sub CncForAllPartsWritesTheContourTheIniAsks()
+        If TestRun.RunInOwnProcess(Me) Then Return
+        TestRun.StartBehindLicenceCheck()
+        ExportJobTests.StartWithDrawnCabinet()
+        Dim dir As String = ExportJobTests.EmptyFolder("cnccontour")
+        ' Boards formatted on the CNC, as the INI says; the part window was never opened.
+        INI.Schreiben("CNC", "Format", "TRUE", globalVars.iniTelteDex)
+        INI.Schreiben("CNC", "Export_Path", dir, globalVars.iniTelteDex)
+        INI.Schreiben("CNC", "Export_Layout", Path.Combine(dir, "layout.tccnc"), globalVars.iniTelteDex)
+        File.WriteAllText(Path.Combine(dir, "layout.tccnc"), "")
+
+        ' The Triviso export writes the programs of all parts (writeCNC); the contour of a .hop
+        ' starts with KB3dg, that of an .mpr with "]1".
+        For Each kind As String() In {New String() {"HOP", "hop", "CALL KB3dg"}, New String() {"MPR", "mpr", "]1"}}
+            INI.Schreiben("CNC", "Export", kind(0), globalVars.iniTelteDex)
+            ExportJobTests.AnswerDialogsWith(Path.Combine(dir, kind(0) & ".TRIVISOXML"))
+            ExportJobTests.Click("Button3_Click")
+            Dim programs As String() = Directory.GetFiles(dir, "*_SeiteLinks*." & kind(1), SearchOption.AllDirectories)
+            Assert.Equal(2, programs.Length)
+            Assert.All(programs, Sub(p) Assert.Contains(kind(2), File.ReadAllText(p)))
+        Next
+        Directory.Delete(dir, True)
     End Sub
 
 End Class
