@@ -474,7 +474,7 @@ Partial Public Class partDisplay
         If isSurface Then
             'Oberflaeche
             If SurfacesInsideSelect.Item(0).surfaceTexture <> "" Then
-                PictureBox1.Image = System.Drawing.Image.FromFile(TelteDex2017.texturPath + "\" + SurfacesInsideSelect.Item(0).surfaceTexture)
+                PictureBox1.Image = System.Drawing.Image.FromFile((TelteDex2017.texturPath + "\" + SurfacesInsideSelect.Item(0).surfaceTexture).Replace("\"c, IO.Path.DirectorySeparatorChar))
             Else
                 PictureBox1.BackColor = SurfacesInsideSelect.Item(0).surfaceRGB
             End If
@@ -483,7 +483,7 @@ Partial Public Class partDisplay
             If isVeneer Then
                 'Fournier
                 If VeneersInsideSelect.Item(0).veneerTexture <> "" Then
-                    PictureBox1.Image = System.Drawing.Image.FromFile(TelteDex2017.texturPath + "\" + VeneersInsideSelect.Item(0).veneerTexture)
+                    PictureBox1.Image = System.Drawing.Image.FromFile((TelteDex2017.texturPath + "\" + VeneersInsideSelect.Item(0).veneerTexture).Replace("\"c, IO.Path.DirectorySeparatorChar))
                 Else
                     PictureBox1.BackColor = VeneersInsideSelect.Item(0).veneerRGB
                 End If
@@ -491,7 +491,7 @@ Partial Public Class partDisplay
                 'Material
                 If Materials.Count <> 0 Then
                     If Materials.Item(0).panelTexture <> "" And File.Exists(TelteDex2017.texturPath + "\" + Materials.Item(0).panelTexture) Then
-                        PictureBox1.Image = System.Drawing.Image.FromFile(TelteDex2017.texturPath + "\" + Materials.Item(0).panelTexture)
+                        PictureBox1.Image = System.Drawing.Image.FromFile((TelteDex2017.texturPath + "\" + Materials.Item(0).panelTexture).Replace("\"c, IO.Path.DirectorySeparatorChar))
                     Else
                         PictureBox1.BackColor = Materials.Item(0).panelRGB
                     End If
@@ -515,7 +515,7 @@ Partial Public Class partDisplay
             'Oberflaeche
             If EdgesTopSelect.Item(0).edgeTexture <> "" And
                         File.Exists(TelteDex2017.texturPath + "\" + EdgesTopSelect.Item(0).edgeTexture) Then
-                PictureBox4.Image = System.Drawing.Image.FromFile(TelteDex2017.texturPath + "\" + EdgesTopSelect.Item(0).edgeTexture)
+                PictureBox4.Image = System.Drawing.Image.FromFile((TelteDex2017.texturPath + "\" + EdgesTopSelect.Item(0).edgeTexture).Replace("\"c, IO.Path.DirectorySeparatorChar))
             Else
                 PictureBox4.BackColor = EdgesTopSelect.Item(0).edgeRGB
             End If
@@ -534,7 +534,7 @@ Partial Public Class partDisplay
             'Quader
             If EdgesInsideSelect.Item(0).edgeTexture <> "" And
                         File.Exists(TelteDex2017.texturPath + "\" + EdgesInsideSelect.Item(0).edgeTexture) Then
-                PictureBox5.Image = System.Drawing.Image.FromFile(TelteDex2017.texturPath + "\" + EdgesInsideSelect.Item(0).edgeTexture)
+                PictureBox5.Image = System.Drawing.Image.FromFile((TelteDex2017.texturPath + "\" + EdgesInsideSelect.Item(0).edgeTexture).Replace("\"c, IO.Path.DirectorySeparatorChar))
             Else
                 PictureBox5.BackColor = EdgesInsideSelect.Item(0).edgeRGB
             End If
@@ -553,7 +553,7 @@ Partial Public Class partDisplay
             'Rechts
             If EdgesBackSelect.Item(0).edgeTexture <> "" And
                         File.Exists(TelteDex2017.texturPath + "\" + EdgesBackSelect.Item(0).edgeTexture) Then
-                PictureBox2.Image = System.Drawing.Image.FromFile(TelteDex2017.texturPath + "\" + EdgesBackSelect.Item(0).edgeTexture)
+                PictureBox2.Image = System.Drawing.Image.FromFile((TelteDex2017.texturPath + "\" + EdgesBackSelect.Item(0).edgeTexture).Replace("\"c, IO.Path.DirectorySeparatorChar))
             Else
                 PictureBox2.BackColor = EdgesBackSelect.Item(0).edgeRGB
             End If
@@ -571,7 +571,7 @@ Partial Public Class partDisplay
             'Vorne
             If EdgesFrontSelect.Item(0).edgeTexture <> "" And
                         File.Exists(TelteDex2017.texturPath + "\" + EdgesFrontSelect.Item(0).edgeTexture) Then
-                PictureBox3.Image = System.Drawing.Image.FromFile(TelteDex2017.texturPath + "\" + EdgesFrontSelect.Item(0).edgeTexture)
+                PictureBox3.Image = System.Drawing.Image.FromFile((TelteDex2017.texturPath + "\" + EdgesFrontSelect.Item(0).edgeTexture).Replace("\"c, IO.Path.DirectorySeparatorChar))
             Else
                 PictureBox3.BackColor = EdgesFrontSelect.Item(0).edgeRGB
             End If

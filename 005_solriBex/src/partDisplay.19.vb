@@ -164,7 +164,7 @@ Partial Public Class partDisplay
             Dim tmarginFromBorder As Integer = 5
             PrintPageVector(sender, e, tnextY, tverticalOffset, tPageMarginsBound, tmarginFromBorder)
         Else
-            Dim emf As Image = Image.FromFile(Application.StartupPath & "\part_" & partCurrent & ".emf")
+            Dim emf As Image = Image.FromFile((Application.StartupPath & "\part_" & partCurrent & ".emf").Replace("\"c, IO.Path.DirectorySeparatorChar))
             Dim adjustedPageSize As New SizeF((CSng(e.MarginBounds.Width)), (CSng(e.MarginBounds.Height)))
 
             Dim imageSize As SizeF = emf.Size

@@ -8,7 +8,7 @@ Imports solriBex
 
 ''' <summary>
 ''' Issue 14, behind the licence check: the single-part window (partDisplay) opened by a
-''' double-click on a board, its single-part CNC export, and the main form's print (Button10).
+''' double-click on a board, its single-part CNC export and print (issue 23), and the main form's print (Button10).
 ''' </summary>
 <Collection("solriBex")>
 Public Class PartDisplayTests
@@ -221,6 +221,52 @@ Public Class PartDisplayTests
         For Each f As String In jobs
             File.Delete(f)
         Next
+    End Sub
+
+    <Fact>
+    Public Sub PartWindowPrintsTheShownPartOnAPage()
+        If TestRun.RunInOwnProcess(Me) Then Return
+        Assert.True(PrinterSettings.InstalledPrinters.Count > 0, "no printer: CUPS with the cups-pdf printer must run (see .ci/run)")
+        TestRun.StartBehindLicenceCheck()
+        AnswerDialogs()
+        DrawTwoCabinets()
+        DoubleClick(Board(0, cabConstants.nameSeiteLinks))
+        Dim folder As String = PdfFolder()
+        Dim before As New HashSet(Of String)(If(Directory.Exists(folder), Directory.GetFiles(folder, "*.pdf"), {}))
+        ' Mono's print preview only writes "do print here" for its print button: the page is sent as
+        ' that button does under .NET, with a printing controller in place of the preview's.
+        Dim failure As Exception = Nothing
+        Dim sendPage As New Timer With {.Interval = 200}
+        AddHandler sendPage.Tick,
+            Sub()
+                Dim preview As PrintPreviewDialog = Application.OpenForms.OfType(Of PrintPreviewDialog)().FirstOrDefault()
+                If preview Is Nothing Then Return
+                sendPage.Stop()
+                preview.BeginInvoke(New Action(
+                    Sub()
+                        Try
+                            preview.Document.PrintController = New StandardPrintController()
+                            preview.Document.Print()
+                        Catch ex As Exception
+                            failure = ex
+                        End Try
+                        preview.Close()
+                    End Sub))
+            End Sub
+        sendPage.Start()
+
+        Click(PartWindow, "ButtonX1_Click_1")
+
+        Assert.Null(failure)
+        Dim jobs As New List(Of String)
+        Dim watch As Stopwatch = Stopwatch.StartNew()
+        While jobs.Count = 0 And watch.ElapsedMilliseconds < 60000
+            Threading.Thread.Sleep(500)
+            If Directory.Exists(folder) Then jobs = Directory.GetFiles(folder, "*.pdf").Where(Function(f) Not before.Contains(f)).ToList()
+        End While
+        Threading.Thread.Sleep(1000)
+        Assert.Contains("Pages:           1" & vbLf, Poppler("pdfinfo", """" & jobs.Single() & """"))
+        File.Delete(jobs.Single())
     End Sub
 
 End Class
