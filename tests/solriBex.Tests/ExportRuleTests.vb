@@ -102,6 +102,7 @@ Public Class ExportRuleTests
             Assert.All(programs, Sub(p) Assert.Contains(kind(2), File.ReadAllText(p)))
         Next
         Directory.Delete(dir, True)
+        File.Delete(Path.Combine(Application.StartupPath, "TimerDrawCNC.log"))
     End Sub
 
 End Class

@@ -267,6 +267,7 @@ Public Class PartDisplayTests
         Threading.Thread.Sleep(1000)
         Assert.Contains("Pages:           1" & vbLf, Poppler("pdfinfo", """" & jobs.Single() & """"))
         File.Delete(jobs.Single())
+        File.Delete(Path.Combine(Application.StartupPath, "part_0.emf"))
     End Sub
 
 End Class
