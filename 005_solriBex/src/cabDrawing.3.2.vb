@@ -504,6 +504,14 @@ Partial Module cabDrawing
             End If
         Next
         If layerMainCATeiler > 0 Then mDMaj = mDMaj + 1
+        ' Without cabinet verticals the rows the main area was split into are divided by their own
+        ' vertical divider count, as the columns above are by their own horizontal one.
+        If cabParameterList(cabParameterActive).cabParaNoVDprop = 0 Then
+            For Each row As cabArea In (From m As cabArea In cabParameterList(cabParameterActive).cabAreaList Where m.idParentCAprop = 0 And m.idLevelprop = 1 And m.idSubAreaprop < 10).ToList
+                CalccabAreasMainVerticals1Middle(row.idCAprop, row.cabAreaParameters.noVDivider)
+                step1String = step1String & ";" & row.idCAprop.ToString & ";"
+            Next
+        End If
 
         'NOTE 3 Unterteilung im Middle ab Unterteilung
         If drawingDepth > 0 Then

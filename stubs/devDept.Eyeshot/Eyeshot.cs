@@ -442,20 +442,29 @@ namespace devDept.Eyeshot
             return true;
         }
 
-        /// <summary>Index of the top visible entity with a vertex or edge near the mouse, or -1.</summary>
+        /// <summary>
+        /// Index of the selectable visible entity whose box (2 pixels wider on each side) the view ray
+        /// through the mouse enters first, or -1.
+        /// </summary>
         public int GetEntityUnderMouseCursor(Point mousePos) => GetEntityUnderMouseCursor(mousePos, true);
         public int GetEntityUnderMouseCursor(Point mousePos, bool firstOnly)
         {
             int best = -1; double bestDepth = double.MaxValue; var cam = ActiveViewport.Camera;
+            var origin = cam.Target + cam.Right * ((mousePos.X - Width / 2.0) / cam.Scale) + cam.Up * ((Height / 2.0 - mousePos.Y) / cam.Scale);
+            double tol = 2 / cam.Scale;
+            double[] o = { origin.X, origin.Y, origin.Z }, d = { cam.ViewDirection.X, cam.ViewDirection.Y, cam.ViewDirection.Z };
             for (int i = 0; i < Entities.Count; i++)
             {
                 var e = Entities[i]; if (!e.Visible || !e.Selectable) continue;
-                var a = WorldToScreen(e.BoxMin); var b = WorldToScreen(e.BoxMax);
-                bool hit = false; double depth = double.MaxValue;
-                foreach (var c in Corners(e.BoxMin, e.BoxMax)) depth = Math.Min(depth, Vector3D.Dot(c - cam.Target, cam.ViewDirection));
-                var sc = Corners(e.BoxMin, e.BoxMax).Select(WorldToScreen).ToList();
-                if (mousePos.X >= sc.Min(p => p.X) - 2 && mousePos.X <= sc.Max(p => p.X) + 2 && mousePos.Y >= sc.Min(p => p.Y) - 2 && mousePos.Y <= sc.Max(p => p.Y) + 2) hit = true;
-                if (hit && depth < bestDepth) { best = i; bestDepth = depth; }
+                double[] lo = { e.BoxMin.X - tol, e.BoxMin.Y - tol, e.BoxMin.Z - tol }, hi = { e.BoxMax.X + tol, e.BoxMax.Y + tol, e.BoxMax.Z + tol };
+                double tIn = double.MinValue, tOut = double.MaxValue;
+                for (int k = 0; k < 3; k++)
+                {
+                    if (Math.Abs(d[k]) < 1e-12) { if (o[k] < lo[k] || o[k] > hi[k]) tIn = double.MaxValue; continue; }
+                    double t1 = (lo[k] - o[k]) / d[k], t2 = (hi[k] - o[k]) / d[k];
+                    tIn = Math.Max(tIn, Math.Min(t1, t2)); tOut = Math.Min(tOut, Math.Max(t1, t2));
+                }
+                if (tIn <= tOut && tIn < bestDepth) { best = i; bestDepth = tIn; }
             }
             return best;
         }

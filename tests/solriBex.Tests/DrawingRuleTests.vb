@@ -1,3 +1,5 @@
+Imports System.Reflection
+Imports System.Windows.Forms
 Imports Xunit
 Imports solriBex
 
@@ -89,6 +91,57 @@ Public Class DrawingRuleTests
         Assert.Equal(3, dividers.Count)
         Assert.All(dividers, Sub(p) Assert.Equal(390.5, p.posXprop, 3))
         Assert.Single(Parts(cab, cabConstants.nameSeiteLinks))
+    End Sub
+
+    ''' <summary>Types a value into one row of SettingsArea for the area the tree names and presses OK.</summary>
+    Private Shared Sub SetArea(idString As String, row As Integer, value As String)
+        MainForm.TreeView1.SelectedNode = MainForm.TreeView1.Nodes.Find(idString, True)(0)
+        globalVars.hotspotAreaSelected = globalVars.cabParameterList(0).cabAreaList.First(Function(a) a.cabAreaParameters.areaIDString = idString).idCAprop
+        Dim dialog As SettingsArea = Global.solriBex.My.MyProject.Forms.SettingsArea
+        dialog.Show()
+        Application.DoEvents()
+        dialog.DataGridView1.Rows.Cast(Of DataGridViewRow)().First(Function(r) CStr(r.Cells(0).Value) = dialog.listSettings(row).nameSetting).Cells(1).Value = value
+        dialog.ButtonX1.PerformClick()
+    End Sub
+
+    <Fact>
+    Public Sub RowsOfShelvesTakeTheirOwnDividers()
+        If TestRun.RunInOwnProcess(Me) Then Return
+        TestRun.StartBehindLicenceCheck()
+        Draw("800", "0", "0", False)
+        ' Two shelves on the cabinet's area, then one divider on each of the three rows they make.
+        SetArea("1", 17, "2")
+        For Each id In {"1_1", "1_2", "1_3"}
+            SetArea(id, 16, "1")
+        Next
+        Dim cab As cabParameter = globalVars.cabParameterList(0)
+        Assert.Equal(2, Parts(cab, cabConstants.nameZwischenBoden).Count)
+        Dim dividers As List(Of cabParts) = Parts(cab, cabConstants.nameMittelSeite)
+        Assert.Equal({119.0, 319.333, 519.667}, dividers.Select(Function(p) Math.Round(p.posZprop, 3)))
+        Assert.All(dividers, Sub(p) Assert.Equal(390.5, p.posXprop, 3))
+        Assert.All(dividers, Sub(p) Assert.Equal(181.333, p.lengthZprop, 3))
+    End Sub
+
+    <Fact>
+    Public Sub AClickOnTheMiddleTopInTheDetailsWindowDividesTheTop()
+        If TestRun.RunInOwnProcess(Me) Then Return
+        TestRun.StartBehindLicenceCheck()
+        Draw("800", "1", "0", False)
+        GetType(DevComponents.DotNetBar.BaseItem).GetMethod("RaiseClick", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(MainForm.ButtonItem106, Nothing)
+        Application.DoEvents()
+        Dim details As VerticalDetails = Application.OpenForms.OfType(Of VerticalDetails)().Single()
+        Dim view As devDept.Eyeshot.ViewportLayout = details.ViewportLayout1
+        ' A left click on the middle of the pick box over the divider's top, as the mouse sends it.
+        Dim mt As devDept.Eyeshot.Entities.Entity = view.Entities.First(Function(en) TryCast(en.EntityData, partDetails)?.partNameprop = "detailMT")
+        Dim at As devDept.Geometry.Point3D = view.WorldToScreen(devDept.Geometry.Point3D.MidPoint(mt.BoxMin, mt.BoxMax))
+        Dim lParam As New IntPtr((CInt(at.Y) << 16) Or CInt(at.X))
+        Dim wndProc As MethodInfo = GetType(Control).GetMethod("WndProc", BindingFlags.NonPublic Or BindingFlags.Instance)
+        wndProc.Invoke(view, New Object() {Message.Create(view.Handle, &H201, New IntPtr(1), lParam)})
+        wndProc.Invoke(view, New Object() {Message.Create(view.Handle, &H202, IntPtr.Zero, lParam)})
+        Application.DoEvents()
+        Assert.Equal(2, view.Entities.Where(Function(en) TryCast(en.EntityData, partDetails)?.partNameprop = "top").Count())
+        details.Close()
+        Assert.Equal(2, Parts(globalVars.cabParameterList(0), cabConstants.nameBodenOben).Count)
     End Sub
 
 End Class
