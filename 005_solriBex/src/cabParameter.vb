@@ -1247,7 +1247,7 @@ Public Class cabParameter
     Public cabDrawerMinHeight4FrontFix As Double = 150.0
     Public cabDrawerMaxHeight As Double = 2000
     Public cabDrawerRailWidth As Double = 100.0
-    Public cabDrawerName As String
+    Public cabDrawerName As String = ""
     Public cabDrawerInteriorName As String
     Public cabWoodenDrawerTypeInterior As Integer = 1
     Public cabSystemDrawerTypeInterior As Integer = 0

@@ -178,7 +178,7 @@ Partial Public Class wizzardAuszug
             End If
         ElseIf comboID = 2 Then
             ' Val stops at the first "/", so "12/A/3/7/T" yields 12, and the next list holds every
-            ' row with NodeID 12. An empty selection yields 0.
+            ' row whose RefTop is 12 (the rows under it). An empty selection yields 0.
             Dim PunkteObjektGruppeID As Integer = Val(ComboBoxEx3.Text)
             checkStrDrawerIDs(comboID) = "-1"
             Dim tmp0() As String = Split(ComboBoxEx3.Text, "/")
@@ -206,7 +206,7 @@ Partial Public Class wizzardAuszug
             If checkObjektTyp <> "" And checkObjektTyp <> "ZARGEN" Then
                 checkObjektTyp = "MHL"
             End If
-            Dim dataWizzard As List(Of BGRObjektKetten) = dataWizzardList.Where(Function(c) c.NodeID = PunkteObjektGruppeID).ToList
+            Dim dataWizzard As List(Of BGRObjektKetten) = dataWizzardList.Where(Function(c) c.RefTop = PunkteObjektGruppeID).ToList
             Dim nodeCounter As Integer = -1
             If dataWizzard.Count > 0 And ComboBoxEx3.Text <> "" Then
                 ComboBoxEx5.Text = ""
@@ -267,7 +267,7 @@ Partial Public Class wizzardAuszug
             If checkObjektTyp <> "" And checkObjektTyp <> "ZARGEN" Then
                 checkObjektTyp = "MHL"
             End If
-            Dim dataWizzard As List(Of BGRObjektKetten) = dataWizzardList.Where(Function(d) d.NodeID = PunkteObjektGruppeID).ToList
+            Dim dataWizzard As List(Of BGRObjektKetten) = dataWizzardList.Where(Function(d) d.RefTop = PunkteObjektGruppeID).ToList
             Dim nodeCounter As Integer = -1
             If dataWizzard.Count > 0 And ComboBoxEx4.Text <> "" Then
                 ComboBoxEx6.Text = ""
@@ -329,7 +329,7 @@ Partial Public Class wizzardAuszug
             If checkObjektTyp <> "" And checkObjektTyp <> "ZARGEN" Then
                 checkObjektTyp = "MHL"
             End If
-            Dim dataWizzard As List(Of BGRObjektKetten) = dataWizzardList.Where(Function(e) e.NodeID = PunkteObjektGruppeID).ToList
+            Dim dataWizzard As List(Of BGRObjektKetten) = dataWizzardList.Where(Function(e) e.RefTop = PunkteObjektGruppeID).ToList
             Dim nodeCounter As Integer = -1
             If dataWizzard.Count > 0 And ComboBoxEx5.Text <> "" Then
                 ComboBoxEx7.Text = ""
@@ -390,7 +390,7 @@ Partial Public Class wizzardAuszug
             If checkObjektTyp <> "" And checkObjektTyp <> "ZARGEN" Then
                 checkObjektTyp = "MHL"
             End If
-            Dim dataWizzard As List(Of BGRObjektKetten) = dataWizzardList.Where(Function(f) f.NodeID = PunkteObjektGruppeID).ToList
+            Dim dataWizzard As List(Of BGRObjektKetten) = dataWizzardList.Where(Function(f) f.RefTop = PunkteObjektGruppeID).ToList
             Dim nodeCounter As Integer = -1
             If dataWizzard.Count > 0 And ComboBoxEx6.Text <> "" Then
                 ComboBoxEx8.Text = ""
@@ -454,7 +454,7 @@ Partial Public Class wizzardAuszug
             If checkObjektTyp <> "" And checkObjektTyp <> "ZARGEN" Then
                 checkObjektTyp = "MHL"
             End If
-            Dim dataWizzard As List(Of BGRObjektKetten) = dataWizzardList.Where(Function(g) g.NodeID = PunkteObjektGruppeID).ToList
+            Dim dataWizzard As List(Of BGRObjektKetten) = dataWizzardList.Where(Function(g) g.RefTop = PunkteObjektGruppeID).ToList
             Dim nodeCounter As Integer = -1
             If dataWizzard.Count > 0 And ComboBoxEx7.Text <> "" Then
                 ComboBoxEx9.Text = ""
@@ -556,7 +556,7 @@ Partial Public Class wizzardAuszug
             If checkObjektTyp <> "" And checkObjektTyp <> "ZARGEN" Then
                 checkObjektTyp = "MHL"
             End If
-            Dim dataWizzard As List(Of BGRObjektKetten) = dataWizzardList.Where(Function(h) h.NodeID = PunkteObjektGruppeID).ToList
+            Dim dataWizzard As List(Of BGRObjektKetten) = dataWizzardList.Where(Function(h) h.RefTop = PunkteObjektGruppeID).ToList
             Dim nodeCounter As Integer = -1
             If dataWizzard.Count > 0 And ComboBoxEx8.Text <> "" Then
                 ComboBoxEx10.Text = ""
@@ -651,7 +651,7 @@ Partial Public Class wizzardAuszug
             If checkObjektTyp <> "" And checkObjektTyp <> "ZARGEN" Then
                 checkObjektTyp = "MHL"
             End If
-            Dim dataWizzard As List(Of BGRObjektKetten) = dataWizzardList.Where(Function(i) i.NodeID = PunkteObjektGruppeID).ToList
+            Dim dataWizzard As List(Of BGRObjektKetten) = dataWizzardList.Where(Function(i) i.RefTop = PunkteObjektGruppeID).ToList
             Dim nodeCounter As Integer = -1
             If dataWizzard.Count > 0 And ComboBoxEx9.Text <> "" Then
                 ' This is the last level, so there is nothing below it to blank, and its rows are

@@ -1,11 +1,10 @@
 Imports System.IO
-Imports System.Text
 Imports System.Windows.Forms
 Imports Xunit
 Imports solriBex
 
 ''' <summary>
-''' Rules of the hardware wizard and of opening a cabinet file (issue 16).
+''' Rules of the hardware wizard and of opening a cabinet file (issues 16, 25).
 ''' </summary>
 <Collection("solriBex")>
 Public Class ImportRuleTests
@@ -21,14 +20,8 @@ Public Class ImportRuleTests
     Public Sub RunnerWizardOfThePartnerModeSavesTheChosenRunner()
         If TestRun.RunInOwnProcess(Me) Then Return
         Start()
-        ' The partner catalogue: one chain node whose levels lead back to itself, of the type that
-        ' ends the required levels (the nominal length).
-        Dim dir As String = ExportJobTests.EmptyFolder("partnercatalogue")
-        File.WriteAllText(Path.Combine(dir, "BGRObjektKetten.csv"), "S;10;H;0;1;Nennlänge;ZARGEN;J;N", Encoding.Default)
-        For Each name As String In {"BGRObjektBedingungen", "BGRObjektMatReferenzen", "BGRObjektMatDaten", "BGRMaterialBedingungen", "BGRMaterialBearbeitungen"}
-            File.WriteAllText(Path.Combine(dir, name & ".csv"), "")
-        Next
-        globalVars.m3BaugruppenPfad = dir
+        ' The stand-in partner catalogue (stubs/PartnerCatalogue); the type's default runner is taken.
+        globalVars.m3BaugruppenPfad = Application.StartupPath & "\PartnerCatalogue"
         globalVars.startPelraTo = True
 
         Dim wizard As wizzardAuszug = Global.solriBex.My.MyProject.Forms.wizzardAuszug
@@ -39,7 +32,50 @@ Public Class ImportRuleTests
 
         Assert.True(wizard.Button1.Enabled)
         wizard.Button1.PerformClick()
-        Assert.Contains("$Zargen;10/0/1;", globalVars.cabParameterList(0).cabDrawerName)
+        Assert.Contains("$Zargen;1/0/1;1/0/1;10/1/101;11/10/450;", globalVars.cabParameterList(0).cabDrawerName)
+    End Sub
+
+    <Fact>
+    Public Sub RunnerWizardFromTheFrontSettingsListsThePartnerCatalogue()
+        If TestRun.RunInOwnProcess(Me) Then Return
+        TestRun.StartBehindLicenceCheck()
+        SettingsDialogTests.DrawCabinetWithFront()
+        ' Partner mode, as the licence sets it, with the stand-in catalogue (stubs/PartnerCatalogue).
+        globalVars.startPelraTo = True
+        globalVars.m3BaugruppenPfad = Application.StartupPath & "\PartnerCatalogue"
+        Dim front As SettingsFront = Global.solriBex.My.MyProject.Forms.SettingsFront
+        globalVars.hotspotSelected = "x_2_0"
+        ' The front's settings saved once (Sichern), so the redraws keep the front.
+        front.Show()
+        front.ButtonX1.PerformClick()
+
+        ' In the wizard: the runners of the type "Zargen", one of them picked, then Speichern.
+        Dim systems, lengths As String()
+        Dim saved As IAsyncResult = Nothing
+        Dim t As New Timer With {.Interval = 200}
+        AddHandler t.Tick,
+            Sub()
+                Dim w As wizzardAuszug = Global.solriBex.My.MyProject.Forms.wizzardAuszug
+                If Not w.Visible Then Return
+                t.Stop()
+                w.ComboBoxEx1.Text = "Zargen"
+                systems = w.ComboBoxEx4.Items.Cast(Of String).Where(Function(s) s <> "").ToArray()
+                w.ComboBoxEx4.SelectedItem = systems.Single(Function(s) s.Contains("/Kugelauszug/"))
+                lengths = w.ComboBoxEx5.Items.Cast(Of String).Where(Function(s) s <> "").Select(Function(s) Split(s, "/")(1)).ToArray()
+                If w.Button1.Enabled Then saved = w.BeginInvoke(New Action(AddressOf w.Button1.PerformClick))
+            End Sub
+        t.Start()
+        ' Row 45 of the front settings opens the wizard.
+        front = Global.solriBex.My.MyProject.Forms.SettingsFront
+        front.Show()
+        Dim row As DataGridViewRow = front.DataGridView1.Rows.Cast(Of DataGridViewRow).First(Function(r) CStr(r.Cells(0).Value) = front.listSettings(46).nameSetting)
+        front.DataGridView1.CurrentCell = row.Cells(1)
+
+        Assert.Equal({"Rollenauszug", "Kugelauszug"}, systems.Select(Function(s) Split(s, "/")(1)))
+        Assert.Equal({"500", "550"}, lengths)
+        front.EndInvoke(saved)
+        Assert.Equal("Zargen - ZARGEN - ZARGEN - Kugelauszug - 500", CStr(row.Cells(1).Value))
+        Assert.StartsWith(CStr(row.Cells(1).Value) & "$Zargen;1/0/1;1/0/1;20/1/102;21/20/500;", globalVars.cabParameterList(0).cabAreaList(2).cabAreaParameters.fronts(0).drawerName)
     End Sub
 
     <Fact>

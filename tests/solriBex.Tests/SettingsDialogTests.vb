@@ -11,7 +11,7 @@ Imports solriBex
 Public Class SettingsDialogTests
 
     ''' <summary>A drawn cabinet of two columns (areas 1, 1_1, 1_2) with a drawer front in area 1_2, picked in the tree.</summary>
-    Private Shared Function DrawCabinetWithFront() As cabParameter
+    Friend Shared Function DrawCabinetWithFront() As cabParameter
         globalVars.cabParameterList.Clear()
         globalVars.cabAreaParameterBackupList.Clear()
         globalVars.cabParameterActive = 0
