@@ -13,6 +13,8 @@ Partial Module cabDrawing
         ' from cabAreaParameterBackupList. The cabinet's horizontal division holds for every column
         ' (a count ending in "+" repeats for all of them).
         cab.cabAreaList.Clear()
+        ' Its top, bottom and side boards are listed again by row as they are drawn (fillAreaPartIDs).
+        cab.cabIDsTopPanel.Clear() : cab.cabIDsBottomPanel.Clear() : cab.cabIDsSideLeftPanel.Clear() : cab.cabIDsSideRightPanel.Clear()
         calcCabinet(cab.cabParaWidthprop, cab.cabParaHeightprop, cab.cabParaDepthprop, cab.cabParaNoVDprop, CStr(cab.cabParaNoHDprop) & "+",
                     cab.cabParaHFirstprop, cabDimensions.slSZ, cabDimensions.slA)
     End Sub
@@ -146,6 +148,8 @@ Partial Module cabDrawing
                                  TelteDex2017.Model1.Entities.Count - 1, partThickness, partLength, partWidth)
         part.partGrainRotated = grainRotated
         changeVarsUI.cabParameterList_cabPartList_Add(part, panelName, grainRotated)
+        ' The board, last in the list, joins the areas it bounds (top, bottom, sides, front, back).
+        If cab.cabPartList.Contains(part) Then fillAreaPartIDs(posX, panelName, panelAreaID, posY, posZ)
         ' The board's entity knows its part-list row ("cab_row", column 36), as the 2D drawings read it.
         Dim tag As Object = TelteDex2017.Model1.Entities(TelteDex2017.Model1.Entities.Count - 1).EntityData
         If cab.cabPartList.Contains(part) AndAlso TypeOf tag Is partDetails Then CType(tag, partDetails).partIDPartlistStr = part.partListArray(36)

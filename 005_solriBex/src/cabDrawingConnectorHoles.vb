@@ -12,8 +12,9 @@ Partial Module cabDrawing
         ' Only parts thinner in Y than three times their type thickness qualify. Their Z start
         ' must lie in [part1ZS, part1ZE) or their Z end in (part1ZS, part1ZE]. Rounding to 6
         ' places keeps float noise from breaking these comparisons. A part that starts below and
-        ' ends above the panel matches neither test.
-        Dim cabPartList = (From cabpart1 In cabParameterList(cabParameterActive).cabPartList Where cabpart1.lengthYprop < cabParameterList(cabParameterActive).partType(cabpart1.partType).partTypeThickness * 3 And cabpart1.lengthYprop > 0 And ((Math.Round(cabpart1.posZprop, 6) >= Math.Round(part1ZS, 6) And Math.Round(cabpart1.posZprop, 6) < Math.Round(part1ZE, 6)) Or (Math.Round(cabpart1.posZprop + cabpart1.lengthZprop, 6) > Math.Round(part1ZS, 6) And Math.Round(cabpart1.posZprop + cabpart1.lengthZprop, 6) <= Math.Round(part1ZE, 6))) Select cabpart1).ToList()
+        ' ends above the panel matches neither test. Hardware rows (part type 990 and above) are
+        ' no boards and have no part type entry, so they are left out.
+        Dim cabPartList = (From cabpart1 In cabParameterList(cabParameterActive).cabPartList Where cabpart1.partType < 990 AndAlso cabpart1.lengthYprop < cabParameterList(cabParameterActive).partType(cabpart1.partType).partTypeThickness * 3 And cabpart1.lengthYprop > 0 And ((Math.Round(cabpart1.posZprop, 6) >= Math.Round(part1ZS, 6) And Math.Round(cabpart1.posZprop, 6) < Math.Round(part1ZE, 6)) Or (Math.Round(cabpart1.posZprop + cabpart1.lengthZprop, 6) > Math.Round(part1ZS, 6) And Math.Round(cabpart1.posZprop + cabpart1.lengthZprop, 6) <= Math.Round(part1ZE, 6))) Select cabpart1).ToList()
 
         Dim idPart As Integer
         Dim posX As Double
@@ -87,7 +88,7 @@ Partial Module cabDrawing
         ' This second pass takes thin-in-Y parts that are flush with the panel's top or bottom
         ' face, matched on rounded Z.
         Dim cabPartList2 = (From cabpart1 In cabParameterList(cabParameterActive).cabPartList Where
-                           cabpart1.lengthYprop < cabParameterList(cabParameterActive).partType(cabpart1.partType).partTypeThickness * 3 And cabpart1.lengthYprop > 0 And
+                           cabpart1.partType < 990 AndAlso cabpart1.lengthYprop < cabParameterList(cabParameterActive).partType(cabpart1.partType).partTypeThickness * 3 And cabpart1.lengthYprop > 0 And
                            ((Math.Round(cabpart1.posZprop + cabpart1.lengthZprop, 6) = Math.Round(part1ZE, 6)) Or
                            (Math.Round(cabpart1.posZprop, 6) = Math.Round(part1ZS, 6)))
                            Select cabpart1
@@ -196,8 +197,8 @@ Partial Module cabDrawing
     Public Sub calcConnectorAreasXZShort(ByVal cabPart As cabParts, ByVal panelNameUsed As String, ByVal partID1 As Integer, ByVal part1XS As Double, ByVal part1XE As Double, ByVal part1YS As Double, ByVal part1YE As Double, ByVal part1ZS As Double, ByVal part1ZE As Double, ByVal areaMinX As Double, ByVal areaMaxX As Double, ByVal areaMinY As Double, ByVal areaMaxY As Double, ByVal areaMinZ As Double, ByVal areaMaxZ As Double)
 
         ' Thin-in-Y parts qualify when their Y end equals part1YS or their Y start equals part1YE,
-        ' so that they sit directly against the panel in Y.
-        Dim cabPartList = (From cabpart1 In cabParameterList(cabParameterActive).cabPartList Where cabpart1.lengthYprop < cabParameterList(cabParameterActive).partType(cabpart1.partType).partTypeThickness * 3 And cabpart1.lengthYprop > 0 And (Math.Round(cabpart1.posYprop + cabpart1.lengthYprop, 6) = Math.Round(part1YS, 6) Or Math.Round(cabpart1.posYprop, 6) = Math.Round(part1YE, 6)) Select cabpart1).ToList()
+        ' so that they sit directly against the panel in Y. Hardware rows are left out as above.
+        Dim cabPartList = (From cabpart1 In cabParameterList(cabParameterActive).cabPartList Where cabpart1.partType < 990 AndAlso cabpart1.lengthYprop < cabParameterList(cabParameterActive).partType(cabpart1.partType).partTypeThickness * 3 And cabpart1.lengthYprop > 0 And (Math.Round(cabpart1.posYprop + cabpart1.lengthYprop, 6) = Math.Round(part1YS, 6) Or Math.Round(cabpart1.posYprop, 6) = Math.Round(part1YE, 6)) Select cabpart1).ToList()
 
         Dim idPart As Integer
         Dim posX As Double
@@ -265,7 +266,7 @@ Partial Module cabDrawing
 
         ' This second pass takes parts thin in X whose Y end or Y start is flush with the panel's.
         Dim cabPartList2 = (From cabpart1 In cabParameterList(cabParameterActive).cabPartList Where
-                           cabpart1.lengthXprop < cabParameterList(cabParameterActive).partType(cabpart1.partType).partTypeThickness * 3 And cabpart1.lengthXprop > 0 And
+                           cabpart1.partType < 990 AndAlso cabpart1.lengthXprop < cabParameterList(cabParameterActive).partType(cabpart1.partType).partTypeThickness * 3 And cabpart1.lengthXprop > 0 And
                            ((Math.Round(cabpart1.posYprop + cabpart1.lengthYprop, 6) = Math.Round(part1YE, 6)) Or
                            (Math.Round(cabpart1.posYprop, 6) = Math.Round(part1YS, 6)))
                            Select cabpart1

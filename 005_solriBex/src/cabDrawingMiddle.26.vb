@@ -625,10 +625,10 @@ Partial Module cabDrawingMiddle
         ' Count check below cover empty lists.
         If drawerListCNC1.Count > 0 Or drawerName.Contains(" >> ") Then
             Dim drawerListCNC1A_maxHeight As Double
-            ' Candidates match the name or its "_b_" variant. Non-"_b_" entries also need a width
-            ' of at least the drawer depth.
+            ' Candidates match the name or its "_b_" variant. Non-"_b_" entries must also fit: a
+            ' wooden box no longer than the drawer depth (a system drawer has no wooden length).
             Dim drawerListCNC1A As List(Of cncDrawers) = drawerListCNC1.Where(Function(elem) ((elem.DrawerName Like drawerName & "*" OrElse elem.DrawerName = "/" & drawerName) OrElse
-                                                                                      (elem.DrawerName Like "*_b_*" AndAlso elem.DrawerName Like drawerName & "_b_")) AndAlso (elem.drawerLengthWoodenDrawer >= drawerDepth OrElse elem.DrawerName Like "*_b_*")).ToList
+                                                                                      (elem.DrawerName Like "*_b_*" AndAlso elem.DrawerName Like drawerName & "_b_")) AndAlso (elem.drawerLengthWoodenDrawer <= drawerDepth OrElse elem.DrawerName Like "*_b_*")).ToList
             drawerListCNC1A_maxHeight = 0
             For Each add As cncDrawers In drawerListCNC1A
                 If add.drawerMinHeight > drawerListCNC1A_maxHeight Then

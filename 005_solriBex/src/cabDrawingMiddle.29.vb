@@ -138,8 +138,8 @@ Partial Module cabDrawingMiddle
         Dim distInternalDrawerRightFallback As Double = distInternalDrawerRight
         ' A DIST-style partType(61) panel name (any case) or startPelraTo sets both internal side
         ' distances to 0. The runner references then fall on the area edges, and the dist-hole
-        ' branches below are skipped.
-        If globalVars.cabParameterList(globalVars.cabParameterActive).partType(61).partTypePanel.panelName.ToUpper.StartsWith("DIST") Or globalVars.startPelraTo Then
+        ' branches below are skipped. A part type without a panel (no material library) has no name.
+        If If(globalVars.cabParameterList(globalVars.cabParameterActive).partType(61).partTypePanel?.panelName, "").ToUpper.StartsWith("DIST") Or globalVars.startPelraTo Then
             distInternalDrawerLeft = 0
             distInternalDrawerRight = 0
         ElseIf INI.Lesen("CNC", "distConnector", iniTelteDex) = "LR" And cabMath.checkVersionOK(202438) Then
@@ -416,7 +416,7 @@ Partial Module cabDrawingMiddle
         'hier die daten der zarge und schublade einlesen
         'hier noch überlegen für "schmale" zargen, da brauchen wir auch mal eine 2 oder 3 punkte technik
         'check if we have a dist box to place the drawer
-        If globalVars.cabParameterList(globalVars.cabParameterActive).partType(61).partTypePanel.panelName.ToUpper.StartsWith("DIST") Or globalVars.startPelraTo Then
+        If If(globalVars.cabParameterList(globalVars.cabParameterActive).partType(61).partTypePanel?.panelName, "").ToUpper.StartsWith("DIST") Or globalVars.startPelraTo Then
             ' Same condition as before the dist branches, so the distances stay 0.
             distInternalDrawerLeft = 0
             distInternalDrawerRight = 0

@@ -91,4 +91,90 @@ Public Class DrawingRuleTests
         Assert.Single(Parts(cab, cabConstants.nameSeiteLinks))
     End Sub
 
+    ''' <summary>A click on a ribbon item of the main form, as its view raises it.</summary>
+    Private Shared Sub Click(item As DevComponents.DotNetBar.BaseItem)
+        GetType(DevComponents.DotNetBar.BaseItem).GetMethod("RaiseClick", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(item, Nothing)
+    End Sub
+
+    ''' <summary>The hardware library in an empty folder of the test's own, which it returns.</summary>
+    Private Shared Function OwnHardwareLibrary(name As String) As String
+        Dim folder As String = IO.Path.Combine(Windows.Forms.Application.StartupPath, name)
+        If IO.Directory.Exists(folder) Then IO.Directory.Delete(folder, True)
+        IO.Directory.CreateDirectory(folder)
+        globalVars.hardwarePathName = folder
+        Return folder
+    End Function
+
+    ''' <summary>Gives the area a front, as the front settings do, and redraws.</summary>
+    Private Shared Sub AddFront(cab As cabParameter, areaIDString As String, front As cabAreaParameter.front)
+        Dim area As cabArea = cab.cabAreaList.First(Function(a) a.cabAreaParameters.areaIDString = areaIDString)
+        changeVarsUI.cabParameterList_cabAreaList_cabAreaParameters_fronts_Add(area.idCAprop, front, area.idCAprop, area.idCAprop, 0)
+        MainForm.drawCabinetLocal(0)
+    End Sub
+
+    <Fact>
+    Public Sub SlidingDoorsAreDrawnWithTheHolesOfTheirFitting()
+        If TestRun.RunInOwnProcess(Me) Then Return
+        TestRun.StartBehindLicenceCheck()
+        Dim folder As String = OwnHardwareLibrary("issue22sliding")
+        Dim cab As cabParameter = Draw("800", "1", "0", False)
+        ' "Slide 16": a panel door whose fitting has one hole 10 deep up into the top, saved in its window.
+        Click(MainForm.ButtonItem175)
+        Dim form As SlidingDoorDetails = Global.solriBex.My.MyProject.Forms.SlidingDoorDetails
+        form.ComboBoxEx3.Text = "Slide 16"
+        form.ComboBoxEx1.Text = "z+"
+        form.ComboBoxEx2.Text = cabConstants.nameBodenOben
+        form.TextBoxX2.Text = "50" : form.TextBoxX3.Text = "20" : form.TextBoxX4.Text = "0" : form.TextBoxX5.Text = "10" : form.TextBoxX6.Text = "5"
+        form.ButtonX3.PerformClick()
+        form.ButtonX5.PerformClick()
+        form.Close()
+
+        ' On the left column (19 to 390.5): one door, half the column and the 25 overlap wide.
+        AddFront(cab, "1_1", New cabAreaParameter.front(100))
+        cab = globalVars.cabParameterList(0)
+        Dim door As cabParts = Assert.Single(cab.cabPartList, Function(p) p.partName = "frontSLD\1_1")
+        Assert.Equal({19.0, 210.75, 582.0}, {door.posXprop, Math.Round(door.lengthXprop, 3), door.lengthZprop})
+        Dim hole As cabParts.Drilling = Assert.Single(Assert.Single(Parts(cab, cabConstants.nameBodenOben)).partDrillings)
+        Assert.Equal({69.0, 701.0, 711.0}, {hole.drillPosX, hole.drillPosZ, hole.drillPosZ1})
+
+        ' The same on the only area of a cabinet without a divider.
+        AddFront(Draw("600", "0", "0", False), "1", New cabAreaParameter.front(100))
+        Assert.Single(globalVars.cabParameterList(0).cabPartList, Function(p) p.partName = "frontSLD\1")
+        Assert.Single(Assert.Single(Parts(globalVars.cabParameterList(0), cabConstants.nameBodenOben)).partDrillings)
+        IO.Directory.Delete(folder, True)
+    End Sub
+
+    <Fact>
+    Public Sub SystemDrawersGetTheirBoxAndRunnerHoles()
+        If TestRun.RunInOwnProcess(Me) Then Return
+        TestRun.StartBehindLicenceCheck()
+        Dim folder As String = OwnHardwareLibrary("issue22drawer")
+        Dim cab As cabParameter = Draw("800", "1", "0", False)
+        ' "Tandem 500", a system drawer (500 long, from 500 deep and 150 high) with one runner hole
+        ' 13 deep into the side, 37 behind the front and 32 above the drawer, saved in its window.
+        Click(MainForm.ButtonItem133)
+        Dim form As DrawerDetails = Global.solriBex.My.MyProject.Forms.DrawerDetails
+        form.ComboBoxEx3.Text = "Tandem"
+        form.ComboBoxEx5.Text = "Tandem 500"
+        form.ComboBoxEx4.Text = form.ComboBoxEx4.Items(1).ToString()
+        form.TextBoxX8.Text = "500" : form.TextBoxX7.Text = "150" : form.TextBoxX11.Text = "500"
+        form.ComboBoxEx1.Text = "x-"
+        form.ComboBoxEx2.Text = cabConstants.nameSeite
+        form.TextBoxX2.Text = "0" : form.TextBoxX3.Text = "37" : form.TextBoxX4.Text = "32" : form.TextBoxX5.Text = "13" : form.TextBoxX6.Text = "5"
+        form.ButtonX3.PerformClick()
+        form.ButtonX5.PerformClick()
+        form.Close()
+
+        ' A drawer front on the right column (409.5 to 781): the box bottom fills the column, 500
+        ' long from the front's back face, and the runner hole goes into the divider on its left.
+        AddFront(cab, "1_2", New cabAreaParameter.front(5) With {.drawerName = "Tandem 500"})
+        cab = globalVars.cabParameterList(0)
+        Dim bottom As cabParts = Assert.Single(Parts(cab, cabConstants.nameSystemDrawerboxBottom))
+        Assert.Equal({409.5, -560.0, 371.5, 500.0}, {bottom.posXprop, bottom.posYprop, bottom.lengthXprop, bottom.lengthYprop})
+        Dim hole As cabParts.Drilling = Assert.Single(Assert.Single(Parts(cab, cabConstants.nameMittelSeite)).partDrillings)
+        Assert.Equal({409.5, 396.5, -523.0}, {hole.drillPosX, hole.drillPosX1, hole.drillPosY})
+        Assert.Single(cab.cabPartList, Function(p) p.partName = "Tandem 500")
+        IO.Directory.Delete(folder, True)
+    End Sub
+
 End Class
