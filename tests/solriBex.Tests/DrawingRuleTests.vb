@@ -4,7 +4,7 @@ Imports Xunit
 Imports solriBex
 
 ''' <summary>
-''' Issue 13, behind the licence check: the drawing rules of the middle section checked on the part
+''' Issues 13 and 22, behind the licence check: the drawing rules of the middle section checked on the part
 ''' list drawCabinetLocal builds (sizes and positions in mm; carcass and fronts 19 thick, the
 ''' carcass from z 100 to 720 over a 100 high plinth, its front face at y -560).
 ''' </summary>
