@@ -78,6 +78,7 @@ namespace CoreExtension.ParserExtension
                 document = XDocument.Load(reader);
             }
             XElement session = document.Root;
+            if (session.Name.LocalName != "Session") throw new InvalidDataException(path + " holds no 3DGENERATOR scene (root " + session.Name + ")");
 
             var scene = new Scene();
             scene.SceneContainer.Children.Clear();
@@ -383,9 +384,10 @@ namespace CoreExtension.ParserExtension
             var root = IsJson(path)
                 ? Newtonsoft.Json.JsonConvert.DeserializeXNode(File.ReadAllText(path)).Root
                 : XDocument.Load(path).Root;
+            if (root.Name.LocalName != "TRayScene" || root.Element("Tree") == null) throw new InvalidDataException(path + " holds no scene tree");
             var scene = new Scene();
             scene.SceneContainer.Children.Clear();
-            foreach (var e in root.Element("Tree")?.Elements() ?? Enumerable.Empty<XElement>())
+            foreach (var e in root.Element("Tree").Elements())
             {
                 var element = Read(e, scene);
                 if (element != null) scene.SceneContainer.AddChild(element);

@@ -98,33 +98,48 @@ namespace PelvaTor.Tests
         }
 
         /// <summary>
-        /// Issue 24: the viewer with a scene, then a broken .xml, .TRayX and .json: each load asks
-        /// about the file log and opens no crash report (whose Close would end the program).
+        /// Issue 24: the viewer with a scene, then a broken .xml, .TRayX and .json; issue 29: files
+        /// that are read but hold no scene (another root, a JSON cut after a value). Each load asks
+        /// about the file log and opens no crash report (whose Close would end the program); a good
+        /// scene loads afterwards.
         /// </summary>
         [Fact]
         public void ABrokenSceneChosenForLoadingLeavesTheViewerRunningWithTheShownScene()
         {
             if (PelvaTorRun.RunInOwnProcess(this)) return;
             var folder = PelvaTorRun.NewSceneFolder();
-            var broken = new[] { "kaputt.xml", "kaputt.TRayX", "kaputt.json" }.Select(n => Path.Combine(folder, n)).ToArray();
+            var broken = new[] { "kaputt.xml", "kaputt.TRayX", "kaputt.json", "liste.xml", "liste.json", "abgeschnitten.json" }.Select(n => Path.Combine(folder, n)).ToArray();
             File.WriteAllText(broken[0], "<Session><Kamera X=\"2000\"");
             File.WriteAllText(broken[1], "<TRayScene><Tree>");
             File.WriteAllText(broken[2], "{\"TRayScene\": {\"Tree\": ");
+            File.WriteAllText(broken[3], "<Einkaufsliste><Milch>1</Milch></Einkaufsliste>");
+            File.WriteAllText(broken[4], "{\"Einkaufsliste\": {\"Milch\": \"1\"}}");
+            File.WriteAllText(broken[5], "{ \"TRayScene\": { \"CurrentCamera\": { \"@Name\": \"Camera\", ");
+            var again = Path.Combine(folder, "wieder.xml");
+            File.Copy(Path.Combine(folder, "OGL.xml"), again);
             var viewer = new global::PelvaTor.PelvaTor(true);
             viewer.Show();
             try
             {
                 Environment.SetEnvironmentVariable("XDG_DESKTOP_DIR", folder);
-                PelvaTorRun.AnswerFileDialogs(new[] { Path.Combine(folder, "OGL.xml") }.Concat(broken).ToArray());
+                PelvaTorRun.AnswerFileDialogs(new[] { Path.Combine(folder, "OGL.xml") }.Concat(broken).Concat(new[] { again }).ToArray());
                 var questions = PelvaTorRun.AnswerMessageBoxes(DialogResult.No);
-                for (var i = 0; i < 4; i++)
+                PelvaTorRun.Call(viewer, "buttonItemLoad_Click", null, EventArgs.Empty);
+                var elements = Field<ComboBoxItem>(viewer, "comboBoxSceneElements").Items.Cast<object>().ToArray();
+                foreach (var _ in broken)
                     PelvaTorRun.Call(viewer, "buttonItemLoad_Click", null, EventArgs.Empty);
 
-                Assert.Equal(new[] { "File reading error", "File reading error", "File reading error" }, questions);
+                Assert.Equal(Enumerable.Repeat("File reading error", broken.Length), questions);
                 Assert.Empty(Application.OpenForms.OfType<Forms.SendCrashReport>());
                 Assert.True(viewer.Visible);
                 Assert.Equal(new[] { "Boden3", "Deckel4", "Seite links1", "Seite rechts2" }, PartNames(viewer));
+                Assert.Equal(elements, Field<ComboBoxItem>(viewer, "comboBoxSceneElements").Items.Cast<object>());
                 Assert.Equal("PelvaTor - " + Path.Combine(folder, "OGL.xml"), viewer.Text);
+
+                PelvaTorRun.Call(viewer, "buttonItemLoad_Click", null, EventArgs.Empty);
+                Assert.Equal(broken.Length, questions.Count);
+                Assert.Equal(new[] { "Boden3", "Deckel4", "Seite links1", "Seite rechts2" }, PartNames(viewer));
+                Assert.Equal("PelvaTor - " + again, viewer.Text);
             }
             finally
             {
