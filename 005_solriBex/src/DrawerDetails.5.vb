@@ -36,9 +36,11 @@ Partial Public Class DrawerDetails
         ' Both counts are taken after the front is added, so drawerFX - count numbers the list
         ' entries from 0.
         Dim count = ViewportLayout1.Entities.Count
+        Dim selectedHole As Integer = -1
         If ListBox1.SelectedItem IsNot Nothing Then
-            Dim selectedHole As Integer = CInt(Val(ListBox1.SelectedItem))
+            selectedHole = CInt(Val(ListBox1.SelectedItem))
         End If
+        ListBox1.Items.Clear()
         Dim drawerFX = ViewportLayout1.Entities.Count
         ' Val reads only "." as the decimal separator, so "12,5" would give 12 without this
         ' replace.
@@ -255,6 +257,7 @@ Partial Public Class DrawerDetails
             End If
             holeMeshAdded = holeMeshAdded + 1
         Next
+        If selectedHole >= 0 And ListBox1.Items.Count > selectedHole Then ListBox1.SelectedIndex = selectedHole
         ViewportLayout1.Refresh()
         ViewportLayout1.Invalidate()
         ViewportLayout1.ActionMode = CType(9, actionType)

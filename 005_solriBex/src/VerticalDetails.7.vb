@@ -95,7 +95,7 @@ Partial Public Class VerticalDetails
         overlapBottomRight = CInt(cabParameterList(cabParameterActive).cabOverlapBottomRight)
 
         detailMiddle = cabParameterList(cabParameterActive).cabDetailMS
-        detailMiddleTop = cabParameterList(cabParameterActive).cabDivideTop
+        detailMiddleTop = If(cabParameterList(cabParameterActive).cabDivideTop, 1, 0)
         detailMiddleBottom = cabParameterList(cabParameterActive).cabDivideBottom
 
     End Sub

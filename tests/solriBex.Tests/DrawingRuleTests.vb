@@ -4,7 +4,7 @@ Imports Xunit
 Imports solriBex
 
 ''' <summary>
-''' Issues 13 and 22, behind the licence check: the drawing rules of the middle section checked on the part
+''' Issues 13, 22 and 28, behind the licence check: the drawing rules of the middle section checked on the part
 ''' list drawCabinetLocal builds (sizes and positions in mm; carcass and fronts 19 thick, the
 ''' carcass from z 100 to 720 over a 100 high plinth, its front face at y -560).
 ''' </summary>
@@ -123,7 +123,7 @@ Public Class DrawingRuleTests
     End Sub
 
     <Fact>
-    Public Sub AClickOnTheMiddleTopInTheDetailsWindowDividesTheTop()
+    Public Sub AClickOnTheMiddleTopInTheDetailsWindowDividesTheTopAndReopensDivided()
         If TestRun.RunInOwnProcess(Me) Then Return
         TestRun.StartBehindLicenceCheck()
         Draw("800", "1", "0", False)
@@ -142,6 +142,12 @@ Public Class DrawingRuleTests
         Assert.Equal(2, view.Entities.Where(Function(en) TryCast(en.EntityData, partDetails)?.partNameprop = "top").Count())
         details.Close()
         Assert.Equal(2, Parts(globalVars.cabParameterList(0), cabConstants.nameBodenOben).Count)
+
+        ' Opened again, the window shows the top divided: both tops and the middle side.
+        Click(MainForm.ButtonItem106)
+        Application.DoEvents()
+        view = Application.OpenForms.OfType(Of VerticalDetails)().Single().ViewportLayout1
+        Assert.Equal({"ms", "top", "top"}, view.Entities.Select(Function(en) TryCast(en.EntityData, partDetails)?.partNameprop).Where(Function(n) n = "top" Or n = "ms").OrderBy(Function(n) n))
     End Sub
 
     ''' <summary>A click on a ribbon item of the main form, as its view raises it.</summary>

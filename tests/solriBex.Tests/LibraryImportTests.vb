@@ -5,7 +5,7 @@ Imports Xunit
 Imports solriBex
 
 ''' <summary>
-''' Issue 16, behind the licence check: the hardware and material libraries (tcHardware.tcHW,
+''' Issues 16 and 28, behind the licence check: the hardware and material libraries (tcHardware.tcHW,
 ''' tcMaterial.tcMAT) through their windows and imports, each on a library of the test's own.
 ''' </summary>
 <Collection("solriBex")>
@@ -188,6 +188,38 @@ Public Class LibraryImportTests
         form.ButtonX5.PerformClick()
 
         Assert.Equal({"Box 450"}, globalVars.cabCNCDrawersList.Select(Function(d) d.drawerName))
+        Directory.Delete(folder, True)
+    End Sub
+
+    <Fact>
+    Public Sub TheHoleListHoldsOneRowPerHoleAndAPickEditsThatHole()
+        If TestRun.RunInOwnProcess(Me) Then Return
+        Dim folder As String = Start()
+        Dim form As DrawerDetails = Global.solriBex.My.MyProject.Forms.DrawerDetails
+        form.fillDrawer()
+        form.Show()
+        ' "Tandem 500" with two holes, saved, then redrawn for a new front height.
+        form.ComboBoxEx3.Text = "Tandem" : form.ComboBoxEx5.Text = "Tandem 500"
+        For Each x As String In {"37", "261"}
+            form.TextBoxX2.Text = x : form.TextBoxX3.Text = "0" : form.TextBoxX4.Text = "32" : form.TextBoxX5.Text = "13" : form.TextBoxX6.Text = "5"
+            form.ButtonX3.PerformClick()
+        Next
+        form.ButtonX5.PerformClick()
+        form.TextBoxX7.Text = "150"
+        ' The runner's .ixm export: both drawer sides, two holes each (x, y, depth, diameter). The
+        ' import puts its holes in place of the drawer's.
+        Dim drill As String = "<operation type=""drill"">|<transform x=""{0}"" y=""{1}"" z=""0"" orx=""0"" ory=""0"" orz=""0""/>|<attribute name=""depth"" value=""{2}""/>|<attribute name=""diameter"" value=""{3}""/>|<attribute name=""wgid"" value=""1""/>|</operation>"
+        Dim side As String = "<part id=""{0}"" type=""DRAWER SIDE {0}"">|<dimension width=""500"" depth=""16"" height=""150""/>|<operations>|{1}|{2}|</operations>|</part>"
+        Dim ixm As String = Path.Combine(folder, "runner.ixm")
+        File.WriteAllLines(ixm, (String.Format(side, "LEFT", String.Format(drill, 64, 40, 10, 8), String.Format(drill, 224, 72, 11, 6)) & "|" &
+                                 String.Format(side, "RIGHT", String.Format(drill, 96, 48, 12, 5), String.Format(drill, 192, 80, 13, 4))).Split("|"c))
+        form.TextBoxX1.Text = ixm
+        form.ButtonX9.PerformClick()
+
+        Assert.Equal(4, form.ListBox1.Items.Count)
+        form.ListBox1.SelectedIndex = 2
+        Assert.Equal({"96", "0", "48", "12", "5"}, {form.TextBoxX2.Text, form.TextBoxX3.Text, form.TextBoxX4.Text, form.TextBoxX5.Text, form.TextBoxX6.Text})
+        File.Delete(Path.Combine(Application.StartupPath, "temp.dxf"))
         Directory.Delete(folder, True)
     End Sub
 
