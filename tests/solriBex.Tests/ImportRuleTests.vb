@@ -4,7 +4,7 @@ Imports Xunit
 Imports solriBex
 
 ''' <summary>
-''' Rules of the hardware wizard and of opening a cabinet file (issues 16, 25).
+''' Rules of the hardware wizard and of opening a cabinet file (issues 16, 25, 30).
 ''' </summary>
 <Collection("solriBex")>
 Public Class ImportRuleTests
@@ -20,7 +20,8 @@ Public Class ImportRuleTests
     Public Sub RunnerWizardOfThePartnerModeSavesTheChosenRunner()
         If TestRun.RunInOwnProcess(Me) Then Return
         Start()
-        ' The stand-in partner catalogue (stubs/PartnerCatalogue); the type's default runner is taken.
+        ' The stand-in partner catalogue (stubs/PartnerCatalogue); the type's defaults are taken, down to the
+        ' system height (a nominal length has no default).
         globalVars.m3BaugruppenPfad = Application.StartupPath & "\PartnerCatalogue"
         globalVars.startPelraTo = True
 
@@ -32,7 +33,7 @@ Public Class ImportRuleTests
 
         Assert.True(wizard.Button1.Enabled)
         wizard.Button1.PerformClick()
-        Assert.Contains("$Zargen;1/0/1;1/0/1;10/1/101;11/10/450;", globalVars.cabParameterList(0).cabDrawerName)
+        Assert.Contains("$Zargen;1/0/1;1/0/1;10/1/101;11/10/25;12/11/1;13/12/125;14/13/35;", globalVars.cabParameterList(0).cabDrawerName)
     End Sub
 
     <Fact>
@@ -49,8 +50,10 @@ Public Class ImportRuleTests
         front.Show()
         front.ButtonX1.PerformClick()
 
-        ' In the wizard: the runners of the type "Zargen", one of them picked, then Speichern.
+        ' In the wizard: the runners of the type "Zargen", one of them picked down to a nominal length, the
+        ' result grid read for each length, then Speichern.
         Dim systems, lengths As String()
+        Dim grids As New List(Of String())
         Dim saved As IAsyncResult = Nothing
         Dim t As New Timer With {.Interval = 200}
         AddHandler t.Tick,
@@ -61,7 +64,11 @@ Public Class ImportRuleTests
                 w.ComboBoxEx1.Text = "Zargen"
                 systems = w.ComboBoxEx4.Items.Cast(Of String).Where(Function(s) s <> "").ToArray()
                 w.ComboBoxEx4.SelectedItem = systems.Single(Function(s) s.Contains("/Kugelauszug/"))
-                lengths = w.ComboBoxEx5.Items.Cast(Of String).Where(Function(s) s <> "").Select(Function(s) Split(s, "/")(1)).ToArray()
+                lengths = w.ComboBoxEx9.Items.Cast(Of String).Where(Function(s) s <> "").Select(Function(s) Split(s, "/")(1)).ToArray()
+                For Each length As String In {"500", "550"}
+                    w.ComboBoxEx9.SelectedItem = w.ComboBoxEx9.Items.Cast(Of String).Single(Function(s) s.Contains("/" & length & "/"))
+                    grids.Add(w.DataGridViewX1.Rows.Cast(Of DataGridViewRow).Select(Function(r) String.Join("|", r.Cells.Cast(Of DataGridViewCell).Select(Function(c) CStr(c.Value)))).ToArray())
+                Next
                 If w.Button1.Enabled Then saved = w.BeginInvoke(New Action(AddressOf w.Button1.PerformClick))
             End Sub
         t.Start()
@@ -73,9 +80,12 @@ Public Class ImportRuleTests
 
         Assert.Equal({"Rollenauszug", "Kugelauszug"}, systems.Select(Function(s) Split(s, "/")(1)))
         Assert.Equal({"500", "550"}, lengths)
+        ' One row for each length: the chosen path to the width, the length found and its runner.
+        Assert.Equal({"ZARGEN|ZARGEN|ZARGEN|Kugelauszug|45 kg|Vollauszug|13|500|KA-500|"}, grids(0))
+        Assert.Equal({"ZARGEN|ZARGEN|ZARGEN|Kugelauszug|45 kg|Vollauszug|13|550|KA-550|"}, grids(1))
         front.EndInvoke(saved)
-        Assert.Equal("Zargen - ZARGEN - ZARGEN - Kugelauszug - 500", CStr(row.Cells(1).Value))
-        Assert.StartsWith(CStr(row.Cells(1).Value) & "$Zargen;1/0/1;1/0/1;20/1/102;21/20/500;", globalVars.cabParameterList(0).cabAreaList(2).cabAreaParameters.fronts(0).drawerName)
+        Assert.Equal("Zargen - ZARGEN - ZARGEN - Kugelauszug - 45 kg - Vollauszug - 13 - 45 - 550", CStr(row.Cells(1).Value))
+        Assert.StartsWith(CStr(row.Cells(1).Value) & "$Zargen;1/0/1;1/0/1;20/1/102;21/20/45;22/21/2;23/22/130;24/23/45;26/24/550;", globalVars.cabParameterList(0).cabAreaList(2).cabAreaParameters.fronts(0).drawerName)
     End Sub
 
     <Fact>
