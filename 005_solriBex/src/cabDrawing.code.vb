@@ -148,11 +148,12 @@ Partial Module cabDrawing
                                  TelteDex2017.Model1.Entities.Count - 1, partThickness, partLength, partWidth)
         part.partGrainRotated = grainRotated
         changeVarsUI.cabParameterList_cabPartList_Add(part, panelName, grainRotated)
+        Dim listed As Boolean = cab.cabPartList.Contains(part)
         ' The board, last in the list, joins the areas it bounds (top, bottom, sides, front, back).
-        If cab.cabPartList.Contains(part) Then fillAreaPartIDs(posX, panelName, panelAreaID, posY, posZ)
+        If listed Then fillAreaPartIDs(posX, panelName, panelAreaID, posY, posZ)
         ' The board's entity knows its part-list row ("cab_row", column 36), as the 2D drawings read it.
         Dim tag As Object = TelteDex2017.Model1.Entities(TelteDex2017.Model1.Entities.Count - 1).EntityData
-        If cab.cabPartList.Contains(part) AndAlso TypeOf tag Is partDetails Then CType(tag, partDetails).partIDPartlistStr = part.partListArray(36)
+        If listed AndAlso TypeOf tag Is partDetails Then CType(tag, partDetails).partIDPartlistStr = part.partListArray(36)
     End Sub
 
     ''' <summary>
