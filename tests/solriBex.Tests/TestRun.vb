@@ -74,6 +74,8 @@ Public Module TestRun
             Console.WriteLine("passed")
             Return 0
         Catch e As TargetInvocationException
+            ' Type and message first: under Mono the full text can itself fail (StackTrace.AddFrames).
+            Console.WriteLine(e.InnerException.GetType().FullName & ": " & e.InnerException.Message)
             Console.WriteLine(e.InnerException)
             Return 1
         End Try
