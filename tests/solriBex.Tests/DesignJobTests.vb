@@ -22,7 +22,7 @@ Public Class DesignJobTests
     End Function
 
     ''' <summary>The grid row of a Settings dialog whose description is name.</summary>
-    Private Shared Function GridRow(grid As DataGridView, name As String) As DataGridViewRow
+    Friend Shared Function GridRow(grid As DataGridView, name As String) As DataGridViewRow
         Return grid.Rows.Cast(Of DataGridViewRow)().First(Function(r) CStr(r.Cells(0).Value) = name)
     End Function
 

@@ -100,7 +100,7 @@ Public Class DrawingRuleTests
         Dim dialog As SettingsArea = Global.solriBex.My.MyProject.Forms.SettingsArea
         dialog.Show()
         Application.DoEvents()
-        dialog.DataGridView1.Rows.Cast(Of DataGridViewRow)().First(Function(r) CStr(r.Cells(0).Value) = dialog.listSettings(row).nameSetting).Cells(1).Value = value
+        DesignJobTests.GridRow(dialog.DataGridView1, dialog.listSettings(row).nameSetting).Cells(1).Value = value
         dialog.ButtonX1.PerformClick()
     End Sub
 
@@ -127,8 +127,7 @@ Public Class DrawingRuleTests
         If TestRun.RunInOwnProcess(Me) Then Return
         TestRun.StartBehindLicenceCheck()
         Draw("800", "1", "0", False)
-        Click(MainForm.ButtonItem106)
-        Application.DoEvents()
+        MainFormItemTests.Click(MainForm.ButtonItem106)
         Dim details As VerticalDetails = Application.OpenForms.OfType(Of VerticalDetails)().Single()
         Dim view As devDept.Eyeshot.ViewportLayout = details.ViewportLayout1
         ' A left click on the middle of the pick box over the divider's top, as the mouse sends it.
@@ -144,15 +143,9 @@ Public Class DrawingRuleTests
         Assert.Equal(2, Parts(globalVars.cabParameterList(0), cabConstants.nameBodenOben).Count)
 
         ' Opened again, the window shows the top divided: both tops and the middle side.
-        Click(MainForm.ButtonItem106)
-        Application.DoEvents()
+        MainFormItemTests.Click(MainForm.ButtonItem106)
         view = Application.OpenForms.OfType(Of VerticalDetails)().Single().ViewportLayout1
         Assert.Equal({"ms", "top", "top"}, view.Entities.Select(Function(en) TryCast(en.EntityData, partDetails)?.partNameprop).Where(Function(n) n = "top" Or n = "ms").OrderBy(Function(n) n))
-    End Sub
-
-    ''' <summary>A click on a ribbon item of the main form, as its view raises it.</summary>
-    Private Shared Sub Click(item As DevComponents.DotNetBar.BaseItem)
-        GetType(DevComponents.DotNetBar.BaseItem).GetMethod("RaiseClick", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(item, Nothing)
     End Sub
 
     ''' <summary>The hardware library in an empty folder of the test's own, which it returns.</summary>
@@ -178,7 +171,7 @@ Public Class DrawingRuleTests
         Dim folder As String = OwnHardwareLibrary("issue22sliding")
         Dim cab As cabParameter = Draw("800", "1", "0", False)
         ' "Slide 16": a panel door whose fitting has one hole 10 deep up into the top, saved in its window.
-        Click(MainForm.ButtonItem175)
+        MainFormItemTests.Click(MainForm.ButtonItem175)
         Dim form As SlidingDoorDetails = Global.solriBex.My.MyProject.Forms.SlidingDoorDetails
         form.ComboBoxEx3.Text = "Slide 16"
         form.ComboBoxEx1.Text = "z+"
@@ -211,7 +204,7 @@ Public Class DrawingRuleTests
         Dim cab As cabParameter = Draw("800", "1", "0", False)
         ' "Tandem 500", a system drawer (500 long, from 500 deep and 150 high) with one runner hole
         ' 13 deep into the side, 37 behind the front and 32 above the drawer, saved in its window.
-        Click(MainForm.ButtonItem133)
+        MainFormItemTests.Click(MainForm.ButtonItem133)
         Dim form As DrawerDetails = Global.solriBex.My.MyProject.Forms.DrawerDetails
         form.ComboBoxEx3.Text = "Tandem"
         form.ComboBoxEx5.Text = "Tandem 500"

@@ -75,7 +75,7 @@ Public Class ImportRuleTests
         ' Row 45 of the front settings opens the wizard.
         front = Global.solriBex.My.MyProject.Forms.SettingsFront
         front.Show()
-        Dim row As DataGridViewRow = front.DataGridView1.Rows.Cast(Of DataGridViewRow).First(Function(r) CStr(r.Cells(0).Value) = front.listSettings(46).nameSetting)
+        Dim row As DataGridViewRow = DesignJobTests.GridRow(front.DataGridView1, front.listSettings(46).nameSetting)
         front.DataGridView1.CurrentCell = row.Cells(1)
 
         Assert.Equal({"Rollenauszug", "Kugelauszug"}, systems.Select(Function(s) Split(s, "/")(1)))

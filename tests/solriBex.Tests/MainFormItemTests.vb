@@ -15,7 +15,7 @@ Public Class MainFormItemTests
     Private Shared answerTimer As Timer
 
     ''' <summary>A click on a ribbon or radial-menu item, as its view raises it.</summary>
-    Private Shared Sub Click(item As DevComponents.DotNetBar.BaseItem)
+    Friend Shared Sub Click(item As DevComponents.DotNetBar.BaseItem)
         GetType(DevComponents.DotNetBar.BaseItem).GetMethod("RaiseClick", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(item, Nothing)
         Application.DoEvents()
     End Sub

@@ -179,6 +179,21 @@ Public Class PartDisplayTests
         End Using
     End Function
 
+    ''' <summary>
+    ''' The PDFs cups-pdf writes into folder that are not in before, oldest first, once count of them
+    ''' are there (it writes one per job, after the job has been sent) or a minute has passed.
+    ''' </summary>
+    Private Shared Function NewPdfJobs(folder As String, before As HashSet(Of String), count As Integer) As List(Of String)
+        Dim jobs As New List(Of String)
+        Dim watch As Stopwatch = Stopwatch.StartNew()
+        While jobs.Count < count And watch.ElapsedMilliseconds < 60000
+            Threading.Thread.Sleep(500)
+            If Directory.Exists(folder) Then jobs = Directory.GetFiles(folder, "*.pdf").Where(Function(f) Not before.Contains(f)).OrderBy(Function(f) File.GetLastWriteTime(f)).ToList()
+        End While
+        Threading.Thread.Sleep(1000)
+        Return jobs
+    End Function
+
     <Fact>
     Public Sub PrintSendsTheModelAndThePartListPageByPage()
         If TestRun.RunInOwnProcess(Me) Then Return
@@ -197,15 +212,8 @@ Public Class PartDisplayTests
 
         Click(MainForm, "Button10_Click")
 
-        ' cups-pdf writes one PDF per job, after the job has been sent.
-        Dim jobs As New List(Of String)
-        Dim watch As Stopwatch = Stopwatch.StartNew()
-        While jobs.Count < 2 And watch.ElapsedMilliseconds < 60000
-            Threading.Thread.Sleep(500)
-            If Directory.Exists(folder) Then jobs = Directory.GetFiles(folder, "*.pdf").Where(Function(f) Not before.Contains(f)).OrderBy(Function(f) File.GetLastWriteTime(f)).ToList()
-        End While
+        Dim jobs As List(Of String) = NewPdfJobs(folder, before, 2)
         Assert.Equal(2, jobs.Count)
-        Threading.Thread.Sleep(1000)
         ' First the model on one page, then the part list on two, each with the header line.
         Assert.Contains("Pages:           1" & vbLf, Poppler("pdfinfo", """" & jobs(0) & """"))
         Assert.Contains("Pages:           2" & vbLf, Poppler("pdfinfo", """" & jobs(1) & """"))
@@ -258,13 +266,7 @@ Public Class PartDisplayTests
         Click(PartWindow, "ButtonX1_Click_1")
 
         Assert.Null(failure)
-        Dim jobs As New List(Of String)
-        Dim watch As Stopwatch = Stopwatch.StartNew()
-        While jobs.Count = 0 And watch.ElapsedMilliseconds < 60000
-            Threading.Thread.Sleep(500)
-            If Directory.Exists(folder) Then jobs = Directory.GetFiles(folder, "*.pdf").Where(Function(f) Not before.Contains(f)).ToList()
-        End While
-        Threading.Thread.Sleep(1000)
+        Dim jobs As List(Of String) = NewPdfJobs(folder, before, 1)
         Assert.Contains("Pages:           1" & vbLf, Poppler("pdfinfo", """" & jobs.Single() & """"))
         File.Delete(jobs.Single())
         File.Delete(Path.Combine(Application.StartupPath, "part_0.emf"))
