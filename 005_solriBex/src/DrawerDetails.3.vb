@@ -205,29 +205,7 @@ Partial Public Class DrawerDetails
                         holePos = "z-"
                     End If
                     ComboBoxEx1.Text = holePos
-                    ' Reference IDs n and n + 20 give the same part name for n from 0 to 9, and
-                    ' IDs 1 and 2 both show the drawer box front.
-                    If currentDrawer(holeSelected).holeReferenceID = 0 Or currentDrawer(holeSelected).holeReferenceID = 20 Then
-                        ComboBoxEx2.Text = cabConstants.nameSeite
-                    ElseIf currentDrawer(holeSelected).holeReferenceID = 1 Or currentDrawer(holeSelected).holeReferenceID = 21 Then
-                        ComboBoxEx2.Text = cabConstants.nameDrawerboxFront
-                    ElseIf currentDrawer(holeSelected).holeReferenceID = 2 Or currentDrawer(holeSelected).holeReferenceID = 22 Then
-                        ComboBoxEx2.Text = cabConstants.nameDrawerboxFront
-                    ElseIf currentDrawer(holeSelected).holeReferenceID = 3 Or currentDrawer(holeSelected).holeReferenceID = 23 Then
-                        ComboBoxEx2.Text = cabConstants.nameDrawerboxBack
-                    ElseIf currentDrawer(holeSelected).holeReferenceID = 4 Or currentDrawer(holeSelected).holeReferenceID = 24 Then
-                        ComboBoxEx2.Text = cabConstants.nameDrawerFront
-                    ElseIf currentDrawer(holeSelected).holeReferenceID = 5 Or currentDrawer(holeSelected).holeReferenceID = 25 Then
-                        ComboBoxEx2.Text = cabConstants.nameDrawerboxSideLeft
-                    ElseIf currentDrawer(holeSelected).holeReferenceID = 6 Or currentDrawer(holeSelected).holeReferenceID = 26 Then
-                        ComboBoxEx2.Text = cabConstants.nameDrawerboxBottom
-                    ElseIf currentDrawer(holeSelected).holeReferenceID = 7 Or currentDrawer(holeSelected).holeReferenceID = 27 Then
-                        ComboBoxEx2.Text = cabConstants.nameBodenUnten
-                    ElseIf currentDrawer(holeSelected).holeReferenceID = 8 Or currentDrawer(holeSelected).holeReferenceID = 28 Then
-                        ComboBoxEx2.Text = cabConstants.nameBodenOben
-                    ElseIf currentDrawer(holeSelected).holeReferenceID = 9 Or currentDrawer(holeSelected).holeReferenceID = 29 Then
-                        ComboBoxEx2.Text = cabConstants.nameDrawerFront & " : " & globalVars.useLanguage.SettingsFreePattern_UntenLinks
-                    End If
+                    showHoleReference()
 
                     ' The marker position uses the same pairing of IDs n and n + 20, and the
                     ' values are set here before redrawAll runs.
@@ -283,6 +261,35 @@ Partial Public Class DrawerDetails
             End If
         End If
 
+    End Sub
+    ''' <summary>
+    ''' Shows the picked hole's reference part in ComboBoxEx2, for a pick in the view and in the
+    ''' hole list alike.
+    ''' </summary>
+    Private Sub showHoleReference()
+        ' Reference IDs n and n + 20 give the same part name for n from 0 to 9, and
+        ' IDs 1 and 2 both show the drawer box front.
+        If currentDrawer(holeSelected).holeReferenceID = 0 Or currentDrawer(holeSelected).holeReferenceID = 20 Then
+            ComboBoxEx2.Text = cabConstants.nameSeite
+        ElseIf currentDrawer(holeSelected).holeReferenceID = 1 Or currentDrawer(holeSelected).holeReferenceID = 21 Then
+            ComboBoxEx2.Text = cabConstants.nameDrawerboxFront
+        ElseIf currentDrawer(holeSelected).holeReferenceID = 2 Or currentDrawer(holeSelected).holeReferenceID = 22 Then
+            ComboBoxEx2.Text = cabConstants.nameDrawerboxFront
+        ElseIf currentDrawer(holeSelected).holeReferenceID = 3 Or currentDrawer(holeSelected).holeReferenceID = 23 Then
+            ComboBoxEx2.Text = cabConstants.nameDrawerboxBack
+        ElseIf currentDrawer(holeSelected).holeReferenceID = 4 Or currentDrawer(holeSelected).holeReferenceID = 24 Then
+            ComboBoxEx2.Text = cabConstants.nameDrawerFront
+        ElseIf currentDrawer(holeSelected).holeReferenceID = 5 Or currentDrawer(holeSelected).holeReferenceID = 25 Then
+            ComboBoxEx2.Text = cabConstants.nameDrawerboxSideLeft
+        ElseIf currentDrawer(holeSelected).holeReferenceID = 6 Or currentDrawer(holeSelected).holeReferenceID = 26 Then
+            ComboBoxEx2.Text = cabConstants.nameDrawerboxBottom
+        ElseIf currentDrawer(holeSelected).holeReferenceID = 7 Or currentDrawer(holeSelected).holeReferenceID = 27 Then
+            ComboBoxEx2.Text = cabConstants.nameBodenUnten
+        ElseIf currentDrawer(holeSelected).holeReferenceID = 8 Or currentDrawer(holeSelected).holeReferenceID = 28 Then
+            ComboBoxEx2.Text = cabConstants.nameBodenOben
+        ElseIf currentDrawer(holeSelected).holeReferenceID = 9 Or currentDrawer(holeSelected).holeReferenceID = 29 Then
+            ComboBoxEx2.Text = cabConstants.nameDrawerFront & " : " & globalVars.useLanguage.SettingsFreePattern_UntenLinks
+        End If
     End Sub
     ''' <summary>
     ''' Switches the dialog to the interior drawer layout. Of the controls set here, only TextBoxX1,

@@ -338,21 +338,7 @@ Partial Public Class DrawerDetails
                 ComboBoxEx1.Text = strHoleDirection
 
 
-                ' The last digit of the reference ID picks the reference corner. For example, 1,
-                ' 11 and 21 all give the same corner.
-                If currentDrawer(holeSelected).holeReferenceID = 1 Or currentDrawer(holeSelected).holeReferenceID = 11 Or currentDrawer(holeSelected).holeReferenceID = 21 Then
-                    ComboBoxEx2.Text = globalVars.useLanguage.SettingsFreePattern_ObenLinks
-                ElseIf currentDrawer(holeSelected).holeReferenceID = 2 Or currentDrawer(holeSelected).holeReferenceID = 12 Or currentDrawer(holeSelected).holeReferenceID = 22 Then
-                    ComboBoxEx2.Text = globalVars.useLanguage.SettingsFreePattern_ObenRechts
-                ElseIf currentDrawer(holeSelected).holeReferenceID = 3 Or currentDrawer(holeSelected).holeReferenceID = 13 Or currentDrawer(holeSelected).holeReferenceID = 23 Then
-                    ComboBoxEx2.Text = globalVars.useLanguage.SettingsFreePattern_UntenLinks
-                ElseIf currentDrawer(holeSelected).holeReferenceID = 4 Or currentDrawer(holeSelected).holeReferenceID = 14 Or currentDrawer(holeSelected).holeReferenceID = 24 Then
-                    ComboBoxEx2.Text = globalVars.useLanguage.SettingsFreePattern_UntenRechts
-                ElseIf currentDrawer(holeSelected).holeReferenceID = 5 Or currentDrawer(holeSelected).holeReferenceID = 15 Or currentDrawer(holeSelected).holeReferenceID = 25 Then
-                    ComboBoxEx2.Text = globalVars.useLanguage.SettingsFreePattern_Mitte
-                ElseIf currentDrawer(holeSelected).holeReferenceID = 6 Or currentDrawer(holeSelected).holeReferenceID = 16 Or currentDrawer(holeSelected).holeReferenceID = 26 Then
-                    ComboBoxEx2.Text = cabConstants.nameHandle
-                End If
+                showHoleReference()
             End If
             listBoxChangeAcctive = False
 

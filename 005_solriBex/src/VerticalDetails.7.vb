@@ -96,7 +96,7 @@ Partial Public Class VerticalDetails
 
         detailMiddle = cabParameterList(cabParameterActive).cabDetailMS
         detailMiddleTop = If(cabParameterList(cabParameterActive).cabDivideTop, 1, 0)
-        detailMiddleBottom = cabParameterList(cabParameterActive).cabDivideBottom
+        detailMiddleBottom = If(cabParameterList(cabParameterActive).cabDivideBottom, 1, 0)
 
     End Sub
 

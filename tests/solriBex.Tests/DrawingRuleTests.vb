@@ -4,7 +4,7 @@ Imports Xunit
 Imports solriBex
 
 ''' <summary>
-''' Issues 13, 22 and 28, behind the licence check: the drawing rules of the middle section checked on the part
+''' Issues 13, 22, 28 and 33, behind the licence check: the drawing rules of the middle section checked on the part
 ''' list drawCabinetLocal builds (sizes and positions in mm; carcass and fronts 19 thick, the
 ''' carcass from z 100 to 720 over a 100 high plinth, its front face at y -560).
 ''' </summary>
@@ -122,30 +122,50 @@ Public Class DrawingRuleTests
         Assert.All(dividers, Sub(p) Assert.Equal(181.333, p.lengthZprop, 3))
     End Sub
 
-    <Fact>
-    Public Sub AClickOnTheMiddleTopInTheDetailsWindowDividesTheTopAndReopensDivided()
-        If TestRun.RunInOwnProcess(Me) Then Return
-        TestRun.StartBehindLicenceCheck()
-        Draw("800", "1", "0", False)
-        MainFormItemTests.Click(MainForm.ButtonItem106)
-        Dim details As VerticalDetails = Application.OpenForms.OfType(Of VerticalDetails)().Single()
-        Dim view As devDept.Eyeshot.ViewportLayout = details.ViewportLayout1
-        ' A left click on the middle of the pick box over the divider's top, as the mouse sends it.
-        Dim mt As devDept.Eyeshot.Entities.Entity = view.Entities.First(Function(en) TryCast(en.EntityData, partDetails)?.partNameprop = "detailMT")
-        Dim at As devDept.Geometry.Point3D = view.WorldToScreen(devDept.Geometry.Point3D.MidPoint(mt.BoxMin, mt.BoxMax))
+    ''' <summary>A left click on the middle of the front of the details window's pick box (in front of the parts), as the mouse sends it.</summary>
+    Private Shared Sub ClickPickBox(view As devDept.Eyeshot.ViewportLayout, name As String)
+        Dim box As devDept.Eyeshot.Entities.Entity = view.Entities.First(Function(en) TryCast(en.EntityData, partDetails)?.partNameprop = name)
+        Dim at As devDept.Geometry.Point3D = view.WorldToScreen(New devDept.Geometry.Point3D((box.BoxMin.X + box.BoxMax.X) / 2, box.BoxMin.Y, (box.BoxMin.Z + box.BoxMax.Z) / 2))
         Dim lParam As New IntPtr((CInt(at.Y) << 16) Or CInt(at.X))
         Dim wndProc As MethodInfo = GetType(Control).GetMethod("WndProc", BindingFlags.NonPublic Or BindingFlags.Instance)
         wndProc.Invoke(view, New Object() {Message.Create(view.Handle, &H201, New IntPtr(1), lParam)})
         wndProc.Invoke(view, New Object() {Message.Create(view.Handle, &H202, IntPtr.Zero, lParam)})
         Application.DoEvents()
-        Assert.Equal(2, view.Entities.Where(Function(en) TryCast(en.EntityData, partDetails)?.partNameprop = "top").Count())
+    End Sub
+
+    ''' <summary>The details window's preview parts of the names given.</summary>
+    Private Shared Function Preview(view As devDept.Eyeshot.ViewportLayout, name As String) As List(Of devDept.Eyeshot.Entities.Entity)
+        Return view.Entities.Where(Function(en) TryCast(en.EntityData, partDetails)?.partNameprop = name).ToList()
+    End Function
+
+    <Fact>
+    Public Sub AClickOnTheMiddleTopOrBottomInTheDetailsWindowDividesItAndItReopensDivided()
+        If TestRun.RunInOwnProcess(Me) Then Return
+        TestRun.StartBehindLicenceCheck()
+        Draw("800", "1", "0", False)
+        MainFormItemTests.Click(MainForm.ButtonItem106)
+        Dim details As VerticalDetails = Application.OpenForms.OfType(Of VerticalDetails)().Single()
+        ClickPickBox(details.ViewportLayout1, "detailMT")
+        Assert.Equal(2, Preview(details.ViewportLayout1, "top").Count)
         details.Close()
         Assert.Equal(2, Parts(globalVars.cabParameterList(0), cabConstants.nameBodenOben).Count)
 
         ' Opened again, the window shows the top divided: both tops and the middle side.
         MainFormItemTests.Click(MainForm.ButtonItem106)
-        view = Application.OpenForms.OfType(Of VerticalDetails)().Single().ViewportLayout1
-        Assert.Equal({"ms", "top", "top"}, view.Entities.Select(Function(en) TryCast(en.EntityData, partDetails)?.partNameprop).Where(Function(n) n = "top" Or n = "ms").OrderBy(Function(n) n))
+        details = Application.OpenForms.OfType(Of VerticalDetails)().Single()
+        Assert.Equal({2, 1}, {Preview(details.ViewportLayout1, "top").Count, Preview(details.ViewportLayout1, "ms").Count})
+
+        ' The bottom likewise: divided by a click, it reopens divided with the middle side down
+        ' through it (from z 0), and the next click counts on from 1 to 2 (9.5 off each half).
+        ClickPickBox(details.ViewportLayout1, "detailMB")
+        details.Close()
+        Assert.Equal(2, Parts(globalVars.cabParameterList(0), cabConstants.nameBodenUnten).Count)
+        MainFormItemTests.Click(MainForm.ButtonItem106)
+        Dim view As devDept.Eyeshot.ViewportLayout = Application.OpenForms.OfType(Of VerticalDetails)().Single().ViewportLayout1
+        Assert.Equal({2, 1}, {Preview(view, "bottom").Count, Preview(view, "ms").Count})
+        Assert.Equal(0.0, Preview(view, "ms").Single().Vertices.Min(Function(p) p.Z), 3)
+        ClickPickBox(view, "detailMB")
+        Assert.Equal({213.0, 213.0}, Preview(view, "bottom").Select(Function(en) Math.Round(en.Vertices.Max(Function(p) p.X) - en.Vertices.Min(Function(p) p.X), 3)))
     End Sub
 
     ''' <summary>The hardware library in an empty folder of the test's own, which it returns.</summary>

@@ -5,7 +5,7 @@ Imports Xunit
 Imports solriBex
 
 ''' <summary>
-''' Issues 16 and 28, behind the licence check: the hardware and material libraries (tcHardware.tcHW,
+''' Issues 16, 28 and 33, behind the licence check: the hardware and material libraries (tcHardware.tcHW,
 ''' tcMaterial.tcMAT) through their windows and imports, each on a library of the test's own.
 ''' </summary>
 <Collection("solriBex")>
@@ -219,6 +219,13 @@ Public Class LibraryImportTests
         Assert.Equal(4, form.ListBox1.Items.Count)
         form.ListBox1.SelectedIndex = 2
         Assert.Equal({"96", "0", "48", "12", "5"}, {form.TextBoxX2.Text, form.TextBoxX3.Text, form.TextBoxX4.Text, form.TextBoxX5.Text, form.TextBoxX6.Text})
+        ' The import's side holes reference the drawer box back (23): the list pick names that part,
+        ' as a pick in the view does, and an add from the boxes (+20 ticked) keeps 23.
+        Assert.Equal(cabConstants.nameDrawerboxBack, form.ComboBoxEx2.Text)
+        form.CheckBoxX1.Checked = True
+        form.ButtonX3.PerformClick()
+        Dim holes = CType(GetType(DrawerDetails).GetField("currentDrawer", BindingFlags.Instance Or BindingFlags.NonPublic).GetValue(form), List(Of cncHoles))
+        Assert.Equal({5, 23}, {holes.Count, holes.Last.holeReferenceID})
         File.Delete(Path.Combine(Application.StartupPath, "temp.dxf"))
         Directory.Delete(folder, True)
     End Sub
