@@ -79,6 +79,7 @@ namespace CoreExtension.ParserExtension
             }
             XElement session = document.Root;
             if (session.Name.LocalName != "Session") throw new InvalidDataException(path + " holds no 3DGENERATOR scene (root " + session.Name + ")");
+            if (session.Elements().All(e => e.Name.LocalName != "Kamera")) throw new InvalidDataException(path + " holds no 3DGENERATOR scene (no Kamera)");
 
             var scene = new Scene();
             scene.SceneContainer.Children.Clear();

@@ -221,7 +221,7 @@ namespace SharpGL
     {
         public SceneControl()
         {
-            Scene = new Scene();
+            Scene = new Scene { CurrentCamera = new SharpGL.SceneGraph.Cameras.LookAtCamera() };
             Scene.OpenGL = OpenGL;
         }
 

@@ -196,7 +196,7 @@ namespace PelvaTor.Tests
 
         public static void Pump() => Application.DoEvents();
 
-        /// <summary>Answers the next file dialogs PelvaTor opens with these paths, one each, as a user types them.</summary>
+        /// <summary>Answers the next file dialogs PelvaTor opens with these paths, one each, as a user types them (null: Cancel).</summary>
         public static void AnswerFileDialogs(params string[] paths)
         {
             var next = new System.Collections.Generic.Queue<string>(paths);
@@ -205,9 +205,10 @@ namespace PelvaTor.Tests
             {
                 var dialog = Application.OpenForms.Cast<Form>().FirstOrDefault(f => f.GetType().Name == "DialogForm");
                 if (dialog == null || next.Count == 0) return;
-                dialog.Controls.OfType<ComboBox>().First(c => c.GetType() == typeof(ComboBox) && c.DropDownStyle == ComboBoxStyle.DropDown).Text = next.Dequeue();
+                var path = next.Dequeue();
+                if (path != null) dialog.Controls.OfType<ComboBox>().First(c => c.GetType() == typeof(ComboBox) && c.DropDownStyle == ComboBoxStyle.DropDown).Text = path;
                 // Pressed after Tick returns, so a box the dialog opens can be answered meanwhile.
-                var button = dialog.Controls.OfType<Button>().First(b => b.Text == "Open" || b.Text == "Save");
+                var button = dialog.Controls.OfType<Button>().First(b => path == null ? b.Text == "Cancel" : b.Text == "Open" || b.Text == "Save");
                 dialog.BeginInvoke(new Action(button.PerformClick));
                 if (next.Count == 0) timer.Stop();
             };

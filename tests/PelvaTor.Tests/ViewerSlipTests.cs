@@ -98,23 +98,26 @@ namespace PelvaTor.Tests
         }
 
         /// <summary>
-        /// Issue 24: the viewer with a scene, then a broken .xml, .TRayX and .json; issue 29: files
-        /// that are read but hold no scene (another root, a JSON cut after a value). Each load asks
-        /// about the file log and opens no crash report (whose Close would end the program); a good
-        /// scene loads afterwards.
+        /// Issue 34: the viewer's Load cancelled right after the start. Issue 24: the viewer with a
+        /// scene, then a broken .xml, .TRayX and .json; issue 29: files that are read but hold no
+        /// scene (another root, a JSON cut after a value); issue 34: a Session without a Kamera
+        /// (empty, or with parts). Each load asks about the file log and opens no crash report
+        /// (whose Close would end the program); a good scene loads afterwards.
         /// </summary>
         [Fact]
         public void ABrokenSceneChosenForLoadingLeavesTheViewerRunningWithTheShownScene()
         {
             if (PelvaTorRun.RunInOwnProcess(this)) return;
             var folder = PelvaTorRun.NewSceneFolder();
-            var broken = new[] { "kaputt.xml", "kaputt.TRayX", "kaputt.json", "liste.xml", "liste.json", "abgeschnitten.json" }.Select(n => Path.Combine(folder, n)).ToArray();
+            var broken = new[] { "kaputt.xml", "kaputt.TRayX", "kaputt.json", "liste.xml", "liste.json", "abgeschnitten.json", "leer.xml", "ohneKamera.xml" }.Select(n => Path.Combine(folder, n)).ToArray();
             File.WriteAllText(broken[0], "<Session><Kamera X=\"2000\"");
             File.WriteAllText(broken[1], "<TRayScene><Tree>");
             File.WriteAllText(broken[2], "{\"TRayScene\": {\"Tree\": ");
             File.WriteAllText(broken[3], "<Einkaufsliste><Milch>1</Milch></Einkaufsliste>");
             File.WriteAllText(broken[4], "{\"Einkaufsliste\": {\"Milch\": \"1\"}}");
             File.WriteAllText(broken[5], "{ \"TRayScene\": { \"CurrentCamera\": { \"@Name\": \"Camera\", ");
+            File.WriteAllText(broken[6], "<Session/>");
+            File.WriteAllLines(broken[7], File.ReadAllLines(Path.Combine(folder, "OGL.xml")).Where(l => !l.StartsWith("<Kamera")));
             var again = Path.Combine(folder, "wieder.xml");
             File.Copy(Path.Combine(folder, "OGL.xml"), again);
             var viewer = new global::PelvaTor.PelvaTor(true);
@@ -122,8 +125,9 @@ namespace PelvaTor.Tests
             try
             {
                 Environment.SetEnvironmentVariable("XDG_DESKTOP_DIR", folder);
-                PelvaTorRun.AnswerFileDialogs(new[] { Path.Combine(folder, "OGL.xml") }.Concat(broken).Concat(new[] { again }).ToArray());
+                PelvaTorRun.AnswerFileDialogs(new[] { null, Path.Combine(folder, "OGL.xml") }.Concat(broken).Concat(new[] { again }).ToArray());
                 var questions = PelvaTorRun.AnswerMessageBoxes(DialogResult.No);
+                Click(Field<ButtonItem>(viewer, "buttonItemViewerLoad"));
                 PelvaTorRun.Call(viewer, "buttonItemLoad_Click", null, EventArgs.Empty);
                 var elements = Field<ComboBoxItem>(viewer, "comboBoxSceneElements").Items.Cast<object>().ToArray();
                 foreach (var _ in broken)
