@@ -124,7 +124,7 @@ Public Class DrawingRuleTests
 
     ''' <summary>A left click on the middle of the front of the details window's pick box (in front of the parts), as the mouse sends it.</summary>
     Private Shared Sub ClickPickBox(view As devDept.Eyeshot.ViewportLayout, name As String)
-        Dim box As devDept.Eyeshot.Entities.Entity = view.Entities.First(Function(en) TryCast(en.EntityData, partDetails)?.partNameprop = name)
+        Dim box As devDept.Eyeshot.Entities.Entity = Preview(view, name).First()
         Dim at As devDept.Geometry.Point3D = view.WorldToScreen(New devDept.Geometry.Point3D((box.BoxMin.X + box.BoxMax.X) / 2, box.BoxMin.Y, (box.BoxMin.Z + box.BoxMax.Z) / 2))
         Dim lParam As New IntPtr((CInt(at.Y) << 16) Or CInt(at.X))
         Dim wndProc As MethodInfo = GetType(Control).GetMethod("WndProc", BindingFlags.NonPublic Or BindingFlags.Instance)
@@ -133,7 +133,7 @@ Public Class DrawingRuleTests
         Application.DoEvents()
     End Sub
 
-    ''' <summary>The details window's preview parts of the names given.</summary>
+    ''' <summary>The details window's preview parts of the name given.</summary>
     Private Shared Function Preview(view As devDept.Eyeshot.ViewportLayout, name As String) As List(Of devDept.Eyeshot.Entities.Entity)
         Return view.Entities.Where(Function(en) TryCast(en.EntityData, partDetails)?.partNameprop = name).ToList()
     End Function
