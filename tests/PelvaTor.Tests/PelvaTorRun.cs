@@ -175,23 +175,32 @@ namespace PelvaTor.Tests
             return true;
         }
 
-        /// <summary>Entry of PelvaTor.Tests.exe: runs one test method (type, method) on this thread.</summary>
+        [System.Runtime.InteropServices.DllImport("libc", EntryPoint = "_exit")]
+        private static extern void ExitNow(int status);
+
+        /// <summary>
+        /// Entry of PelvaTor.Tests.exe: runs one test method (type, method) on this thread. Once the
+        /// verdict is written the process ends at once: Mono's own shutdown can hang now and then.
+        /// </summary>
         [STAThread]
         public static int Main(string[] args)
         {
             IsOwnProcess = true;
+            var status = 0;
             try
             {
                 var type = typeof(PelvaTorRun).Assembly.GetType(args[0]);
                 type.GetMethod(args[1]).Invoke(Activator.CreateInstance(type), null);
                 Console.WriteLine("passed");
-                return 0;
             }
             catch (TargetInvocationException e)
             {
                 Console.WriteLine(e.InnerException);
-                return 1;
+                status = 1;
             }
+            Console.Out.Flush();
+            ExitNow(status);
+            return status;
         }
 
         public static void Pump() => Application.DoEvents();

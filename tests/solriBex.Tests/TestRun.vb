@@ -64,21 +64,31 @@ Public Module TestRun
         End SyncLock
     End Sub
 
-    ''' <summary>Entry of solriBex.Tests.exe: runs one test method (type, method) on this thread.</summary>
+    <Runtime.InteropServices.DllImport("libc", EntryPoint:="_exit")>
+    Private Sub ExitNow(status As Integer)
+    End Sub
+
+    ''' <summary>
+    ''' Entry of solriBex.Tests.exe: runs one test method (type, method) on this thread. Once the
+    ''' verdict is written the process ends at once: Mono's own shutdown can hang now and then.
+    ''' </summary>
     <STAThread>
     Public Function Main(args As String()) As Integer
         IsOwnProcess = True
+        Dim status As Integer = 0
         Try
             Dim type As Type = GetType(TestRun).Assembly.GetType(args(0))
             type.GetMethod(args(1)).Invoke(Activator.CreateInstance(type), Nothing)
             Console.WriteLine("passed")
-            Return 0
         Catch e As TargetInvocationException
             ' Type and message first: under Mono the full text can itself fail (StackTrace.AddFrames).
             Console.WriteLine(e.InnerException.GetType().FullName & ": " & e.InnerException.Message)
             Console.WriteLine(e.InnerException)
-            Return 1
+            status = 1
         End Try
+        Console.Out.Flush()
+        ExitNow(status)
+        Return status
     End Function
 
     ''' <summary>
