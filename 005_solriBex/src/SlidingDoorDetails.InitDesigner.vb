@@ -82,52 +82,52 @@ Partial Class SlidingDoorDetails
         Me.ViewportLayout1.Dock = System.Windows.Forms.DockStyle.Fill
         Me.Controls.Add(Me.ViewportLayout1)
         Me.TextBoxX2.Name = "TextBoxX2"
-        Me.TextBoxX2.Location = New System.Drawing.Point(10, 10)
+        Me.TextBoxX2.Location = New System.Drawing.Point(310, 130)
         Me.TextBoxX2.Size = New System.Drawing.Size(140, 24)
         Me.Controls.Add(Me.TextBoxX2)
-        Me.LabelX1.Text = "LabelX1"
+        Me.LabelX1.Text = "dx"
         Me.LabelX1.Name = "LabelX1"
-        Me.LabelX1.Location = New System.Drawing.Point(160, 10)
+        Me.LabelX1.Location = New System.Drawing.Point(160, 130)
         Me.LabelX1.Size = New System.Drawing.Size(140, 24)
         Me.Controls.Add(Me.LabelX1)
-        Me.LabelX2.Text = "LabelX2"
+        Me.LabelX2.Text = "dy"
         Me.LabelX2.Name = "LabelX2"
-        Me.LabelX2.Location = New System.Drawing.Point(310, 10)
+        Me.LabelX2.Location = New System.Drawing.Point(460, 130)
         Me.LabelX2.Size = New System.Drawing.Size(140, 24)
         Me.Controls.Add(Me.LabelX2)
         Me.TextBoxX3.Name = "TextBoxX3"
-        Me.TextBoxX3.Location = New System.Drawing.Point(460, 10)
+        Me.TextBoxX3.Location = New System.Drawing.Point(610, 130)
         Me.TextBoxX3.Size = New System.Drawing.Size(140, 24)
         Me.Controls.Add(Me.TextBoxX3)
-        Me.LabelX3.Text = "LabelX3"
+        Me.LabelX3.Text = "dz"
         Me.LabelX3.Name = "LabelX3"
-        Me.LabelX3.Location = New System.Drawing.Point(610, 10)
+        Me.LabelX3.Location = New System.Drawing.Point(160, 160)
         Me.LabelX3.Size = New System.Drawing.Size(140, 24)
         Me.Controls.Add(Me.LabelX3)
         Me.TextBoxX4.Name = "TextBoxX4"
-        Me.TextBoxX4.Location = New System.Drawing.Point(10, 40)
+        Me.TextBoxX4.Location = New System.Drawing.Point(310, 160)
         Me.TextBoxX4.Size = New System.Drawing.Size(140, 24)
         Me.Controls.Add(Me.TextBoxX4)
-        Me.LabelX4.Text = "LabelX4"
+        Me.LabelX4.Text = "Tiefe"
         Me.LabelX4.Name = "LabelX4"
-        Me.LabelX4.Location = New System.Drawing.Point(160, 40)
+        Me.LabelX4.Location = New System.Drawing.Point(460, 160)
         Me.LabelX4.Size = New System.Drawing.Size(140, 24)
         Me.Controls.Add(Me.LabelX4)
         Me.TextBoxX5.Name = "TextBoxX5"
-        Me.TextBoxX5.Location = New System.Drawing.Point(310, 40)
+        Me.TextBoxX5.Location = New System.Drawing.Point(610, 160)
         Me.TextBoxX5.Size = New System.Drawing.Size(140, 24)
         Me.Controls.Add(Me.TextBoxX5)
-        Me.LabelX5.Text = "LabelX5"
+        Me.LabelX5.Text = "Durchmesser"
         Me.LabelX5.Name = "LabelX5"
-        Me.LabelX5.Location = New System.Drawing.Point(460, 40)
+        Me.LabelX5.Location = New System.Drawing.Point(160, 190)
         Me.LabelX5.Size = New System.Drawing.Size(140, 24)
         Me.Controls.Add(Me.LabelX5)
         Me.TextBoxX6.Name = "TextBoxX6"
-        Me.TextBoxX6.Location = New System.Drawing.Point(610, 40)
+        Me.TextBoxX6.Location = New System.Drawing.Point(310, 190)
         Me.TextBoxX6.Size = New System.Drawing.Size(140, 24)
         Me.Controls.Add(Me.TextBoxX6)
         Me.ComboBoxEx1.Name = "ComboBoxEx1"
-        Me.ComboBoxEx1.Location = New System.Drawing.Point(10, 70)
+        Me.ComboBoxEx1.Location = New System.Drawing.Point(10, 160)
         Me.ComboBoxEx1.Size = New System.Drawing.Size(140, 24)
         Me.Controls.Add(Me.ComboBoxEx1)
         Me.ComboItem1.Text = "ComboItem1"
@@ -142,18 +142,18 @@ Partial Class SlidingDoorDetails
         Me.ComboBoxEx1.Items.Add(Me.ComboItem5)
         Me.ComboItem6.Text = "ComboItem6"
         Me.ComboBoxEx1.Items.Add(Me.ComboItem6)
-        Me.ButtonX3.Text = "ButtonX3"
+        Me.ButtonX3.Text = "+"
         Me.ButtonX3.Name = "ButtonX3"
-        Me.ButtonX3.Location = New System.Drawing.Point(160, 70)
+        Me.ButtonX3.Location = New System.Drawing.Point(460, 190)
         Me.ButtonX3.Size = New System.Drawing.Size(140, 24)
         Me.Controls.Add(Me.ButtonX3)
-        Me.ButtonX4.Text = "ButtonX4"
+        Me.ButtonX4.Text = "-"
         Me.ButtonX4.Name = "ButtonX4"
-        Me.ButtonX4.Location = New System.Drawing.Point(310, 70)
+        Me.ButtonX4.Location = New System.Drawing.Point(610, 190)
         Me.ButtonX4.Size = New System.Drawing.Size(140, 24)
         Me.Controls.Add(Me.ButtonX4)
         Me.ComboBoxEx2.Name = "ComboBoxEx2"
-        Me.ComboBoxEx2.Location = New System.Drawing.Point(460, 70)
+        Me.ComboBoxEx2.Location = New System.Drawing.Point(10, 130)
         Me.ComboBoxEx2.Size = New System.Drawing.Size(140, 24)
         Me.Controls.Add(Me.ComboBoxEx2)
         Me.ComboItem7.Text = "ComboItem7"
@@ -169,7 +169,7 @@ Partial Class SlidingDoorDetails
         Me.ComboItem12.Text = "ComboItem12"
         Me.ComboBoxEx2.Items.Add(Me.ComboItem12)
         Me.ComboBoxEx3.Name = "ComboBoxEx3"
-        Me.ComboBoxEx3.Location = New System.Drawing.Point(610, 70)
+        Me.ComboBoxEx3.Location = New System.Drawing.Point(10, 10)
         Me.ComboBoxEx3.Size = New System.Drawing.Size(140, 24)
         Me.Controls.Add(Me.ComboBoxEx3)
         Me.ComboItem13.Text = "ComboItem13"
@@ -184,137 +184,137 @@ Partial Class SlidingDoorDetails
         Me.ComboBoxEx3.Items.Add(Me.ComboItem17)
         Me.ComboItem18.Text = "ComboItem18"
         Me.ComboBoxEx3.Items.Add(Me.ComboItem18)
-        Me.ButtonX6.Text = "ButtonX6"
+        Me.ButtonX6.Text = "Muster hinzufügen"
         Me.ButtonX6.Name = "ButtonX6"
-        Me.ButtonX6.Location = New System.Drawing.Point(10, 100)
+        Me.ButtonX6.Location = New System.Drawing.Point(10, 220)
         Me.ButtonX6.Size = New System.Drawing.Size(140, 24)
         Me.Controls.Add(Me.ButtonX6)
-        Me.ButtonX7.Text = "ButtonX7"
+        Me.ButtonX7.Text = "Muster entfernen"
         Me.ButtonX7.Name = "ButtonX7"
-        Me.ButtonX7.Location = New System.Drawing.Point(160, 100)
+        Me.ButtonX7.Location = New System.Drawing.Point(160, 220)
         Me.ButtonX7.Size = New System.Drawing.Size(140, 24)
         Me.Controls.Add(Me.ButtonX7)
-        Me.LabelX6.Text = "LabelX6"
+        Me.LabelX6.Text = "Überstand unten"
         Me.LabelX6.Name = "LabelX6"
-        Me.LabelX6.Location = New System.Drawing.Point(310, 100)
+        Me.LabelX6.Location = New System.Drawing.Point(160, 10)
         Me.LabelX6.Size = New System.Drawing.Size(140, 24)
         Me.Controls.Add(Me.LabelX6)
-        Me.CheckBoxX1.Text = "CheckBoxX1"
+        Me.CheckBoxX1.Text = "Bohrung spiegeln"
         Me.CheckBoxX1.Name = "CheckBoxX1"
-        Me.CheckBoxX1.Location = New System.Drawing.Point(460, 100)
+        Me.CheckBoxX1.Location = New System.Drawing.Point(10, 190)
         Me.CheckBoxX1.Size = New System.Drawing.Size(140, 24)
         Me.Controls.Add(Me.CheckBoxX1)
-        Me.LabelX7.Text = "LabelX7"
+        Me.LabelX7.Text = "Überstand oben"
         Me.LabelX7.Name = "LabelX7"
-        Me.LabelX7.Location = New System.Drawing.Point(610, 100)
+        Me.LabelX7.Location = New System.Drawing.Point(460, 10)
         Me.LabelX7.Size = New System.Drawing.Size(140, 24)
         Me.Controls.Add(Me.LabelX7)
         Me.TextBoxX7.Name = "TextBoxX7"
-        Me.TextBoxX7.Location = New System.Drawing.Point(10, 130)
+        Me.TextBoxX7.Location = New System.Drawing.Point(310, 10)
         Me.TextBoxX7.Size = New System.Drawing.Size(140, 24)
         Me.Controls.Add(Me.TextBoxX7)
         Me.TextBoxX8.Name = "TextBoxX8"
-        Me.TextBoxX8.Location = New System.Drawing.Point(160, 130)
+        Me.TextBoxX8.Location = New System.Drawing.Point(610, 10)
         Me.TextBoxX8.Size = New System.Drawing.Size(140, 24)
         Me.Controls.Add(Me.TextBoxX8)
         Me.ComboBoxEx4.Name = "ComboBoxEx4"
-        Me.ComboBoxEx4.Location = New System.Drawing.Point(310, 130)
+        Me.ComboBoxEx4.Location = New System.Drawing.Point(10, 40)
         Me.ComboBoxEx4.Size = New System.Drawing.Size(140, 24)
         Me.Controls.Add(Me.ComboBoxEx4)
         Me.ComboItem19.Text = "ComboItem19"
         Me.ComboBoxEx4.Items.Add(Me.ComboItem19)
         Me.ComboItem20.Text = "ComboItem20"
         Me.ComboBoxEx4.Items.Add(Me.ComboItem20)
-        Me.LabelX8.Text = "LabelX8"
+        Me.LabelX8.Text = "Überlappung Tür"
         Me.LabelX8.Name = "LabelX8"
-        Me.LabelX8.Location = New System.Drawing.Point(460, 130)
+        Me.LabelX8.Location = New System.Drawing.Point(160, 40)
         Me.LabelX8.Size = New System.Drawing.Size(140, 24)
         Me.Controls.Add(Me.LabelX8)
         Me.TextBoxX9.Name = "TextBoxX9"
-        Me.TextBoxX9.Location = New System.Drawing.Point(610, 130)
+        Me.TextBoxX9.Location = New System.Drawing.Point(310, 40)
         Me.TextBoxX9.Size = New System.Drawing.Size(140, 24)
         Me.Controls.Add(Me.TextBoxX9)
-        Me.LabelX9.Text = "LabelX9"
+        Me.LabelX9.Text = "Abstand Spur 1"
         Me.LabelX9.Name = "LabelX9"
-        Me.LabelX9.Location = New System.Drawing.Point(10, 160)
+        Me.LabelX9.Location = New System.Drawing.Point(460, 40)
         Me.LabelX9.Size = New System.Drawing.Size(140, 24)
         Me.Controls.Add(Me.LabelX9)
         Me.TextBoxX10.Name = "TextBoxX10"
-        Me.TextBoxX10.Location = New System.Drawing.Point(160, 160)
+        Me.TextBoxX10.Location = New System.Drawing.Point(610, 40)
         Me.TextBoxX10.Size = New System.Drawing.Size(140, 24)
         Me.Controls.Add(Me.TextBoxX10)
-        Me.LabelX10.Text = "LabelX10"
+        Me.LabelX10.Text = "Abstand Spur 2"
         Me.LabelX10.Name = "LabelX10"
-        Me.LabelX10.Location = New System.Drawing.Point(310, 160)
+        Me.LabelX10.Location = New System.Drawing.Point(160, 70)
         Me.LabelX10.Size = New System.Drawing.Size(140, 24)
         Me.Controls.Add(Me.LabelX10)
         Me.TextBoxX11.Name = "TextBoxX11"
-        Me.TextBoxX11.Location = New System.Drawing.Point(460, 160)
+        Me.TextBoxX11.Location = New System.Drawing.Point(310, 70)
         Me.TextBoxX11.Size = New System.Drawing.Size(140, 24)
         Me.Controls.Add(Me.TextBoxX11)
-        Me.ButtonX1.Text = "ButtonX1"
+        Me.ButtonX1.Text = "Löschen"
         Me.ButtonX1.Name = "ButtonX1"
-        Me.ButtonX1.Location = New System.Drawing.Point(610, 160)
+        Me.ButtonX1.Location = New System.Drawing.Point(160, 250)
         Me.ButtonX1.Size = New System.Drawing.Size(140, 24)
         Me.Controls.Add(Me.ButtonX1)
-        Me.ButtonX5.Text = "ButtonX5"
+        Me.ButtonX5.Text = "Sichern"
         Me.ButtonX5.Name = "ButtonX5"
-        Me.ButtonX5.Location = New System.Drawing.Point(10, 190)
+        Me.ButtonX5.Location = New System.Drawing.Point(310, 250)
         Me.ButtonX5.Size = New System.Drawing.Size(140, 24)
         Me.Controls.Add(Me.ButtonX5)
-        Me.ButtonX2.Text = "ButtonX2"
+        Me.ButtonX2.Text = "Schließen"
         Me.ButtonX2.Name = "ButtonX2"
-        Me.ButtonX2.Location = New System.Drawing.Point(160, 190)
+        Me.ButtonX2.Location = New System.Drawing.Point(460, 250)
         Me.ButtonX2.Size = New System.Drawing.Size(140, 24)
         Me.Controls.Add(Me.ButtonX2)
-        Me.LabelX11.Text = "LabelX11"
+        Me.LabelX11.Text = "dz2"
         Me.LabelX11.Name = "LabelX11"
-        Me.LabelX11.Location = New System.Drawing.Point(310, 190)
+        Me.LabelX11.Location = New System.Drawing.Point(460, 70)
         Me.LabelX11.Size = New System.Drawing.Size(140, 24)
         Me.Controls.Add(Me.LabelX11)
         Me.TextBoxX12.Name = "TextBoxX12"
-        Me.TextBoxX12.Location = New System.Drawing.Point(460, 190)
+        Me.TextBoxX12.Location = New System.Drawing.Point(610, 70)
         Me.TextBoxX12.Size = New System.Drawing.Size(140, 24)
         Me.Controls.Add(Me.TextBoxX12)
-        Me.CheckBoxX2.Text = "CheckBoxX2"
+        Me.CheckBoxX2.Text = "Nut"
         Me.CheckBoxX2.Name = "CheckBoxX2"
-        Me.CheckBoxX2.Location = New System.Drawing.Point(610, 190)
+        Me.CheckBoxX2.Location = New System.Drawing.Point(10, 100)
         Me.CheckBoxX2.Size = New System.Drawing.Size(140, 24)
         Me.Controls.Add(Me.CheckBoxX2)
-        Me.LabelX12.Text = "LabelX12"
+        Me.LabelX12.Text = "Breite"
         Me.LabelX12.Name = "LabelX12"
-        Me.LabelX12.Location = New System.Drawing.Point(10, 220)
+        Me.LabelX12.Location = New System.Drawing.Point(160, 100)
         Me.LabelX12.Size = New System.Drawing.Size(140, 24)
         Me.Controls.Add(Me.LabelX12)
         Me.TextBoxX13.Name = "TextBoxX13"
-        Me.TextBoxX13.Location = New System.Drawing.Point(160, 220)
+        Me.TextBoxX13.Location = New System.Drawing.Point(310, 100)
         Me.TextBoxX13.Size = New System.Drawing.Size(140, 24)
         Me.Controls.Add(Me.TextBoxX13)
-        Me.LabelX13.Text = "LabelX13"
+        Me.LabelX13.Text = "Tiefe"
         Me.LabelX13.Name = "LabelX13"
-        Me.LabelX13.Location = New System.Drawing.Point(310, 220)
+        Me.LabelX13.Location = New System.Drawing.Point(460, 100)
         Me.LabelX13.Size = New System.Drawing.Size(140, 24)
         Me.Controls.Add(Me.LabelX13)
         Me.TextBoxX14.Name = "TextBoxX14"
-        Me.TextBoxX14.Location = New System.Drawing.Point(460, 220)
+        Me.TextBoxX14.Location = New System.Drawing.Point(610, 100)
         Me.TextBoxX14.Size = New System.Drawing.Size(140, 24)
         Me.Controls.Add(Me.TextBoxX14)
-        Me.ButtonX10.Text = "ButtonX10"
+        Me.ButtonX10.Text = "..."
         Me.ButtonX10.Name = "ButtonX10"
-        Me.ButtonX10.Location = New System.Drawing.Point(610, 220)
+        Me.ButtonX10.Location = New System.Drawing.Point(310, 220)
         Me.ButtonX10.Size = New System.Drawing.Size(140, 24)
         Me.Controls.Add(Me.ButtonX10)
-        Me.ButtonX9.Text = "ButtonX9"
+        Me.ButtonX9.Text = "Import"
         Me.ButtonX9.Name = "ButtonX9"
-        Me.ButtonX9.Location = New System.Drawing.Point(10, 250)
+        Me.ButtonX9.Location = New System.Drawing.Point(610, 220)
         Me.ButtonX9.Size = New System.Drawing.Size(140, 24)
         Me.Controls.Add(Me.ButtonX9)
         Me.TextBoxX1.Name = "TextBoxX1"
-        Me.TextBoxX1.Location = New System.Drawing.Point(160, 250)
+        Me.TextBoxX1.Location = New System.Drawing.Point(460, 220)
         Me.TextBoxX1.Size = New System.Drawing.Size(140, 24)
         Me.Controls.Add(Me.TextBoxX1)
         Me.ComboBoxEx5.Name = "ComboBoxEx5"
-        Me.ComboBoxEx5.Location = New System.Drawing.Point(310, 250)
+        Me.ComboBoxEx5.Location = New System.Drawing.Point(10, 70)
         Me.ComboBoxEx5.Size = New System.Drawing.Size(140, 24)
         Me.Controls.Add(Me.ComboBoxEx5)
         Me.ComboItem21.Text = "ComboItem21"
@@ -330,12 +330,12 @@ Partial Class SlidingDoorDetails
         Me.ComboItem26.Text = "ComboItem26"
         Me.ComboBoxEx5.Items.Add(Me.ComboItem26)
         Me.TextBoxX15.Name = "TextBoxX15"
-        Me.TextBoxX15.Location = New System.Drawing.Point(460, 250)
+        Me.TextBoxX15.Location = New System.Drawing.Point(10, 250)
         Me.TextBoxX15.Size = New System.Drawing.Size(140, 24)
         Me.Controls.Add(Me.TextBoxX15)
         Me.ClientSize = New System.Drawing.Size(1000, 700)
         Me.Name = "SlidingDoorDetails"
-        Me.Text = "SlidingDoorDetails"
+        Me.Text = "Einstellungen : Schiebetür"
         Me.ViewportLayout1.SendToBack()
         Me.ResumeLayout(False)
         Me.PerformLayout()
