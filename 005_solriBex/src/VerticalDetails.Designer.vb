@@ -263,17 +263,17 @@ Partial Class VerticalDetails
         Me.ComboBoxEx4.Location = New System.Drawing.Point(460, 10)
         Me.ComboBoxEx4.Size = New System.Drawing.Size(140, 24)
         Me.Controls.Add(Me.ComboBoxEx4)
-        Me.ComboItem19.Text = "ComboItem19"
+        Me.ComboItem19.Text = "Eckaufschlag"
         Me.ComboBoxEx4.Items.Add(Me.ComboItem19)
-        Me.ComboItem20.Text = "ComboItem20"
+        Me.ComboItem20.Text = "Mittelaufschlag"
         Me.ComboBoxEx4.Items.Add(Me.ComboItem20)
-        Me.ComboItem21.Text = "ComboItem21"
+        Me.ComboItem21.Text = "Einschlagend"
         Me.ComboBoxEx4.Items.Add(Me.ComboItem21)
-        Me.ComboItem22.Text = "ComboItem22"
+        Me.ComboItem22.Text = "Typ TG"
         Me.ComboBoxEx4.Items.Add(Me.ComboItem22)
-        Me.ComboItem23.Text = "ComboItem23"
+        Me.ComboItem23.Text = "Winkelband"
         Me.ComboBoxEx4.Items.Add(Me.ComboItem23)
-        Me.ComboItem24.Text = "ComboItem24"
+        Me.ComboItem24.Text = "Stollentopfband"
         Me.ComboBoxEx4.Items.Add(Me.ComboItem24)
         Me.CheckBoxX2.Text = "Innenschubkasten"
         Me.CheckBoxX2.Name = "CheckBoxX2"
