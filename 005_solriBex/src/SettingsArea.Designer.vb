@@ -88,12 +88,12 @@ Partial Class SettingsArea
         Me.ComboBox1.Size = New System.Drawing.Size(200, 24)
         Me.ComboBox1.Anchor = System.Windows.Forms.AnchorStyles.Bottom Or System.Windows.Forms.AnchorStyles.Left
         Me.ComboBox1.Visible = False
-        Me.ButtonX2.Text = "ButtonX2"
+        Me.ButtonX2.Text = "Abbrechen"
         Me.ButtonX2.Name = "ButtonX2"
         Me.ButtonX2.Location = New System.Drawing.Point(723, 568)
         Me.ButtonX2.Size = New System.Drawing.Size(85, 24)
         Me.ButtonX2.Anchor = System.Windows.Forms.AnchorStyles.Bottom Or System.Windows.Forms.AnchorStyles.Right
-        Me.ButtonX1.Text = "ButtonX1"
+        Me.ButtonX1.Text = "Sichern"
         Me.ButtonX1.Name = "ButtonX1"
         Me.ButtonX1.Location = New System.Drawing.Point(814, 568)
         Me.ButtonX1.Size = New System.Drawing.Size(85, 24)
@@ -112,7 +112,7 @@ Partial Class SettingsArea
         Me.Controls.Add(Me.ExpandableSplitter1)
         Me.Controls.Add(Me.Panel1)
         Me.Name = "SettingsArea"
-        Me.Text = "SettingsArea"
+        Me.Text = "Einstellungen Bereich"
         Me.ResumeLayout(False)
         Me.PerformLayout()
     End Sub

@@ -54,12 +54,12 @@ Partial Class SettingsFront
         Me.ListBox1.Size = Me.RichTextBox1.Size
         Me.ListBox1.Anchor = Me.RichTextBox1.Anchor
         Me.ListBox1.Visible = False
-        Me.ButtonX2.Text = "ButtonX2"
+        Me.ButtonX2.Text = "Abbrechen"
         Me.ButtonX2.Name = "ButtonX2"
         Me.ButtonX2.Location = New System.Drawing.Point(723, 568)
         Me.ButtonX2.Size = New System.Drawing.Size(85, 24)
         Me.ButtonX2.Anchor = System.Windows.Forms.AnchorStyles.Bottom Or System.Windows.Forms.AnchorStyles.Right
-        Me.ButtonX1.Text = "ButtonX1"
+        Me.ButtonX1.Text = "Sichern"
         Me.ButtonX1.Name = "ButtonX1"
         Me.ButtonX1.Location = New System.Drawing.Point(814, 568)
         Me.ButtonX1.Size = New System.Drawing.Size(85, 24)
@@ -72,7 +72,7 @@ Partial Class SettingsFront
         Me.Controls.Add(Me.ViewportLayout1)
         Me.Controls.Add(Me.DataGridView1)
         Me.Name = "SettingsFront"
-        Me.Text = "SettingsFront"
+        Me.Text = "Einstellungen - Front"
         Me.ResumeLayout(False)
         Me.PerformLayout()
     End Sub
