@@ -132,7 +132,7 @@ Partial Public Class DrawerDetails
     ''' <summary>
     ''' Stores the press location for the pick in SelectionChanged.
     ''' </summary>
-    Private Sub ViewportLayout1_MouseDown1(sender As Object, e As MouseEventArgs)
+    Private Sub ViewportLayout1_MouseDown1(sender As Object, e As MouseEventArgs) Handles ViewportLayout1.MouseDown
         mousePos = e.Location
     End Sub
 

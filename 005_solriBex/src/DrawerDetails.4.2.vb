@@ -281,12 +281,11 @@ Partial Public Class DrawerDetails
         If Not listBoxChangeAcctive Then
             listBoxChangeAcctive = True
 
-            redrawAll()
-
             If currentDrawer.Count > 0 Then
                 ' List items are numbers counting up from the first item, so the index is the
                 ' difference. If the first item is 1 and 4 is selected, the index is 3.
                 holeSelected = CInt(Val(ListBox1.SelectedItem) - Val(ListBox1.Items(0)))
+                redrawAll()
                 ' A value stored as an "=" expression is shown as that expression instead of the
                 ' number.
                 If currentDrawer(holeSelected).holePosXEval.StartsWith("=") Then

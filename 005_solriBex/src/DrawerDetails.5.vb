@@ -36,10 +36,10 @@ Partial Public Class DrawerDetails
         ' Both counts are taken after the front is added, so drawerFX - count numbers the list
         ' entries from 0.
         Dim count = ViewportLayout1.Entities.Count
-        Dim selectedHole As Integer = -1
-        If ListBox1.SelectedItem IsNot Nothing Then
-            selectedHole = CInt(Val(ListBox1.SelectedItem))
-        End If
+        ' The list is refilled and holeSelected's row picked again with the list's handler held
+        ' off, so the hole boxes keep what they show.
+        Dim listBoxWasActive As Boolean = listBoxChangeAcctive
+        listBoxChangeAcctive = True
         ListBox1.Items.Clear()
         Dim drawerFX = ViewportLayout1.Entities.Count
         ' Val reads only "." as the decimal separator, so "12,5" would give 12 without this
@@ -257,7 +257,8 @@ Partial Public Class DrawerDetails
             End If
             holeMeshAdded = holeMeshAdded + 1
         Next
-        If selectedHole >= 0 And ListBox1.Items.Count > selectedHole Then ListBox1.SelectedIndex = selectedHole
+        If holeSelected >= 0 And ListBox1.Items.Count > holeSelected Then ListBox1.SelectedIndex = holeSelected
+        listBoxChangeAcctive = listBoxWasActive
         ViewportLayout1.Refresh()
         ViewportLayout1.Invalidate()
         ViewportLayout1.ActionMode = CType(9, actionType)

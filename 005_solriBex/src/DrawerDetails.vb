@@ -141,10 +141,7 @@ Partial Public Class DrawerDetails
     Dim listArrows As New List(Of Integer)
     Dim drawID As Integer
     Dim arrowName As String
-    ''' <summary>
-    ''' This flag starts False, so any code that relies on it being True must set it explicitly.
-    ''' </summary>
-    Dim firstDraw As Boolean
+    Dim firstDraw As Boolean = True
     ''' <summary>
     ''' The three marker coordinates start at 0.0, which places the marker at the origin until they
     ''' are assigned.

@@ -197,7 +197,7 @@ Partial Public Class FreePattern
     ''' <summary>
     ''' Only stores the press position; SelectionChanged uses it to find the picked entity.
     ''' </summary>
-    Private Sub ViewportLayout1_MouseDown1(sender As Object, e As MouseEventArgs)
+    Private Sub ViewportLayout1_MouseDown1(sender As Object, e As MouseEventArgs) Handles ViewportLayout1.MouseDown
         mousePos = e.Location
     End Sub
 

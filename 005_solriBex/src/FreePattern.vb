@@ -126,7 +126,7 @@ Partial Public Class FreePattern
     Dim listArrows As New List(Of Integer)
     Dim drawID As Integer
     Dim arrowName As String
-    Dim firstDraw As Boolean
+    Dim firstDraw As Boolean = True
     ''' <summary>
     ''' The three coordinates are Doubles that start at 0.0 until they are assigned.
     ''' </summary>

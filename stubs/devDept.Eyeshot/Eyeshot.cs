@@ -19,7 +19,8 @@ using Point = System.Drawing.Point;
 
 namespace devDept.Eyeshot
 {
-    public enum actionType { None, SelectByPick, SelectByBox, SelectVisibleByPick, SelectVisibleByBox, SelectVisibleByPickDynamic, Zoom, Pan, Rotate, ZoomWindow }
+    // 005 sets the mode 9 by number in windows that pick through SelectionChanged, so 9 is a pick mode.
+    public enum actionType { None, SelectByBox, SelectVisibleByBox, Zoom, Pan, Rotate, ZoomWindow, SelectByPick, SelectVisibleByPick, SelectVisibleByPickDynamic }
     public enum textureMappingType { Cubic, Box, Plate, Cylindrical, Spherical }
     public enum viewType { Iso, Top, Bottom, Front, Back, Left, Right, Isometric, Trimetric, Dimetric, Axonometric, TopRight, BottomLeft, FrontLeftBottom, Viewport }
     public enum displayType { Wireframe, Shaded, Rendered, Flat, HiddenLines }

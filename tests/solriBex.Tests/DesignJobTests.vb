@@ -101,12 +101,17 @@ Public Class DesignJobTests
         dialog.Show()
         Application.DoEvents()
         dialog.ComboBoxEx3.Text = "Test pattern"
+        dialog.ComboBoxEx2.Text = globalVars.useLanguage.SettingsFreePattern_UntenRechts
         dialog.TextBoxX2.Text = "37"
-        dialog.TextBoxX3.Text = "0"
+        dialog.TextBoxX3.Text = "450"
         dialog.TextBoxX4.Text = "100"
         dialog.TextBoxX5.Text = "5"
         dialog.TextBoxX6.Text = "8"
         dialog.ButtonX3.PerformClick()
+        ' A press on the hole in the view fills the boxes from it again.
+        dialog.TextBoxX4.Text = "" : dialog.TextBoxX6.Text = ""
+        TestRun.PressOnHole(dialog.ViewportLayout1, 0)
+        Assert.Equal({"37", "450", "100", "5", "8"}, {dialog.TextBoxX2.Text, dialog.TextBoxX3.Text, dialog.TextBoxX4.Text, dialog.TextBoxX5.Text, dialog.TextBoxX6.Text})
         dialog.ButtonX5.PerformClick()
         dialog.Close()
 

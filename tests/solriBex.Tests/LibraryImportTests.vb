@@ -198,14 +198,14 @@ Public Class LibraryImportTests
         Dim form As DrawerDetails = Global.solriBex.My.MyProject.Forms.DrawerDetails
         form.fillDrawer()
         form.Show()
-        ' "Tandem 500" with two holes, saved, then redrawn for a new front height.
+        ' "Tandem 500" with two holes, saved, then redrawn for a new front height and a bottom 450 long.
         form.ComboBoxEx3.Text = "Tandem" : form.ComboBoxEx5.Text = "Tandem 500"
         For Each x As String In {"37", "261"}
             form.TextBoxX2.Text = x : form.TextBoxX3.Text = "0" : form.TextBoxX4.Text = "32" : form.TextBoxX5.Text = "13" : form.TextBoxX6.Text = "5"
             form.ButtonX3.PerformClick()
         Next
         form.ButtonX5.PerformClick()
-        form.TextBoxX7.Text = "150"
+        form.TextBoxX7.Text = "150" : form.TextBoxX11.Text = "450"
         ' The runner's .ixm export: both drawer sides, two holes each (x, y, depth, diameter). The
         ' import puts its holes in place of the drawer's.
         Dim drill As String = "<operation type=""drill"">|<transform x=""{0}"" y=""{1}"" z=""0"" orx=""0"" ory=""0"" orz=""0""/>|<attribute name=""depth"" value=""{2}""/>|<attribute name=""diameter"" value=""{3}""/>|<attribute name=""wgid"" value=""1""/>|</operation>"
@@ -217,15 +217,35 @@ Public Class LibraryImportTests
         form.ButtonX9.PerformClick()
 
         Assert.Equal(4, form.ListBox1.Items.Count)
-        form.ListBox1.SelectedIndex = 2
-        Assert.Equal({"96", "0", "48", "12", "5"}, {form.TextBoxX2.Text, form.TextBoxX3.Text, form.TextBoxX4.Text, form.TextBoxX5.Text, form.TextBoxX6.Text})
-        ' The import's side holes reference the drawer box back (23): the list pick names that part,
-        ' as a pick in the view does, and an add from the boxes (+20 ticked) keeps 23.
+        Dim holes = CType(GetType(DrawerDetails).GetField("currentDrawer", BindingFlags.Instance Or BindingFlags.NonPublic).GetValue(form), List(Of cncHoles))
+        Dim boxes = Function() {form.TextBoxX2.Text, form.TextBoxX3.Text, form.TextBoxX4.Text, form.TextBoxX5.Text, form.TextBoxX6.Text}
+        ' A list pick fills the boxes and highlights that hole (and its mirrored copy) in the view.
+        form.ListBox1.SelectedIndex = 1
+        Assert.Equal({"224", "0", "72", "11", "6"}, boxes())
+        Assert.Equal({1, 1}, form.ViewportLayout1.Entities.Where(Function(en) en.Color = Drawing.Color.Yellow).Select(Function(en) CType(en.EntityData, partDetails).partIDprop))
+        ' A press on the third hole in the view fills the boxes from it, names the part its
+        ' reference (23) stands for, and its row stays picked; a press on empty space changes nothing.
+        ' Seen from behind, as the user turns the view: the holes lie on the outside of the drawer box back.
+        form.ViewportLayout1.SetView(devDept.Eyeshot.viewType.Back)
+        TestRun.PressOnHole(form.ViewportLayout1, 2)
+        TestRun.PressOnView(form.ViewportLayout1, New Drawing.Point(1, 1))
+        Assert.Equal({"96", "0", "48", "12", "5"}, boxes())
         Assert.Equal(cabConstants.nameDrawerboxBack, form.ComboBoxEx2.Text)
+        Assert.Equal(2, form.ListBox1.SelectedIndex)
+        ' An add from the boxes (+20 ticked) keeps 23.
         form.CheckBoxX1.Checked = True
         form.ButtonX3.PerformClick()
-        Dim holes = CType(GetType(DrawerDetails).GetField("currentDrawer", BindingFlags.Instance Or BindingFlags.NonPublic).GetValue(form), List(Of cncHoles))
         Assert.Equal({5, 23}, {holes.Count, holes.Last.holeReferenceID})
+        ' With the row picked, the side chosen as reference stays for the next add.
+        form.ComboBoxEx2.SelectedItem = cabConstants.nameSeite
+        form.CheckBoxX1.Checked = False
+        form.ButtonX3.PerformClick()
+        Assert.Equal({cabConstants.nameSeite, "6", "0"}, {form.ComboBoxEx2.Text, CStr(holes.Count), CStr(holes.Last.holeReferenceID)})
+        ' After the picked hole is deleted, the values typed into the boxes stay for an add.
+        form.TextBoxX2.Text = "300"
+        form.ButtonX4.PerformClick()
+        form.ButtonX3.PerformClick()
+        Assert.Equal({"6", "300"}, {CStr(holes.Count), CStr(holes.Last.holePosX)})
         File.Delete(Path.Combine(Application.StartupPath, "temp.dxf"))
         Directory.Delete(folder, True)
     End Sub

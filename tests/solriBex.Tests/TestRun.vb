@@ -140,4 +140,21 @@ Public Module TestRun
         End Get
     End Property
 
+    ''' <summary>
+    ''' A left mouse press on a window's 3D view at the middle of hole index's mesh, as a click there
+    ''' reaches the view.
+    ''' </summary>
+    Public Sub PressOnHole(view As devDept.Eyeshot.Environment, index As Integer)
+        Dim hole = view.Entities.First(Function(en) TypeOf en.EntityData Is solriBex.partDetails AndAlso CType(en.EntityData, solriBex.partDetails).partNameprop = "hole" AndAlso CType(en.EntityData, solriBex.partDetails).partIDprop = index)
+        Dim p = view.WorldToScreen((hole.BoxMin + hole.BoxMax) / 2)
+        PressOnView(view, New Drawing.Point(CInt(p.X), CInt(p.Y)))
+    End Sub
+
+    ''' <summary>A left mouse press on a window's 3D view at place, where no other control of its window lies above it.</summary>
+    Public Sub PressOnView(view As devDept.Eyeshot.Environment, place As Drawing.Point)
+        Dim form As Form = view.FindForm()
+        Xunit.Assert.Same(view, form.GetChildAtPoint(form.PointToClient(view.PointToScreen(place))))
+        GetType(Control).GetMethod("OnMouseDown", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(view, {New MouseEventArgs(MouseButtons.Left, 1, place.X, place.Y, 0)})
+    End Sub
+
 End Module
