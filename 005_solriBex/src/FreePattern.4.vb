@@ -357,9 +357,6 @@ Partial Public Class FreePattern
 
         If Not listBoxChangeAcctive Then
             listBoxChangeAcctive = True
-            ' The redraw runs once, before the fields are updated. Field changes made below happen
-            ' while the guard is set, so they do not re-run this handler.
-            redrawAll()
 
             ' currentHinge must already hold a pattern's holes. It is set by
             ' ComboBoxEx3_SelectedIndexChanged.
@@ -368,6 +365,10 @@ Partial Public Class FreePattern
                 'Fill Hole Values
 
                 holeSelected = CInt(Val(ListBox1.SelectedItem) - Val(ListBox1.Items(0)))
+                ' The redraw runs once, after holeSelected is set and before the fields are
+                ' updated. Field changes made below happen while the guard is set, so they do not
+                ' re-run this handler.
+                redrawAll()
 
                 ' A value such as "=A+10" is shown as the formula text. Any Eval text not starting
                 ' with "=" falls back to the numeric field.

@@ -95,12 +95,11 @@ Partial Public Class FreePattern
         ' may be added between this point and the holes.
         blockEntities = ViewportLayout1.Entities.Count
 
-        If ListBox1.SelectedItem Is Nothing = False Then
-            ' Val reads only the leading number of a line such as "3 / ...", which is the hole
-            ' index. It is read before Clear because the selection is lost once the list is
-            ' rebuilt.
-            indexListBox = Val(ListBox1.SelectedItem)
-        End If
+        ' The list is refilled and holeSelected's row picked again with the list's handler held
+        ' off, so the hole boxes keep what they show.
+        indexListBox = holeSelected
+        Dim listBoxWasActive As Boolean = listBoxChangeAcctive
+        listBoxChangeAcctive = True
 
         ListBox1.Items.Clear()
         tmpEntitiesBlock = ViewportLayout1.Entities.Count
@@ -333,6 +332,7 @@ Partial Public Class FreePattern
             ViewportLayout1.Entities(indexListBox + blockEntities).Selected = True
             ListBox1.SelectedIndex = indexListBox
         End If
+        listBoxChangeAcctive = listBoxWasActive
 
         ViewportLayout1.Refresh()
         ViewportLayout1.Invalidate()

@@ -108,10 +108,20 @@ Public Class DesignJobTests
         dialog.TextBoxX5.Text = "5"
         dialog.TextBoxX6.Text = "8"
         dialog.ButtonX3.PerformClick()
-        ' A press on the hole in the view fills the boxes from it again.
-        dialog.TextBoxX4.Text = "" : dialog.TextBoxX6.Text = ""
+        dialog.TextBoxX3.Text = "300" : dialog.TextBoxX4.Text = "150" : dialog.TextBoxX5.Text = "10" : dialog.TextBoxX6.Text = "6"
+        dialog.ButtonX3.PerformClick()
+        ' The redraw after the adds shows row 0 picked. A list pick of the second row fills the boxes
+        ' and colours its hole; a press on the first hole in the view then fills them from that hole,
+        ' picks its row and colours it, and a press on empty space changes nothing.
+        Dim boxes = Function() {dialog.TextBoxX2.Text, dialog.TextBoxX3.Text, dialog.TextBoxX4.Text, dialog.TextBoxX5.Text, dialog.TextBoxX6.Text}
+        Dim yellow = Function() dialog.ViewportLayout1.Entities.Where(Function(en) en.Color = Drawing.Color.Yellow).Select(Function(en) CType(en.EntityData, partDetails).partIDprop)
+        dialog.ListBox1.SelectedIndex = 1
+        Assert.Equal({"37", "300", "150", "10", "6"}, boxes())
+        Assert.Equal({1}, yellow())
         TestRun.PressOnHole(dialog.ViewportLayout1, 0)
-        Assert.Equal({"37", "450", "100", "5", "8"}, {dialog.TextBoxX2.Text, dialog.TextBoxX3.Text, dialog.TextBoxX4.Text, dialog.TextBoxX5.Text, dialog.TextBoxX6.Text})
+        TestRun.PressOnView(dialog.ViewportLayout1, New Drawing.Point(1, 1))
+        Assert.Equal({"37", "450", "100", "5", "8"}, boxes())
+        Assert.Equal({0, 0}, {dialog.ListBox1.SelectedIndex, yellow().Single()})
         dialog.ButtonX5.PerformClick()
         dialog.Close()
 
@@ -120,9 +130,7 @@ Public Class DesignJobTests
         changeVarsUI.loadHardware()
         Dim pattern As cncFreePattern = Assert.Single(globalVars.cabCNCFreePatternList)
         Assert.Equal("Test pattern", pattern.freePatternName)
-        Dim hole As cncHoles = Assert.Single(pattern.freePatternHoles)
-        Assert.Equal(5.0, hole.holeDepth)
-        Assert.Equal(8.0, hole.holeDiameter)
+        Assert.Equal({5.0, 8.0, 10.0, 6.0}, pattern.freePatternHoles.SelectMany(Function(hole) {hole.holeDepth, hole.holeDiameter}))
     End Sub
 
 End Class
