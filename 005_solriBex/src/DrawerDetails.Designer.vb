@@ -134,18 +134,6 @@ Partial Class DrawerDetails
         Me.ComboBoxEx1.Location = New System.Drawing.Point(460, 130)
         Me.ComboBoxEx1.Size = New System.Drawing.Size(140, 24)
         Me.Controls.Add(Me.ComboBoxEx1)
-        Me.ComboItem1.Text = "ComboItem1"
-        Me.ComboBoxEx1.Items.Add(Me.ComboItem1)
-        Me.ComboItem2.Text = "ComboItem2"
-        Me.ComboBoxEx1.Items.Add(Me.ComboItem2)
-        Me.ComboItem3.Text = "ComboItem3"
-        Me.ComboBoxEx1.Items.Add(Me.ComboItem3)
-        Me.ComboItem4.Text = "ComboItem4"
-        Me.ComboBoxEx1.Items.Add(Me.ComboItem4)
-        Me.ComboItem5.Text = "ComboItem5"
-        Me.ComboBoxEx1.Items.Add(Me.ComboItem5)
-        Me.ComboItem6.Text = "ComboItem6"
-        Me.ComboBoxEx1.Items.Add(Me.ComboItem6)
         Me.ButtonX3.Text = "+"
         Me.ButtonX3.Name = "ButtonX3"
         Me.ButtonX3.Location = New System.Drawing.Point(610, 160)
@@ -160,18 +148,6 @@ Partial Class DrawerDetails
         Me.ComboBoxEx2.Location = New System.Drawing.Point(310, 130)
         Me.ComboBoxEx2.Size = New System.Drawing.Size(140, 24)
         Me.Controls.Add(Me.ComboBoxEx2)
-        Me.ComboItem7.Text = "ComboItem7"
-        Me.ComboBoxEx2.Items.Add(Me.ComboItem7)
-        Me.ComboItem8.Text = "ComboItem8"
-        Me.ComboBoxEx2.Items.Add(Me.ComboItem8)
-        Me.ComboItem9.Text = "ComboItem9"
-        Me.ComboBoxEx2.Items.Add(Me.ComboItem9)
-        Me.ComboItem10.Text = "ComboItem10"
-        Me.ComboBoxEx2.Items.Add(Me.ComboItem10)
-        Me.ComboItem11.Text = "ComboItem11"
-        Me.ComboBoxEx2.Items.Add(Me.ComboItem11)
-        Me.ComboItem12.Text = "ComboItem12"
-        Me.ComboBoxEx2.Items.Add(Me.ComboItem12)
         Me.ButtonX5.Text = "Sichern"
         Me.ButtonX5.Name = "ButtonX5"
         Me.ButtonX5.Location = New System.Drawing.Point(610, 40)
@@ -181,18 +157,6 @@ Partial Class DrawerDetails
         Me.ComboBoxEx3.Location = New System.Drawing.Point(10, 10)
         Me.ComboBoxEx3.Size = New System.Drawing.Size(140, 24)
         Me.Controls.Add(Me.ComboBoxEx3)
-        Me.ComboItem13.Text = "ComboItem13"
-        Me.ComboBoxEx3.Items.Add(Me.ComboItem13)
-        Me.ComboItem14.Text = "ComboItem14"
-        Me.ComboBoxEx3.Items.Add(Me.ComboItem14)
-        Me.ComboItem15.Text = "ComboItem15"
-        Me.ComboBoxEx3.Items.Add(Me.ComboItem15)
-        Me.ComboItem16.Text = "ComboItem16"
-        Me.ComboBoxEx3.Items.Add(Me.ComboItem16)
-        Me.ComboItem17.Text = "ComboItem17"
-        Me.ComboBoxEx3.Items.Add(Me.ComboItem17)
-        Me.ComboItem18.Text = "ComboItem18"
-        Me.ComboBoxEx3.Items.Add(Me.ComboItem18)
         Me.ButtonX6.Text = "Löschen"
         Me.ButtonX6.Name = "ButtonX6"
         Me.ButtonX6.Location = New System.Drawing.Point(610, 70)
@@ -230,10 +194,6 @@ Partial Class DrawerDetails
         Me.ComboBoxEx4.Location = New System.Drawing.Point(310, 10)
         Me.ComboBoxEx4.Size = New System.Drawing.Size(140, 24)
         Me.Controls.Add(Me.ComboBoxEx4)
-        Me.ComboItem19.Text = "ComboItem19"
-        Me.ComboBoxEx4.Items.Add(Me.ComboItem19)
-        Me.ComboItem20.Text = "ComboItem20"
-        Me.ComboBoxEx4.Items.Add(Me.ComboItem20)
         Me.CheckBoxX2.Text = "Innenschubkasten"
         Me.CheckBoxX2.Name = "CheckBoxX2"
         Me.CheckBoxX2.Location = New System.Drawing.Point(460, 10)
@@ -243,18 +203,6 @@ Partial Class DrawerDetails
         Me.ComboBoxEx5.Location = New System.Drawing.Point(160, 10)
         Me.ComboBoxEx5.Size = New System.Drawing.Size(140, 24)
         Me.Controls.Add(Me.ComboBoxEx5)
-        Me.ComboItem25.Text = "ComboItem25"
-        Me.ComboBoxEx5.Items.Add(Me.ComboItem25)
-        Me.ComboItem26.Text = "ComboItem26"
-        Me.ComboBoxEx5.Items.Add(Me.ComboItem26)
-        Me.ComboItem27.Text = "ComboItem27"
-        Me.ComboBoxEx5.Items.Add(Me.ComboItem27)
-        Me.ComboItem28.Text = "ComboItem28"
-        Me.ComboBoxEx5.Items.Add(Me.ComboItem28)
-        Me.ComboItem29.Text = "ComboItem29"
-        Me.ComboBoxEx5.Items.Add(Me.ComboItem29)
-        Me.ComboItem30.Text = "ComboItem30"
-        Me.ComboBoxEx5.Items.Add(Me.ComboItem30)
         Me.LabelX8.Text = "Abstand RW"
         Me.LabelX8.Name = "LabelX8"
         Me.LabelX8.Location = New System.Drawing.Point(10, 70)
