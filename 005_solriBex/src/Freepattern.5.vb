@@ -12,7 +12,6 @@ Partial Public Class FreePattern
         Dim blockEntities As Integer
         Dim myBox As Mesh
         Dim currentCNCHole As Integer
-        Dim indexListBox As Integer
         Dim tmpEntitiesBlock As Integer
 
         drawID = 12
@@ -89,7 +88,6 @@ Partial Public Class FreePattern
 
         'draw holes
         currentCNCHole = 0
-        indexListBox = -1
         ' Holes are appended from this index on, in the same order as the list lines. So list line
         ' n is entity blockEntities + n, which the reselection after the loop relies on. Nothing
         ' may be added between this point and the holes.
@@ -97,7 +95,6 @@ Partial Public Class FreePattern
 
         ' The list is refilled and holeSelected's row picked again with the list's handler held
         ' off, so the hole boxes keep what they show.
-        indexListBox = holeSelected
         Dim listBoxWasActive As Boolean = listBoxChangeAcctive
         listBoxChangeAcctive = True
 
@@ -326,11 +323,10 @@ Partial Public Class FreePattern
             currentCNCHole = currentCNCHole + 1
         Next
 
-        ' The bounds check skips reselection when the list now has fewer holes than the stored
-        ' index.
-        If indexListBox >= 0 And ViewportLayout1.Entities.Count > indexListBox + blockEntities Then
-            ViewportLayout1.Entities(indexListBox + blockEntities).Selected = True
-            ListBox1.SelectedIndex = indexListBox
+        ' The bounds check skips reselection when the list now has fewer holes than holeSelected.
+        If holeSelected >= 0 And ViewportLayout1.Entities.Count > holeSelected + blockEntities Then
+            ViewportLayout1.Entities(holeSelected + blockEntities).Selected = True
+            ListBox1.SelectedIndex = holeSelected
         End If
         listBoxChangeAcctive = listBoxWasActive
 
