@@ -56,6 +56,8 @@ Partial Public Class TelteDex2017
         End If
 
         writeLogFile("INI fertig")
+        ' The drawing below reads the ini* values (iniIsInch ...): read them once the INI is settled.
+        getINIVals()
 
         'nur für Service
         If File.Exists(Application.StartupPath & "\BrararioOPT.exe") Then Button4.Visible = True

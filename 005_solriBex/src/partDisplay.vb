@@ -353,7 +353,8 @@ Partial Public Class partDisplay
     ''' space, a hyphen and a space.
     ''' </summary>
     Private Const trennerDescription As String = " - "
-    Private formLoading As Boolean
+    ' True until OnLoad, so what the designer puts into the boxes is not written to the INI.
+    Private formLoading As Boolean = True
     ''' <summary>
     ''' These Public Booleans can be set by code outside the form before or after it loads. They
     ''' start as False.

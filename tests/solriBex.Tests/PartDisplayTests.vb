@@ -117,6 +117,20 @@ Public Class PartDisplayTests
         Assert.Equal({562.0, 350.0, 19.0}, {PartWindow.partCNC.lengthXprop, PartWindow.partCNC.lengthYprop, PartWindow.partCNC.lengthZprop})
     End Sub
 
+    ''' <summary>Issue 46: the part window, made as the start makes it, writes none of its designer values over the CNC settings.</summary>
+    <Fact>
+    Public Sub MakingThePartWindowKeepsTheCNCSettingsInTheINI()
+        If TestRun.RunInOwnProcess(Me) Then Return
+        TestRun.StartBehindLicenceCheck()
+        INI.Schreiben("CNC", "RotateToXUpToMM", "600", globalVars.iniTelteDex)
+        INI.Schreiben("CNC", "Nesting", "True", globalVars.iniTelteDex)
+
+        Dim window As New partDisplay()
+
+        Assert.Equal("600", INI.Lesen("CNC", "RotateToXUpToMM", globalVars.iniTelteDex))
+        Assert.Equal("True", INI.Lesen("CNC", "Nesting", globalVars.iniTelteDex))
+    End Sub
+
     <Fact>
     Public Sub SinglePartTopProgramIsWrittenAsHopAndAsTccnc()
         If TestRun.RunInOwnProcess(Me) Then Return

@@ -96,7 +96,7 @@ Public Module TestRun
     ''' (TelteDex2017.28.vb): the INI beside the program (BaseColor2024 answered, 0 = the classic
     ''' design, so the constructor asks nothing), the catalogue file names and folders and the texture files (Session.Load
     ''' tells a project from a catalogue by them), the language file (its texts name the parts the
-    ''' drawing code compares), what OnLoad sets before the licence check (drawingDepth 100, the
+    ''' drawing code compares), what OnLoad sets before the licence check (the ini* values, drawingDepth 100, the
     ''' plane to move in, the visible* flags on, no entity, cabinet, label or vertex selected), and
     ''' justStarting off as at the end of OnLoad.
     ''' </summary>
@@ -111,6 +111,7 @@ Public Module TestRun
         MainForm.texturPathAhorn1 = Path.Combine(MainForm.texturPath, "Ahorn1.jpg")
         MainForm.texturPathcreme = Path.Combine(MainForm.texturPath, "creme.jpg")
         MainForm.texturPathWarning = Path.Combine(MainForm.texturPath, "warning.jpg")
+        MainForm.getINIVals()
         MainForm.languageUsed.Load(Application.StartupPath & "\de-DE.tcLang")
         globalVars.movePlane = devDept.Geometry.Plane.XZ
         globalVars.drawingDepth = 100
