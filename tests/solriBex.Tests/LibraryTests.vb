@@ -35,6 +35,26 @@ Public Class LibraryTests
         Assert.Contains("Testdowel 8x35", MainForm.ComboBoxItem1.Items.Cast(Of Object).Select(Function(o) o.ToString()))
     End Sub
 
+    ''' <summary>
+    ''' Issue 47: the library shipped beside the program, read as OnLoad reads it (fillMaterial), gives the connection
+    ''' drop-downs the second item OnLoad selects. ShippedLibrary holds a copy no test writes.
+    ''' </summary>
+    <Fact>
+    Public Sub ShippedHardwareLibraryFillsTheConnectionDropDowns()
+        If TestRun.RunInOwnProcess(Me) Then Return
+        TestRun.StartBehindLicenceCheck()
+        ' OnLoad adds its first cabinet before it reads the library.
+        globalVars.cabParameterList.Clear()
+        cabDrawing.addCabinetParameters("1000", "2000", "500", "0", "0", False, 0)
+        globalVars.hardwarePathName = System.Windows.Forms.Application.StartupPath & "\ShippedLibrary"
+
+        MainForm.fillMaterial()
+
+        For Each combo As DevComponents.DotNetBar.ComboBoxItem In {MainForm.ComboBoxItem1, MainForm.ComboBoxItem2, MainForm.ComboBoxItem8}
+            Assert.Equal({"", "ClamexP14", "Dowel", "Minifix"}, combo.Items.Cast(Of Object).Select(Function(o) o.ToString()))
+        Next
+    End Sub
+
     <Fact>
     Public Sub MaterialLibraryKeepsASavedPanel()
         If TestRun.RunInOwnProcess(Me) Then Return
