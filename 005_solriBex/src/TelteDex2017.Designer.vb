@@ -1388,18 +1388,12 @@ Partial Class TelteDex2017
         Me.ItemPanel4.Items.Add(Me.LabelItem3)
         Me.ComboBoxItem2.Name = "ComboBoxItem2"
         Me.ItemPanel4.Items.Add(Me.ComboBoxItem2)
-        Me.ComboItem5.Text = "ComboItem5"
+        Me.ComboItem5.Text = "Dowel"
         Me.ComboBoxItem2.Items.Add(Me.ComboItem5)
-        Me.ComboItem6.Text = "ComboItem6"
+        Me.ComboItem6.Text = "Minifix"
         Me.ComboBoxItem2.Items.Add(Me.ComboItem6)
-        Me.ComboItem7.Text = "ComboItem7"
+        Me.ComboItem7.Text = "ClamexP14"
         Me.ComboBoxItem2.Items.Add(Me.ComboItem7)
-        Me.ComboItem2.Text = "ComboItem2"
-        Me.ComboBoxItem2.Items.Add(Me.ComboItem2)
-        Me.ComboItem3.Text = "ComboItem3"
-        Me.ComboBoxItem2.Items.Add(Me.ComboItem3)
-        Me.ComboItem4.Text = "ComboItem4"
-        Me.ComboBoxItem2.Items.Add(Me.ComboItem4)
         Me.TextBoxItem5.Name = "TextBoxItem5"
         Me.ItemPanel4.Items.Add(Me.TextBoxItem5)
         Me.TextBoxItem6.Name = "TextBoxItem6"
@@ -1412,10 +1406,6 @@ Partial Class TelteDex2017
         Me.LabelItem6.Text = "Beschlag"
         Me.LabelItem6.Name = "LabelItem6"
         Me.ItemPanel4.Items.Add(Me.LabelItem6)
-        Me.ComboItem12.Text = "ComboItem12"
-        Me.ComboBoxItem3.Items.Add(Me.ComboItem12)
-        Me.ComboItem13.Text = "ComboItem13"
-        Me.ComboBoxItem3.Items.Add(Me.ComboItem13)
         Me.TextBoxItem7.Name = "TextBoxItem7"
         Me.ItemPanel4.Items.Add(Me.TextBoxItem7)
         Me.LabelItem5.Text = "Beschlag"
@@ -1462,10 +1452,6 @@ Partial Class TelteDex2017
         Me.ButtonItem87.Text = "Bogen"
         Me.ButtonItem87.Name = "ButtonItem87"
         Me.ItemPanel2.Items.Add(Me.ButtonItem87)
-        Me.ComboItem14.Text = "ComboItem14"
-        Me.ComboBoxItem4.Items.Add(Me.ComboItem14)
-        Me.ComboItem15.Text = "ComboItem15"
-        Me.ComboBoxItem4.Items.Add(Me.ComboItem15)
         Me.TextBoxItem10.Name = "TextBoxItem10"
         Me.ItemPanel2.Items.Add(Me.TextBoxItem10)
         Me.ButtonItem88.Text = "Ausschnitt"
@@ -1511,18 +1497,6 @@ Partial Class TelteDex2017
         Me.ItemPanel5.Dock = System.Windows.Forms.DockStyle.Top
         Me.ItemPanel5.Height = 120
         Me.MetroTabPanel6.Controls.Add(Me.ItemPanel5)
-        Me.ComboItem16.Text = "ComboItem16"
-        Me.ComboBoxItem4.Items.Add(Me.ComboItem16)
-        Me.ComboItem17.Text = "ComboItem17"
-        Me.ComboBoxItem4.Items.Add(Me.ComboItem17)
-        Me.ComboItem18.Text = "ComboItem18"
-        Me.ComboBoxItem4.Items.Add(Me.ComboItem18)
-        Me.ComboItem19.Text = "ComboItem19"
-        Me.ComboBoxItem4.Items.Add(Me.ComboItem19)
-        Me.ComboItem20.Text = "ComboItem20"
-        Me.ComboBoxItem4.Items.Add(Me.ComboItem20)
-        Me.ComboItem21.Text = "ComboItem21"
-        Me.ComboBoxItem4.Items.Add(Me.ComboItem21)
         Me.MetroTabItem6.Text = "MATERIAL"
         Me.MetroShell1.Items.Add(Me.MetroTabItem6)
         Me.MetroTabItem6.Panel = Me.MetroTabPanel6
@@ -1557,28 +1531,6 @@ Partial Class TelteDex2017
         Me.ButtonItem82.Text = "Gerade"
         Me.ButtonItem82.Name = "ButtonItem82"
         Me.ItemPanel5.Items.Add(Me.ButtonItem82)
-        Me.ComboItem22.Text = "ComboItem22"
-        Me.ComboBoxItem4.Items.Add(Me.ComboItem22)
-        Me.ComboItem23.Text = "ComboItem23"
-        Me.ComboBoxItem4.Items.Add(Me.ComboItem23)
-        Me.ComboItem24.Text = "ComboItem24"
-        Me.ComboBoxItem4.Items.Add(Me.ComboItem24)
-        Me.ComboItem25.Text = "ComboItem25"
-        Me.ComboBoxItem4.Items.Add(Me.ComboItem25)
-        Me.ComboItem26.Text = "ComboItem26"
-        Me.ComboBoxItem4.Items.Add(Me.ComboItem26)
-        Me.ComboItem27.Text = "ComboItem27"
-        Me.ComboBoxItem4.Items.Add(Me.ComboItem27)
-        Me.ComboItem28.Text = "ComboItem28"
-        Me.ComboBoxItem4.Items.Add(Me.ComboItem28)
-        Me.ComboItem29.Text = "ComboItem29"
-        Me.ComboBoxItem4.Items.Add(Me.ComboItem29)
-        Me.ComboItem30.Text = "ComboItem30"
-        Me.ComboBoxItem4.Items.Add(Me.ComboItem30)
-        Me.ComboItem31.Text = "ComboItem31"
-        Me.ComboBoxItem4.Items.Add(Me.ComboItem31)
-        Me.ComboItem32.Text = "ComboItem32"
-        Me.ComboBoxItem4.Items.Add(Me.ComboItem32)
         Me.ExpandableSplitter1.Name = "ExpandableSplitter1"
         Me.MetroTabPanel6.Controls.Add(Me.ExpandableSplitter1)
         Me.Panel1.Name = "Panel1"
@@ -1927,22 +1879,12 @@ Partial Class TelteDex2017
         Me.ItemPanel6.Items.Add(Me.LabelItem7)
         Me.ComboBoxItem7.Name = "ComboBoxItem7"
         Me.ItemPanel6.Items.Add(Me.ComboBoxItem7)
-        Me.ComboItem1.Text = "ComboItem1"
-        Me.ComboBoxItem7.Items.Add(Me.ComboItem1)
-        Me.ComboItem33.Text = "ComboItem33"
-        Me.ComboBoxItem7.Items.Add(Me.ComboItem33)
-        Me.ComboItem34.Text = "ComboItem34"
-        Me.ComboBoxItem7.Items.Add(Me.ComboItem34)
         Me.ButtonItem128.Text = "Einstellungen"
         Me.ButtonItem128.Name = "ButtonItem128"
         Me.ItemPanel6.Items.Add(Me.ButtonItem128)
         Me.LabelItem12.Text = "Beschlag"
         Me.LabelItem12.Name = "LabelItem12"
         Me.ItemPanel6.Items.Add(Me.LabelItem12)
-        Me.ComboItem35.Text = "ComboItem35"
-        Me.ComboBoxItem7.Items.Add(Me.ComboItem35)
-        Me.ComboItem36.Text = "ComboItem36"
-        Me.ComboBoxItem7.Items.Add(Me.ComboItem36)
         Me.ButtonItem127.Text = "Einstellungen"
         Me.ButtonItem127.Name = "ButtonItem127"
         Me.ItemPanel6.Items.Add(Me.ButtonItem127)
@@ -1963,10 +1905,6 @@ Partial Class TelteDex2017
         Me.ButtonItem130.Text = "Einstellungen"
         Me.ButtonItem130.Name = "ButtonItem130"
         Me.ItemPanel6.Items.Add(Me.ButtonItem130)
-        Me.ComboItem39.Text = "ComboItem39"
-        Me.ComboBoxItem12.Items.Add(Me.ComboItem39)
-        Me.ComboItem40.Text = "ComboItem40"
-        Me.ComboBoxItem12.Items.Add(Me.ComboItem40)
         Me.ButtonItem135.Text = "Alle Schränke"
         Me.ButtonItem135.Name = "ButtonItem135"
         Me.ItemPanel6.Items.Add(Me.ButtonItem135)
@@ -2111,10 +2049,6 @@ Partial Class TelteDex2017
         Me.ItemPanel6.Items.Add(Me.LabelItem13)
         Me.ComboBoxItem13.Name = "ComboBoxItem13"
         Me.ItemPanel6.Items.Add(Me.ComboBoxItem13)
-        Me.ComboItem41.Text = "ComboItem41"
-        Me.ComboBoxItem13.Items.Add(Me.ComboItem41)
-        Me.ComboItem42.Text = "ComboItem42"
-        Me.ComboBoxItem13.Items.Add(Me.ComboItem42)
         Me.ButtonItem175.Text = "Schiebetürbeschlag"
         Me.ButtonItem175.Name = "ButtonItem175"
         Me.ItemPanel6.Items.Add(Me.ButtonItem175)
@@ -2709,12 +2643,6 @@ Partial Class TelteDex2017
         Me.ItemPanel8.Items.Add(Me.ButtonItem240)
         Me.ComboBoxItem18.Name = "ComboBoxItem18"
         Me.ItemPanel8.Items.Add(Me.ComboBoxItem18)
-        Me.ComboItem8.Text = "ComboItem8"
-        Me.ComboBoxItem18.Items.Add(Me.ComboItem8)
-        Me.ComboItem9.Text = "ComboItem9"
-        Me.ComboBoxItem18.Items.Add(Me.ComboItem9)
-        Me.ComboItem10.Text = "ComboItem10"
-        Me.ComboBoxItem18.Items.Add(Me.ComboItem10)
         Me.ButtonItem242.Text = "Bohrmuster"
         Me.ButtonItem242.Name = "ButtonItem242"
         Me.ItemPanel8.Items.Add(Me.ButtonItem242)
@@ -3853,21 +3781,8 @@ Partial Class TelteDex2017
         Me.ComboBoxEx6.Name = "ComboBoxEx6"
         Me.ComboBoxEx6.Location = New System.Drawing.Point(460, 460)
         Me.ComboBoxEx6.Size = New System.Drawing.Size(140, 24)
+        Me.ComboBoxEx6.Visible = False
         Me.MetroTabPanel8.Controls.Add(Me.ComboBoxEx6)
-        Me.ComboItem51.Text = "ComboItem51"
-        Me.ComboBoxEx6.Items.Add(Me.ComboItem51)
-        Me.ComboItem52.Text = "ComboItem52"
-        Me.ComboBoxEx6.Items.Add(Me.ComboItem52)
-        Me.ComboItem53.Text = "ComboItem53"
-        Me.ComboBoxEx6.Items.Add(Me.ComboItem53)
-        Me.ComboItem54.Text = "ComboItem54"
-        Me.ComboBoxEx6.Items.Add(Me.ComboItem54)
-        Me.ComboItem55.Text = "ComboItem55"
-        Me.ComboBoxEx6.Items.Add(Me.ComboItem55)
-        Me.ComboItem56.Text = "ComboItem56"
-        Me.ComboBoxEx6.Items.Add(Me.ComboItem56)
-        Me.ComboItem57.Text = "ComboItem57"
-        Me.ComboBoxEx6.Items.Add(Me.ComboItem57)
         Me.ComboBoxItem8.Items.AddRange(New Object() {"Dowel", "Minifix", "ClamexP14"})
         Me.ClientSize = New System.Drawing.Size(1000, 700)
         Me.Name = "TelteDex2017"
