@@ -232,9 +232,9 @@ Partial Public Class DrawerDetails
                     ' Without a "/" the bottom distance is set to 0.
                     Dim splitsoll1 As String() = Split(TextBoxX10.Text, "/")
                     If splitsoll1.Count = 2 Then
-                        cabCNCDrawersList(cabCNCDrawersList.Count - 1).drawerDistToBottomBottomSystemDrawer = Val(Replace(splitsoll1.Last, ",", "."))
+                        dra.drawerDistToBottomBottomSystemDrawer = Val(Replace(splitsoll1.Last, ",", "."))
                     Else
-                        cabCNCDrawersList(cabCNCDrawersList.Count - 1).drawerDistToBottomBottomSystemDrawer = 0
+                        dra.drawerDistToBottomBottomSystemDrawer = 0
                         End If
 
                 End If
