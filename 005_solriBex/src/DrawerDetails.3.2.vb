@@ -127,7 +127,7 @@ Partial Public Class DrawerDetails
 
             ' OrElse means the overwrite question appears only when the drawer already exists, and
             ' a new entry is added without asking. Any answer other than No goes ahead.
-            If indexOfCurrentDrawer = -1 OrElse MessageBox.Show(New Form With {.TopMost = True}, cabConstants.msgUeberschreibenJN, "", MessageBoxButtons.YesNo) <> DialogResult.No Then
+            If indexOfCurrentDrawer = -1 OrElse ShowYesNoTopMost(cabConstants.msgUeberschreibenJN) <> DialogResult.No Then
                 If indexOfCurrentDrawer = -1 Then
                     cabCNCDrawersList.Add(New cncDrawers(ComboBoxEx3.Text))
                     ' The new entry is cleared first so it holds exactly the holes of
@@ -299,7 +299,7 @@ Partial Public Class DrawerDetails
             ' An empty drawer name means the whole family named in ComboBoxEx3 is deleted after
             ' confirmation.
             If ComboBoxEx5.Text = "" Then
-                If MessageBox.Show(New Form With {.TopMost = True}, ComboBoxEx3.Text & cabConstants.msgLoeschenJN, "", MessageBoxButtons.YesNo) = DialogResult.No Then
+                If ShowYesNoTopMost(ComboBoxEx3.Text & cabConstants.msgLoeschenJN) = DialogResult.No Then
 
                 Else
                     cabCNCDrawersList.RemoveAll(
@@ -311,7 +311,7 @@ Partial Public Class DrawerDetails
                 End If
             Else
                 If indexOfCurrentDrawer <> -1 Then
-                    If MessageBox.Show(New Form With {.TopMost = True}, ComboBoxEx5.Text & cabConstants.msgLoeschenJN, "", MessageBoxButtons.YesNo) = DialogResult.No Then
+                    If ShowYesNoTopMost(ComboBoxEx5.Text & cabConstants.msgLoeschenJN) = DialogResult.No Then
 
                     Else
                         cabCNCDrawersList.RemoveAt(indexOfCurrentDrawer)
@@ -331,6 +331,12 @@ Partial Public Class DrawerDetails
         End If
 
     End Sub
+
+    Private Function ShowYesNoTopMost(text As String) As DialogResult
+        Using owner As New Form With {.TopMost = True}
+            Return MessageBox.Show(owner, text, "", MessageBoxButtons.YesNo)
+        End Using
+    End Function
 
     Private Sub ButtonX7_Click(sender As Object, e As EventArgs) Handles ButtonX7.Click
 
