@@ -21,7 +21,7 @@ Partial Public Class DrawerDetails
 
             ' Picking an entity without part data, an existing arrow or a detail entity only
             ' clears the arrows, so arrows are never placed on arrows.
-            If pickedPartDetails Is Nothing OrElse pickedPartDetails.partNameprop.StartsWith("arrow") Or pickedPartDetails.partNameprop.StartsWith("detail") Then
+            If pickedPartDetails Is Nothing OrElse pickedPartDetails.partNameprop.StartsWith("arrow") OrElse pickedPartDetails.partNameprop.StartsWith("detail") Then
                 If listArrows.Count > 0 Then
                     ' Removes the contiguous block of arrow entities in one call, which holds only
                     ' while no other entity has been added after them.
