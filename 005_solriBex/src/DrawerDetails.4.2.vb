@@ -149,7 +149,6 @@ Partial Public Class DrawerDetails
 
                         End If
 
-                        currentDrawer.Last.holePosZ = hole.holePosZ
                         currentDrawer.Last.holeDepth = hole.holeDepth
                         currentDrawer.Last.holeDiameter = hole.holeDiameter
 
