@@ -165,7 +165,7 @@ Partial Public Class DrawerDetails
                     Dim cncNme = Mid(Replace(UCase(zn.holePosZEval), "$LZ$", 1000), 2)
                     ' $PLZ$ becomes the text "origin+front value". For example, origin 425 and
                     ' TextBoxX7 "30,5" give "425+30.5".
-                    finalZ = cabMath.solveEquation(Replace(UCase(Mid(Replace(UCase(zn.holePosZEval), "$PLZ$", markerPosZ.ToString & "+" & Val(Replace(TextBoxX7.Text, ",", "."))), 2)), "0.5Z", 1000 / 2))
+                    finalZ = cabMath.solveEquation(Replace(UCase(Replace(UCase(cncNme), "$PLZ$", markerPosZ.ToString & "+" & Val(Replace(TextBoxX7.Text, ",", ".")))), "0.5Z", 1000 / 2))
                 End If
                 zm.Translate(finalX, finalY, finalZ)
                 ' The same index goes on the mirrored copy, so picking either mesh selects the
@@ -215,8 +215,8 @@ Partial Public Class DrawerDetails
                         finalY1 = cabMath.solveEquation(siEE)
                     End If
                     If zn.holePosZEval.StartsWith("=") Then
-                        Replace(UCase((Mid(Replace(UCase(zn.holePosZEval), "$LZ$", 1000), 2))), "0.5Z", 1000 / 2)
-                        finalZ1 = cabMath.solveEquation(Mid(Replace(UCase(zn.holePosZEval), "$PLZ$", markerPosZ.ToString & "+" & Val(Replace(TextBoxX7.Text, ",", "."))), 2))
+                        Dim siZZ As String = Replace(UCase((Mid(Replace(UCase(zn.holePosZEval), "$LZ$", 1000), 2))), "0.5Z", 1000 / 2)
+                        finalZ1 = cabMath.solveEquation(Replace(UCase(siZZ), "$PLZ$", markerPosZ.ToString & "+" & Val(Replace(TextBoxX7.Text, ",", "."))))
                     End If
                     zm.Translate(500 - finalX1, finalY1, finalZ1)
                     zm.EntityData = New partDetails(0, holeMeshAdded, "hole", 0, 0, 0, 0, 0, 0, 0, 0)
