@@ -803,10 +803,12 @@ Public Class Estimating
 
     ''' <summary>
     ''' Toggling between the full cost-centre view and the surcharge-only view rebuilds the
-    ''' cost-centre grid, whichever category is selected at the time.
+    ''' cost-centre grid, but only while the cost-centre category is selected.
     ''' </summary>
     Private Sub CheckBox1_CheckedChanged(sender As Object, e As EventArgs) Handles CheckBox1.CheckedChanged
-        doCheckboxX1_CheckedChanged()
+        If CheckBoxX1.Checked Then
+            doCheckboxX1_CheckedChanged()
+        End If
 
     End Sub
 
