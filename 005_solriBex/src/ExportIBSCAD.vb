@@ -86,14 +86,27 @@ Module ExportIBSCAD
             ix += 1
         Next
 
+        Dim loftSolid As Object = Nothing
+        Dim cad3DPLine0Delete As Boolean = False
         Dim cad3DPLine2Delete As Boolean = False
         Dim timeStart As Date = Now
-        ' Delete is retried for up to two seconds; after that both outlines stay.
-        While Not (cad3DPLine2Delete Or Now.AddSeconds(-2) > timeStart)
+        ' The outlines are deleted only once the loft solid exists; delete is retried for up to
+        ' two seconds; after that any outline not yet deleted stays.
+        While Not ((cad3DPLine0Delete And cad3DPLine2Delete) Or Now.AddSeconds(-2) > timeStart)
             Try
-                c2.Delete()
-                c0.Delete()
-                cad3DPLine2Delete = True
+                If loftSolid Is Nothing AndAlso CADDoc.ModelSpace.Count > k + 1 Then
+                    loftSolid = CADDoc.ModelSpace.Item(k + 1)
+                End If
+                If loftSolid IsNot Nothing Then
+                    If Not cad3DPLine2Delete Then
+                        c2.Delete()
+                        cad3DPLine2Delete = True
+                    End If
+                    If Not cad3DPLine0Delete Then
+                        c0.Delete()
+                        cad3DPLine0Delete = True
+                    End If
+                End If
             Catch ex As Exception
 
             End Try
@@ -110,9 +123,10 @@ Module ExportIBSCAD
         If lay0 = 0 Then
             CADDoc.Layers.Add(layerName)
         End If
-        ' Takes the newest model space item as the loft solid, which holds only once the outlines
-        ' are gone.
-        CADDoc.ModelSpace.Item(CADDoc.ModelSpace.Count - 1).Layer = layerName
+        ' Takes the model space item added after the outlines as the loft solid, when it exists.
+        If loftSolid IsNot Nothing Then
+            loftSolid.Layer = layerName
+        End If
 
     End Sub
 End Module
