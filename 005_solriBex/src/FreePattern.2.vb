@@ -85,7 +85,7 @@ Partial Public Class FreePattern
             Dim partDetailsBlock As partDetails = findPartDetailsUnderMouse(entSelected)
             ' Tags made by drawArrows begin with "arrow", so picking an arrow never draws arrows
             ' around that arrow.
-            If partDetailsBlock Is Nothing OrElse partDetailsBlock.partNameprop.StartsWith("arrow") Or partDetailsBlock.partNameprop.StartsWith("detail") Then
+            If partDetailsBlock Is Nothing OrElse partDetailsBlock.partNameprop.StartsWith("arrow") OrElse partDetailsBlock.partNameprop.StartsWith("detail") Then
                 If listArrows.Count > 0 Then
                     ' Removes listArrows.Count entities from the first stored index on. The stored
                     ' indices stay valid only while no entity in front of them is removed.
