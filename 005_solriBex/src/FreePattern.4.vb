@@ -87,9 +87,9 @@ Partial Public Class FreePattern
 
                     'Create holes of current inner or outer hinge
                     currentHinge = New List(Of cncHoles)(elem.freePatternHoles)
+                    holeSelected = -1
 
-                    ' For an empty hole list, the hole fields keep the previous pattern's values
-                    ' and holeSelected is left unchanged.
+                    ' For an empty hole list, the hole fields keep the previous pattern's values.
                     If currentHinge.Count > 0 Then
 
                         'Fill Hole Values
@@ -296,7 +296,9 @@ Partial Public Class FreePattern
             If selectedPosID <> -1 Then
                 ' The confirmation is owned by a new TopMost form, so it appears above other
                 ' windows.
-                x = MessageBox.Show(New Form With {.TopMost = True}, ComboBoxEx3.Text & msgLoeschenJN, "", MessageBoxButtons.YesNo)
+                Using topForm As New Form With {.TopMost = True}
+                    x = MessageBox.Show(topForm, ComboBoxEx3.Text & msgLoeschenJN, "", MessageBoxButtons.YesNo)
+                End Using
                 ' Any answer other than No deletes. With YesNo buttons, that means only Yes.
                 If x <> DialogResult.No Then
                     ' The removal must happen before saveHardware, so the saved data no longer
@@ -360,7 +362,7 @@ Partial Public Class FreePattern
 
             ' currentHinge must already hold a pattern's holes. It is set by
             ' ComboBoxEx3_SelectedIndexChanged.
-            If currentHinge.Count > 0 Then
+            If currentHinge.Count > 0 AndAlso ListBox1.SelectedItem IsNot Nothing Then
 
                 'Fill Hole Values
 
