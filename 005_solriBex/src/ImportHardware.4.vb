@@ -147,7 +147,7 @@ Partial Public Class ImportHardware
         ' The click has not yet been written to the cell here, so the new state is the negation of
         ' the stored value.
         Dim checkboxBool As Boolean = Not DataGridView1.Item(0, DataGridView1.CurrentCell.RowIndex).Value
-        If CheckBox2.Checked = True Then
+        If CheckBox2.Checked = True And e.ColumnIndex = 0 Then
             ' In family mode, every row with the same family, including the clicked row, gets the
             ' same tick state.
             For XCount As Integer = 0 To DataGridView1.Rows.Count - 1
