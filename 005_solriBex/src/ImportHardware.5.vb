@@ -401,6 +401,7 @@ Partial Public Class ImportHardware
                 End If
             End If
         Loop
+        FileM.Close()
         FileM = Nothing
     End Sub
 
