@@ -220,7 +220,7 @@ Public Class LidDetails
 
 
         ' This 480 x 480 lid spans x 10..490 and z 10..490 and is added on every draw; the branch
-        ' below adds either two half lids or another full lid on top of it.
+        ' below either replaces it with two half lids or adds another full lid on top of it.
         mesh = devDept.Eyeshot.Entities.Mesh.CreateBox(480, 19, 480, devDept.Eyeshot.Entities.Mesh.natureType.Plain, devDept.Eyeshot.Entities.Mesh.edgeStyleType.Sharp)
         mesh.Translate(10, -19, 10)
         mesh.EntityData = New partDetails(0, (0), "lid", (0), (0), (0), (0), (0), (0), (0), (0))
@@ -248,6 +248,8 @@ Public Class LidDetails
             End If
         End If
         If zweiTuerig Then
+            ' The full lid added above is the last entity; it is taken out so the halves and gap show.
+            ViewportLayout1.Entities.RemoveAt(ViewportLayout1.Entities.Count - 1)
             ' Two half lids, each 235 high: the lower spans z 10..245, the upper z 255..490,
             ' leaving a 10 gap between them.
             mesh = devDept.Eyeshot.Entities.Mesh.CreateBox(480, 19, 235, devDept.Eyeshot.Entities.Mesh.natureType.Plain, devDept.Eyeshot.Entities.Mesh.edgeStyleType.Sharp)
@@ -369,7 +371,7 @@ Public Class LidDetails
             ' inner width 500 - 2 × 19.
             If c.holePosXEval.StartsWith("=") Then
                 If Not (c.holePosXEval.Contains("$")) Then
-                    holeX = cabMath.solveEquation(Replace(c.holePosXEval, "0.5", "250"))
+                    holeX = cabMath.solveEquation(System.Text.RegularExpressions.Regex.Replace(c.holePosXEval, "(?<![\d.])0\.5(?!\d)", "250"))
                 Else
                     holeX = cabMath.solveEquation(Replace(c.holePosXEval, "$LX$", "462"))
                 End If
@@ -378,7 +380,7 @@ Public Class LidDetails
             End If
             If c.holePosYEval.StartsWith("=") Then
                 If Not (c.holePosYEval.Contains("$")) Then
-                    holeY = cabMath.solveEquation(Replace(c.holePosYEval, "0.5", "250"))
+                    holeY = cabMath.solveEquation(System.Text.RegularExpressions.Regex.Replace(c.holePosYEval, "(?<![\d.])0\.5(?!\d)", "250"))
                 Else
                     holeY = cabMath.solveEquation(c.holePosYEval)
                 End If
@@ -394,13 +396,13 @@ Public Class LidDetails
                 ' half-lid height; $PLZ$ or $LZ$ on the upper half lid becomes 250.
                 If c.holeReferenceID = 2 Or c.holeReferenceID = 22 Then
                     If Not (tmpEquation.Contains("$")) Then
-                        holeZ = cabMath.solveEquation(Replace(tmpEquation, "0.5", "117.5"))
+                        holeZ = cabMath.solveEquation(System.Text.RegularExpressions.Regex.Replace(tmpEquation, "(?<![\d.])0\.5(?!\d)", "117.5"))
                     Else
                         holeZ = cabMath.solveEquation(tmpEquation)
                     End If
                 ElseIf c.holeReferenceID = 3 Or c.holeReferenceID = 23 Then
                     If Not (tmpEquation.Contains("$")) Then
-                        holeZ = cabMath.solveEquation(Replace(tmpEquation, "0.5", "117.5"))
+                        holeZ = cabMath.solveEquation(System.Text.RegularExpressions.Regex.Replace(tmpEquation, "(?<![\d.])0\.5(?!\d)", "117.5"))
                     Else
                         If tmpEquation.Contains("$PLZ$") Then
                             holeZ = cabMath.solveEquation(Replace(tmpEquation, "$PLZ$", "250"))
@@ -411,19 +413,19 @@ Public Class LidDetails
                     End If
                 ElseIf c.holeReferenceID = 4 Or c.holeReferenceID = 24 Then
                     If Not (tmpEquation.Contains("$")) Then
-                        holeZ = cabMath.solveEquation(Replace(tmpEquation, "0.5", "250"))
+                        holeZ = cabMath.solveEquation(System.Text.RegularExpressions.Regex.Replace(tmpEquation, "(?<![\d.])0\.5(?!\d)", "250"))
                     Else
                         holeZ = cabMath.solveEquation(tmpEquation)
                     End If
                 ElseIf c.holeReferenceID = 5 Or c.holeReferenceID = 25 Then
                     If Not (tmpEquation.Contains("$")) Then
-                        holeZ = cabMath.solveEquation(Replace(tmpEquation, "0.5", "250"))
+                        holeZ = cabMath.solveEquation(System.Text.RegularExpressions.Regex.Replace(tmpEquation, "(?<![\d.])0\.5(?!\d)", "250"))
                     Else
                         holeZ = cabMath.solveEquation(tmpEquation)
                     End If
                 Else
                     If Not (tmpEquation.Contains("$")) Then
-                        holeZ = cabMath.solveEquation(Replace(tmpEquation, "0.5", "250"))
+                        holeZ = cabMath.solveEquation(System.Text.RegularExpressions.Regex.Replace(tmpEquation, "(?<![\d.])0\.5(?!\d)", "250"))
                     Else
                         holeZ = cabMath.solveEquation(tmpEquation)
                     End If
@@ -547,7 +549,7 @@ Public Class LidDetails
             Dim pds As partDetails
             pds = findPartDetailsUnderMouse(entSelected)
 
-            If pds Is Nothing Or pds.partNameprop.StartsWith("arrow") Or pds.partNameprop.StartsWith("detail") Then
+            If pds Is Nothing OrElse pds.partNameprop.StartsWith("arrow") OrElse pds.partNameprop.StartsWith("detail") Then
                 If listArrows.Count > 0 Then
                     ' Removal by range relies on the arrows having been appended consecutively, so
                     ' their stored indices start at listArrows(0).
@@ -1035,6 +1037,7 @@ Public Class LidDetails
                     ' The working list is cleared and refilled with the stored hole objects, so
                     ' both lists point at the same cncHoles instances.
                     currentLid.Clear()
+                    holeSelected = -1
                     For Each _hole As cncHoles In _lid.patternHoles
                         currentLid.Add(_hole)
                     Next
@@ -1096,7 +1099,7 @@ Public Class LidDetails
             If editHinge <> -1 Then
                 ' An invisible TopMost owner form keeps the confirmation box above other windows;
                 ' every answer other than No deletes.
-                Dim frm As New Form() With {.TopMost = True}
+                Using frm As New Form() With {.TopMost = True}
                 If MessageBox.Show(frm, ComboBoxEx3.Text & msgLoeschenJN, "", MessageBoxButtons.YesNo) <> DialogResult.No Then
                     cabCNCLidList.RemoveAt(editHinge)
                     ignoreTextChanged = True
@@ -1109,6 +1112,7 @@ Public Class LidDetails
                     fillLids()
                     ignoreTextChanged = False
                 End If
+                End Using
             End If
         End If
     End Sub
