@@ -136,12 +136,16 @@ Partial Public Class partDisplay
                             addMaterialSetPartType(cabParameterList(idPart).cabPartList(idSubPart).partType)
                         End If
                     ElseIf partsAktivIDs_List.Length > 2 Then
-                        ' idPart here still holds the last entry parsed in the first loop.
-                        For Each pt As PartTypes In cabParameterList(idPart).partType
-                            If partsAktivIDs_List.Contains(pt.partTypeGroupID) Then
-                                addMaterialSetPartType(pt.partTypeID)
-                            End If
-                        Next
+                        ' idPart here is the cabinet of the current entry.
+                        If sub_listStr.Length > 1 Then
+                            idPart = Val(sub_listStr(0)) - 1
+                            cabParameterActive = idPart
+                            For Each pt As PartTypes In cabParameterList(idPart).partType
+                                If partsAktivIDs_List.Contains(pt.partTypeGroupID) Then
+                                    addMaterialSetPartType(pt.partTypeID)
+                                End If
+                            Next
+                        End If
                     End If
                 Next
             End If
@@ -225,7 +229,7 @@ Partial Public Class partDisplay
         End If
 
         If ComboBoxEx4.Text = "" Then
-            newVeneersFront.Add(New Veneers)
+            newVeneersBack.Add(New Veneers)
         End If
 
         If ComboBoxEx8.Text = "" Then
@@ -254,12 +258,12 @@ Partial Public Class partDisplay
         If newPanel.Count > 0 And newSurfacesFront.Count > 0 And newSurfacesBack.Count > 0 And newVeneersFront.Count > 0 And newVeneersBack.Count > 0 And newEdgesFront.Count > 0 And newEdgesBack.Count > 0 And newEdgesLeft.Count > 0 And newEdgesRight.Count > 0 Then
 
             cabMaterialsetList.Add(New Materialsets(MatSetNameText, newPanel.Item(0), newVeneersBack.Item(0), newVeneersFront.Item(0), newSurfacesBack.Item(0), newSurfacesFront.Item(0), newEdgesFront.Item(0), newEdgesBack.Item(0), newEdgesLeft.Item(0), newEdgesRight.Item(0)))
-        End If
 
-        ' Last is the set just added when the block above ran. Both the main model and the detail
-        ' viewport get the material so each can render it.
-        TelteDex2017.addNewMaterial(TelteDex2017.Model1, cabMaterialsetList.Last, True)
-        TelteDex2017.addNewMaterial(ViewportLayout1Detail, cabMaterialsetList.Last, False)
+            ' Last is the set just added. Both the main model and the detail
+            ' viewport get the material so each can render it.
+            TelteDex2017.addNewMaterial(TelteDex2017.Model1, cabMaterialsetList.Last, True)
+            TelteDex2017.addNewMaterial(ViewportLayout1Detail, cabMaterialsetList.Last, False)
+        End If
     End Sub
 
     ''' <summary>
