@@ -23,9 +23,9 @@ Partial Public Module PelraTo
         ' first referenced ID.
         Dim foundObjIDList = (From p In dataWizzardMatRefList Where p.cabinetObjektID = objName And p.objektUnterteil = 1 And p.objektRelID = refBottomIDs(0)).ToList
         ' Each ID is wrapped in ";" on both sides so that Contains(";" & id & ";") only matches
-        ' whole IDs. For example ";12;" is not found in ";112;". Only entries 0 to 8 go into this
+        ' whole IDs. For example ";12;" is not found in ";112;". Entries 0 to 9 go into this
         ' string.
-        partRelIDString = ";" & refBottomIDs(0) & ";" & refBottomIDs(1) & ";" & refBottomIDs(2) & ";" & refBottomIDs(3) & ";" & refBottomIDs(4) & ";" & refBottomIDs(5) & ";" & refBottomIDs(6) & ";" & refBottomIDs(7) & ";" & refBottomIDs(8) & ";"
+        partRelIDString = ";" & refBottomIDs(0) & ";" & refBottomIDs(1) & ";" & refBottomIDs(2) & ";" & refBottomIDs(3) & ";" & refBottomIDs(4) & ";" & refBottomIDs(5) & ";" & refBottomIDs(6) & ";" & refBottomIDs(7) & ";" & refBottomIDs(8) & ";" & refBottomIDs(9) & ";"
         For i As Integer = 0 To 9
             ' Val gives 0 for empty or non-numeric entries, so those entries are skipped.
             If Val(refBottomIDs(i)) > 0 Then
@@ -117,6 +117,7 @@ Partial Public Module PelraTo
                 Next
                 If searchedObjID = -1 Then
                     Dim foundMaterialien = (From p In dataWizzardMatDatenList Where p.matDatenId = Objekt.objektID).ToList
+                    If foundMaterialien.Count = 0 Then Continue For
                     Dim cabObj As cabArea = cabParameterList(cabParameterActive).cabAreaList(cabParameterList(cabParameterActive).cabPartList(Val(Replace(cabAreaInID, cabParameterActive & "_", ""))).idParentAreaprop)
                     ' cabObj is the area at the leading numeric part of cabAreaInID. All area
                     ' sizes and positions below come from it.
@@ -417,6 +418,8 @@ Partial Public Module PelraTo
                                             useLid.patternHoles(useLid.patternHoles.Count - 1).holeDirection = New vec3DTC(0, -1, 0)
                                         ElseIf Arbeitung.Var2.Contains("z-") Then
                                             useLid.patternHoles(useLid.patternHoles.Count - 1).holeDirection = New vec3DTC(0, 0, -1)
+                                        ElseIf Arbeitung.Var2.Contains("x+") Then
+                                            useLid.patternHoles(useLid.patternHoles.Count - 1).holeDirection = New vec3DTC(1, 0, 0)
                                         ElseIf Arbeitung.Var2.Contains("x") Then
                                             useLid.patternHoles(useLid.patternHoles.Count - 1).holeDirection = New vec3DTC(-1, 0, 0)
                                         End If
