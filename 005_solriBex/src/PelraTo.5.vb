@@ -16,18 +16,18 @@ Partial Public Module PelraTo
         ' These references are the items handled in the loop below. Their objektBedingung equals
         ' refBottomIDs(0).
         Dim refTempBottomList As List(Of BGRObjektMatReferenz) = dataWizzardMatRefList.Where(Function(p) p.objektBedingung = refBottomIDs(0)).ToList()
-        ' Builds a ';'-delimited list of the first nine IDs so that membership can be tested with
+        ' Builds a ';'-delimited list of the first ten IDs so that membership can be tested with
         ' ";id;". For example, "12","0","7" gives ";12;0;7;", and removing ";0;" leaves ";12;7;".
-        refTempStr = ";" & refBottomIDs(0) & ";" & refBottomIDs(1) & ";" & refBottomIDs(2) & ";" & refBottomIDs(3) & ";" & refBottomIDs(4) & ";" & refBottomIDs(5) & ";" & refBottomIDs(6) & ";" & refBottomIDs(7) & ";" & refBottomIDs(8) & ";"
+        refTempStr = ";" & refBottomIDs(0) & ";" & refBottomIDs(1) & ";" & refBottomIDs(2) & ";" & refBottomIDs(3) & ";" & refBottomIDs(4) & ";" & refBottomIDs(5) & ";" & refBottomIDs(6) & ";" & refBottomIDs(7) & ";" & refBottomIDs(8) & ";" & refBottomIDs(9) & ";"
         refTempStr = Replace(refTempStr, ";0;", ";")
 
         ' Index 9 is read, so refBottomIDs must hold at least ten entries. Entries whose Val is
         ' zero, negative or non-numeric skip the fit check.
         For i = 0 To 9
             If Val(refBottomIDs(i)) > 0 Then
-                ' The conditions are looked up by array position i, not by the ID value at that
-                ' position. ToList runs the query before i changes.
-                Dim refObjektBedingungenList As List(Of BGRObjektBedingungen) = dataWizzardBedList.Where(Function(p) p.objektID = i).ToList()
+                ' The conditions are looked up by the ID value at array position i.
+                ' ToList runs the query before i changes.
+                Dim refObjektBedingungenList As List(Of BGRObjektBedingungen) = dataWizzardBedList.Where(Function(p) p.objektID = Val(refBottomIDs(i))).ToList()
                 Dim bedIsOK As Boolean = True
                 ' The last entry in cabPartList is the part being placed. Its
                 ' partListArray(m3OBJIDPartlist) is split on '/' to get the value for $GEW$.
@@ -126,7 +126,7 @@ Partial Public Module PelraTo
                     End If
                 Next
 
-                If (refMatWidth = -1) Then
+                If (refMatWidth = -1) AndAlso dataWizzardMatDatenList.Any(Function(p) p.matBedingungID = itemRef.objektMatID) Then
                     Dim refItemMatDatenList As List(Of BGRObjektMatDaten) = dataWizzardMatDatenList.Where(Function(p) p.matBedingungID = itemRef.objektMatID).ToList()
                     ' Strips the "<active cabinet index + 1>_" prefix to get the area index. With
                     ' cabinet 0, "1_5" gives 5, and a non-numeric rest gives 0.
@@ -263,16 +263,16 @@ Partial Public Module PelraTo
                                                 ' Reordering them changes the reference IDs.
                                                 If bearbeitung.Var1.Contains("Seite") Then
                                                     useDrawer.drawerHoles(useDrawer.drawerHoles.Count - 1).holeReferenceID = 0
-                                                ElseIf bearbeitung.Var1.Contains("Front") Then
-                                                    useDrawer.drawerHoles(useDrawer.drawerHoles.Count - 1).holeReferenceID = 1
+                                                ElseIf bearbeitung.Var1.Contains("Front 1 - Innen") Then
+                                                    useDrawer.drawerHoles(useDrawer.drawerHoles.Count - 1).holeReferenceID = 5
                                                 ElseIf bearbeitung.Var1.Contains("Front 1") Then
                                                     useDrawer.drawerHoles(useDrawer.drawerHoles.Count - 1).holeReferenceID = 2
                                                 ElseIf bearbeitung.Var1.Contains("Front 2") Then
                                                     useDrawer.drawerHoles(useDrawer.drawerHoles.Count - 1).holeReferenceID = 3
+                                                ElseIf bearbeitung.Var1.Contains("Front") Then
+                                                    useDrawer.drawerHoles(useDrawer.drawerHoles.Count - 1).holeReferenceID = 1
                                                 ElseIf bearbeitung.Var1.Contains("unten links") Then
                                                     useDrawer.drawerHoles(useDrawer.drawerHoles.Count - 1).holeReferenceID = 4
-                                                ElseIf bearbeitung.Var1.Contains("Front 1 - Innen") Then
-                                                    useDrawer.drawerHoles(useDrawer.drawerHoles.Count - 1).holeReferenceID = 5
                                                 End If
 
                                                 ' Any Var8 containing "=1" adds 20 to the reference
@@ -454,10 +454,10 @@ Partial Public Module PelraTo
                                                 End If
 
                                                 ' The copy is placed at the opposite side of the
-                                                ' area width: X + width - DimX + left gap.
+                                                ' area width: area X + width - relative X - DimX + left gap - right gap.
                                                 If bearbeitung.Var9 = "Spiegeln=1" Then
                                                     partId = TelteDex2017.Model1.Entities.Count - 1
-                                                    cabDrawing.drawPart(drawerPosX + moduleCabArea.widthprop - drawerDimXEval + (referencePosXL2 - referencePosXL1), drawerPosY, drawerPosZ, drawerDimXEval, drawerDimY, drawerDimZ, 0,
+                                                    cabDrawing.drawPart(moduleCabArea.posXprop + moduleCabArea.widthprop - cabMath.solveEquation(drawerPosXStr) - drawerDimXEval + (referencePosXL2 - referencePosXL1) - (referencePosXR2 - referencePosXR1), drawerPosY, drawerPosZ, drawerDimXEval, drawerDimY, drawerDimZ, 0,
                                                                                                          "M3DingSK", drawerView, 0, "f0", 0,
                                                                                                          0, 0, 0, 0, 0)
                                                     partId2 = TelteDex2017.Model1.Entities.Count - 1
@@ -512,16 +512,16 @@ Partial Public Module PelraTo
                                             useDrawer.drawerHoles.Add(New cncHoles)
                                             If bearbeitung.Var1.Contains("Seite") Then
                                                 useDrawer.drawerHoles(useDrawer.drawerHoles.Count - 1).holeReferenceID = 0
-                                            ElseIf bearbeitung.Var1.Contains("Front") Then
-                                                useDrawer.drawerHoles(useDrawer.drawerHoles.Count - 1).holeReferenceID = 1
+                                            ElseIf bearbeitung.Var1.Contains("Front 1 - Innen") Then
+                                                useDrawer.drawerHoles(useDrawer.drawerHoles.Count - 1).holeReferenceID = 5
                                             ElseIf bearbeitung.Var1.Contains("Front 1") Then
                                                 useDrawer.drawerHoles(useDrawer.drawerHoles.Count - 1).holeReferenceID = 2
                                             ElseIf bearbeitung.Var1.Contains("Front 2") Then
                                                 useDrawer.drawerHoles(useDrawer.drawerHoles.Count - 1).holeReferenceID = 3
+                                            ElseIf bearbeitung.Var1.Contains("Front") Then
+                                                useDrawer.drawerHoles(useDrawer.drawerHoles.Count - 1).holeReferenceID = 1
                                             ElseIf bearbeitung.Var1.Contains("unten links") Then
                                                 useDrawer.drawerHoles(useDrawer.drawerHoles.Count - 1).holeReferenceID = 4
-                                            ElseIf bearbeitung.Var1.Contains("Front 1 - Innen") Then
-                                                useDrawer.drawerHoles(useDrawer.drawerHoles.Count - 1).holeReferenceID = 5
                                             End If
 
                                             If bearbeitung.Var8.Contains("=1") Then
