@@ -211,7 +211,7 @@ Partial Public Module PelraTo
 
                                 ' The part text is the prefix, the reference name, "/" and the
                                 ' material text, and the price is passed as text.
-                                Call cabDrawing.addHWtoPartList(globalVars.m3NULLStr & tmpMatRef.objektName & "/" & matPreis(0).matText, tmpPreis.ToString, "", 0, "", False)
+                                Call cabDrawing.addHWtoPartList(globalVars.m3NULLStr & tmpMatRef.objektName & "/" & If(matPreis.Count > 0, matPreis(0).matText, ""), tmpPreis.ToString, "", 0, "", False)
 
                             Next
 
