@@ -104,6 +104,7 @@ Partial Public Module PelraTo
 
                 If qListe.Count > 0 Then
                     Dim scoreItems As New List(Of Double)
+                    Dim scoreIndex As New List(Of Integer)
                     For i = 0 To qListe.Count - 1
                         ' Only system-height entries with a positive height get a score; the
                         ' others join itemIDList without one.
@@ -122,6 +123,7 @@ Partial Public Module PelraTo
                                     ' drops it.
                                     If calcBool = -99991 Then  'Prüfen Bedingung
                                         itemIDList.Add(qListe(i))
+                                        scoreIndex.Add(itemIDList.Count - 1)
                                         'Nennhöhe Höhe ermitteln:
                                         Dim calcIwert As Double = valFromString(Replace(qBedItem(0).Bedingung, "$H$>=", ""))
                                         ' A condition starting with "($B$<" is treated as holding
@@ -150,7 +152,7 @@ Partial Public Module PelraTo
                                         ' the system height whose NodeID equals bgrID(6) keeps its
                                         ' score; any other gets -1, which can never beat the start
                                         ' value of -1.
-                                        If qListe(i).RefObjektTyp <> nameTypSystemhoehe Or qListe(i).NodeID = bgrID(6) Or bgrID(6) = 0 Or Not useDrawer.drawerDescription.Contains("Innenauszug") Then
+                                        If qListe(i).RefObjektTyp <> nameTypSystemhoehe OrElse qListe(i).NodeID = bgrID(6) OrElse bgrID(6) = 0 OrElse useDrawer.drawerDescription Is Nothing OrElse Not useDrawer.drawerDescription.Contains("Innenauszug") Then
                                             scoreItems.Add(calcIwert)
                                         Else
                                             scoreItems.Add(-1)
@@ -172,7 +174,7 @@ Partial Public Module PelraTo
                     If scoreItems.Count > 0 Then
                         For i = 0 To scoreItems.Count - 1
                             ' The strict comparison keeps the first of equal scores; maxPosition
-                            ' is then used directly as an index into itemIDList.
+                            ' is then mapped to its entry in itemIDList.
                             If scoreItems(i) > maxPositionV Then
                                 maxPositionV = scoreItems(i)
                                 maxPosition = i
@@ -180,11 +182,12 @@ Partial Public Module PelraTo
                         Next
                         'Eintragen in AreaDetailList:
                         If maxPosition >= 0 Then
+                            maxPosition = scoreIndex(maxPosition)
                             bgrID(7) = itemIDList(maxPosition).NodeID
                             'Eintragen in Bottomliste
                             bgrIntID(7) = itemIDList(maxPosition).RefBottom
 
-                            If Not useDrawer.drawerDescription.EndsWith(" - " + itemIDList(maxPosition).RefObjektWert) Then useDrawer.drawerDescription += " - " + itemIDList(maxPosition).RefObjektWert
+                            If useDrawer.drawerDescription Is Nothing OrElse Not useDrawer.drawerDescription.EndsWith(" - " + itemIDList(maxPosition).RefObjektWert) Then useDrawer.drawerDescription += " - " + itemIDList(maxPosition).RefObjektWert
                         End If
                     End If
                 End If
@@ -222,6 +225,7 @@ Partial Public Module PelraTo
                 End If
                 If qListe.Count > 0 Then
                     Dim scoreItems As New List(Of Double)
+                    Dim scoreIndex2 As New List(Of Integer)
                     If qListe(0).RefObjektTyp = "Einschubelement" Then
                         'Einschubelement:
                         Dim savefrontID As Integer = -1
@@ -248,6 +252,7 @@ Partial Public Module PelraTo
                                 Dim qBedItem As List(Of BGRObjektBedingungen) = (From element In dataWizzardBedList Where element.objektID = qListe2(i).objektID Select element).ToList
                                 If qBedItem.Count > 0 Then
                                     itemIDList2.Add(qListe2(i))
+                                    scoreIndex2.Add(itemIDList2.Count - 1)
                                     'Nennlänge ermitteln:
                                     scoreItems.Add(valFromString(Replace(qBedItem(0).Bedingung, "$L$>=", "")))
                                 End If
@@ -264,6 +269,7 @@ Partial Public Module PelraTo
                                 End If
                             Next
                             'Eintragen in AreaDetailList:
+                            maxPosition2 = scoreIndex2(maxPosition2)
                             bgrID(9) = itemIDList2(maxPosition2).NodeID
                             'Eintragen in Bottomliste
                             bgrIntID(9) = itemIDList2(maxPosition2).RefBottom
@@ -281,6 +287,7 @@ Partial Public Module PelraTo
                                 Dim qBedItem As List(Of BGRObjektBedingungen) = (From element In dataWizzardBedList Where element.objektID = qListe(i).objektID Select element).ToList
                                 If qBedItem.Count > 0 Then
                                     itemIDList2.Add(qListe(i))
+                                    scoreIndex2.Add(itemIDList2.Count - 1)
                                     'Nennlänge ermitteln:
                                     scoreItems.Add(valFromString(Replace(qBedItem(0).Bedingung, "$L$>=", "")))
                                 End If
@@ -297,6 +304,7 @@ Partial Public Module PelraTo
                                 End If
                             Next
                             'Eintragen in AreaDetailList:
+                            maxPosition2 = scoreIndex2(maxPosition2)
                             bgrID(7 + rabbetGroove) = itemIDList2(maxPosition2).NodeID
                             'Eintragen in Bottomliste
                             bgrIntID(7 + rabbetGroove) = itemIDList2(maxPosition2).RefBottom
