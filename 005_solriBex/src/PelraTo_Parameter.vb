@@ -80,7 +80,7 @@ Partial Public Module PelraTo
                 globalVars.ValmetraVerz = StrReverse(globalVars.ValmetraVerz)
                 Dim pfadsep = Split(globalVars.ValmetraVerz, "\")
                 If pfadsep.Length > 1 Then
-                    globalVars.ValmetraVerz = pfadsep(1)
+                    globalVars.ValmetraVerz = Mid(globalVars.ValmetraVerz, Len(pfadsep(0)) + 2)
                 End If
 
                 globalVars.ValmetraVerz = StrReverse(globalVars.ValmetraVerz)
@@ -144,11 +144,11 @@ Partial Public Module PelraTo
             End If
             If cmdArray(4) <> "" Then
                 cmdKommission = cmdArray(4)
-            Else : cmdKommission = ProjektInfos_Text
+            Else : cmdKommission = ProjektKommission_Text
             End If
             If cmdArray(5) <> "" Then
                 cmdBeschreibung = cmdArray(5)
-            Else : cmdBeschreibung = ProjektKommission_Text
+            Else : cmdBeschreibung = ProjektInfos_Text
             End If
         Else : Exit Sub
         End If
@@ -164,7 +164,7 @@ Partial Public Module PelraTo
             ValmetraVerz = StrReverse(ValmetraVerz)
             Dim pfadsep = Split(ValmetraVerz, "\")
             If pfadsep.Length > 1 Then
-                ValmetraVerz = pfadsep(1)
+                ValmetraVerz = Mid(ValmetraVerz, Len(pfadsep(0)) + 2)
             End If
 
             ValmetraVerz = StrReverse(ValmetraVerz)
@@ -174,7 +174,7 @@ Partial Public Module PelraTo
             cmdVerz = Trim(Mid(cmdVerz, 1, Len(cmdVerz) - 1))
         End If
         ' Quotes are stripped because a quoted argument may still carry them.
-        Arbeitsverzeichnis_Text = Replace(cmdVerz, Chr(34), "")
+        Arbeitsverzeichnis_Text = Replace(Trim(ValmetraVerz), Chr(34), "")
         ProjektKunde_Text = cmdKunde
         If IO.Directory.Exists(Arbeitsverzeichnis_Text & "\TCX") = False Then
             MkDir(Arbeitsverzeichnis_Text & "\TCX")
@@ -309,6 +309,7 @@ Partial Public Module PelraTo
         If IO.File.Exists(pathObjektKette) Then
             Dim fs As FileStream = New FileStream(pathObjektKette, FileMode.Open, FileAccess.Read)
             Dim sr As StreamReader = New StreamReader(pathObjektKette, System.Text.Encoding.Default)
+            Try
             dataWizzardList = New List(Of BGRObjektKetten)
             While Not sr.EndOfStream
                 ' These two files are split on ';' without quote handling. Ketten rows need 9
@@ -336,10 +337,11 @@ Partial Public Module PelraTo
                 dataWizzardBed.NodeID = Val(katalogString(0))
                 dataWizzardBed.ObjektID = Val(katalogString(1))
                 dataWizzardBed.Bedingung = katalogString(2)
-                ' When the optional column is absent, Untergruppe is not reset, so the row keeps
-                ' whatever the shared dataWizzardBed holds from the previous row.
+                ' When the optional column is absent, Untergruppe is reset to its default value.
                 If katalogString.Length > 3 Then
                     dataWizzardBed.Untergruppe = Val(katalogString(3))
+                Else
+                    dataWizzardBed.Untergruppe = Nothing
                 End If
                 dataWizzardBedList.Add(dataWizzardBed)
             End While
@@ -360,6 +362,8 @@ Partial Public Module PelraTo
                 dataWizzardMatBed.Bedingung = katalogString(2)
                 If katalogString.Length > 3 Then
                     dataWizzardMatBed.Untergruppe = Val(katalogString(3))
+                Else
+                    dataWizzardMatBed.Untergruppe = Nothing
                 End If
                 dataWizzardMatBedList.Add(dataWizzardMatBed)
             End While
@@ -379,6 +383,8 @@ Partial Public Module PelraTo
                 dataWizzardMatRef.objektTyp = katalogString(4)
                 If katalogString.Length > 5 Then
                     dataWizzardMatRef.Untergruppe = Val(katalogString(5))
+                Else
+                    dataWizzardMatRef.Untergruppe = Nothing
                 End If
                 dataWizzardMatRefList.Add(dataWizzardMatRef)
             End While
@@ -477,6 +483,10 @@ Partial Public Module PelraTo
 
             srd.Dispose()
             srd = Nothing
+            Finally
+                sr.Dispose()
+                fs.Dispose()
+            End Try
         End If
 
     End Sub
