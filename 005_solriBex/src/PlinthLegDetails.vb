@@ -42,8 +42,7 @@ Public Class PlinthLegDetails
     Dim firstDraw As Boolean = True
     ''' <summary>
     ''' Reference point for the marker cross and the origin that hole positions are added to;
-    ''' drawHingeDetails overwrites all three for each hole, so after a redraw with holes they hold
-    ''' the values of the last hole.
+    ''' drawHingeDetails overwrites all three for each hole and restores them after the hole loop.
     ''' </summary>
     Dim markerPosX As Double
     Dim markerPosY As Double
@@ -240,6 +239,9 @@ Public Class PlinthLegDetails
 
         Dim i As Integer
         i = 0
+        Dim keepMarkerX As Double = markerPosX
+        Dim keepMarkerY As Double = markerPosY
+        Dim keepMarkerZ As Double = markerPosZ
         ' The marker cross above is already drawn with the values from before this loop; from here
         ' on each hole resets the marker to the default and then adjusts it for its reference.
         For Each hole As cncHoles In currentPlinthLeg
@@ -316,6 +318,9 @@ Public Class PlinthLegDetails
             End If
             i += 1
         Next
+        markerPosX = keepMarkerX
+        markerPosY = keepMarkerY
+        markerPosZ = keepMarkerZ
 
         ViewportLayout1.Refresh()
         ViewportLayout1.Invalidate()
@@ -395,7 +400,7 @@ Public Class PlinthLegDetails
             pDetails = findPartDetailsUnderMouse(entSelected)
             ' Picks on an arrow or a "detail" part only remove the current arrows, so arrows are
             ' never placed around arrows.
-            If pDetails Is Nothing Or pDetails.partNameprop.StartsWith("arrow") Or pDetails.partNameprop.StartsWith("detail") Then
+            If pDetails Is Nothing OrElse pDetails.partNameprop.StartsWith("arrow") OrElse pDetails.partNameprop.StartsWith("detail") Then
                 If listArrows.Count > 0 Then
                     ViewportLayout1.Entities.RemoveRange(listArrows.Item(0), listArrows.Count)
                     listArrows.Clear()
@@ -704,10 +709,10 @@ Public Class PlinthLegDetails
                     rID = 0
                 End If
 
-                ' A hole is added only with positive depth and diameter. These fields get no comma
-                ' replacement, so "8,5" reads as 8.
-                If Val(TextBoxX5.Text) > 0 And Val(TextBoxX6.Text) > 0 Then
-                    currentPlinthLeg.Add(New cncHoles(Val(TextBoxX2.Text), Val(TextBoxX3.Text), Val(TextBoxX4.Text), Val(TextBoxX5.Text), Val(TextBoxX6.Text), pAxis, pDegree, pSquare, rID))
+                ' A hole is added only with positive depth and diameter. Commas become dots, so
+                ' "8,5" reads as 8.5.
+                If Val(Replace(TextBoxX5.Text, ",", ".")) > 0 And Val(Replace(TextBoxX6.Text, ",", ".")) > 0 Then
+                    currentPlinthLeg.Add(New cncHoles(Val(Replace(TextBoxX2.Text, ",", ".")), Val(Replace(TextBoxX3.Text, ",", ".")), Val(Replace(TextBoxX4.Text, ",", ".")), Val(Replace(TextBoxX5.Text, ",", ".")), Val(Replace(TextBoxX6.Text, ",", ".")), pAxis, pDegree, pSquare, rID))
                 End If
             End If
 
@@ -863,18 +868,19 @@ Public Class PlinthLegDetails
     End Sub
 
     Private Sub ComboBoxEx4_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ComboBoxEx4.SelectedIndexChanged
-        ' Compares legName across all families; every match reloads the fields and replaces the
-        ' working list, so the last match wins.
+        ' Compares legName within the selected family; every match reloads the fields and
+        ' replaces the working list, so the last match wins.
         If drawID = 12 Then
             For Each plinthLeg As cncPlinthLeg In cabCNCPlinthLegList
 
-                If plinthLeg.legName = ComboBoxEx4.Text Then
+                If plinthLeg.legName = ComboBoxEx4.Text And plinthLeg.legFamilyName = ComboBoxEx3.Text Then
                     TextBoxX8.Text = plinthLeg.legDiameter
                     TextBoxX9.Text = plinthLeg.legHeightMin
                     TextBoxX10.Text = plinthLeg.legHeight
                     CheckBoxX1.Checked = plinthLeg.legSquare
 
                     currentPlinthLeg.Clear()
+                    holeSelected = -1
                     For Each hole As cncHoles In plinthLeg.patternHoles
                         currentPlinthLeg.Add(hole)
                     Next
@@ -926,8 +932,8 @@ Public Class PlinthLegDetails
             index = -1
             counter = 0
             For Each plinthLeg As cncPlinthLeg In cabCNCPlinthLegList
-                ' The entry to delete is found by leg name alone, and the last match wins.
-                If plinthLeg.legName = ComboBoxEx4.Text Then
+                ' The entry to delete is found by family and leg name, and the last match wins.
+                If plinthLeg.legName = ComboBoxEx4.Text And plinthLeg.legFamilyName = ComboBoxEx3.Text Then
                     index = counter
                 End If
                 counter += 1
@@ -935,9 +941,11 @@ Public Class PlinthLegDetails
             If index <> -1 Then
                 ' The confirmation uses a new owner form with TopMost set and shows the family
                 ' name followed by msgLoeschenJN; answering No leaves the list untouched.
-                If MessageBox.Show(New Form With {.TopMost = True}, ComboBoxEx3.Text & msgLoeschenJN, "", MessageBoxButtons.YesNo) = Windows.Forms.DialogResult.No Then
-                    Exit Sub
-                End If
+                Using owner As New Form With {.TopMost = True}
+                    If MessageBox.Show(owner, ComboBoxEx3.Text & msgLoeschenJN, "", MessageBoxButtons.YesNo) = Windows.Forms.DialogResult.No Then
+                        Exit Sub
+                    End If
+                End Using
                 cabCNCPlinthLegList.RemoveAt(index)
                 ignoreTextChanged = True
                 Call saveHardware()
