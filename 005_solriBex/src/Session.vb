@@ -302,7 +302,9 @@ Public Class Session
         globalVars.cabParameterActive = 0
         globalVars.maxCab = globalVars.cabParameterList.Count - 1
 
+        TelteDex2017.stopUndoRedo = True
         TelteDex2017.drawCabinetLocal(0)
+        TelteDex2017.stopUndoRedo = False
 
         TelteDex2017.ButtonItem116.Enabled = True
 
@@ -606,7 +608,7 @@ Public Class Session
             End If
 
             ' The active index is reset only while maxCab is taken, and is restored before the
-            ' redraw.
+            ' redraw when it is still within the loaded list.
             Dim nummer As Integer = globalVars.cabParameterActive
 
             globalVars.cabParameterActive = 0
@@ -624,7 +626,7 @@ Public Class Session
             Next
 
 
-            globalVars.cabParameterActive = nummer
+            If nummer <= globalVars.maxCab Then globalVars.cabParameterActive = nummer
 
 
             TelteDex2017.drawCabinetLocal(0)
