@@ -18,7 +18,7 @@ Partial Public Class SettingsArea
         Dim nodeNumberList As Integer = Val(Replace(hotspotAreaSelected, "cubeArea", ""))
 
         Dim readCAlist As List(Of cabArea) = (From cabAr In cabParameterList(cabParameterActive).cabAreaList Where cabAr.idCAprop = hotspotAreaSelected).ToList  'Alle Kinder Bereiche finden
-        useNTCA = readCAlist.First
+        useNTCA = readCAlist.FirstOrDefault
         ' When several areas share the selected ID, the first one is used. If the list entry at
         ' position hotspotAreaSelected has idSubAreaprop 10, the last one is used instead.
         If readCAlist.Count > 1 Then
@@ -385,14 +385,16 @@ Partial Public Class SettingsArea
             'Abstand der Front zum Einlegeboden
             listSettings.Add(New dataSettings(SettingsFrontText_DistInlayFrontConst, My.Resources.flag_germany, SettingsFrontText_DistInlayFrontHilfe1Const, useNTCA.cabAreaParameters.offsetInlayFront))
 
-            ' This block has no placeholder branch. Below 202316 every later row sits two
-            ' positions lower in listSettings, unlike the other version checks, which keep the
-            ' count fixed.
+            ' Below 202316 two placeholders keep every later row at the same position in
+            ' listSettings, like the other version checks, which keep the count fixed.
             If checkVersionOK(202316) Then
                 'Winkel horizontale Füße 
                 listSettings.Add(New dataSettings(useLanguage.angleHorizontal, My.Resources.flag_germany, useLanguage.angleHorizontalHelp, useNTCA.cabAreaParameters.angleHorizontal))
                 'Stopper Breite
                 listSettings.Add(New dataSettings(useLanguage.widthStopper, My.Resources.flag_germany, useLanguage.widthStopperHelp, useNTCA.cabAreaParameters.widthStopper))
+            Else
+                listSettings.Add(New dataSettings("", My.Resources.flag_germany, "", ""))
+                listSettings.Add(New dataSettings("", My.Resources.flag_germany, "", ""))
             End If
 
             'Name des Bereichs
