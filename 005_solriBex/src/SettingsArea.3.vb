@@ -112,6 +112,9 @@ Partial Public Class SettingsArea
                 RichTextBox1.Visible = True
                 ListBox1.Visible = False
             End If
+        Else
+            RichTextBox1.Visible = True
+            ListBox1.Visible = False
         End If
 
         ' The cabinet is redrawn on every cell entry, whichever branch ran.
