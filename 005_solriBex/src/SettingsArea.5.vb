@@ -34,7 +34,6 @@ Partial Public Class SettingsArea
         box.Translate(250, 480, 19)
         box.EntityData = New partDetails(0, 0, "rw", 0, 0, 0, 0, 0, 0, 0, 0)
         ViewportLayout1.Entities.Add(box, 0, Color.Red)
-        ViewportLayout1.Entities.Add(box, 0, Color.Red)
 
         ViewportLayout1.SetView(viewType.Front)
         ViewportLayout1.SetView(viewType.Trimetric)
