@@ -57,8 +57,8 @@ Partial Public Class SettingsArea
         ViewportLayout1.Entities.Add(TestBox1, 0, Color.FromArgb(55, Color.Aqua))
 
         TestBox1 = Mesh.CreateBox(19, 500, 1000 + 19, devDept.Eyeshot.Entities.Mesh.natureType.Smooth, devDept.Eyeshot.Entities.Mesh.edgeStyleType.BoundingBox)
-        ' Right side panel, x 1000 to 1019.
-        TestBox1.Translate(1000, 0, 0)
+        ' Right side panel, x 1019 to 1038.
+        TestBox1.Translate(1000 + 19, 0, 0)
         TestBox1.EntityData = New partDetails(0, 0, "sl", 0, 0, 0, 0, 0, 0, 0, 0)
         ViewportLayout1.Entities.Add(TestBox1, 0, Color.FromArgb(55, Color.Aqua))
         ' Seven holes per block at a pitch of 32: i runs from 0 to 6, so the low block spans z 80
@@ -139,7 +139,7 @@ Partial Public Class SettingsArea
         ViewportLayout1.Entities.Add(TestBox1, 0, Color.FromArgb(55, Color.Aqua))
 
         TestBox1 = Mesh.CreateBox(19, 500, 1000 + 19, devDept.Eyeshot.Entities.Mesh.natureType.Smooth, devDept.Eyeshot.Entities.Mesh.edgeStyleType.BoundingBox)
-        TestBox1.Translate(1000, 0, 0)
+        TestBox1.Translate(1000 + 19, 0, 0)
         TestBox1.EntityData = New partDetails(0, 0, "sl", 0, 0, 0, 0, 0, 0, 0, 0)
         ViewportLayout1.Entities.Add(TestBox1, 0, Color.FromArgb(55, Color.Aqua))
         For i As Integer = 0 To 6 Step 1
@@ -197,7 +197,7 @@ Partial Public Class SettingsArea
         ViewportLayout1.Entities.Add(TestBox1, 0, Color.FromArgb(55, Color.Aqua))
 
         TestBox1 = Mesh.CreateBox(19, 500, 1000 + 19, devDept.Eyeshot.Entities.Mesh.natureType.Smooth, devDept.Eyeshot.Entities.Mesh.edgeStyleType.BoundingBox)
-        TestBox1.Translate(1000, 0, 0)
+        TestBox1.Translate(1000 + 19, 0, 0)
         TestBox1.EntityData = New partDetails(0, 0, "sl", 0, 0, 0, 0, 0, 0, 0, 0)
         ViewportLayout1.Entities.Add(TestBox1, 0, Color.FromArgb(55, Color.Aqua))
         For i As Integer = 0 To 6 Step 1
@@ -254,7 +254,7 @@ Partial Public Class SettingsArea
         ViewportLayout1.Entities.Add(TestBox1, 0, Color.FromArgb(55, Color.Aqua))
 
         TestBox1 = Mesh.CreateBox(19, 500, 1000 + 19, devDept.Eyeshot.Entities.Mesh.natureType.Smooth, devDept.Eyeshot.Entities.Mesh.edgeStyleType.BoundingBox)
-        TestBox1.Translate(1000, 0, 0)
+        TestBox1.Translate(1000 + 19, 0, 0)
         TestBox1.EntityData = New partDetails(0, 0, "sl", 0, 0, 0, 0, 0, 0, 0, 0)
         ViewportLayout1.Entities.Add(TestBox1, 0, Color.FromArgb(55, Color.Aqua))
         For i As Integer = 0 To 6 Step 1
