@@ -56,8 +56,8 @@ Partial Public Class SettingsArea
         ViewportLayout1.Entities.Add(boxSlide1, 0, Color.FromArgb(55, Color.Aqua))
 
         Dim boxSlide2 = devDept.Eyeshot.Entities.Mesh.CreateBox(19, 500, 1000 + 19, CType(8, Eyeshot.Entities.Mesh.natureType), CType(2, Eyeshot.Entities.Mesh.edgeStyleType))
-        ' Translating by 1000 puts the right side at x 1000 to 1019. No holes are drawn in it.
-        boxSlide2.Translate(1000, 0, 0)
+        ' Translating by 1000 + 19 puts the right side at x 1019 to 1038. No holes are drawn in it.
+        boxSlide2.Translate(1000 + 19, 0, 0)
         boxSlide2.EntityData = New partDetails(0, 0, "sl", 0, 0, 0, 0, 0, 0, 0, 0)
         ViewportLayout1.Entities.Add(boxSlide2, 0, Color.FromArgb(55, Color.Aqua))
 
@@ -140,7 +140,7 @@ Partial Public Class SettingsArea
         ViewportLayout1.Entities.Add(boxSlide1, 0, Color.FromArgb(55, Color.Aqua))
 
         Dim boxSlide2 = devDept.Eyeshot.Entities.Mesh.CreateBox(19, 500, 1000 + 19, CType(8, Eyeshot.Entities.Mesh.natureType), CType(2, Eyeshot.Entities.Mesh.edgeStyleType))
-        boxSlide2.Translate(1000, 0, 0)
+        boxSlide2.Translate(1000 + 19, 0, 0)
         boxSlide2.EntityData = New partDetails(0, 0, "sl", 0, 0, 0, 0, 0, 0, 0, 0)
         ViewportLayout1.Entities.Add(boxSlide2, 0, Color.FromArgb(55, Color.Aqua))
 
@@ -201,7 +201,7 @@ Partial Public Class SettingsArea
         ViewportLayout1.Entities.Add(boxSlide1, 0, Color.FromArgb(55, Color.Aqua))
 
         Dim boxSlide2 = devDept.Eyeshot.Entities.Mesh.CreateBox(19, 500, 1000 + 19, CType(8, Eyeshot.Entities.Mesh.natureType), CType(2, Eyeshot.Entities.Mesh.edgeStyleType))
-        boxSlide2.Translate(1000, 0, 0)
+        boxSlide2.Translate(1000 + 19, 0, 0)
         boxSlide2.EntityData = New partDetails(0, 0, "sl", 0, 0, 0, 0, 0, 0, 0, 0)
         ViewportLayout1.Entities.Add(boxSlide2, 0, Color.FromArgb(55, Color.Aqua))
 
@@ -261,7 +261,7 @@ Partial Public Class SettingsArea
         ViewportLayout1.Entities.Add(boxSlide1, 0, Color.FromArgb(55, Color.Aqua))
 
         Dim boxSlide2 = devDept.Eyeshot.Entities.Mesh.CreateBox(19, 500, 1000 + 19, CType(8, Eyeshot.Entities.Mesh.natureType), CType(2, Eyeshot.Entities.Mesh.edgeStyleType))
-        boxSlide2.Translate(1000, 0, 0)
+        boxSlide2.Translate(1000 + 19, 0, 0)
         boxSlide2.EntityData = New partDetails(0, 0, "sl", 0, 0, 0, 0, 0, 0, 0, 0)
         ViewportLayout1.Entities.Add(boxSlide2, 0, Color.FromArgb(55, Color.Aqua))
 
@@ -284,9 +284,9 @@ Partial Public Class SettingsArea
 
             Dim cylinder3 = devDept.Eyeshot.Entities.Mesh.CreateCylinder(4, 13, 8)
             cylinder3.Rotate(Math.PI / 2, New devDept.Geometry.Vector3D(0, 1, 0))
-            ' In VB, 450 / 2 is floating-point division, so the middle row sits at y = 50 + 225 =
-            ' 275, between the front row at 50 and the back row at 450.
-            cylinder3.Translate(6, 50 + 450 / 2, 380 + i * 32)
+            ' In VB, / is floating-point division, so the middle row sits at y = (50 + 450) / 2 =
+            ' 250, midway between the front row at 50 and the back row at 450.
+            cylinder3.Translate(6, (50 + 450) / 2, 380 + i * 32)
             cylinder3.EntityData = New partDetails(0, 0, "lr", 0, 0, 0, 0, 0, 0, 0, 0)
 
             ViewportLayout1.Entities.Add(cylinder3, 0, Color.Red)
