@@ -147,21 +147,21 @@ Partial Public Class SettingsArea
         meshBox.EntityData = New partDetails(0, 0, "zb", 0, 0, 0, 0, 0, 0, 0, 0)
         Me.ViewportLayout1.Entities.Add(meshBox, 0, System.Drawing.Color.Aqua)
         ' The left half-shelf is 615.5 wide and 300 deep (Y 200 to 500). At X=250 it reaches
-        ' X=865.5, left of the divider at 875.
+        ' X=865.5, where the divider begins.
         meshBox = devDept.Eyeshot.Entities.Mesh.CreateBox(615.5, 300, 19, devDept.Eyeshot.Entities.Mesh.natureType.RichSmooth, devDept.Eyeshot.Entities.Mesh.edgeStyleType.Sharp)
         meshBox.Translate(250, 200, 500)
         meshBox.EntityData = New partDetails(0, 0, "zb", 0, 0, 0, 0, 0, 0, 0, 0)
         Me.ViewportLayout1.Entities.Add(meshBox, 0, System.Drawing.Color.Aqua)
         meshBox = devDept.Eyeshot.Entities.Mesh.CreateBox(615.5, 300, 19, devDept.Eyeshot.Entities.Mesh.natureType.RichSmooth, devDept.Eyeshot.Entities.Mesh.edgeStyleType.Sharp)
-        ' The right half-shelf starts at X=894, the divider's right face (875+19), at the same
+        ' The right half-shelf starts at X=884.5, the divider's right face (865.5+19), at the same
         ' height z=500.
-        meshBox.Translate(894, 200, 500)
+        meshBox.Translate(884.5, 200, 500)
         meshBox.EntityData = New partDetails(0, 0, "zb", 0, 0, 0, 0, 0, 0, 0, 0)
         Me.ViewportLayout1.Entities.Add(meshBox, 0, System.Drawing.Color.Aqua)
-        ' The ms divider is 19 × 300 × 462. From (875,200,269) it rises from the lower shelf's
+        ' The ms divider is 19 × 300 × 462. From (865.5,200,269) it rises from the lower shelf's
         ' upper face at 269 to z=731, and it shares the half-shelves' depth range Y 200 to 500.
         meshBox = devDept.Eyeshot.Entities.Mesh.CreateBox(19, 300, 462, devDept.Eyeshot.Entities.Mesh.natureType.RichSmooth, devDept.Eyeshot.Entities.Mesh.edgeStyleType.Sharp)
-        meshBox.Translate(875, 200, 269)
+        meshBox.Translate(865.5, 200, 269)
         meshBox.EntityData = New partDetails(0, 0, "ms", 0, 0, 0, 0, 0, 0, 0, 0)
         Me.ViewportLayout1.Entities.Add(meshBox, 0, System.Drawing.Color.Aqua)
         ' The arrow starts near the front (Y=10) at X=750, z=500 and points +Y. Its 150 shaft and
