@@ -356,9 +356,9 @@ Partial Public Class SettingsArea
         msh.EntityData = New partDetails(0, 0, "top", 0, 0, 0, 0, 0, 0, 0, 0)
         ViewportLayout1.Entities.Add(msh, 0, Color.Aqua)
 
-        ' Here the bottom is also 600 deep but starts at y 0. It therefore runs to y 600 and
-        ' protrudes at the back, while the top protrudes at the front.
-        msh = Mesh.CreateBox(1250, 600, 19, Mesh.natureType.RuledGlossy, Mesh.edgeStyleType.Sharp)
+        ' Here the bottom stays 500 deep at y 0 to 500, flush with the shelves, so only the top
+        ' protrudes, at the front.
+        msh = Mesh.CreateBox(1250, 500, 19, Mesh.natureType.RuledGlossy, Mesh.edgeStyleType.Sharp)
         msh.Translate(250, 0, 0)
         msh.EntityData = New partDetails(0, 0, "bottom", 0, 0, 0, 0, 0, 0, 0, 0)
         ViewportLayout1.Entities.Add(msh, 0, Color.Aqua)
