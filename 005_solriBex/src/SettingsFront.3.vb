@@ -14,8 +14,8 @@ Partial Public Class SettingsFront
         ' hotspotSelected is split on "_". Part 1 is the cabAreaList key and part 2 the fronts
         ' key, so for "x_3_1" area 3 and front 1 are edited.
         Dim hotspotSP() As String = Split(globalVars.hotspotSelected, "_")
-        ' If the hotspot has fewer than two parts, nothing is applied, backed up or redrawn.
-        If hotspotSP.Length >= 2 Then
+        ' If the hotspot has fewer than three parts, nothing is applied, backed up or redrawn.
+        If hotspotSP.Length >= 3 Then
             ' Area of the selected hotspot. It supplies the oneFront flag and the ID values handed
             ' to cabParameterBackup after the loop.
             Dim cabArea As cabArea = globalVars.cabParameterList(globalVars.cabParameterActive).cabAreaList(hotspotSP(1))
