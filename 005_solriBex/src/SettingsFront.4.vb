@@ -42,7 +42,7 @@ Partial Public Class SettingsFront
         ' hotspotSelected is split on "_"; the second part picks the area in the active cabinet
         ' and the third part picks the front in that area.
         parts = Split(globalVars.hotspotSelected, "_")
-        If parts.Length >= 2 Then
+        If parts.Length >= 3 Then
             Dim cabAreaActive = globalVars.cabParameterList(globalVars.cabParameterActive).cabAreaList(CInt(parts(1)))
             Dim frontActive As cabAreaParameter.front
             ' Only the drawer name of this front is used, in the wizard branch below.
@@ -371,13 +371,13 @@ Partial Public Class SettingsFront
                     RichTextBox1.Text = listSettings(36).textSetting
                 Case listSettings(37).nameSetting 'frontCaseOverlap
                     drawFrameWidth()
-                    RichTextBox1.Text = listSettings(38).textSetting
+                    RichTextBox1.Text = listSettings(37).textSetting
                 Case listSettings(38).nameSetting 'frontSpacing
                     drawFrameMinSize()
-                    RichTextBox1.Text = listSettings(39).textSetting
+                    RichTextBox1.Text = listSettings(38).textSetting
                 Case listSettings(39).nameSetting 'frontFillingOverlap
                     drawFrameFillingOverlap()
-                    RichTextBox1.Text = listSettings(30).textSetting
+                    RichTextBox1.Text = listSettings(39).textSetting
                 Case listSettings(40).nameSetting 'frontFrameType
                     drawFrameType()
                     RichTextBox1.Text = listSettings(40).textSetting
