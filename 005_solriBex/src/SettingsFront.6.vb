@@ -49,7 +49,7 @@ Partial Public Class SettingsFront
                 sM.Vertices(5).Y += 16
             ElseIf drawerTyp >= 4 Then
                 ' For system types, four corners move 8 inward along X, leaving an 8-thick side.
-                ' This matches the 8-wide rails at X 37 and 463 used by types 5 and 6.
+                ' This matches the 8-wide rails at X 37 and 455 used by types 5 and 6.
                 sM.Vertices(1).X -= 8
                 sM.Vertices(2).X -= 8
                 sM.Vertices(5).X -= 8
@@ -227,9 +227,9 @@ Partial Public Class SettingsFront
             Me.ViewportLayout1.Entities.Add(sM, 0, System.Drawing.Color.Gray)
             ' drawerrail right
             sM = Mesh.CreateBox(8, frontHeight - 50, 10, Mesh.natureType.RichPlain, Mesh.edgeStyleType.Sharp)
-            ' The right rail at X 463 to 471 takes the outer 8 of the right side's span, mirroring
+            ' The right rail at X 455 to 463 takes the inner 8 of the right side's span, mirroring
             ' the left rail.
-            sM.Translate(463, 0, 425 + woodDrawerThickness - 10)
+            sM.Translate(455, 0, 425 + woodDrawerThickness - 10)
             sM.EntityData = New partDetails(0, 0, "drawerrail")
             Me.ViewportLayout1.Entities.Add(sM, 0, System.Drawing.Color.Gray)
 
@@ -264,7 +264,7 @@ Partial Public Class SettingsFront
             Me.ViewportLayout1.Entities.Add(sM, 0, System.Drawing.Color.Gray)
             ' drawerrail right
             sM = Mesh.CreateBox(8, frontHeight - 50, 10, Mesh.natureType.RichPlain, Mesh.edgeStyleType.Sharp)
-            sM.Translate(463, 0, 425 + woodDrawerThickness - 10)
+            sM.Translate(455, 0, 425 + woodDrawerThickness - 10)
             sM.EntityData = New partDetails(0, 0, "drawerrail")
             Me.ViewportLayout1.Entities.Add(sM, 0, System.Drawing.Color.Gray)
 
@@ -275,9 +275,9 @@ Partial Public Class SettingsFront
             Me.ViewportLayout1.Entities.Add(sM, 0, System.Drawing.Color.Gray)
             ' 1-layer inlay. covering length of the full front instead of only the back 1-layer
             sM = Mesh.CreateBox(8, frontHeight - 50, woodDrawerThickness / 3, Mesh.natureType.RichPlain, Mesh.edgeStyleType.Sharp)
-            ' The right inlay uses the same X 463 as the right rail and the same middle third in Z
+            ' The right inlay uses the same X 455 as the right rail and the same middle third in Z
             ' as the left inlay.
-            sM.Translate(463, 0, 425 + woodDrawerThickness / 3)
+            sM.Translate(455, 0, 425 + woodDrawerThickness / 3)
             sM.EntityData = New partDetails(0, 0, "drawerinlay")
             Me.ViewportLayout1.Entities.Add(sM, 0, System.Drawing.Color.Gray)
 
@@ -287,7 +287,8 @@ Partial Public Class SettingsFront
         End If
 
         ' sM still refers to the last mesh created in the branch taken above.
-        Me.ViewportLayout1.Entities.Add(sM, 0, System.Drawing.Color.Red)
+        sM.ColorMethod = colorMethodType.byEntity
+        sM.Color = System.Drawing.Color.Red
 
         ' Front view, matching the ViewportLayout view used by this page for the drawer type
         ' preview.
