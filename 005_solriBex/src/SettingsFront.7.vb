@@ -39,7 +39,6 @@ Partial Public Class SettingsFront
         ' exactly, from Z 425 to 625.
         bott = Mesh.CreateArrow(New Point3D(500, -30, 425), New Vector3D(0, 0, 1), 20, basesmall - 50, 30, 50, 12, Mesh.natureType.Plastic)
         ViewportLayout1.Entities.Add(bott, 0, Color.Red)
-        ViewportLayout1.Entities.Add(bott, 0, Color.Red)
 
         ' The front view looks along Y, so the vertical Z height the arrow measures shows up
         ' directly.
@@ -129,7 +128,6 @@ Partial Public Class SettingsFront
         ' - 100 = 400 plus a 50 cone gives 450, which is the box depth. Starting at Y -30, the tip
         ' ends at Y 420.
         bott = Mesh.CreateArrow(New Point3D(500, -30, 425 + basesmall + 50), New Vector3D(0, 1, 0), 20, baseLarge - 100, 30, 50, 12, Mesh.natureType.Plastic)
-        ViewportLayout1.Entities.Add(bott, 0, Color.Red)
         ViewportLayout1.Entities.Add(bott, 0, Color.Red)
 
         ' The top view looks down Z, so the Y depth lies flat on screen.
