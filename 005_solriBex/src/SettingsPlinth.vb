@@ -393,20 +393,19 @@ Public Class SettingsPlinth
                     End If
 
                 Case listSettings(25).nameSetting   ' Settings_OverlapRightSideBack
-                    ' These overlaps go through Val, not valFromString. Val stops at the first
-                    ' character it cannot read and uses the period as decimal separator, so "12,5"
-                    ' is stored as 12.
-                    cabParameterList(cabParameterActive).cabPlinthRightOverlapBack = Val(DataGridView1(1, a).Value)
+                    ' These overlaps go through valFromString like the other distances, so a
+                    ' decimal value such as "12,5" keeps its fractional part.
+                    cabParameterList(cabParameterActive).cabPlinthRightOverlapBack = valFromString(DataGridView1(1, a).Value)
                 Case listSettings(26).nameSetting   ' Settings_OverlapLeftSideBack
-                    cabParameterList(cabParameterActive).cabPlinthLeftOverlapBack = Val(DataGridView1(1, a).Value)
+                    cabParameterList(cabParameterActive).cabPlinthLeftOverlapBack = valFromString(DataGridView1(1, a).Value)
                 Case listSettings(27).nameSetting   ' Settings_OverlapLeftSideBottomTrim
-                    cabParameterList(cabParameterActive).cabPlinthTrimBottomOverlapLeft = Val(DataGridView1(1, a).Value)
+                    cabParameterList(cabParameterActive).cabPlinthTrimBottomOverlapLeft = valFromString(DataGridView1(1, a).Value)
                 Case listSettings(28).nameSetting   ' Settings_OverlapRightSideBottomTrim
-                    cabParameterList(cabParameterActive).cabPlinthTrimBottomOverlapRight = Val(DataGridView1(1, a).Value)
+                    cabParameterList(cabParameterActive).cabPlinthTrimBottomOverlapRight = valFromString(DataGridView1(1, a).Value)
                 Case listSettings(29).nameSetting   ' Settings_OverlapTopSideBottomTrim
-                    cabParameterList(cabParameterActive).cabPlinthTrimBottomOverlapTop = Val(DataGridView1(1, a).Value)
+                    cabParameterList(cabParameterActive).cabPlinthTrimBottomOverlapTop = valFromString(DataGridView1(1, a).Value)
                 Case listSettings(30).nameSetting   ' Settings_OverlapBottomSideBottomTrim
-                    cabParameterList(cabParameterActive).cabPlinthTrimBottomOverlapBottom = Val(DataGridView1(1, a).Value)
+                    cabParameterList(cabParameterActive).cabPlinthTrimBottomOverlapBottom = valFromString(DataGridView1(1, a).Value)
 
             End Select
         Next a
@@ -594,6 +593,14 @@ Public Class SettingsPlinth
                 Case listSettings(26).nameSetting   ' Settings_OverlapLeftSideBack
                     drawPlinthOverlapLeftBack()
                     RichTextBox1.Text() = listSettings(26).textSetting
+                Case listSettings(27).nameSetting   ' Settings_OverlapLeftSideBottomTrim
+                    RichTextBox1.Text() = listSettings(27).textSetting
+                Case listSettings(28).nameSetting   ' Settings_OverlapRightSideBottomTrim
+                    RichTextBox1.Text() = listSettings(28).textSetting
+                Case listSettings(29).nameSetting   ' Settings_OverlapTopSideBottomTrim
+                    RichTextBox1.Text() = listSettings(29).textSetting
+                Case listSettings(30).nameSetting   ' Settings_OverlapBottomSideBottomTrim
+                    RichTextBox1.Text() = listSettings(30).textSetting
             End Select
 
             ' back to Home
