@@ -502,6 +502,7 @@ Public Class SettingsTrim
             ' Picks the drawer by the row's description. Each drawer adds its parts after the
             ' three cabinet boxes, and several of them recolour entities by their position from
             ' the end of the list.
+            If listSettings.Exists(Function(s) s.nameSetting = CStr(DataGridView1(0, RowIndex).Value)) Then
             Select Case DataGridView1(0, DataGridView1.CurrentCell.RowIndex).Value
 
                 Case listSettings(0).nameSetting
@@ -573,7 +574,7 @@ Public Class SettingsTrim
 
                 Case listSettings(11).nameSetting
 
-                        drawPlinthLegsOffsetRight()
+                        drawBefestigung()
 
                         Me.RichTextBox1.Text = listSettings(11).textSetting
 
@@ -614,6 +615,7 @@ Public Class SettingsTrim
                         Me.RichTextBox1.Text = listSettings(17).textSetting
 
             End Select
+            End If
 
 
             ' Runs after the drawer's own SetView calls, so this is the view left on screen for
@@ -1076,6 +1078,7 @@ Public Class SettingsTrim
 
             ' The handler is attached to the editing text box that the grid supplies for this edit
             ' session.
+            RemoveHandler CType(e.Control, DataGridViewTextBoxEditingControl).KeyPress, AddressOf txtmontant_keypress
             AddHandler CType(e.Control, DataGridViewTextBoxEditingControl).KeyPress, AddressOf txtmontant_keypress
 
         Else
