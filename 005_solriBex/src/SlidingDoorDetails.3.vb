@@ -77,7 +77,7 @@ Partial Public Class SlidingDoorDetails
             ' Clicking one of the arrows, a detail part or an entity without partDetails removes
             ' the current arrows and draws no new ones. Because arrow names start with "arrow", an
             ' arrow never gets arrows of its own.
-            If pd Is Nothing OrElse pd.partNameprop.StartsWith("arrow") Or pd.partNameprop.StartsWith("detail") Then
+            If pd Is Nothing OrElse pd.partNameprop.StartsWith("arrow") OrElse pd.partNameprop.StartsWith("detail") Then
                 If listArrows.Count > 0 Then
                     ' The arrows are always added one after another at the end of the entity list,
                     ' so their indices are consecutive. Removing Count entities from the first
