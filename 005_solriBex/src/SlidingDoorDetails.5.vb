@@ -63,7 +63,7 @@ Partial Public Class SlidingDoorDetails
         ' Forces the viewport's window handle to exist now, before the materials and display
         ' settings below are applied.
         ViewportLayout1.CreateControl()
-        ViewportLayout1.CreateGraphics()
+        ViewportLayout1.CreateGraphics().Dispose()
 
         'Texture and Material Mapping
         Dim materialHolz As New Material("MatHolz", Color.FromArgb(100, 100, 100), Color.White, 1.0F, CType(Image.FromFile(My.Forms.TelteDex2017.texturPathAhorn1, True), Bitmap))
