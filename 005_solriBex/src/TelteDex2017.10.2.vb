@@ -36,8 +36,8 @@ Partial Public Class TelteDex2017
 
         If InStr(panelName, cabConstants.nameWall) > 0 Then
 
-            ' pSolid is created only when neither export flag is set. Otherwise it stays Nothing.
-            If export3DwithoutTextures = False And exportOBJreal = False Then
+            ' pSolid is created only when OBJ export is off. Otherwise it stays Nothing.
+            If exportOBJreal = False Then
                 pSolid = pm.ConvertToSolid
             End If
 
@@ -200,13 +200,12 @@ Partial Public Class TelteDex2017
                         Dim windowX As Double = row.windowPosX
                         Dim windowY As Double = row.windowPosY
                         ' Atan only returns angles between -π/2 and π/2, so a segment pointing
-                        ' into the third quadrant gets π added. For a vertical segment (dx = 0),
+                        ' toward negative X gets π added. For a vertical segment (dx = 0),
                         ' the division gives ±Infinity and Atan gives ±π/2.
                         Dim useAngleWin As Double = Math.Atan((cabWallPolygon(cutPartNo + 1).y - cabWallPolygon(cutPartNo).y) /
                                                               (cabWallPolygon(cutPartNo + 1).x - cabWallPolygon(cutPartNo).x))
 
-                        If cabWallPolygon(cutPartNo + 1).y - cabWallPolygon(cutPartNo).y < 0 And
-                            cabWallPolygon(cutPartNo + 1).x - cabWallPolygon(cutPartNo).x < 0 Then
+                        If cabWallPolygon(cutPartNo + 1).x - cabWallPolygon(cutPartNo).x < 0 Then
                             useAngleWin = Math.PI + useAngleWin
                         End If
 
@@ -262,7 +261,7 @@ Partial Public Class TelteDex2017
             End If
 
             ' The current entity count is stored as the part's ID before the solid is added.
-            If useOriWall = False Then
+            If useOriWall = False AndAlso pSolid IsNot Nothing Then
                 pSolid.EntityData = New partDetails(partTyp, Model1.Entities.Count, panelNameUsed, partLength, partWidth, partThickness,
                                                 angleL, angleR, angleF, angleB,
                                                 partSubType)
