@@ -75,12 +75,13 @@ Partial Public Class TelteDex2017
                 End If
 
                 ' If neither the X nor the Z extent is within 0.01 of the thickness, the first
-                ' turn went the wrong way. Adding 2·rotangle and negating rotangle corrects it:
+                ' turn went the wrong way. Turning 2·rotangle back against the first turn and
+                ' negating rotangle corrects it:
                 ' with r = 30 and cabAngleZprop not 90, the entity goes to −30, then +30, and
                 ' rotangle becomes −30.
                 If Math.Abs(Model1.Entities(lastDrawnPartID).BoxSize.Z - partThickness) > 0.01 And
                    Math.Abs(Model1.Entities(lastDrawnPartID).BoxSize.X - partThickness) > 0.01 Then
-                    Model1.Entities(lastDrawnPartID).Rotate(2 * rotangle / 180 * Math.PI, New Geometry.Vector3D(0, 1, 0))
+                    Model1.Entities(lastDrawnPartID).Rotate(If(cabParameterList(cabParameterActive).cabAngleZprop = 90, -2, 2) * rotangle / 180 * Math.PI, New Geometry.Vector3D(0, 1, 0))
                     rotangle = -rotangle
                 End If
                 ' The box is read only for cabAngleZprop values of 0, 90 and 270. For any other
