@@ -29,10 +29,10 @@ Partial Public Class TelteDex2017
         ' below, so handles, profiles, drawer parts and distance parts take precedence over it.
         Dim isToreplace = False
 
-        ' The Count test guards the index into partType before it is read; if the list holds fewer
-        ' entries than panelSubTypeUsed, isToreplace stays False. VB's And does not short-circuit,
+        ' The Count test guards the index into partType before it is read; if the list holds
+        ' panelSubTypeUsed entries or fewer, isToreplace stays False. VB's And does not short-circuit,
         ' so both conditions on the next line are evaluated whenever this guard passes.
-        If globalVars.cabParameterList(globalVars.cabParameterActive).partType.Count >= panelSubTypeUsed Then
+        If globalVars.cabParameterList(globalVars.cabParameterActive).partType.Count > panelSubTypeUsed Then
             If panelNameUsed.StartsWith(cabConstants.nameSockel) And globalVars.cabParameterList(globalVars.cabParameterActive).partType(panelSubTypeUsed).partTypeMaterialName IsNot Nothing Then isToreplace = True
         End If
 
@@ -568,6 +568,8 @@ Partial Public Class TelteDex2017
                                                     Dim g = Graphics.FromImage(img)
                                                     Dim sb As New SolidBrush(Color.FromArgb(Val(argb(1)), Val(argb(2)), Val(argb(3)), Val(argb(4))))
                                                     g.FillRectangle(sb, 0, 0, 64, 64)
+                                                    sb.Dispose()
+                                                    g.Dispose()
                                                     snew = New Material(materialname, Color.FromArgb(100, 100, 100), Color.White, 1.0F, img)
                                                     snew.Density = 0.0008
                                                     Call modelMaterialAdd(Model1, snew)
@@ -575,10 +577,10 @@ Partial Public Class TelteDex2017
                                             Else
                                                 ' Anything else (no ".\" prefix, no existing file,
                                                 ' no ARGB prefix) is registered under the raw
-                                                ' setting name with the warning image. This is the
-                                                ' only creation path that also applies a material in
-                                                ' the same call, and it reports the warning image
-                                                ' path in panelTexture.
+                                                ' setting name with the warning image. This creation
+                                                ' path applies the material in the same call, and
+                                                ' it reports the warning image path in
+                                                ' panelTexture.
                                                 If System.IO.File.Exists(texturPathWarning) Then
                                                     snew = New Material(globalVars.cabParameterList(globalVars.cabParameterActive).partType(partTyp).partTypeMaterialName, Color.FromArgb(100, 100, 100), Color.White, 1.0F, CType(Bitmap.FromFile(texturPathWarning, True), Bitmap))
                                                     snew.Density = 0.0008
@@ -587,6 +589,10 @@ Partial Public Class TelteDex2017
                                                     pmApplyMaterial(pm, partOrientation, panelNameUsed, panelLX, panelLY, panelLZ, panelTexture, panelAreaID, panelName, grainIsRotated)
                                                 End If
 
+                                            End If
+                                            If panelTexture = "" And getMatByName(Model1, UCase(materialname), True).Count > 0 Then
+                                                panelTexture = materialnameUse
+                                                pmApplyMaterial(pm, partOrientation, panelNameUsed, panelLX, panelLY, panelLZ, panelTexture, panelAreaID, panelName, grainIsRotated, 1, 1)
                                             End If
                                         Else
                                             'UI - settings -material specific sizing
@@ -657,8 +663,9 @@ Partial Public Class TelteDex2017
 
                 Dim w As Double = Bit.Height ' Get the height of the image
                 Dim h As Double = Bit.Width ' Get the width of the image
+                Bit.Dispose()
 
-                f2 = (valFromString(TextBoxX5.Text) / valFromString(TextBoxX4.Text)) ' Calculate the ratio of two textbox values
+                If valFromString(TextBoxX4.Text) <> 0 Then f2 = (valFromString(TextBoxX5.Text) / valFromString(TextBoxX4.Text)) ' Calculate the ratio of two textbox values
             End If
 
             Dim handle As Boolean = False ' Flag to indicate whether a handle is used
