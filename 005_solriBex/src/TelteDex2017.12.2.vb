@@ -180,7 +180,6 @@ Partial Public Class TelteDex2017
         WSK.Add(New Point3D(0, 16, -32))
         WSK.Add(New Point3D(0, 16, 2))
         WSK.Add(New Point3D(0, -2, 2))
-        WSK.Add(New Point3D(0, 15, 2))
 
         Dim W_WSK As New List(Of Point3D)
         W_WSK.Add(New Point3D(0, -2, 2))
@@ -309,7 +308,6 @@ Partial Public Class TelteDex2017
                     changeRotReg = i + 1
                     ' varA4 is reset per edge, so BOL placement applies only when this edge's own
                     ' profileID chooses BOL further down.
-                    neu = True
                     varA4 = 0
                     ' The number after "P" replaces profileID for this edge: "P2;..." gives 2,
                     ' because Val stops at the first non-digit.
@@ -617,6 +615,8 @@ Partial Public Class TelteDex2017
                     End If
                     ' n points give n lines. The closing line makes the outline a closed contour
                     ' for the Region below.
+                    If MDREILANG.Count = 0 Then Continue For
+                    neu = True
                     subtractionCurveList.Clear()
                     For ID1 = 1 To MDREILANG.Count - 1
                         subtractionCurveList.Add(New Line(MDREILANG(ID1 - 1).X, MDREILANG(ID1 - 1).Y, MDREILANG(ID1 - 1).Z, MDREILANG(ID1).X, MDREILANG(ID1).Y, MDREILANG(ID1).Z))
@@ -840,7 +840,7 @@ Partial Public Class TelteDex2017
         Else
             ' Only the first "P" edge is cut, and only when four or more entries exist. Part-list
             ' slots and the frontDOL/frontDOR swap are not touched here.
-            If changeRotReg > 0 Then
+            If changeRotReg > 0 And MDREILANG.Count > 0 Then
                 subtractionCurveList.Clear()
                 For ID1 = 1 To MDREILANG.Count - 1
 
