@@ -93,8 +93,10 @@ Partial Public Class TelteDex2017
                             ' A new TopMost form is passed as owner so the message box appears in
                             ' front of the model window. The box shows the same text that was
                             ' built into pickText.
+                            Using ownerForm As New Form With {.TopMost = True}
                             MessageBox.Show(
-                            New Form With {.TopMost = True}, "dx=" & Math.Round(pickedVertex.X - moveFromPick.X, 2) & "/ dy=" & Math.Round(pickedVertex.Y - moveFromPick.Y, 2) & "/ dz=" & Math.Round(pickedVertex.Z - moveFromPick.Z, 2) & vbCrLf & "l=" & Math.Sqrt((pickedVertex.X - moveFromPick.X) * (pickedVertex.X - moveFromPick.X) + (pickedVertex.Y - moveFromPick.Y) * (pickedVertex.Y - moveFromPick.Y) + (pickedVertex.Z - moveFromPick.Z) * (pickedVertex.Z - moveFromPick.Z)))
+                            ownerForm, "dx=" & Math.Round(pickedVertex.X - moveFromPick.X, 2) & "/ dy=" & Math.Round(pickedVertex.Y - moveFromPick.Y, 2) & "/ dz=" & Math.Round(pickedVertex.Z - moveFromPick.Z, 2) & vbCrLf & "l=" & Math.Sqrt((pickedVertex.X - moveFromPick.X) * (pickedVertex.X - moveFromPick.X) + (pickedVertex.Y - moveFromPick.Y) * (pickedVertex.Y - moveFromPick.Y) + (pickedVertex.Z - moveFromPick.Z) * (pickedVertex.Z - moveFromPick.Z)))
+                            End Using
                             ' Clearing CTRLDown and moveFromPick ends the measurement. The next
                             ' Ctrl click therefore starts a new first point instead of measuring
                             ' from the old one.
@@ -481,8 +483,8 @@ Partial Public Class TelteDex2017
                         ' operand, so checkVersionOK is called whenever this test runs.
                         If hotspotSelected = "cubeCabinet" And ced.partNameprop = "cubeCabinet" And checkVersionOK(202533) = True Then
                             Dim hotspotSelectedTemp As String = hotspotSelected
-                            Dim hotspotPosX As Integer = cabParameterList(hotspotCabinetSelected).cabPosXText
-                            Dim hotspotPosY As Integer = cabParameterList(hotspotCabinetSelected).cabPosYText
+                            Dim hotspotPosX As String = cabParameterList(hotspotCabinetSelected).cabPosXText
+                            Dim hotspotPosY As String = cabParameterList(hotspotCabinetSelected).cabPosYText
 
                             ' The cabinet at index hotspotCabinetSelected first takes the clicked
                             ' cabinet's left snap attachment and its position texts.
@@ -935,7 +937,7 @@ Partial Public Class TelteDex2017
                                 RadialMenuFrontOverlapLeft.Visible = True
                                 RadialMenuFrontOverlapRight.Visible = True
                                 RadialMenuFrontHeight.Visible = True
-                                RadialMenuFrontOverlapLeft.Visible = True
+                                RadialMenuFrontOverlapTop.Visible = True
                                 RadialMenuFrontOverlapBottom.Visible = True
 
                                 RadialMenuFrontOverlapTop.Image = My.Resources.TelteDex_Icons_136
@@ -1650,7 +1652,9 @@ Partial Public Class TelteDex2017
                             ' Unlike the Ctrl measurement, these values are not rounded and
                             ' nothing goes to the clipboard. Example: first (100,0,0) and second
                             ' (100,300,400) show dx=0, dy=300, dz=400 and l=500.
-                            MessageBox.Show(New Form With {.TopMost = True}, "dx=" & (ced.partLengthprop - moveFromPick.X) & "/ dy=" & (ced.partWidthprop - moveFromPick.Y) & "/ dz=" & (ced.partThickprop - moveFromPick.Z) & vbCrLf & "l=" & Math.Sqrt((ced.partLengthprop - moveFromPick.X) * (ced.partLengthprop - moveFromPick.X) + (ced.partWidthprop - moveFromPick.Y) * (ced.partWidthprop - moveFromPick.Y) + (ced.partThickprop - moveFromPick.Z) * (ced.partThickprop - moveFromPick.Z)))
+                            Using ownerForm As New Form With {.TopMost = True}
+                                MessageBox.Show(ownerForm, "dx=" & (ced.partLengthprop - moveFromPick.X) & "/ dy=" & (ced.partWidthprop - moveFromPick.Y) & "/ dz=" & (ced.partThickprop - moveFromPick.Z) & vbCrLf & "l=" & Math.Sqrt((ced.partLengthprop - moveFromPick.X) * (ced.partLengthprop - moveFromPick.X) + (ced.partWidthprop - moveFromPick.Y) * (ced.partWidthprop - moveFromPick.Y) + (ced.partThickprop - moveFromPick.Z) * (ced.partThickprop - moveFromPick.Z)))
+                            End Using
 
                             ' All measuring state is cleared so the next Pick click starts over.
                             ' Then redrawActiveOnly is set to 1 before drawCabinetLocal(0) is
@@ -1748,9 +1752,9 @@ Partial Public Class TelteDex2017
                                     drawArrowTC(New Point3D(pickedEntity.BoxMin.X + (pickedEntity.BoxMax.X - pickedEntity.BoxMin.X) / 2, (pickedEntity.BoxMin.Y) + (pickedEntity.BoxMax.Y - pickedEntity.BoxMin.Y) / 2, pickedEntity.BoxMax.Z - 30), arrowTCL1, arrowTCL2, arrowTCRad1, arrowTCRad2, New Vector3D(0, 0, 1), "ArrowPartZmax", 0)
                                     cabArrowsTemp.Add(Model1.Entities.Count - 1)
                                 ElseIf cabParameterList(cabPartList(0).partCabinetActive).cabAngleZprop = 270 Then
-                                    drawArrowTC(New Point3D(pickedEntity.BoxMin.X + (pickedEntity.BoxMax.Y - pickedEntity.BoxMin.Y) / 2, (pickedEntity.BoxMin.Y) - 30, pickedEntity.BoxMin.Z + (pickedEntity.BoxMax.Z - pickedEntity.BoxMin.Z) / 2), arrowTCL1, arrowTCL2, arrowTCRad1, arrowTCRad2, New Vector3D(0, -1, 0), "ArrowPartXmin", 0)
+                                    drawArrowTC(New Point3D(pickedEntity.BoxMin.X + (pickedEntity.BoxMax.X - pickedEntity.BoxMin.X) / 2, (pickedEntity.BoxMin.Y) - 30, pickedEntity.BoxMin.Z + (pickedEntity.BoxMax.Z - pickedEntity.BoxMin.Z) / 2), arrowTCL1, arrowTCL2, arrowTCRad1, arrowTCRad2, New Vector3D(0, -1, 0), "ArrowPartXmin", 0)
                                     cabArrowsTemp.Add(Model1.Entities.Count - 1)
-                                    drawArrowTC(New Point3D(pickedEntity.BoxMax.X + (pickedEntity.BoxMax.Y - pickedEntity.BoxMin.Y) / 2, (pickedEntity.BoxMin.Y) + 30, pickedEntity.BoxMin.Z + (pickedEntity.BoxMax.Z - pickedEntity.BoxMin.Z) / 2), arrowTCL1, arrowTCL2, arrowTCRad1, arrowTCRad2, New Vector3D(0, 1, 0), "ArrowPartXmax", 0)
+                                    drawArrowTC(New Point3D(pickedEntity.BoxMin.X + (pickedEntity.BoxMax.X - pickedEntity.BoxMin.X) / 2, (pickedEntity.BoxMax.Y) + 30, pickedEntity.BoxMin.Z + (pickedEntity.BoxMax.Z - pickedEntity.BoxMin.Z) / 2), arrowTCL1, arrowTCL2, arrowTCRad1, arrowTCRad2, New Vector3D(0, 1, 0), "ArrowPartXmax", 0)
                                     cabArrowsTemp.Add(Model1.Entities.Count - 1)
 
                                     drawArrowTC(New Point3D(pickedEntity.BoxMin.X + (pickedEntity.BoxMax.X - pickedEntity.BoxMin.X) / 2, (pickedEntity.BoxMin.Y) + (pickedEntity.BoxMax.Y - pickedEntity.BoxMin.Y) / 2, pickedEntity.BoxMin.Z + 30), arrowTCL1, arrowTCL2, arrowTCRad1, arrowTCRad2, New Vector3D(0, 0, -1), "ArrowPartZmin", 0)
@@ -1759,9 +1763,9 @@ Partial Public Class TelteDex2017
                                     cabArrowsTemp.Add(Model1.Entities.Count - 1)
                                 ElseIf cabParameterList(cabPartList(0).partCabinetActive).cabAngleZprop = 90 Then
 
-                                    drawArrowTC(New Point3D(pickedEntity.BoxMin.X + (pickedEntity.BoxMax.Y - pickedEntity.BoxMin.Y) / 2, (pickedEntity.BoxMin.Y) - 30, pickedEntity.BoxMin.Z + (pickedEntity.BoxMax.Z - pickedEntity.BoxMin.Z) / 2), arrowTCL1, arrowTCL2, arrowTCRad1, arrowTCRad2, New Vector3D(0, -1, 0), "ArrowPartXmax", 0)
+                                    drawArrowTC(New Point3D(pickedEntity.BoxMin.X + (pickedEntity.BoxMax.X - pickedEntity.BoxMin.X) / 2, (pickedEntity.BoxMin.Y) - 30, pickedEntity.BoxMin.Z + (pickedEntity.BoxMax.Z - pickedEntity.BoxMin.Z) / 2), arrowTCL1, arrowTCL2, arrowTCRad1, arrowTCRad2, New Vector3D(0, -1, 0), "ArrowPartXmax", 0)
                                     cabArrowsTemp.Add(Model1.Entities.Count - 1)
-                                    drawArrowTC(New Point3D(pickedEntity.BoxMax.X + (pickedEntity.BoxMax.Y - pickedEntity.BoxMin.Y) / 2, (pickedEntity.BoxMin.Y) + 30, pickedEntity.BoxMin.Z + (pickedEntity.BoxMax.Z - pickedEntity.BoxMin.Z) / 2), arrowTCL1, arrowTCL2, arrowTCRad1, arrowTCRad2, New Vector3D(0, 1, 0), "ArrowPartXmin", 0)
+                                    drawArrowTC(New Point3D(pickedEntity.BoxMin.X + (pickedEntity.BoxMax.X - pickedEntity.BoxMin.X) / 2, (pickedEntity.BoxMax.Y) + 30, pickedEntity.BoxMin.Z + (pickedEntity.BoxMax.Z - pickedEntity.BoxMin.Z) / 2), arrowTCL1, arrowTCL2, arrowTCRad1, arrowTCRad2, New Vector3D(0, 1, 0), "ArrowPartXmin", 0)
                                     cabArrowsTemp.Add(Model1.Entities.Count - 1)
 
                                     drawArrowTC(New Point3D(pickedEntity.BoxMin.X + (pickedEntity.BoxMax.X - pickedEntity.BoxMin.X) / 2, (pickedEntity.BoxMin.Y) + (pickedEntity.BoxMax.Y - pickedEntity.BoxMin.Y) / 2, pickedEntity.BoxMin.Z + 30), arrowTCL1, arrowTCL2, arrowTCRad1, arrowTCRad2, New Vector3D(0, 0, -1), "ArrowPartZmin", 0)
