@@ -177,7 +177,7 @@ Partial Public Class TelteDex2017
             For sCount = 1 To IntegerInput5.Value
                 If rotateWallIn = 270 Then
                     ent = Mesh.CreateBox(cabParameterList(cabParameterActive).partType(12).partTypeThickness, wCab / (IntegerInput5.Value), hCab / 2 - 4) ' thickness
-                    ent.Translate(New Vector3D(dragFrom.X + ((sCount - 1) * (hCab / (IntegerInput5.Value))), dragFrom.Y, dragFrom.Z))
+                    ent.Translate(New Vector3D(dragFrom.X, dragFrom.Y + ((sCount - 1) * (wCab / (IntegerInput5.Value))), dragFrom.Z))
                     pmApplyMaterial(ent, "XZ", "", 20, 500, 20, defaultMat, 0, "", False, 1, 1)
                     Model1.Entities.Add(ent, 0, Color.Beige)
                 Else
@@ -257,7 +257,7 @@ Partial Public Class TelteDex2017
             For sCount = 1 To IntegerInput6.Value
                 If rotateWallIn = 270 Then
                     ent = Mesh.CreateBox(dCab, cabParameterList(cabParameterActive).partType(8).partTypeThickness, hCab) ' 20 thickness bas
-                    ent.Translate(New Vector3D(dragFrom.X + (sCount * (wCab / (IntegerInput6.Value + 1))), dragFrom.Y, dragFrom.Z))
+                    ent.Translate(New Vector3D(dragFrom.X, dragFrom.Y + (sCount * (wCab / (IntegerInput6.Value + 1))), dragFrom.Z))
                 Else
                     ent = Mesh.CreateBox(cabParameterList(cabParameterActive).partType(8).partTypeThickness, dCab, hCab) ' 20 thickness bas
                     ent.Translate(New Vector3D(dragFrom.X + (sCount * (wCab / (IntegerInput6.Value + 1))), dragFrom.Y, dragFrom.Z))
@@ -292,7 +292,7 @@ Partial Public Class TelteDex2017
             ' TextBoxItem1 is the width, TextBoxItem2 the height and TextBoxItem3 the depth, as
             ' stored at the end of the branch. Each panel is added only when its guarding
             ' thickness is above 0.
-            If cabParameterList(cabParameterActive).partType(1).partTypeThickness > 0 Then
+            If cabParameterList(cabParameterActive).partType(5).partTypeThickness > 0 Then
                 ent = Mesh.CreateBox(cabParameterList(cabParameterActive).partType(5).partTypeThickness, valFromString(TextBoxItem3.Text), valFromString(TextBoxItem2.Text))
                 ent.Translate(New Vector3D(dragFrom.X, dragFrom.Y - cabMetric, dragFrom.Z))
                 pmApplyMaterial(ent, "XZ", "", 20, 500, 20, defaultMat, 0, "", False, 1, 1)
@@ -304,7 +304,7 @@ Partial Public Class TelteDex2017
                 ' The top spans the width between the two side panels and sits at height minus its
                 ' own thickness, so its upper face meets the full height.
                 ent = Mesh.CreateBox(valFromString(TextBoxItem1.Text) - cabParameterList(cabParameterActive).partType(5).partTypeThickness - cabParameterList(cabParameterActive).partType(6).partTypeThickness, valFromString(TextBoxItem3.Text), cabParameterList(cabParameterActive).partType(1).partTypeThickness)
-                ent.Translate(New Vector3D(dragFrom.X, dragFrom.Y - cabMetric, dragFrom.Z + valFromString(TextBoxItem2.Text) - cabParameterList(cabParameterActive).partType(1).partTypeThickness))
+                ent.Translate(New Vector3D(dragFrom.X + cabParameterList(cabParameterActive).partType(5).partTypeThickness, dragFrom.Y - cabMetric, dragFrom.Z + valFromString(TextBoxItem2.Text) - cabParameterList(cabParameterActive).partType(1).partTypeThickness))
                 pmApplyMaterial(ent, "XZ", "", 20, 500, 20, defaultMat, 0, "", False, 1, 1)
                 Model1.Entities.Add(ent, 0, Color.Beige)
             End If
@@ -328,7 +328,7 @@ Partial Public Class TelteDex2017
             End If
 
             ' Back
-            If cabParameterList(cabParameterActive).partType(5).partTypeThickness > 0 Then
+            If cabParameterList(cabParameterActive).partType(9).partTypeThickness > 0 Then
                 ' The back panel fits between the sides, the top and the bottom, and sits 10 units
                 ' in from the rear face: Y = depth - back thickness - 10.
                 ent = Mesh.CreateBox(valFromString(TextBoxItem1.Text) - cabParameterList(cabParameterActive).partType(5).partTypeThickness - cabParameterList(cabParameterActive).partType(6).partTypeThickness, cabParameterList(cabParameterActive).partType(9).partTypeThickness, valFromString(TextBoxItem2.Text) - cabParameterList(cabParameterActive).partType(2).partTypeThickness - cabParameterList(cabParameterActive).partType(1).partTypeThickness)
