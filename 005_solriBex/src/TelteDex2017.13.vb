@@ -152,7 +152,11 @@ Partial Public Class TelteDex2017
                     Else
                         ' A throwaway TopMost form is used as owner so the message appears in
                         ' front of other windows.
-                        If materialstrs(matID) <> "" Then MessageBox.Show(New Form With {.TopMost = True}, materialstrs(matID) & " : " & cabConstants.msgNichtGefunden)
+                        If materialstrs(matID) <> "" Then
+                            Using msgOwner As New Form With {.TopMost = True}
+                                MessageBox.Show(msgOwner, materialstrs(matID) & " : " & cabConstants.msgNichtGefunden)
+                            End Using
+                        End If
                     End If
                 End If
             Next
@@ -304,7 +308,11 @@ Partial Public Class TelteDex2017
                     Else
                         ' Only codes found in neither the panel nor the veneer list are reported
                         ' to the user.
-                        If materialstrs(matID) <> "" Then MessageBox.Show(New Form With {.TopMost = True}, materialstrs(matID) & " : " & cabConstants.msgNichtGefunden)
+                        If materialstrs(matID) <> "" Then
+                            Using msgOwner As New Form With {.TopMost = True}
+                                MessageBox.Show(msgOwner, materialstrs(matID) & " : " & cabConstants.msgNichtGefunden)
+                            End Using
+                        End If
                     End If
                 End If
             Next
