@@ -119,7 +119,7 @@ Partial Public Class TelteDex2017
         ' Digits alone compare the whole-number part, so "18" matches 18 and 18.8. With "," or "."
         ' the match is exact. Val stops at a comma, which is why it is replaced by a dot. Empty or
         ' non-positive input only drops sets with empty names.
-        If Not TextBoxX1.Text.Contains(",") And Not TextBoxX1.Text.Contains(".") And TextBoxX1.Text <> "" Then
+        If Not TextBoxX1.Text.Contains(",") And Not TextBoxX1.Text.Contains(".") And Not TextBoxX1.Text.Contains("K") And TextBoxX1.Text <> "" Then
             cabMaterialsetThik = cabMaterialsetListThick.Where(Function(a) Int(a.materialPanelThickness) = Val(TextBoxX1.Text)).ToList
 
         ElseIf Val(Replace(TextBoxX1.Text, ",", ".")) > 0 Then
@@ -234,6 +234,8 @@ Partial Public Class TelteDex2017
                 ' Only the top-left 50x50 is painted; the rest of the 64x64 bitmap stays
                 ' transparent.
                 g.FillRectangle(colBack, 0, 0, 50, 50)
+                g.Dispose()
+                colBack.Dispose()
                 ImageList2.Images.Add(bmp1)
                 disposeBMP(bmp1)
 
@@ -242,7 +244,9 @@ Partial Public Class TelteDex2017
                 ' A missing file adds no image, so the item gets the previous item's image, or
                 ' index -1 if none exists yet.
                 If File.Exists(materialNameWork) Then
-                    ImageList2.Images.Add(Bitmap.FromFile(materialNameWork))
+                    Using texImg As Image = Bitmap.FromFile(materialNameWork)
+                        ImageList2.Images.Add(New Bitmap(texImg))
+                    End Using
                 End If
 
             End If
