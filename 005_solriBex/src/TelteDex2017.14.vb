@@ -168,7 +168,9 @@ Partial Public Class TelteDex2017
             Else
                 If singlePart <> "" Then
                     ' A topmost owner form keeps the message in front of the other windows.
-                    MessageBox.Show(New Form With {.TopMost = True}, singlePart + " : " + cabConstants.msgNichtGefunden)
+                    Using ownerForm As New Form With {.TopMost = True}
+                        MessageBox.Show(ownerForm, singlePart + " : " + cabConstants.msgNichtGefunden)
+                    End Using
                 End If
             End If
         Next
