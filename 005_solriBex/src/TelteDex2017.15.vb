@@ -88,7 +88,7 @@ Partial Public Class TelteDex2017
                         Dim cdq As List(Of cabPartsParameter) = cabPartsBackupList.Where(Function(b) b.partIDStr = cdn).ToList
                         If cdm2 = "" Then
                             If cdp.Length > 2 Then
-                                cabPartsBackupList.RemoveAll(Function(b) b.partIDStr.StartsWith(cdo))
+                                cabPartsBackupList.RemoveAll(Function(b) b.partIDStr IsNot Nothing AndAlso b.partIDStr.StartsWith(cdn))
                             End If
                         ElseIf cdq.Count > 0 Then
                             cdq(0).offsetPosY = valFromString(cdm2)
@@ -135,7 +135,7 @@ Partial Public Class TelteDex2017
 
                                         ' cdo holds only the part-pair suffix, without the hole
                                         ' fields. An empty entry removes every backup entry whose
-                                        ' ID starts with it.
+                                        ' ID starts with the full key in cdn.
                                         cdo &= infoTrenner & cabParameterList(cabParameterActive).cabPartList(cdm6).idPartStr & infoTrenner & cabParameterList(cabParameterActive).cabPartList(cdm7).idPartStr
                                         cdo &= infoTrenner & cabParameterList(cabParameterActive).cabPartList(cdm6).idParentAreaprop & infoTrenner & cabParameterList(cabParameterActive).cabPartList(cdm7).idParentAreaprop
                                     Else
@@ -164,7 +164,7 @@ Partial Public Class TelteDex2017
                             End If
                             Dim cdr As List(Of cabPartsParameter) = cabPartsBackupList.Where(Function(b) b.partIDStr = cdn).ToList
                             If cdm2 = "" Then
-                                cabPartsBackupList.RemoveAll(Function(b) b.partIDStr.StartsWith(cdo))
+                                cabPartsBackupList.RemoveAll(Function(b) b.partIDStr.StartsWith(cdn))
                             ElseIf cdr.Count > 0 Then
                                 cdr(0).offsetPosY = valFromString(cdm2)
                                 cdr(0).cabParameterActiveID = cabParameterActive
