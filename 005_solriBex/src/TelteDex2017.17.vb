@@ -94,8 +94,9 @@ Partial Public Class TelteDex2017
         End If
 
         index1 = Model1.GetEntityUnderMouseCursor(Model1.PointToClient(New System.Drawing.Point(e.X, e.Y)), True)
-        ' This is stored so the next event can restore this entity's color and material.
-        globalVars.entityIndexLast = index1
+        ' This is cleared here and set again once this entity's color and material are saved, so
+        ' the next event restores only an entity whose values were saved.
+        globalVars.entityIndexLast = -1
 
         ' A new item is being dragged, and the cursor is over no entity or over entity 0, which
         ' this test treats the same as a miss. The item is snapped to a wall, and the method
@@ -397,6 +398,7 @@ Partial Public Class TelteDex2017
                         ' the "Mat" preview, so the next event can put them back.
                         globalVars.entityIndexLastColor = entity0.Color
                         globalVars.entityIndexLastTexture = entity0.MaterialName
+                        globalVars.entityIndexLast = index1
 
                         ' True is -1 in Visual Basic, so 1 And True gives 1 and 1 And False gives
                         ' 0. The test passes exactly when DragStr is not "Mat".
@@ -807,8 +809,9 @@ Partial Public Class TelteDex2017
                                         entCabinetNewHeight = heighti
                                         entCabinetNewDepth = depthi
 
+                                    Else
+                                        dragFrom = dragTo
                                     End If
-                                    dragFrom = dragTo
                                 Else 'My ROTATION--------------------
                                     'from PARTS which contains a part.cabparameterList(ID-Part)
                                     Dim widthi1 As Integer = cabMath.valFromString(TextBoxItem1.Text)
@@ -914,7 +917,7 @@ Partial Public Class TelteDex2017
                                 entity0.MaterialName = DragValSplit(0)
                                 ' Recorded values are used as entity indices when the preview is
                                 ' restored.
-                                globalVars.entityIndexLastList.Add(part01.partIDprop)
+                                globalVars.entityIndexLastList.Add(index1)
                             Else
 
                                 'Group
@@ -922,7 +925,7 @@ Partial Public Class TelteDex2017
                                     ' A part whose name holds strEinzelteilMarker gets the
                                     ' material alone, even in group mode.
                                     entity0.MaterialName = DragValSplit(0)
-                                    globalVars.entityIndexLastList.Add(part01.partIDprop)
+                                    globalVars.entityIndexLastList.Add(index1)
                                 Else
 
                                     ' innerNr counts the position in Model1.Entities, so it can be
