@@ -474,7 +474,7 @@ Partial Public Class TelteDex2017
             If globalVars.cabParameterList(globalVars.moveCabinet).cabPosXprop + diffmoveXBefore > cabDimensions.roomWidth - globalVars.cabParameterList(globalVars.moveCabinet).cabParaWidthprop Then
                 diffmoveXBefore = -1 * globalVars.cabParameterList(globalVars.moveCabinet).cabPosXprop + cabDimensions.roomWidth - globalVars.cabParameterList(globalVars.moveCabinet).cabParaWidthprop
             End If
-            If globalVars.cabParameterList(globalVars.moveCabinet).cabPosYprop + diffmoveYBefore < -1 * cabMath.maxWert(cabDimensions.roomDepth1, cabDimensions.roomDepth2) - globalVars.cabParameterList(globalVars.moveCabinet).cabParaDepthprop Then
+            If globalVars.cabParameterList(globalVars.moveCabinet).cabPosYprop + diffmoveYBefore < -1 * cabMath.maxWert(cabDimensions.roomDepth1, cabDimensions.roomDepth2) + globalVars.cabParameterList(globalVars.moveCabinet).cabParaDepthprop Then
 
                 diffmoveYBefore = -1 * globalVars.cabParameterList(globalVars.moveCabinet).cabPosYprop - (cabMath.maxWert(cabDimensions.roomDepth1, cabDimensions.roomDepth2) - globalVars.cabParameterList(globalVars.moveCabinet).cabParaDepthprop)
 
@@ -1094,7 +1094,7 @@ Partial Public Class TelteDex2017
         ' Area arrow names begin with the area index, which Val reads as the leading number (e.g.
         ' "3ArrowAreaHeight" gives 3). Names with no number give 0. If the index is past the
         ' active cabinet's areas, the method stops and releases the flags first.
-        If globalVars.cabParameterList(globalVars.cabParameterActive).cabAreaList.Count < Int(Val(cabChangeStr)) Then
+        If globalVars.cabParameterList(globalVars.cabParameterActive).cabAreaList.Count <= Int(Val(cabChangeStr)) Then
 
             maxID = maxID
 
@@ -1351,7 +1351,7 @@ Partial Public Class TelteDex2017
                 Next
 
                 changeVarsUI.cabParameterList_cabAreaList_cabAreaParameters_yDiffTopFront(Int(Val(cabChangeStr)), yDiffTopFrontBackup + diffmoveXBefore, Int(Val(cabChangeStr)), Int(Val(cabChangeStr)))
-                cabHTB = globalVars.cabParameterList(globalVars.cabParameterActive).cabParaDepthprop + globalVars.cabParameterList(globalVars.cabParameterActive).cabAreaList(Int(Val(cabChangeStr))).cabAreaParameters.yDiffTopBack - globalVars.cabParameterList(globalVars.cabParameterActive).cabAreaList(2).cabAreaParameters.yDiffTopFront
+                cabHTB = globalVars.cabParameterList(globalVars.cabParameterActive).cabParaDepthprop + globalVars.cabParameterList(globalVars.cabParameterActive).cabAreaList(Int(Val(cabChangeStr))).cabAreaParameters.yDiffTopBack - globalVars.cabParameterList(globalVars.cabParameterActive).cabAreaList(Int(Val(cabChangeStr))).cabAreaParameters.yDiffTopFront
 
                 'überprüfung der groesse des Schrank ob unterschritten mindestmaß
                 If cabHTB > 50 And cabHTB <= globalVars.cabDepth Then
@@ -1380,7 +1380,7 @@ Partial Public Class TelteDex2017
                 Next
 
                 changeVarsUI.cabParameterList_cabAreaList_cabAreaParameters_yDiffFront(Int(Val(cabChangeStr)), yDiffBackup + diffmoveYBefore, Int(Val(cabChangeStr)), Int(Val(cabChangeStr)))
-                cabHTB = globalVars.cabParameterList(globalVars.cabParameterActive).cabParaDepthprop + globalVars.cabParameterList(globalVars.cabParameterActive).cabAreaList(Int(Val(cabChangeStr))).cabAreaParameters.yDiffBack - globalVars.cabParameterList(globalVars.cabParameterActive).cabAreaList(2).cabAreaParameters.yDiffFront
+                cabHTB = globalVars.cabParameterList(globalVars.cabParameterActive).cabParaDepthprop + globalVars.cabParameterList(globalVars.cabParameterActive).cabAreaList(Int(Val(cabChangeStr))).cabAreaParameters.yDiffBack - globalVars.cabParameterList(globalVars.cabParameterActive).cabAreaList(Int(Val(cabChangeStr))).cabAreaParameters.yDiffFront
 
                 'überprüfung der groesse des Schrank ob unterschritten mindestmaß
                 If cabHTB > 50 Then
@@ -1407,7 +1407,7 @@ Partial Public Class TelteDex2017
                 Next
 
                 changeVarsUI.cabParameterList_cabAreaList_cabAreaParameters_yDiffBack(Int(Val(cabChangeStr)), yDiffBackBackup + diffmoveYBefore, Int(Val(cabChangeStr)), Int(Val(cabChangeStr)))
-                cabHTB = globalVars.cabParameterList(globalVars.cabParameterActive).cabParaDepthprop + globalVars.cabParameterList(globalVars.cabParameterActive).cabAreaList(Int(Val(cabChangeStr))).cabAreaParameters.yDiffBack - globalVars.cabParameterList(globalVars.cabParameterActive).cabAreaList(2).cabAreaParameters.yDiffFront
+                cabHTB = globalVars.cabParameterList(globalVars.cabParameterActive).cabParaDepthprop + globalVars.cabParameterList(globalVars.cabParameterActive).cabAreaList(Int(Val(cabChangeStr))).cabAreaParameters.yDiffBack - globalVars.cabParameterList(globalVars.cabParameterActive).cabAreaList(Int(Val(cabChangeStr))).cabAreaParameters.yDiffFront
 
                 'überprüfung der groesse des Schrank ob unterschritten mindestmaß
                 If cabHTB > 50 Then
@@ -1433,7 +1433,7 @@ Partial Public Class TelteDex2017
                 Next
 
                 changeVarsUI.cabParameterList_cabAreaList_cabAreaParameters_yDiffFront(Int(Val(cabChangeStr)), yDiffBackup + diffmoveXBefore, Int(Val(cabChangeStr)), Int(Val(cabChangeStr)))
-                cabHTB = globalVars.cabParameterList(globalVars.cabParameterActive).cabParaDepthprop + globalVars.cabParameterList(globalVars.cabParameterActive).cabAreaList(Int(Val(cabChangeStr))).cabAreaParameters.yDiffBack - globalVars.cabParameterList(globalVars.cabParameterActive).cabAreaList(2).cabAreaParameters.yDiffFront
+                cabHTB = globalVars.cabParameterList(globalVars.cabParameterActive).cabParaDepthprop + globalVars.cabParameterList(globalVars.cabParameterActive).cabAreaList(Int(Val(cabChangeStr))).cabAreaParameters.yDiffBack - globalVars.cabParameterList(globalVars.cabParameterActive).cabAreaList(Int(Val(cabChangeStr))).cabAreaParameters.yDiffFront
 
                 'überprüfung der groesse des Schrank ob unterschritten mindestmaß
                 If cabHTB > 50 Then
@@ -1458,7 +1458,7 @@ Partial Public Class TelteDex2017
                 Next
 
                 changeVarsUI.cabParameterList_cabAreaList_cabAreaParameters_yDiffFront(Int(Val(cabChangeStr)), yDiffBackup + diffmoveXBefore, Int(Val(cabChangeStr)), Int(Val(cabChangeStr)))
-                cabHTB = globalVars.cabParameterList(globalVars.cabParameterActive).cabParaDepthprop + globalVars.cabParameterList(globalVars.cabParameterActive).cabAreaList(Int(Val(cabChangeStr))).cabAreaParameters.yDiffBack - globalVars.cabParameterList(globalVars.cabParameterActive).cabAreaList(2).cabAreaParameters.yDiffFront
+                cabHTB = globalVars.cabParameterList(globalVars.cabParameterActive).cabParaDepthprop + globalVars.cabParameterList(globalVars.cabParameterActive).cabAreaList(Int(Val(cabChangeStr))).cabAreaParameters.yDiffBack - globalVars.cabParameterList(globalVars.cabParameterActive).cabAreaList(Int(Val(cabChangeStr))).cabAreaParameters.yDiffFront
 
                 'überprüfung der groesse des Schrank ob unterschritten mindestmaß
                 If cabHTB > 50 Then
@@ -1673,7 +1673,7 @@ Partial Public Class TelteDex2017
                     changeVarsUI.cabParameterList_cabParaWidthprop(globalVars.cabParameterActive, cabLTB)
 
                 Else
-                    cabLTB = cabDimensions.roomWidth
+                    cabLTB = cabDimensions.roomDepth1
                     changeVarsUI.cabParameterList_cabParaWidthprop(globalVars.cabParameterActive, cabLTB)
 
                 End If
@@ -1983,7 +1983,7 @@ Partial Public Class TelteDex2017
 
                     ElseIf (partYMinBackup + diffmoveYBefore) < -globalVars.cabDepth + globalVars.cabParameterList(globalVars.cabParameterActive).partType(9).partTypeThickness + globalVars.cabParameterList(globalVars.cabParameterActive).cabDistanceBack Then
                         diffmoveYBefore = -1 * (globalVars.cabParameterList(globalVars.cabParameterActive).cabAreaList(lastEntSelectedPD.partAreaIDprop).depthprop / 2 - partYMinBackup)
-                        changeVarsUI.cabParameterList_cabAreaList_cabAreaParameters_offsetBack(lastEntSelectedPD.partAreaIDprop, -globalVars.cabDepth + globalVars.cabParameterList(globalVars.cabParameterActive).partType(9).partTypeThickness + globalVars.cabParameterList(globalVars.cabParameterActive).cabDistanceBack + globalVars.cabParameterList(globalVars.cabParameterActive).partType(9).partTypeThickness + globalVars.cabParameterList(globalVars.cabParameterActive).cabDistanceBack, lastEntSelectedPD.partAreaIDprop, lastEntSelectedPD.partAreaIDprop)
+                        changeVarsUI.cabParameterList_cabAreaList_cabAreaParameters_offsetBack(lastEntSelectedPD.partAreaIDprop, -globalVars.cabDepth + globalVars.cabParameterList(globalVars.cabParameterActive).partType(9).partTypeThickness + globalVars.cabParameterList(globalVars.cabParameterActive).cabDistanceBack, lastEntSelectedPD.partAreaIDprop, lastEntSelectedPD.partAreaIDprop)
                         enterValInTextBox(CStr(partYMinBackup + diffmoveYBefore), cabChangeStr + " ; " + lastEntSelectedPD.partNameprop)
 
                     Else
@@ -2032,10 +2032,10 @@ Partial Public Class TelteDex2017
                     enterValInTextBox(CStr(partYMaxBackup + diffmoveYBefore), cabConstants.labelOverlapPartBack + " (" + lastEntSelectedPD.partNameprop + ")")
 
 
-                ElseIf lastEntSelectedPD.partNameprop = cabConstants.nameZwischenBoden Or lastEntSelectedPD.partNameprop = cabConstants.nameFachBoden And globalVars.cabParameterList(globalVars.cabParameterActive).cabAreaList(lastEntSelectedPD.partAreaIDprop).idSubAreaprop = 0 Then
+                ElseIf (lastEntSelectedPD.partNameprop = cabConstants.nameZwischenBoden Or lastEntSelectedPD.partNameprop = cabConstants.nameFachBoden) And globalVars.cabParameterList(globalVars.cabParameterActive).cabAreaList(lastEntSelectedPD.partAreaIDprop).idSubAreaprop = 0 Then
                     changeVarsUI.cabParameterList_cabAreaList_cabAreaParameters_overlapHorizontalBack(lastEntSelectedPD.partAreaIDprop, partYMaxBackup + diffmoveYBefore, lastEntSelectedPD.partAreaIDprop, lastEntSelectedPD.partAreaIDprop)
 
-                ElseIf lastEntSelectedPD.partNameprop = cabConstants.nameZwischenBoden Or lastEntSelectedPD.partNameprop = cabConstants.nameFachBoden And globalVars.cabParameterList(globalVars.cabParameterActive).cabAreaList(lastEntSelectedPD.partAreaIDprop).idSubAreaprop >= 10 Then
+                ElseIf (lastEntSelectedPD.partNameprop = cabConstants.nameZwischenBoden Or lastEntSelectedPD.partNameprop = cabConstants.nameFachBoden) And globalVars.cabParameterList(globalVars.cabParameterActive).cabAreaList(lastEntSelectedPD.partAreaIDprop).idSubAreaprop >= 10 Then
                     changeVarsUI.cabParameterList_cabAreaList_cabAreaParameters_overlapHorizontalFront(lastEntSelectedPD.partAreaIDprop, partYMaxBackup + diffmoveYBefore, lastEntSelectedPD.partAreaIDprop, lastEntSelectedPD.partAreaIDprop)
 
                 ElseIf lastEntSelectedPD.partNameprop = cabConstants.nameSeiteInnenLinks Then
@@ -2076,7 +2076,7 @@ Partial Public Class TelteDex2017
                     changeVarsUI.cabParameterList_cabTrimPanelTopOverlapRight(partXMaxBackup + diffmoveXBefore)
                 ElseIf lastEntSelectedPD.partNameprop = cabConstants.nameZwischenBoden Then
 
-                    changeVarsUI.cabParameterList_cabAreaList_cabAreaParameters_overlapHorizontalRight(lastEntSelectedPD.partAreaIDprop, partXMaxBackup - diffmoveXBefore, lastEntSelectedPD.partAreaIDprop, lastEntSelectedPD.partAreaIDprop)
+                    changeVarsUI.cabParameterList_cabAreaList_cabAreaParameters_overlapHorizontalRight(lastEntSelectedPD.partAreaIDprop, partXMaxBackup + diffmoveXBefore, lastEntSelectedPD.partAreaIDprop, lastEntSelectedPD.partAreaIDprop)
 
                 ElseIf lastEntSelectedPD.partNameprop = cabConstants.nameBodenUnten Then
                     changeVarsUI.cabParameterList_cabAreaList_cabAreaParameters_overlapHorizontalBottomRight(lastEntSelectedPD.partAreaIDprop, partXMaxBackup + diffmoveXBefore, lastEntSelectedPD.partAreaIDprop, lastEntSelectedPD.partAreaIDprop)
@@ -2102,7 +2102,7 @@ Partial Public Class TelteDex2017
 
                 ElseIf lastEntSelectedPD.partNameprop = cabConstants.nameSeiteInnenLinks Then
 
-                    changeVarsUI.cabParameterList_cabAreaList_cabAreaParameters_overlapVerticalBottom(lastEntSelectedPD.partAreaIDprop - 1, -(partZMaxBackup - diffmove.Z), lastEntSelectedPD.partAreaIDprop - 1, lastEntSelectedPD.partAreaIDprop - 1)
+                    changeVarsUI.cabParameterList_cabAreaList_cabAreaParameters_overlapVerticalBottom(lastEntSelectedPD.partAreaIDprop - 1, -(partZMinBackup + diffmove.Z), lastEntSelectedPD.partAreaIDprop - 1, lastEntSelectedPD.partAreaIDprop - 1)
 
 
                 ElseIf lastEntSelectedPD.partNameprop = cabConstants.nameMittelSeite Or lastEntSelectedPD.partNameprop = cabConstants.nameSeiteInnenRechts Then
