@@ -53,7 +53,7 @@ Partial Public Class TelteDex2017
             End If
             Dim cabPL As New List(Of cabParts)
             ' A blank current cell leaves cabPL empty, so no existing part is passed to drawPart.
-            If cabParameterList(sp1).cabPartList.Count > sp2 And DataGridView1(DataGridView1.CurrentCell.ColumnIndex, DataGridView1.CurrentCell.RowIndex).Value <> "" Then
+            If sp1 >= 0 AndAlso sp1 < cabParameterList.Count AndAlso cabParameterList(sp1).cabPartList.Count > sp2 And DataGridView1(DataGridView1.CurrentCell.ColumnIndex, DataGridView1.CurrentCell.RowIndex).Value <> "" Then
                 cabPL.Add(cabParameterList(sp1).cabPartList(sp2))
             End If
             ' A non-empty partActiveIDs means an existing part is edited. Otherwise the
@@ -66,7 +66,7 @@ Partial Public Class TelteDex2017
                 partDisplay.TextBoxX36.Enabled = False
                 partDisplay.TextBoxX37.Enabled = False
                 partDisplay.TextBoxX37.Text = "1"
-                If headerRowAnzahlTeil >= 0 And DataGridView1.Rows.Count > headerRowAnzahlTeil Then
+                If headerRowAnzahlTeil >= 0 And DataGridView1.Columns.Count > headerRowAnzahlTeil Then
                     partDisplay.TextBoxX37.Text = DataGridView1(headerRowAnzahlTeil, DataGridView1.CurrentCell.RowIndex).Value
                 End If
                 partDisplay.TextBoxX35.Enabled = True
@@ -172,7 +172,7 @@ Partial Public Class TelteDex2017
                 If partNr.Length > 1 And ListView2.Visible = False And
                     LabelX12.Visible = False And DataGridView1.Rows.Count > 2 And
                     Val(partNr(0)) - 1 < cabParameterList.Count Then
-                    If Val(partNr(0)) > 0 And Val(partNr(1)) > 0 Then
+                    If Val(partNr(0)) > 0 And Val(partNr(1)) > 0 AndAlso Val(partNr(1)) - 1 < cabParameterList(Val(partNr(0)) - 1).cabPartList.Count Then
                         ' The selection is cleared only when a valid ID is found, so entering a
                         ' row without one keeps the previous highlight.
                         Model1.Entities.ClearSelection()
