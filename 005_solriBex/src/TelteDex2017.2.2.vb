@@ -88,6 +88,9 @@ Partial Public Class TelteDex2017
                     Dim bmp As New Bitmap(64, 64)
                     Dim g As System.Drawing.Graphics = System.Drawing.Graphics.FromImage(bmp)
                     Dim sb As New SolidBrush(surfaceFarbe2)
+                    g.FillRectangle(sb, 0, 0, 64, 64)
+                    sb.Dispose()
+                    g.Dispose()
 
                     If getMatByName(vp, newMaterialName2).Count = 0 Then modelMaterialAdd(vp, mat)
 
@@ -98,7 +101,9 @@ Partial Public Class TelteDex2017
                         If System.IO.File.Exists(speicherBMP) Then
                             Try
                                 bmp.Save(speicherBMP)
-                                ImageList2.Images.Add(Image.FromFile(speicherBMP))
+                                Using img As Image = Image.FromFile(speicherBMP)
+                                    ImageList2.Images.Add(New Bitmap(img))
+                                End Using
                                 ' The set keeps the index of the image just added, which the list
                                 ' item below uses.
                                 m.materialImageListID = ImageList2.Images.Count - 1
@@ -148,7 +153,9 @@ Partial Public Class TelteDex2017
 
                         If fillImageList = True Then
                             Try
-                                ImageList2.Images.Add(Image.FromFile(path))
+                                Using img As Image = Image.FromFile(path)
+                                    ImageList2.Images.Add(New Bitmap(img))
+                                End Using
                                 m.materialImageListID = ImageList2.Images.Count - 1
                             Catch ex As Exception
                                 matError = True
@@ -165,6 +172,8 @@ Partial Public Class TelteDex2017
                         ' Only 50 x 50 of the 64 x 64 thumbnail is painted red; the rest stays
                         ' transparent.
                         g.FillRectangle(sb, 0, 0, 50, 50)
+                        sb.Dispose()
+                        g.Dispose()
 
                         ' Every set with an unusable texture shares the single "warning" material.
                         If getMatByName(vp, "warning").Count = 0 Then modelMaterialAdd(vp, mat)
@@ -225,8 +234,10 @@ Partial Public Class TelteDex2017
 
                         If getMatByName(vp, fInfo.Name).Count = 0 Then modelMaterialAdd(vp, mat)
                         If fillList Then
-                            ImageList2.Images.Add(Image.FromFile(pic))
-                            If Not (texturmat.StartsWith("$") And texturmat.EndsWith("$") And CheckBoxX6.Checked = False) Then
+                            Using img As Image = Image.FromFile(pic)
+                                ImageList2.Images.Add(New Bitmap(img))
+                            End Using
+                            If Not (fInfo.Name.StartsWith("$") And fInfo.Name.EndsWith("$") And CheckBoxX6.Checked = False) Then
                                 ListView1.Items.Add(fInfo.Name)
                                 ListView1.Items(ListView1.Items.Count - 1).ImageIndex = ImageList2.Images.Count - 1
                             End If
