@@ -319,19 +319,17 @@ Partial Public Class TelteDex2017
                 ' viewer.
                 dxfChangeHeader(fn)
                 start2DDXF(fn)
-                ' The temporary entities are removed only when the viewer executable exists.
-                ' Otherwise they stay in the model and are part of every later cabinet's DXF.
-                If System.IO.File.Exists(tc2DCAD_EXE) Then
-                    ' Removing from the end down to startProcessing keeps the remaining indices
-                    ' valid while deleting.
-                    For j = Model1.Entities.Count - 1 To startProcessing Step -1
-                        Try
-                            Model1.Entities.RemoveAt(j)
-                        Catch ex As Exception
+                ' The temporary entities are removed after each cabinet's export, so they never
+                ' become part of a later cabinet's DXF.
+                ' Removing from the end down to startProcessing keeps the remaining indices
+                ' valid while deleting.
+                For j = Model1.Entities.Count - 1 To startProcessing Step -1
+                    Try
+                        Model1.Entities.RemoveAt(j)
+                    Catch ex As Exception
 
-                        End Try
-                    Next
-                End If
+                    End Try
+                Next
             End If
         Next
         Model1.ActiveViewport.Background.TopColor = System.Drawing.Color.LightGray
