@@ -47,6 +47,8 @@ Partial Public Class TelteDex2017
                     End If
                 End With
             End If
+        Else
+            drawCondition = False
         End If
         ' Counted before anything is added, so the selection loop at the end selects exactly the
         ' outline and dimensions this call creates.
@@ -83,7 +85,7 @@ Partial Public Class TelteDex2017
                         Dim circleCenter As Point2D
                         With Model1.Entities(entC)
                             circleCenter = New Point2D(0, 0)
-                            circleCenter.X = .BoxMin.X + .BoxSize.Z / 2 - cabParameterList(nri).cabPosXprop
+                            circleCenter.X = .BoxMin.X + .BoxSize.Z / 2
                             circleCenter.Y = .BoxMin.Z + .BoxSize.Z / 2
                             Dim crcl As ICurve = New Circle(circleCenter.X, circleCenter.Y, 0, .BoxSize.Z / 2)
                             lc.Add(crcl)
