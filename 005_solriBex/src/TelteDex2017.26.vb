@@ -41,6 +41,8 @@ Partial Public Class TelteDex2017
                     ab = False
                 End If
             End If
+        Else
+            ab = False
         End If
 
         Dim newEntityCount As Integer = Model1.Entities.Count
@@ -74,7 +76,7 @@ Partial Public Class TelteDex2017
                     compositeCurves.Clear()
                     'If hole is visible add hole differently
                     If oPartDetails.partNameprop = "hole" And Model1.Entities.Item(entC).BoxSize.X = Model1.Entities.Item(entC).BoxSize.Y Then
-                        compositeCurves.Add(New Circle((Model1.Entities.Item(entC).BoxMin.X + Model1.Entities.Item(entC).BoxSize.X / 2), (Model1.Entities.Item(entC).BoxMin.Y + Model1.Entities.Item(entC).BoxSize.X / 2), 0, Model1.Entities.Item(entC).BoxSize.X / 2))
+                        compositeCurves.Add(New Circle((Model1.Entities.Item(entC).BoxMin.X + Model1.Entities.Item(entC).BoxSize.X / 2), (Model1.Entities.Item(entC).BoxMin.Y + Model1.Entities.Item(entC).BoxSize.X / 2 - globalVars.cabParameterList(wallIdx).cabPosYprop), 0, Model1.Entities.Item(entC).BoxSize.X / 2))
                     ElseIf oPartDetails.partNameprop = "hole" Then      ' framecabinet: hole should be smaler than its mother part!!!
                         ' Holes with a non-square box are drawn as their bounding rectangle,
                         ' shifted by the cabinet's Y position.
@@ -240,7 +242,7 @@ Partial Public Class TelteDex2017
                                 End If
 
                                 Dim polyline01 As New CompositeCurve(compCurves)
-                                polyline01.Translate(-globalVars.cabParameterList(wallIdx).cabPosXprop, 0.0, 0.0)
+                                polyline01.Translate(-globalVars.cabParameterList(wallIdx).cabPosXprop, moveY - globalVars.cabParameterList(wallIdx).cabPosYprop, 0.0)
                                 Dim region2 As New Region(polyline01)
 
                                 Model1.Entities.Add(polyline01, friendlyName, colorLayer)
