@@ -579,7 +579,7 @@ Partial Public Class TelteDex2017
                 If xlsVersion.StartsWith("NIX OK") Then 'oder Error
 
                     Dim tmpSStr As String() = Strings.Split(xlsVersion, ",")
-                    If tmpSStr.Length > 5 Then
+                    If tmpSStr.Length > 6 Then
                         INI.Schreiben("PelraTo", "FileDate", tmpSStr(1) & "-" & tmpSStr(2) & "-" & tmpSStr(3) & "-" & tmpSStr(4) & "-" & tmpSStr(5) & "-" & tmpSStr(6), iniTelteDex)
                     ElseIf tmpSStr.Length > 3 Then
                         INI.Schreiben("PelraTo", "FileDate", tmpSStr(1) & "-" & tmpSStr(2) & "-" & tmpSStr(3), iniTelteDex)
@@ -714,10 +714,10 @@ Partial Public Class TelteDex2017
                     End With
                 End If
                 ' Index 0 keeps the default start file. A higher index looks for tcStart_ followed
-                ' by the stored index text; a stored "2" gives tcStart_2.tc3d. A missing file also
+                ' by the leading number of the stored index; a stored "2" gives tcStart_2.tc3d. A missing file also
                 ' leaves the default.
                 If Val(help1) > 0 Then
-                    Dim start As String = Application.StartupPath & "\tcStart_" & help1 & ".tc3d"
+                    Dim start As String = Application.StartupPath & "\tcStart_" & Val(help1) & ".tc3d"
                     If File.Exists(start) Then
                         startFileName = start
                     End If
