@@ -47,9 +47,10 @@ Partial Class TelteDex2017
 
         'MATERIAL.list - Import
         For Each m As Materialsets In cabMaterialsetList.OrderBy(Function(a) a.materialName).ToList
-            ' An empty text selects the solid-colour branch below. surfaceRGB is not reset per
-            ' set, so it keeps the previous set's colour unless a branch assigns it.
+            ' An empty text selects the solid-colour branch below. surfaceRGB is reset per
+            ' set, so it falls back to the default colour unless a branch assigns it.
             text = ""
+            surfaceRGB = Nothing
 
             ' Missing texture names are written back into the set as "", so later runs see a
             ' string.
@@ -101,7 +102,7 @@ Partial Class TelteDex2017
             End If
             bmpError = False
             '.dcmp 3Drei-Kante:
-            If startPelraTo And m.materialPanel.panelName = m3DummyStr Then
+            If startPelraTo AndAlso m.materialPanel IsNot Nothing AndAlso m.materialPanel.panelName = m3DummyStr Then
                 If m.materialEdgeFront.edgeTexture Is Nothing Then m.materialEdgeFront.edgeTexture = ""
                 text = m.materialEdgeFront.edgeTexture
                 If text = "" And File.Exists(texturPath & "\Dummy.jpg") Then
@@ -126,6 +127,8 @@ Partial Class TelteDex2017
                 Dim myBrush As New SolidBrush(surfaceRGB)
                 ' Only 50x50 of the 64x64 swatch is filled; the rest stays transparent.
                 g.FillRectangle(myBrush, 0, 0, 50, 50)
+                myBrush.Dispose()
+                g.Dispose()
 
                 If getMatByName(vp, matName).Count = 0 Then modelMaterialAdd(vp, mat)
                 If fillImageList Then
@@ -135,7 +138,9 @@ Partial Class TelteDex2017
                     If File.Exists(bmpPath) Then
                         Try
                             bmp.Save(bmpPath)
-                            ImageList2.Images.Add(Image.FromFile(bmpPath))
+                            Using img As Image = Image.FromFile(bmpPath)
+                                ImageList2.Images.Add(New Bitmap(img))
+                            End Using
                             ' The last index in ImageList2 becomes the set's swatch index.
                             m.materialImageListID = ImageList2.Images.Count - 1
                         Catch ex As Exception
@@ -192,6 +197,8 @@ Partial Class TelteDex2017
                     Dim g As Drawing.Graphics = Drawing.Graphics.FromImage(bmp)
                     Dim myBrush As New SolidBrush(System.Drawing.Color.Red)
                     g.FillRectangle(myBrush, 0, 0, 50, 50)
+                    myBrush.Dispose()
+                    g.Dispose()
 
                     If getMatByName(vp, "warning").Count = 0 Then modelMaterialAdd(vp, mat)
                     If fillImageList Then
@@ -252,7 +259,9 @@ Partial Class TelteDex2017
                         If fillList Then
                             ' Box swatches are added whenever fillList is set, independent of
                             ' fillImageList.
-                            ImageList2.Images.Add(Image.FromFile(boxMaterialFile))
+                            Using img As Image = Image.FromFile(boxMaterialFile)
+                                ImageList2.Images.Add(New Bitmap(img))
+                            End Using
                             ListView1.Items.Add(riFile.Name)
                             ListView1.Items.Item(ListView1.Items.Count - 1).ImageIndex = ImageList2.Images.Count - 1
                         End If
@@ -385,6 +394,7 @@ Partial Class TelteDex2017
         Try
             ImageList1.Images.Add(Image.FromFile(Me.texturPathWarning))
         Catch ex As Exception
+            ImageList1.Images.Add(New Bitmap(64, 64))
         End Try
 
         ' The "..." entry shows three red 8x8 squares at x = 10, 28 and 46.
@@ -394,6 +404,8 @@ Partial Class TelteDex2017
         g.FillRectangle(myBrush, 10, 30, 8, 8)
         g.FillRectangle(myBrush, 28, 30, 8, 8)
         g.FillRectangle(myBrush, 46, 30, 8, 8)
+        myBrush.Dispose()
+        g.Dispose()
         Try
             ImageList1.Images.Add(bmp)
             ListView2.Items.Add("...")
@@ -412,9 +424,11 @@ Partial Class TelteDex2017
             If f_low.EndsWith("tc3d") And (f_Array.Last.ToUpper.Contains(filtertext) Or filtertext = "") Then
                 ' The preview is a PNG with the same base name beside the file, e.g. shelf.tc3d
                 ' and shelf.png. If the PNG cannot be loaded, the component is not listed at all.
-                If File.Exists(Replace(f_low, "tc3d", "png")) Then
+                If File.Exists(IO.Path.ChangeExtension(f_low, ".png")) Then
                     Try
-                        ImageList1.Images.Add(Image.FromFile(Replace(f_low, ".tc3d", ".png")))
+                        Using img As Image = Image.FromFile(IO.Path.ChangeExtension(f_low, ".png"))
+                            ImageList1.Images.Add(New Bitmap(img))
+                        End Using
                         ListView2.Items.Add(f_Array.Last)
                         ListView2.Items.Item(ListView2.Items.Count - 1).ImageIndex = ImageList1.Images.Count - 1
                     Catch ex As Exception
