@@ -342,7 +342,7 @@ Partial Public Class TelteDex2017
                     ' or higher; otherwise snapID is cleared again.
                     snapID = globalVars.cabParameterList(globalVars.cabParameterActive).cabIDAttachedToSnapAreaRightTopFront(0)
 
-                    If globalVars.cabParameterList(globalVars.cabParameterActive).cabIDAttachedToSnapAreaRightTopFront(0) >= 0 AndAlso globalVars.cabParameterList(globalVars.cabParameterList(globalVars.cabParameterActive).cabIDAttachedToSnapAreaRightTopFront(0)).cabEndLeftprop < globalVars.corpusClosed Then
+                    If globalVars.cabParameterList(globalVars.cabParameterActive).cabIDAttachedToSnapAreaRightTopFront(0) >= 0 AndAlso globalVars.cabParameterList(globalVars.cabParameterActive).cabIDAttachedToSnapAreaRightTopFront(0) < globalVars.cabParameterList.Count AndAlso globalVars.cabParameterList(globalVars.cabParameterList(globalVars.cabParameterActive).cabIDAttachedToSnapAreaRightTopFront(0)).cabEndLeftprop < globalVars.corpusClosed Then
                         snapID = globalVars.invalidID
                     End If
 
