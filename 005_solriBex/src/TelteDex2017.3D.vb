@@ -317,7 +317,7 @@ Partial Public Class TelteDex2017
                             End While
 
                             If eStart2 - countA > 0 Then
-                                While partDetails2.partIDStr.Contains("front") = False And eStart2 - countA > 0
+                                While (partDetails2 Is Nothing OrElse partDetails2.partIDStr Is Nothing OrElse partDetails2.partIDStr.Contains("front") = False) AndAlso eStart2 - countA > 0
 
                                     partDetails2 = Model1.Entities(eStart2 - countA).EntityData
                                     countA = countA + 1
@@ -327,7 +327,7 @@ Partial Public Class TelteDex2017
                             ' line through its own centre, and a lying handle turns about a line
                             ' parallel to X. On other fronts, only lying handles (Z size below X
                             ' size) turn about that X-parallel line.
-                            If partDetails2 IsNot Nothing Then
+                            If partDetails2 IsNot Nothing AndAlso partDetails2.partIDStr IsNot Nothing Then
                                 If partDetails2.partIDStr.Contains("frontDOR") Then
                                     If maxZ1 > maxX1 Then
                                         Model1.Entities(i).Rotate(180 * piDegree, New Point3D(Model1.Entities(i).BoxMin.X + Model1.Entities(i).BoxSize.X / 2, Model1.Entities(i).BoxMin.Y + Model1.Entities(i).BoxSize.Y / 2, Model1.Entities(i).BoxMin.Z + Model1.Entities(i).BoxSize.Z / 2), New Point3D(Model1.Entities(i).BoxMin.X + Model1.Entities(i).BoxSize.X / 2, Model1.Entities(i).BoxMin.Y + Model1.Entities(i).BoxSize.Y / 2, Model1.Entities(i).BoxMin.Z + Model1.Entities(i).BoxSize.Z / 2 + 1))
