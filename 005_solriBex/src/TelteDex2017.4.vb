@@ -121,7 +121,7 @@ Partial Class TelteDex2017
                         materialNew1 = New Material(panelTexture2, Color.FromArgb(100, 100, 100), Color.White, 1, DirectCast(Bitmap.FromFile(panelTexture1, True), Bitmap))
                     Else
                         If File.Exists(texturPathWarning) Then
-                            materialNew1 = New Material(panelTexture1, Color.FromArgb(100, 100, 100), Color.White, 1, DirectCast(Bitmap.FromFile(texturPathWarning, True), Bitmap))
+                            materialNew1 = New Material(panelTexture2, Color.FromArgb(100, 100, 100), Color.White, 1, DirectCast(Bitmap.FromFile(texturPathWarning, True), Bitmap))
                             materialNew1.Density = 8 / 10000
                             modelMaterialAdd(Model1, materialNew1)
                         End If
