@@ -357,7 +357,7 @@ Partial Public Class TelteDex2017
             dataObjectUndo.roomSockelleistenCutoutDM = cabDimensions.sockelleisteCutout
             dataObjectUndo.heyKitchenDM = cabDimensions.heyKitchenVals
             '--------
-            For elem As Integer = drawCabParameterActive To drawCabParameterActive
+            For elem As Integer = 0 To globalVars.cabParameterList.Count - 1
                 dataObjectUndo.cabParameterListDM.Add(globalVars.cabParameterList(elem))
             Next
 
