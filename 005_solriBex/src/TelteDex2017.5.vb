@@ -453,7 +453,7 @@ Partial Public Class TelteDex2017
                     ProgressBarX1.Refresh()
                     ProgressBarX1.Update()
 
-                    cabParameterList(cabParameterActive).cabNoItems = cabParameterList(cabParameterActive).cabLastPartID - cabParameterList(cabParameterActive).cabLastPartID
+                    cabParameterList(cabParameterActive).cabNoItems = cabParameterList(cabParameterActive).cabLastPartID - cabParameterList(cabParameterActive).cabFirstPartID
                 Next i
 
                 ProgressBarX1.Visible = False
@@ -699,7 +699,7 @@ Partial Public Class TelteDex2017
                                 ' edges and type-0 parts are left out and pdcounter sets each
                                 ' row's place.
                                 If CheckBoxX4.Checked = True And partlistAllow = True Then
-                                    If Val(pd.partIDPartlistStr) - 1 = drawCabParameterActive And pd.partTypeID <> 0 And pd.partTextureName <> "__EDGE__" And Not labelPartbox.Contains(nameSockel) Then
+                                    If Val(pd.partIDPartlistStr) - 1 = drawCabParameterActive And pd.partTypeID <> 0 And pd.partTextureName <> "__EDGE__" And Not pd.partNameprop.Contains(nameSockel) Then
                                         Dim st1() As String
                                         st1 = Split(pd.partIDPartlistStr, "_")
                                         drawPartlist(drawCabParameterActive, Val(st1.Last) - 1, pdcounter, labelPartbox)
