@@ -203,11 +203,11 @@ Partial Public Class TelteDex2017
                                             ' The candidates share column 36 and the counts of
                                             ' outline points and cutouts. The list includes the
                                             ' current part itself.
-                                            Dim cpartPoly = (From cabPart1 In cabParameterList(i).cabPartList Where cabPart1.partListArray(36) = cabPart.partListArray(36) And cabPart1.partPolygonBottom.Count = cabPart.partPolygonBottom.Count And cabPart1.partCutouts.Count = cabPart.partCutouts.Count).ToList
+                                            Dim cpartPoly = (From cabPart1 In cabParameterList(i).cabPartList Where Not cabPart1.partPolygonBottom Is Nothing AndAlso (cabPart1.partListArray(36) = cabPart.partListArray(36) And cabPart1.partPolygonBottom.Count = cabPart.partPolygonBottom.Count And cabPart1.partCutouts.Count = cabPart.partCutouts.Count)).ToList
                                             If cpartPoly.Count > 1 Then
                                                 Dim foundIdent As Integer = -1
                                                 For j = 0 To cpartPoly.Count - 1
-                                                    If cabPart.partListArray(36) <> cpartPoly(j).partListArray(36) And cabPart.partPolygonBottom.Count = cpartPoly(j).partPolygonBottom.Count And cabPart.partCutouts.Count = cpartPoly(j).partCutouts.Count Then
+                                                    If Not cpartPoly(j) Is cabPart And cabPart.partPolygonBottom.Count = cpartPoly(j).partPolygonBottom.Count And cabPart.partCutouts.Count = cpartPoly(j).partCutouts.Count Then
                                                         If foundIdent = -1 Then
                                                             foundIdent = j
                                                             For Each checkDrill In cabPart.partDrillings
@@ -234,7 +234,7 @@ Partial Public Class TelteDex2017
                                                             ' candidate.
                                                             If Not cabPart.partDrillings.Count = cpartPoly(j).partDrillings.Count Then
                                                                 foundIdent = -1
-                                                                Exit For
+                                                                Continue For
                                                             End If
                                                         Else
                                                             Exit For
@@ -312,8 +312,10 @@ Partial Public Class TelteDex2017
                                         ' Only the first part written in the whole run gets
                                         ' topFound true. bottomFound is reset at the start of each
                                         ' cabinet, so the first part of every cabinet gets it.
-                                        topFound = False
-                                        bottomFound = False
+                                        If doIt Then
+                                            topFound = False
+                                            bottomFound = False
+                                        End If
                                         model1.Entities(cabPart.idPartCAD).Selected = False
                                         model1.Entities.Regen()
                                         model1.Invalidate()
@@ -413,14 +415,18 @@ Partial Public Class TelteDex2017
                     model1.ActiveViewport.Background.BottomColor = Color.White
                     ' Renders at four times the viewport size on white. Example: 800×600 gives
                     ' 3200×2400.
-                    model1.RenderToBitmap(New Size(model1.Width * 4, model1.Height * 4)).Save(projectName & ".jpg", Drawing.Imaging.ImageFormat.Jpeg)
+                    Using bmpFull = model1.RenderToBitmap(New Size(model1.Width * 4, model1.Height * 4))
+                        bmpFull.Save(projectName & ".jpg", Drawing.Imaging.ImageFormat.Jpeg)
+                    End Using
 
                     ' The second image shows the cabinet with fronts hidden and open. The grey
                     ' background, the fronts and the ComboBox2 text are restored afterwards.
                     visibleFront = False
                     openFront = True
                     drawCabinetLocal(0)
-                    model1.RenderToBitmap(New Size(model1.Width * 4, model1.Height * 4)).Save(projectName & "_1.jpg", Drawing.Imaging.ImageFormat.Jpeg)
+                    Using bmpOpen = model1.RenderToBitmap(New Size(model1.Width * 4, model1.Height * 4))
+                        bmpOpen.Save(projectName & "_1.jpg", Drawing.Imaging.ImageFormat.Jpeg)
+                    End Using
                     model1.ActiveViewport.Background.TopColor = Color.LightGray
                     model1.ActiveViewport.Background.BottomColor = Color.DarkGray
                     visibleFront = True
