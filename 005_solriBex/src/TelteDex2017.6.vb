@@ -557,12 +557,10 @@ Partial Public Class TelteDex2017
             ComboBoxItem21.Text = "komisch"
             ComboBoxItem12.Text = globalVars.cabParameterList(globalVars.cabParameterActive).cabClothRailName
             ComboBoxItem12.Text = "komisch"
-            ' The handle button's current text is checked before the stored handle type. If it
-            ' already shows ButtonItem120's text, it switches to ButtonItem20's look and
-            ' cabHandleType is not consulted. Otherwise types 0 to 5 map to ButtonItem119, 118, 1,
-            ' 117, 120 and 245. Example: type 4 shows ButtonItem120's look on one call; on the
-            ' next call the equality holds, so ButtonItem20's look is shown.
-            If ButtonItem101.Text = ButtonItem120.Text Then
+            ' Types 0 to 5 map to ButtonItem119, 118, 1, 117, 120 and 245. Only for another
+            ' stored type does a button still showing ButtonItem120's text switch to ButtonItem20's
+            ' look. Example: type 4 shows ButtonItem120's look on every call.
+            If ButtonItem101.Text = ButtonItem120.Text And (globalVars.cabParameterList(globalVars.cabParameterActive).cabHandleType < 0 Or globalVars.cabParameterList(globalVars.cabParameterActive).cabHandleType > 5) Then
                 ButtonItem101.Image = ButtonItem20.Image
                 ButtonItem101.Text = ButtonItem20.Text
             Else
