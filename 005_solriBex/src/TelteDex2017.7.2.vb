@@ -21,6 +21,7 @@ Partial Public Class TelteDex2017
         Dim cabPartTemp As cabParts = cabPart
         Dim patifix, tempaddLength, tempaddWidth, tempSawLength, tempSawWidth As Double
         Dim noDecimal, cutMinX, cutRest, cutRestTemp, cutMinY As Integer
+        Dim partBaseName As String = Replace(cabPartTemp.partListArray(1), " / " & "Übermaß!", "")
 
         ' Val reads only up to the first character it cannot parse and accepts only "." as the
         ' decimal point, so "12,5" would read as 12 without the swap. An empty column reads as 0.
@@ -118,7 +119,7 @@ Partial Public Class TelteDex2017
                         If Val(Replace(cabPartTemp.partListArray(13), ",", ".")) > 0 Then tempSawWidth = tempSawWidth + Val(iniCNCPremillEdgeMM)
                         If Val(Replace(cabPartTemp.partListArray(10), ",", ".")) > 0 Then tempSawLength = tempSawLength + Val(iniCNCPremillEdgeMM)
                         If Val(Replace(cabPartTemp.partListArray(16), ",", ".")) > 0 Then tempSawLength = tempSawLength + Val(iniCNCPremillEdgeMM)
-                    ElseIf cabPartTemp.partListArray(1) = cabConstants.nameDrawerboxSideLeft Or cabPartTemp.partListArray(1) = cabConstants.nameDrawerboxBack Or cabPartTemp.partListArray(1) = cabConstants.nameDrawerboxSideRight Or cabPartTemp.partListArray(1) = cabConstants.nameDrawerboxFront Or cabPartTemp.partListArray(1) = cabConstants.nameSystemDrawerboxBack Or cabPartTemp.partListArray(1) = cabConstants.nameSystemDrawerboxFront Then
+                    ElseIf partBaseName = cabConstants.nameDrawerboxSideLeft Or partBaseName = cabConstants.nameDrawerboxBack Or partBaseName = cabConstants.nameDrawerboxSideRight Or partBaseName = cabConstants.nameDrawerboxFront Or partBaseName = cabConstants.nameSystemDrawerboxBack Or partBaseName = cabConstants.nameSystemDrawerboxFront Then
                         Dim hInn, hOut, vInn, vOut As Double
                         hInn = Val(Replace(cabPartTemp.partListArray(7), ",", "."))
                         hOut = Val(Replace(cabPartTemp.partListArray(13), ",", "."))
@@ -200,7 +201,7 @@ Partial Public Class TelteDex2017
 
         ' For these drawer box parts, columns 24 and 26 also add the length angle allowance, so
         ' they can enlarge both dimensions.
-        If cabPartTemp.partListArray(1) = cabConstants.nameDrawerboxSideLeft Or cabPartTemp.partListArray(1) = cabConstants.nameDrawerboxBack Or cabPartTemp.partListArray(1) = cabConstants.nameDrawerboxSideRight Or cabPartTemp.partListArray(1) = cabConstants.nameDrawerboxFront Then
+        If partBaseName = cabConstants.nameDrawerboxSideLeft Or partBaseName = cabConstants.nameDrawerboxBack Or partBaseName = cabConstants.nameDrawerboxSideRight Or partBaseName = cabConstants.nameDrawerboxFront Then
             If Val(cabPartTemp.partListArray(26)) <> 0 Then    '20.09.2017 Add für den Kreis
                 If InStr(iniAddLength, "/") > 0 Then
                     tempSawLength = tempSawLength + iniAddLengthAngle
@@ -404,7 +405,7 @@ Partial Public Class TelteDex2017
         End If
 
         ' The message is set before the keyword scan below, which matches it again.
-        If (cabPartTemp.partListArray(1) = cabConstants.nameRW And startPelraTo) AndAlso Not cabParameterList(cabParameterActive).topBehindBack AndAlso (cabParameterList(cabParameterActive).cabWall <> 0 And cabParameterList(cabParameterActive).isSlopedCab) Then
+        If (partBaseName = cabConstants.nameRW And startPelraTo) AndAlso Not cabParameterList(cabParameterActive).topBehindBack AndAlso (cabParameterList(cabParameterActive).cabWall <> 0 And cabParameterList(cabParameterActive).isSlopedCab) Then
             cabPartTemp.partNameFull = " RW nicht hinter Boden oben!"         '190612 nur wenn real nach hinten versetzt
             cabPartTemp.partIsTooBig = True
         End If
