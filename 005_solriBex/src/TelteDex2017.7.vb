@@ -30,8 +30,8 @@ Partial Public Class TelteDex2017
         globalVars.cabParameterList(cabParameterListID).dimCabWidth = 0
         globalVars.cabParameterList(cabParameterListID).dimCabHeight = 0
         ' With no drawing depth nothing is drawn, and the stored dim* indices keep their previous
-        ' values.
-        If globalVars.drawingDepth > 0 Then
+        ' values. The same holds while an OBJ export skips dimensions.
+        If globalVars.drawingDepth > 0 And Not (globalVars.exportOBJ = True And (globalVars.visibleDim = False Or globalVars.exportOBJreal = True)) Then
             ' Inner depth runs from cabPosY - t - r to cabPosY - cabDepth + t + r, where t is the
             ' partType(7) thickness and r is rahmenVersatz. It lies at the top face, is turned 90°
             ' about Y through (tabPosX, 0, top) and is shifted by t in X. Example: cabDepth 560, t
