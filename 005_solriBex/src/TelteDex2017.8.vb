@@ -305,8 +305,6 @@ Partial Public Class TelteDex2017
 
         If cabParameterList.Count > 0 Then rotateMeshToWall(cm)
         cm.EntityData = New partDetails(0, 0, cubeName, 0, 0, 0, 3, 0, 0, 0, -1, xStart1, yStart1, zStart1)
-        addMeshToViewport(cm, helpLayer)
-        cabIDsTCcube.Add(Model1.Entities.Count - 1)
         If visibleTCCube = False Or (drawRoom3D = 0 And drawCabParameterActive <> cabParameterActive) Then cm.Visible = False
     End Sub
 
