@@ -487,13 +487,12 @@ Partial Public Class TelteDex2017
         lineCubeXX.Add(New Line(x0 + cubeSize / 2, y0 + cubeSize / 2, z0, x0 - cubeSize / 2, y0 + cubeSize, z0))
         lineCubeXX.Add(New Line(x0 - cubeSize / 2, y0 + cubeSize, z0, x0 - cubeSize / 2, y0 + cubeSize / 2, z0))
         lineCubeXX.Add(New Line(x0 - cubeSize / 2, y0 + cubeSize / 2, z0, x0 - cubeSize, y0 + cubeSize / 2, z0))
-        lineCubeXX.Add(New Line(x0 - cubeSize, y0 + cubeSize / 2, z0, x0, y0, z0))
+        lineCubeXX.Add(New Line(x0 - cubeSize, y0 + cubeSize / 2, z0, x0 - cubeSize, y0, z0))
 
         curvaCubeXX = New Entities.CompositeCurve(lineCubeXX)
 
         Dim curveCubeRegion As New Region(CType(curvaCubeXX, Entities.ICurve))
         meshCubeXX = curveCubeRegion.ConvertToMesh(0.25, CType(5, Mesh.natureType))
-        If cabParameterList.Count > 0 Then rotateMeshToWall(meshCubeXX)
         addMeshToViewport(meshCubeXX, 10007)
         cabIDsTCcube.Add(Model1.Entities.Count - 1)
         If visibleTCCube = 0 Or (drawRoom3D = 0 And Not (drawCabParameterActive = cabParameterActive)) Then
@@ -503,13 +502,13 @@ Partial Public Class TelteDex2017
         meshCubeXX.Rotate(angleCubeX, New Vector3D(1, 0, 0))
         meshCubeXX.Rotate(angleCubeY, New Vector3D(0, 1, 0))
         meshCubeXX.Translate(New Geometry.Vector3D(xStart1, yStart1, zStart1))
+        If cabParameterList.Count > 0 Then rotateMeshToWall(meshCubeXX)
         meshCubeXX.EntityData = New partDetails(0, 0, cubeName, 0, 0, 0, 0, 0, 0, 0, -1, xStart1, yStart1, zStart1)
 
         ' The same quarter turn of the region about X as in drawCubeTCmidways gives the upright
         ' copy.
         curveCubeRegion.Rotate(Math.PI / 2, New Vector3D(1, 0, 0))
         meshCubeXX = curveCubeRegion.ConvertToMesh(0.25, CType(5, Mesh.natureType))
-        If cabParameterList.Count > 0 Then rotateMeshToWall(meshCubeXX)
         addMeshToViewport(meshCubeXX, 10007)
         cabIDsTCcube.Add(Model1.Entities.Count - 1)
         If visibleTCCube = 0 Or (drawRoom3D = 0 And Not (drawCabParameterActive = cabParameterActive)) Then
@@ -519,6 +518,7 @@ Partial Public Class TelteDex2017
         meshCubeXX.Rotate(angleCubeX, New Vector3D(1, 0, 0))
         meshCubeXX.Rotate(angleCubeY, New Vector3D(0, 1, 0))
         meshCubeXX.Translate(New Geometry.Vector3D(xStart1, yStart1, zStart1))
+        If cabParameterList.Count > 0 Then rotateMeshToWall(meshCubeXX)
         meshCubeXX.EntityData = New partDetails(0, 0, cubeName, 0, 0, 0, 0, 0, 0, 0, -1, xStart1, yStart1, zStart1)
 
     End Sub
