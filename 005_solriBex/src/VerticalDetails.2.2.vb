@@ -245,7 +245,7 @@ Partial Public Class VerticalDetails
         ElseIf detailMiddleTop >= 1 Then
             ' Left half of the split top. The right half starts at 259.5 = 240.5 + 19, the
             ' divider's right face.
-            box = devDept.Eyeshot.Entities.Mesh.CreateBox(222.5, 500, 19, devDept.Eyeshot.Entities.Mesh.natureType.RichSmooth, devDept.Eyeshot.Entities.Mesh.edgeStyleType.Sharp)
+            box = devDept.Eyeshot.Entities.Mesh.CreateBox(221.5, 500, 19, devDept.Eyeshot.Entities.Mesh.natureType.RichSmooth, devDept.Eyeshot.Entities.Mesh.edgeStyleType.Sharp)
             box.Translate(19, 0, 981)
             If detailMiddleTop = 2 Then  'daca top e taiat cu 9.5mm in arc (fiecare pe jumate a 19mm), sa raman intr-un bloc mai mic
                 ' Only vertices at the divider end (max X) move, so the outer end still meets the
@@ -258,7 +258,7 @@ Partial Public Class VerticalDetails
             box.EntityData = New partDetails(0, 0, "top", 0, 0, 0, 0, 0, 0, 0, 0)
             ViewportLayout1.Entities.Add(box, 0, System.Drawing.Color.Aqua)
 
-            box = devDept.Eyeshot.Entities.Mesh.CreateBox(222.5, 500, 19, devDept.Eyeshot.Entities.Mesh.natureType.RichSmooth, devDept.Eyeshot.Entities.Mesh.edgeStyleType.Sharp)
+            box = devDept.Eyeshot.Entities.Mesh.CreateBox(221.5, 500, 19, devDept.Eyeshot.Entities.Mesh.natureType.RichSmooth, devDept.Eyeshot.Entities.Mesh.edgeStyleType.Sharp)
             box.Translate(259.5, 0, 981)
             If detailMiddleTop = 2 Then  'daca top e taiat cu 9.5mm in arc (fiecare pe jumate a 19mm), sa raman intr-un bloc mai mic
                 box.Vertices(0).X += 9.5
@@ -317,7 +317,7 @@ Partial Public Class VerticalDetails
             box.EntityData = New partDetails(0, 0, "bottom", 0, 0, 0, 0, 0, 0, 0, 0)
             ViewportLayout1.Entities.Add(box, 0, System.Drawing.Color.Aqua)
         ElseIf detailMiddleBottom >= 1 Then
-            box = devDept.Eyeshot.Entities.Mesh.CreateBox(222.5, 500, 19, devDept.Eyeshot.Entities.Mesh.natureType.RichSmooth, devDept.Eyeshot.Entities.Mesh.edgeStyleType.Sharp)
+            box = devDept.Eyeshot.Entities.Mesh.CreateBox(221.5, 500, 19, devDept.Eyeshot.Entities.Mesh.natureType.RichSmooth, devDept.Eyeshot.Entities.Mesh.edgeStyleType.Sharp)
             box.Translate(19, 0, 0)
             If detailMiddleBottom = 2 Then  'daca bottom e taiat cu 9.5mm in arc (fiecare pe jumate a 19mm), sa raman intr-un bloc mai mic
                 box.Vertices(1).X -= 9.5
@@ -328,7 +328,7 @@ Partial Public Class VerticalDetails
             box.EntityData = New partDetails(0, 0, "bottom", 0, 0, 0, 0, 0, 0, 0, 0)
             ViewportLayout1.Entities.Add(box, 0, System.Drawing.Color.Aqua)
 
-            box = devDept.Eyeshot.Entities.Mesh.CreateBox(222.5, 500, 19, devDept.Eyeshot.Entities.Mesh.natureType.RichSmooth, devDept.Eyeshot.Entities.Mesh.edgeStyleType.Sharp)
+            box = devDept.Eyeshot.Entities.Mesh.CreateBox(221.5, 500, 19, devDept.Eyeshot.Entities.Mesh.natureType.RichSmooth, devDept.Eyeshot.Entities.Mesh.edgeStyleType.Sharp)
             box.Translate(259.5, 0, 0)
             If detailMiddleBottom = 2 Then  'daca bottom e taiat cu 9.5mm in arc (fiecare pe jumate a 19mm), sa raman intr-un bloc mai mic
                 box.Vertices(0).X += 9.5

@@ -165,7 +165,7 @@ Public Class DrawingRuleTests
         Assert.Equal({2, 1}, {Preview(view, "bottom").Count, Preview(view, "ms").Count})
         Assert.Equal(0.0, Preview(view, "ms").Single().Vertices.Min(Function(p) p.Z), 3)
         ClickPickBox(view, "detailMB")
-        Assert.Equal({213.0, 213.0}, Preview(view, "bottom").Select(Function(en) Math.Round(en.Vertices.Max(Function(p) p.X) - en.Vertices.Min(Function(p) p.X), 3)))
+        Assert.Equal({212.0, 212.0}, Preview(view, "bottom").Select(Function(en) Math.Round(en.Vertices.Max(Function(p) p.X) - en.Vertices.Min(Function(p) p.X), 3)))
     End Sub
 
     ''' <summary>The hardware library in an empty folder of the test's own, which it returns.</summary>
