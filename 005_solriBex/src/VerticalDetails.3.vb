@@ -81,7 +81,7 @@ Partial Public Class VerticalDetails
         ' A quarter turn about Z points this arrow the opposite way from the back arrow, which
         ' turns +90 degrees.
         dimArrowShelfF.Rotate(-1.5707963267948966, Vector3D.AxisZ)
-        dimArrowShelfF.Translate(250, dimShelfL, 500)
+        dimArrowShelfF.Translate(250, dimShelfF, 500)
         dimArrowShelfF.EntityData = New partDetails(0, 0, "arrowShelfF", 0, 0, 0, 0, 0, 0, 0, 0)
         '----------------------------------------------------------------------------------------------------------
         ViewportLayout1.Entities.Add(dimArrowShelfF, 0, Color.FromArgb(255, 0, 255, 0))
