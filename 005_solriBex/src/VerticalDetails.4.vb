@@ -249,9 +249,9 @@ Partial Public Class VerticalDetails
             boxLeft.EntityData = New partDetails(0, 0, "drawerrail", 0, 0, 0, 0, 0, 0, 0, 0)
             Me.ViewportLayout1.Entities.Add(boxLeft, 0, Drawing.Color.Gray)
             boxLeft = devDept.Eyeshot.Entities.Mesh.CreateBox(8, cabinetdepth - 50, 10)
-            ' The right rail starts at X 463 and ends at 471, the outer X of the right drawer
-            ' side.
-            boxLeft.Translate(463, 0, 425 + drawerheight - 10)
+            ' The right rail starts at X 455 and ends at 463, the inner X of the narrowed right
+            ' drawer side.
+            boxLeft.Translate(455, 0, 425 + drawerheight - 10)
             boxLeft.EntityData = New partDetails(0, 0, "drawerrail", 0, 0, 0, 0, 0, 0, 0, 0)
             Me.ViewportLayout1.Entities.Add(boxLeft, 0, Drawing.Color.Gray)
 
@@ -280,7 +280,7 @@ Partial Public Class VerticalDetails
             boxLeft.EntityData = New partDetails(0, 0, "drawerrail", 0, 0, 0, 0, 0, 0, 0, 0)
             Me.ViewportLayout1.Entities.Add(boxLeft, 0, Drawing.Color.Gray)
             boxLeft = devDept.Eyeshot.Entities.Mesh.CreateBox(8, cabinetdepth - 50, 10)
-            boxLeft.Translate(463, 0, 425 + drawerheight - 10)
+            boxLeft.Translate(455, 0, 425 + drawerheight - 10)
             boxLeft.EntityData = New partDetails(0, 0, "drawerrail", 0, 0, 0, 0, 0, 0, 0, 0)
             Me.ViewportLayout1.Entities.Add(boxLeft, 0, Drawing.Color.Gray)
             'inlays
@@ -289,7 +289,7 @@ Partial Public Class VerticalDetails
             boxLeft.EntityData = New partDetails(0, 0, "drawerinlay", 0, 0, 0, 0, 0, 0, 0, 0)
             Me.ViewportLayout1.Entities.Add(boxLeft, 0, Drawing.Color.Gray)
             boxLeft = devDept.Eyeshot.Entities.Mesh.CreateBox(8, cabinetdepth - 50, drawerheight / 3)
-            boxLeft.Translate(463, 0, 425 + drawerheight / 3)
+            boxLeft.Translate(455, 0, 425 + drawerheight / 3)
             boxLeft.EntityData = New partDetails(0, 0, "drawerinlay", 0, 0, 0, 0, 0, 0, 0, 0)
             Me.ViewportLayout1.Entities.Add(boxLeft, 0, Drawing.Color.Gray)
 
