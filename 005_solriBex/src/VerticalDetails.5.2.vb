@@ -7,8 +7,10 @@ Partial Public Class VerticalDetails
             ' height 120. Both boxes must be filled before the loop, which matches on their
             ' values.
             Dim splitCombo As String() = Split(ComboBoxEx4.Text, "/")
-            TextBoxX8.Text = splitCombo(0)
-            TextBoxX7.Text = splitCombo(1)
+            If UBound(splitCombo) >= 1 Then
+                TextBoxX8.Text = splitCombo(0)
+                TextBoxX7.Text = splitCombo(1)
+            End If
 
             ' There is no early exit, so the last matching entry wins. With no match, createDrawer
             ' keeps its previous holes.
