@@ -118,17 +118,17 @@ Partial Public Class TelteDex2017
                 ' only once per part; entry 20 below works the same. The right end is the area
                 ' numbered cabParaNoVDprop + 1.
                 If einzelboden And cabPart.idParentAreaprop <= 1 And globalVars.cabParameterList(globalVars.cabParameterActive).cabEndLeftprop = 6 Then
-                    cabPart.partListArray(109) = CDbl(Val(Replace(cabPart.partListArray(109), ",", "."))) + 1 & " (" & globalVars.cabPricingList(19).pricePrice & "x" & (1) & ")"
+                    cabPart.partListArray(109) = CDbl(Val(Replace(cabPart.partListArray(109), ",", "."))) + CDbl(Val(Replace(globalVars.cabPricingList(19).pricePrice, ",", "."))) & " (" & globalVars.cabPricingList(19).pricePrice & "x" & (1) & ")"
                     preisTeile = preisTeile + CDbl(Val(Replace(globalVars.cabPricingList(19).pricePrice, ",", ".")))
                 ElseIf einzelboden And (cabPart.idParentAreaprop = 0 Or cabPart.idParentAreaprop = globalVars.cabParameterList(globalVars.cabParameterActive).cabParaNoVDprop + 1) And globalVars.cabParameterList(globalVars.cabParameterActive).cabEndRightprop = 6 Then
-                    cabPart.partListArray(109) = CDbl(Val(Replace(cabPart.partListArray(109), ",", "."))) + 1 & " (" & globalVars.cabPricingList(19).pricePrice & "x" & (1) & ")"
+                    cabPart.partListArray(109) = CDbl(Val(Replace(cabPart.partListArray(109), ",", "."))) + CDbl(Val(Replace(globalVars.cabPricingList(19).pricePrice, ",", "."))) & " (" & globalVars.cabPricingList(19).pricePrice & "x" & (1) & ")"
                     preisTeile = preisTeile + CDbl(Val(Replace(globalVars.cabPricingList(19).pricePrice, ",", ".")))
                 End If
                 If einzelboden And cabPart.idParentAreaprop <= 1 And globalVars.cabParameterList(globalVars.cabParameterActive).cabEndLeftprop = 5 Then
-                    cabPart.partListArray(110) = CDbl(Val(Replace(cabPart.partListArray(110), ",", "."))) + 1 & " (" & globalVars.cabPricingList(20).pricePrice & "x" & (1) & ")"
+                    cabPart.partListArray(110) = CDbl(Val(Replace(cabPart.partListArray(110), ",", "."))) + CDbl(Val(Replace(globalVars.cabPricingList(20).pricePrice, ",", "."))) & " (" & globalVars.cabPricingList(20).pricePrice & "x" & (1) & ")"
                     preisTeile = preisTeile + CDbl(Val(Replace(globalVars.cabPricingList(20).pricePrice, ",", ".")))
                 ElseIf einzelboden And (cabPart.idParentAreaprop = 0 Or cabPart.idParentAreaprop = globalVars.cabParameterList(globalVars.cabParameterActive).cabParaNoVDprop + 1) And globalVars.cabParameterList(globalVars.cabParameterActive).cabEndRightprop = 5 Then
-                    cabPart.partListArray(110) = CDbl(Val(Replace(cabPart.partListArray(110), ",", "."))) + 1 & " (" & globalVars.cabPricingList(20).pricePrice & "x" & (1) & ")"
+                    cabPart.partListArray(110) = CDbl(Val(Replace(cabPart.partListArray(110), ",", "."))) + CDbl(Val(Replace(globalVars.cabPricingList(20).pricePrice, ",", "."))) & " (" & globalVars.cabPricingList(20).pricePrice & "x" & (1) & ")"
                     preisTeile = preisTeile + CDbl(Val(Replace(globalVars.cabPricingList(20).pricePrice, ",", ".")))
                 End If
             Else
@@ -317,7 +317,7 @@ Partial Public Class TelteDex2017
 
         ' Column 49 stays "1" after the charge, so any later call charges entry 3 again and raises
         ' the counter again.
-        If cabPart.partListArray(49) = "1" Or (anzDrillFront = 11 And anzDrillBack = 1) Then
+        If cabPart.partListArray(49) = "1" Or (anzDrillFront = 1 And anzDrillBack = 1) Then
             preisTeile = preisTeile + globalVars.cabPricingList(3).pricePrice
             cabPart.partListArray(79) = (1 * globalVars.cabPricingList(3).pricePrice) & " (" & globalVars.cabPricingList(3).pricePrice & "x1)"
             globalVars.priceDV(globalVars.cabParameterActive).dv_mittelseite_stk.valueDV = globalVars.priceDV(globalVars.cabParameterActive).dv_mittelseite_stk.valueDV + 1
