@@ -91,6 +91,7 @@ Partial Module allImports
             fieldParameterActive = 0
             lineCount = 0
             Dim DetailReader As New StreamReader(filePath)
+            Try
 
             ' The inner loops also stop at end of stream, so a block cut short ends the outer loop
             ' as well.
@@ -158,13 +159,14 @@ Partial Module allImports
                                 ' area with id "1".
                                 cabParameterList(cabParameterActive).cabParaNoVDprop = Val(Mid(lineContent, InStr(lineContent, ":") + 1)) - 1
                                 divideInnerCheck = Val(Mid(lineContent, InStr(lineContent, ":") + 1)) - 1
+                                posIndexT = 1
                                 cabParameterList(cabParameterActive).cabDetailMS = 1
                                 cabParameterList(cabParameterActive).cabDivideTop = True
                                 cabParameterList(cabParameterActive).cabDivideBottom = True
                                 If divideInnerCheck <= 0 Then
-                                    ' Once posIndexT is 0, nothing in this method sets it back to
-                                    ' 1. Every later position string in the file then loses its
-                                    ' first two characters, e.g. "1_2_1" becomes "2_1".
+                                    ' posIndexT stays 0 until the next mainCount line. Position
+                                    ' strings read until then lose their first two characters,
+                                    ' e.g. "1_2_1" becomes "2_1".
                                     posIndexT = 0
                                     cabParameterList(cabParameterActive).cabDivideTop = False
                                     cabParameterList(cabParameterActive).cabDivideBottom = False
@@ -187,9 +189,8 @@ Partial Module allImports
                         linecontentPrev = lineContent
                     ElseIf lineContent = strFieldMain Then
                         fieldParameter.Add(New fieldAPP(1))
-                        ' This adds one to the active index instead of using Count - 1. The two
-                        ' agree only while the active entry is the last one in the list.
-                        fieldParameterActive = fieldParameterActive + 1
+                        ' The entry just added becomes the active one.
+                        fieldParameterActive = fieldParameter.Count - 1
                         ' Unlike the root and inner loops, this one reads before testing. It stops
                         ' at the "depthFixed:" line, and linecontentPrev is not updated here.
                         Do While DetailReader.EndOfStream = False And lineContent.StartsWith("itemXXX") = False And lineContent.StartsWith("depthFixed:") = False
@@ -211,7 +212,7 @@ Partial Module allImports
                         Loop
                     ElseIf lineContent = strFieldInner Then
                         fieldParameter.Add(New fieldAPP(2))
-                        fieldParameterActive = fieldParameterActive + 1
+                        fieldParameterActive = fieldParameter.Count - 1
                         Do While DetailReader.EndOfStream = False And lineContent.StartsWith("item") = False
                             If lineContent.StartsWith(bottomLeftX) Then
                                 fieldParameter(fieldParameterActive).XMin = Val(Mid(lineContent, InStr(lineContent, ":") + 1))
@@ -544,6 +545,7 @@ Partial Module allImports
                                         End If
                                     ElseIf fieldParameter(fieldParameterActive).frontName = strInteriorShelfGlas Then
                                         clabaAreasParameter.noHDividerInterior = fieldParameter(fieldParameterActive).frontQuantity
+                                        cabAreaParameterBackupList.First(Function(cabinets) cabinets.areaIDString = clabaAreasParameter.areaIDString).noHDividerInterior += fieldParameter(fieldParameterActive).frontQuantity
                                     End If
 
                                 End If
@@ -753,11 +755,13 @@ Partial Module allImports
                     linecontentPrev = lineContent
                 End If
             Loop
+            Finally
             ' Once the reader is released, the cabinet is redrawn and the first viewport zoomed to
             ' fit.
             DetailReader.Dispose()
 
             DetailReader = Nothing
+            End Try
             TelteDex2017.drawCabinetLocal(0)
             TelteDex2017.Model1.Viewports(0).ZoomFit()
         End If
