@@ -53,6 +53,7 @@ Partial Module allImports
         FileCopy(materialPathName & "\" & materialFileName, materialPathName & "\" & Replace(materialFileName, ".tcMAT", "_bak.tcMAT"))
 
         objStreamReader = New StreamReader(Application.StartupPath + "\Valmetra\Objekte.csv", System.Text.Encoding.Default)
+        Try
 
         ' Append mode adds rows to the existing 3db file, so importing again writes the same
         ' materials a second time.
@@ -214,6 +215,11 @@ Partial Module allImports
         '____________________________________________________________________________________________________
         objStreamWriter.Close()
         objFileStream.Close()
+        Finally
+            If objStreamReader IsNot Nothing Then objStreamReader.Dispose()
+            If objStreamWriter IsNot Nothing Then objStreamWriter.Close()
+            If objFileStream IsNot Nothing Then objFileStream.Close()
+        End Try
 
     End Sub
 
