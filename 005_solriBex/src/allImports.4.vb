@@ -65,6 +65,7 @@ Partial Module allImports
             ' Encoding.Default is the system ANSI code page. This matches CSV files saved by
             ' typical Windows spreadsheet tools.
             file2Read = New StreamReader(FileString, System.Text.Encoding.Default)
+            Try
 
             If startPelraTo = True Then
                 ' The user is asked to clear the library only when startPelraTo is set. Otherwise
@@ -90,7 +91,7 @@ Partial Module allImports
                 arrLineInSplitted = Split(lineIn, ";")
 
                 'alsaVia soll andere Textur bekommen
-                If arrLineInSplitted(intTextureField) <> "" Then
+                If arrLineInSplitted.Length > intTextureField AndAlso arrLineInSplitted(intTextureField) <> "" Then
                     ' Textures are stored relative to the texture folder. If texturePathName is
                     ' "C:\Tex", then "C:\Tex\oak.jpg" becomes ".\oak.jpg". Paths on another drive
                     ' or a network share are cleared. A bare file name gets ".\" prepended.
@@ -121,7 +122,7 @@ Partial Module allImports
 
                 ' Dashes in the name are replaced before any delete or add. This way DEL rows and
                 ' lookups match names stored with the same replacement.
-                If replaceDashStr <> "" Then arrLineInSplitted(intNameField) = Replace(arrLineInSplitted(intNameField), "-", replaceDashStr)
+                If replaceDashStr <> "" AndAlso arrLineInSplitted.Length > intNameField Then arrLineInSplitted(intNameField) = Replace(arrLineInSplitted(intNameField), "-", replaceDashStr)
 
                 ' Rows with fewer than 13 fields are ignored. This includes blank lines and rows
                 ' with an unknown type in field 0.
@@ -272,8 +273,10 @@ Partial Module allImports
 
 
             Loop
+            Finally
             ' The reader is closed before saving so the import file is not held open.
             file2Read.Dispose()
+            End Try
             file2Read = Nothing
 
             ' Saving and reloading makes the lists reflect the stored file before the views are
@@ -283,13 +286,12 @@ Partial Module allImports
             Materialset.fillAll()
             If startPelraTo = True Then
                 If MsgBox("Materialsets importieren?", MsgBoxStyle.YesNo) = MsgBoxResult.Yes Then
-                    ' All existing material sets are dropped before the set file is read. Sets not
-                    ' listed in that file are lost even if their components still exist.
-                    cabMaterialsetList.Clear()
-
                     OFDialog.InitialDirectory = partDisplay.tccncExportPath
                     OFDialog.Filter = "csv Files (*.csv)|*.csv"
                     If OFDialog.ShowDialog() = DialogResult.OK Then
+                        ' All existing material sets are dropped before the set file is read. Sets not
+                        ' listed in that file are lost even if their components still exist.
+                        cabMaterialsetList.Clear()
                         FileString = OFDialog.FileName
 
                         If File.Exists(materialPathName + "\" + Replace(materialFileName, ".tcMAT", "_bak.tcMAT")) Then
