@@ -58,6 +58,7 @@ Module allImports
             ' Encoding.Default is the system ANSI code page, not UTF-8, which decides how umlauts
             ' in the export are read.
             sr = New IO.StreamReader(fileToOpen, System.Text.Encoding.Default)
+            Try
             Do Until sr.EndOfStream = True
 
                 ' The first line of the file is a header and is read and discarded here; each pass
@@ -70,10 +71,10 @@ Module allImports
                 line = Trim(sr.ReadLine)
 
                 cabSplits = Split(line, ";")
-                ' Ten separators add ten empty fields, so a row of 30 fields becomes 40; indices
-                ' up to 35 are read below without a length check.
+                ' Missing separators are added as empty fields, so a shorter row becomes 40
+                ' fields; indices up to 35 are read below without a length check.
                 If cabSplits.Length < 40 Then
-                    line = line & ";;;;;;;;;;"
+                    line = line & New String(";"c, 40 - cabSplits.Length)
                     cabSplits = Split(line, ";")
                 End If
                 ' Paths under texturePathName become relative to it. Other drive or UNC paths are
@@ -213,7 +214,9 @@ Module allImports
                     If cabSplits.Length > iMaxHeigth Then cabEdgeList.Last.edgeMaxWidth = cabMath.valFromString(cabSplits(iMaxHeigth))
                 End If
             Loop
+            Finally
             sr.Dispose()
+            End Try
             sr = Nothing
             ' Saving before loading makes the lists and views below reflect what was written to
             ' the material file.
