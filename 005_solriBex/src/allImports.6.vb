@@ -209,6 +209,7 @@ Partial Module allImports
         strWriter = New System.IO.StreamWriter(fstream1, System.Text.Encoding.Default)
 
 
+        Try
         Do While sReader2.EndOfStream = False
 
             a = Trim(sReader2.ReadLine)
@@ -229,7 +230,7 @@ Partial Module allImports
 
 
                 ' Rows with an empty name field are skipped.
-                If buffarray(posNameMaterial) <> "" Then
+                If posNameMaterial >= 0 AndAlso buffarray(posNameMaterial) <> "" Then
                     If posTextur > -1 Then
                         If buffarray(posTextur) <> "" Then
                             ' Texture paths under texturePathName become relative. With
@@ -251,7 +252,7 @@ Partial Module allImports
 
                     End If
 
-                    If buffarray(posTextur) <> "" Then
+                    If posTextur > -1 AndAlso buffarray(posTextur) <> "" Then
                         Dim texturDatei = buffarray(posTextur)
                         ' If the file named with spaces is missing but a copy with underscores
                         ' exists, the underscore name is kept. "oak grain.jpg" becomes
@@ -276,7 +277,7 @@ Partial Module allImports
                     ' Any row whose raw length exceeds 100000 with a thickness under 10 is an edge
                     ' band, and every other row is a panel. Val stops at a comma, so a thickness
                     ' of "0,8" counts as 0 in this test.
-                    If Val(buffarray(posRawLengthMaterial)) > 100000 And Val(buffarray(posThicknessMaterial)) < 10 Then
+                    If posRawLengthMaterial >= 0 AndAlso posThicknessMaterial >= 0 AndAlso Val(buffarray(posRawLengthMaterial)) > 100000 AndAlso Val(buffarray(posThicknessMaterial)) < 10 Then
                         ImportType = 1
                     End If
 
@@ -466,6 +467,12 @@ Partial Module allImports
             End If
 
         Loop
+        Catch
+            sReader2.Dispose()
+            strWriter.Close()
+            fstream1.Close()
+            Throw
+        End Try
         ' The reader is closed before saving. Saving writes the lists to the material file,
         ' loading reads it back, and fillAll refreshes the material sets from that state, so this
         ' order matters.
