@@ -103,8 +103,8 @@ Partial Module allImports
 
                 showTickets.ShowDialog()
 
-                ' The label text is stored as it is. Val below reads only its leading digits, but
-                ' the whole text goes into the file name: "2" opens tcStart_2.tc3d in the startup
+                ' The label text is stored as it is. Val below reads only its leading digits, and
+                ' that number goes into the file name: "2 - ..." opens tcStart_2.tc3d in the startup
                 ' folder.
                 startFileNumber = showTickets.Label1.Text
                 INI.Schreiben("PelraTo", "StartkorpusIndex", startFileNumber, fileAllIniName)
@@ -112,7 +112,7 @@ Partial Module allImports
 
             ' Index 0 or non-numeric text falls back to tcStart.tc3d.
             If Val(startFileNumber) > 0 Then
-                startIniOpen = Application.StartupPath & "\tcStart_" & startFileNumber & ".tc3d"
+                startIniOpen = Application.StartupPath & "\tcStart_" & Val(startFileNumber) & ".tc3d"
                 ' If the numbered file is missing, startFileName keeps its earlier value.
                 If IO.File.Exists(startIniOpen) Then globalVars.startFileName = startIniOpen
             Else
@@ -162,6 +162,7 @@ PauseAbbrechen:
 
             inputlines = New IO.StreamReader(importText)
 
+            Try
             Do While inputlines.EndOfStream = False
 
                 ' ReadToEnd consumes the whole file, so this loop body runs once; an empty file
@@ -325,15 +326,15 @@ PauseAbbrechen:
                                 If linePartAr.Length > 9 Then
                                     If linePartAr(4).StartsWith("X:") = True Then
                                         globalVars.cabParameterList.Item(globalVars.cabParameterActive).cabPosRotText = CStr(cabMath.valFromString(Mid(linePartAr(4), 3)))
-                                        lineAr(0) = Replace(lineAr(0), linePartAr(4) + ",", "")
+                                        lineAr(numb0 + 1) = Replace(lineAr(numb0 + 1), linePartAr(4) + ",", "")
                                     End If
                                     If linePartAr(5).StartsWith("Y:") = True Then
                                         globalVars.cabParameterList.Item(globalVars.cabParameterActive).cabPosRotText = globalVars.cabParameterList.Item(globalVars.cabParameterActive).cabPosRotText + "/" + CStr(cabMath.valFromString(Mid(linePartAr(5), 3)))
-                                        lineAr(0) = Replace(lineAr(0), linePartAr(5) + ",", "")
+                                        lineAr(numb0 + 1) = Replace(lineAr(numb0 + 1), linePartAr(5) + ",", "")
                                     End If
                                     If linePartAr(6).StartsWith("Z:") = True Then
                                         globalVars.cabParameterList.Item(globalVars.cabParameterActive).cabPosRotText = globalVars.cabParameterList.Item(globalVars.cabParameterActive).cabPosRotText + "/" + CStr(cabMath.valFromString(Mid(linePartAr(6), 3)))
-                                        lineAr(0) = Replace(lineAr(0), linePartAr(6) + ",", "")
+                                        lineAr(numb0 + 1) = Replace(lineAr(numb0 + 1), linePartAr(6) + ",", "")
                                     End If
                                 End If
 
@@ -379,8 +380,10 @@ PauseAbbrechen:
 
             Loop
 
+            Finally
             inputlines.Dispose()
             inputlines = Nothing
+            End Try
 
         End If 'If Dir(fileName.ToString(), FileAttribute.Normal) <> "" Then
 
@@ -463,11 +466,11 @@ PauseAbbrechen:
                         lineAr = Split(childLine, ":")
 
                         If lineAr.Length > 1 Then
-                            If line.Contains("parentId:") Then
+                            If childLine.Contains("parentId:") Then
                                 parentIdStr = lineAr(1)
-                            ElseIf line.Contains("type:") Then
+                            ElseIf childLine.Contains("type:") Then
                                 typeStr = lineAr(1)
-                            ElseIf line.Contains("box:") Then
+                            ElseIf childLine.Contains("box:") Then
                                 Dim boxLine As String = ""
                                 ' A box block ends at a line that is exactly "}".
                                 Do Until inputlines.EndOfStream Or boxLine = "}"
@@ -475,13 +478,13 @@ PauseAbbrechen:
                                     boxLine = Replace(boxLine, """", "")
                                     lineAr = Split(boxLine, ":")
 
-                                    If line.Contains("x:") Then
+                                    If boxLine.Contains("x:") Then
                                         posXStr = lineAr(1)
-                                    ElseIf line.Contains("y:") Then
+                                    ElseIf boxLine.Contains("y:") Then
                                         posYStr = lineAr(1)
-                                    ElseIf line.Contains("width:") Then
+                                    ElseIf boxLine.Contains("width:") Then
                                         widthStr = lineAr(1)
-                                    ElseIf line.Contains("height:") Then
+                                    ElseIf boxLine.Contains("height:") Then
                                         heightStr = lineAr(1)
                                     End If
                                 Loop
