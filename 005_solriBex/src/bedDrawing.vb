@@ -123,10 +123,10 @@ Module bedDrawing
         ' the plinth and are cabHeight - plinth tall.
         If (globalVars.cabParameterList(globalVars.cabParameterActive).leftDeleted = True) Then
 
-            drawPart(0, -globalVars.cabDepth, cabPlinth, cabTrimLeft, globalVars.cabParameterList(globalVars.cabParameterActive).partType(44).partTypeThicknessGes,
+            drawPart(cabPosLeft, globalVars.cabParameterList(globalVars.cabParameterActive).cabPosYprop - globalVars.cabDepth, globalVars.cabParameterList(globalVars.cabParameterActive).cabPosZprop + cabPlinth, cabTrimLeft, globalVars.cabParameterList(globalVars.cabParameterActive).partType(44).partTypeThicknessGes,
                bodyHeight, 0, cabConstants.nameFrontBlende, "XZ", 0, 0, 0, 0, 0, 0, 0, 0)
             ' The door starts one 5 mm gap to the right of the trim.
-            drawPart(cabTrimLeft + cabGapDoor, -globalVars.cabDepth, cabPlinth, cabDoorWidth, globalVars.cabParameterList(globalVars.cabParameterActive).partType(12).partTypeThicknessGes,
+            drawPart(cabPosLeft + cabTrimLeft + cabGapDoor, globalVars.cabParameterList(globalVars.cabParameterActive).cabPosYprop - globalVars.cabDepth, globalVars.cabParameterList(globalVars.cabParameterActive).cabPosZprop + cabPlinth, cabDoorWidth, globalVars.cabParameterList(globalVars.cabParameterActive).partType(12).partTypeThicknessGes,
               bodyHeight, 0, cabConstants.nameDoorLeft, "XZ", 0, 0, 0, 0, 0, 0, 0, 0)
 
         End If
