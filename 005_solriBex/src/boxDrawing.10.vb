@@ -47,7 +47,7 @@ Partial Module boxDrawing
         ' on this plane.
         list.Add(New Line(0, 0, 0, sht + 0.3, 0, 0))
         list.Add(New Line(sht + 0.3, 0, 0, sht + 0.3, 0, sht + 0.3 + 1.2))
-        list.Add(New Line(sht + 0.3 + 1.2, 0, sht + 0.3 + 1.2, sht + 0.3 + 12, 0, sht + 0.3 + 1.2))
+        list.Add(New Line(sht + 0.3, 0, sht + 0.3 + 1.2, sht + 0.3 + 12, 0, sht + 0.3 + 1.2))
         list.Add(New Line(sht + 0.3 + 12, 0, sht + 0.3 + 1.2, sht + 0.3 + 12, 0, sht + 0.3))
         list.Add(New Line(sht + 0.3 + 12, 0, sht + 0.3, sht + 0.3 + 1.2, 0, sht + 0.3))
         list.Add(New Line(sht + 0.3 + 1.2, 0, sht + 0.3, sht + 0.3 + 1.2, 0, 0))
