@@ -5,7 +5,7 @@ Imports devDept.Geometry
 Partial Module boxDrawing
 
     ''' <summary>
-    ''' Draws a FastClip as three solids, adds its three holes to part partIDFix, and adds one
+    ''' Draws a FastClip as two solids, adds its three holes to part partIDFix, and adds one
     ''' FastClip entry to the parts list. Only rotate = 180 mirrors the clip; any other value draws
     ''' it unrotated.
     ''' </summary>
@@ -176,7 +176,6 @@ Partial Module boxDrawing
         If globalVars.startBox And globalVars.openFront Then
             solM.Visible = False
         End If
-        TelteDex2017.Model1.Entities.Add(solM, 0, System.Drawing.Color.LightSlateGray)
 
 
         ' 70 by 40 plate drawn as its own solid, not joined to the first one.
