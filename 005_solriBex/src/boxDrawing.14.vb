@@ -320,7 +320,7 @@ Partial Module boxDrawing
             solidAus.Translate(posXF, 0, posZF - posSchubriegelTascheZ - (posSchubriegelTascheB2 / 2.0))
 
             If isBack = 1 Then
-                solidAus.Translate(0, -holeYVeti1 - posSchubriegelTaschel, 0)
+                solidAus.Translate(0, -holeYVeti1 - posSchubriegelTascheL2, 0)
             Else
                 solidAus.Translate(0, -cabDepth + holeYVeti1, 0)
             End If
