@@ -203,12 +203,12 @@ Partial Module boxDrawing
                             ElseIf cabParameterList(cabParameterActive).cabPartList(i).partName.StartsWith(cabConstants.nameSeiteLinks) Then
                                 drawPart(cabParameterList(cabParameterActive).cabPartList(i).posXprop - 0.1,
                               cabParameterList(cabParameterActive).cabPartList(i).posYprop + cabParameterList(cabParameterActive).cabPartList(i).lengthYprop - pPosX - pLength1,
-                              cabParameterList(cabParameterActive).cabPartList(i).posYprop + pPosY,
+                              cabParameterList(cabParameterActive).cabPartList(i).posZprop + pPosY,
                               pLength1, 0.1, pWidth1, 0, cabParameterList(cabParameterActive).cabPartList(i).partCutouts(0).cutoutString, cabParameterList(cabParameterActive).cabPartList(i).partOrientation, 0, 0, 0, 0, i, 0, 0, 0)
                             ElseIf cabParameterList(cabParameterActive).cabPartList(i).partName.StartsWith(cabConstants.nameSeiteRechts) Then
-                                drawPart(cabParameterList(cabParameterActive).cabPartList(i).posXprop + 0.1,
+                                drawPart(cabParameterList(cabParameterActive).cabPartList(i).posXprop + cabParameterList(cabParameterActive).cabPartList(i).lengthXprop,
                               cabParameterList(cabParameterActive).cabPartList(i).posYprop + pPosX,
-                              cabParameterList(cabParameterActive).cabPartList(i).posYprop + pPosY,
+                              cabParameterList(cabParameterActive).cabPartList(i).posZprop + pPosY,
                               pLength1, 0.1, pWidth1, 0, cabParameterList(cabParameterActive).cabPartList(i).partCutouts(0).cutoutString, cabParameterList(cabParameterActive).cabPartList(i).partOrientation, 0, 0, 0, 0, i, 0, 0, 0)
                             End If
                         End If
