@@ -106,6 +106,7 @@ Partial Module boxDrawing
 
 
                 Next
+                box_x_back = globalVars.cabParameterList(globalVars.cabParameterActive).cabAreaList(0).posXprop - globalVars.cabParameterList(globalVars.cabParameterActive).partType(7).partTypeThickness
 
             Else 'Seiteninnen horizontale Platten
                 Dim side_aussparungHoehe As Double = 250
