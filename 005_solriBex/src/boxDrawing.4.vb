@@ -98,6 +98,7 @@ Partial Module boxDrawing
                     cabParameterList_cabAreaList_idFrontprop_Add(cabParameterActive, 0, cabParameterList(cabParameterActive).cabPartList.Count - 1)
 
                 Next
+                xPos = cabParameterList(cabParameterActive).cabAreaList(0).posXprop - cabParameterList(cabParameterActive).partType(7).partTypeThickness
 
             Else
                 Dim leistenInputWidth As Double = (250)
@@ -151,11 +152,11 @@ Partial Module boxDrawing
                 Dim heightfront As Double = useCabWidth - distConnectorPalette - distConnectorPalette
                 'Ausschnitt Griffe
                 drawPart(xPos + distConnectorPalette, yPos - thicknessConnectorPalette,
-                             cabAreaIn.posZprop + actualHeight - widthConnectorPalette / 2,
+                             cabAreaIn.posZprop + thicknessFProfile + actualHeight - widthConnectorPalette / 2,
                                      heightfront, thicknessConnectorPalette, widthConnectorPalette, cabAreaIn.idCAprop, nameHandle, "XZ", cabAreaIn.idCAprop, "f0", 0, 0, 0, 0, 0, 0)
                 ' Deckel
                 drawPart(xPos + distConnectorPalette, yPos + cabParameterList(cabParameterActive).partType(7).partTypeThicknessGes,
-                                    cabAreaIn.posZprop + actualHeight - widthConnectorPalette / 2,
+                                    cabAreaIn.posZprop + thicknessFProfile + actualHeight - widthConnectorPalette / 2,
                                         heightfront, thicknessConnectorPalette, widthConnectorPalette, cabAreaIn.idCAprop, nameHerd, "XZ", cabAreaIn.idCAprop, "f0", 0, 0, 0, 0, 0, 0)
             End If
             'Fronteinbauelemente - Clip
