@@ -298,12 +298,11 @@ Partial Module boxDrawing
                 Dim cF As Integer = globalVars.cabParameterList(globalVars.cabParameterActive).cabPlinthOffsetFront
                 ' Spacing of the cL cross boards along the depth, measured from -useCabDepth. A
                 ' depth of 600 with bW 100 and cL 3 gives 250, so the boards start at 0, 250 and
-                ' 500. cL and cF must be at least 2, because 1 makes the divisor zero and the
-                ' Double division yields Infinity rather than an error.
-                Dim disL As Double = (globalVars.cabDepth - bW) / (cL - 1)
+                ' 500. A count of 1 gives a spacing of 0, so the single row sits at the start.
+                Dim disL As Double = If(cL <> 1, (globalVars.cabDepth - bW) / (cL - 1), 0.0)
                 ' Same spacing for the cF block columns across the width, starting at X 0.
-                Dim disF As Double = (globalVars.cabWidth - bW) / (cF - 1)
-                Dim disF1 As Double = (globalVars.cabWidth - useCabBoxMovement - useCabBoxMovement - bW) / (cF - 1)
+                Dim disF As Double = If(cF <> 1, (globalVars.cabWidth - bW) / (cF - 1), 0.0)
+                Dim disF1 As Double = If(cF <> 1, (globalVars.cabWidth - useCabBoxMovement - useCabBoxMovement - bW) / (cF - 1), 0.0)
                 For ipal1 As Double = 0.0 To cL - 1
                     ' With a frame the cross board overhangs the area by the frame thickness on
                     ' each side. Otherwise it overhangs by the full partType(7) thickness.
@@ -404,9 +403,9 @@ Partial Module boxDrawing
                 Dim oben3 As Double = oben2 + pT
                 Dim cL As Integer = globalVars.cabParameterList(globalVars.cabParameterActive).cabPlinthOffsetLeft
                 Dim cF As Integer = globalVars.cabParameterList(globalVars.cabParameterActive).cabPlinthOffsetFront
-                Dim disL As Double = (globalVars.cabDepth - bW) / (cL - 1)
+                Dim disL As Double = If(cL <> 1, (globalVars.cabDepth - bW) / (cL - 1), 0.0)
                 Dim disL_ As Double = (globalVars.cabDepth - useCabBoxMovement - useCabBoxMovement - bW) / (cL - 1)
-                Dim disF As Double = (globalVars.cabWidth - bW) / (cF - 1)
+                Dim disF As Double = If(cF <> 1, (globalVars.cabWidth - bW) / (cF - 1), 0.0)
                 For ipal1 As Double = 0.0 To cL - 1
                     ' Cross boards lie on the blocks at oben2 and always overhang by the full
                     ' partType(7) thickness, whatever boxRahmen says.
