@@ -44,24 +44,24 @@ Partial Module boxDrawing
             Dim niedrigBoxPosZSecondLine As Double = niedrigBoxPosZFirstLine + plinthHeight
             ' The counts computed above are replaced here. From this point cabPlinthOffsetLeft is
             ' the number of rows in depth and cabPlinthOffsetFront the number of blocks across.
-            ' Both must be at least 2. A value of 1 makes the divisors below zero and gives
-            ' Infinity or NaN positions instead of an error.
+            ' With a count of 1 the divisors below are held at 1, so the single row or block
+            ' sits at the start.
             niedrigBoxCountDepth = CInt(cabParameterList.Item(cabParameterActive).cabPlinthOffsetLeft)
             niedrigBoxCountWidth = CInt(cabParameterList.Item(cabParameterActive).cabPlinthOffsetFront)
 
 
             ' Block rows are spread so the last row ends at cabDepth. For example, cabDepth 800
             ' with 3 rows gives (800-100)/2 = 350, so rows sit at 0, 350 and 700.
-            Dim schrauberBoxDistY As Double = (cabDepth - niedrigBoxWidth) / (niedrigBoxCountDepth - 1)
+            Dim schrauberBoxDistY As Double = (cabDepth - niedrigBoxWidth) / Math.Max(niedrigBoxCountDepth - 1, 1)
             ' Without a frame the boards stay inside one correction at each end. With 800, a
             ' correction of 19 and 3 rows, the pitch is 331, the first row starts at -800+19 and
             ' the last ends at -19.
-            Dim boxDistY As Double = (cabDepth - defPL_Korrektur - defPL_Korrektur - niedrigBoxWidth) / (niedrigBoxCountDepth - 1)
+            Dim boxDistY As Double = (cabDepth - defPL_Korrektur - defPL_Korrektur - niedrigBoxWidth) / Math.Max(niedrigBoxCountDepth - 1, 1)
             If boxRahmen = True Then
-                boxDistY = (cabDepth - niedrigBoxWidth) / (niedrigBoxCountDepth - 1)
+                boxDistY = (cabDepth - niedrigBoxWidth) / Math.Max(niedrigBoxCountDepth - 1, 1)
             End If
             '''' Weitenverteilung: 4 Reihen
-            Dim schrauberBoxDistX As Double = (cabWidth - niedrigBoxWidth) / (niedrigBoxCountWidth - 1)
+            Dim schrauberBoxDistX As Double = (cabWidth - niedrigBoxWidth) / Math.Max(niedrigBoxCountWidth - 1, 1)
             'From BOT to TOP
             Dim panelDeduct As Double = 0
             ' For "PLFix" the boards grow by panelDeduct on each side and shift left by the same
@@ -135,20 +135,20 @@ Partial Module boxDrawing
             Dim hoheBoxLengthX As Double = cabAreaIn.widthprop + cabParameterList.Item(cabParameterActive).partType.Item(7).partTypeThickness + cabParameterList.Item(cabParameterActive).partType.Item(7).partTypeThickness - defPL_Korrektur - defPL_Korrektur
             Dim hoheBoxPosY As Double = -useCabDepth + defPL_Korrektur
             ' The deck boards sit on 100 high runners drawn from Z 0. movePaletteZ lifts the
-            ' boards and panels but not the runners. Panels start at movePaletteZ + 224, which is
-            ' 100 above the top of the 24 thick boards.
+            ' boards and panels but not the runners. Panels start at movePaletteZ + 124, on top
+            ' of the 24 thick boards.
             Dim hoheBoxPosZ As Double = 0 + movePaletteZ + hoheBoxHeight
-            Dim hoheBoxPosZTop As Double = hoheBoxPosZ + hoheBoxHeight + plinthHeight
+            Dim hoheBoxPosZTop As Double = hoheBoxPosZ + plinthHeight
             hoheBoxCountDepth = CInt(cabParameterList.Item(cabParameterActive).cabPlinthOffsetLeft)
             hoheBoxCountWidth = CInt(cabParameterList.Item(cabParameterActive).cabPlinthOffsetFront)
 
             Dim schrauberBoxDistY As Double = (cabDepth - hoheBoxWidth) / (hoheBoxCountDepth - 1)
-            Dim boxDistY As Double = (cabDepth - defPL_Korrektur - defPL_Korrektur - hoheBoxWidth) / (hoheBoxCountDepth - 1)
+            Dim boxDistY As Double = (cabDepth - defPL_Korrektur - defPL_Korrektur - hoheBoxWidth) / Math.Max(hoheBoxCountDepth - 1, 1)
             If boxRahmen = True Then
-                boxDistY = (cabDepth - hoheBoxWidth) / (hoheBoxCountDepth - 1)
+                boxDistY = (cabDepth - hoheBoxWidth) / Math.Max(hoheBoxCountDepth - 1, 1)
             End If
             '''' Weitenverteilung: 4 Reihen
-            Dim schrauberBoxDistX As Double = (cabWidth - hoheBoxWidth - hoheBoxDist - hoheBoxDist) / (hoheBoxCountWidth - 1)
+            Dim schrauberBoxDistX As Double = (cabWidth - hoheBoxWidth - hoheBoxDist - hoheBoxDist) / Math.Max(hoheBoxCountWidth - 1, 1)
             'From BOT to TOP
             For gibtDepthLine As Integer = 0 To hoheBoxCountDepth - 1
                 If boxRahmen = True Then
@@ -232,12 +232,12 @@ Partial Module boxDrawing
                 hoheBoxCountWidth = CInt(cabParameterList.Item(cabParameterActive).cabPlinthOffsetFront)
 
                 Dim schrauberBoxDistY As Double = (cabDepth - hoheBoxDepth) / (hoheBoxCountDepth - 1)
-                Dim boxDistY As Double = (cabDepth - defPL_Korrektur - defPL_Korrektur - hoheBoxDepth) / (hoheBoxCountDepth - 1)
+                Dim boxDistY As Double = (cabDepth - defPL_Korrektur - defPL_Korrektur - hoheBoxDepth) / Math.Max(hoheBoxCountDepth - 1, 1)
                 If boxRahmen = True Then
-                    boxDistY = (cabDepth - hoheBoxWidth) / (hoheBoxCountDepth - 1)
+                    boxDistY = (cabDepth - hoheBoxDepth) / Math.Max(hoheBoxCountDepth - 1, 1)
                 End If
                 '''' Weitenverteilung: 4 Reihen
-                Dim schrauberBoxDistX As Double = (cabWidth - hoheBoxWidth - hoheBoxDist - hoheBoxDist) / (hoheBoxCountWidth - 1)
+                Dim schrauberBoxDistX As Double = (cabWidth - hoheBoxWidth - hoheBoxDist - hoheBoxDist) / Math.Max(hoheBoxCountWidth - 1, 1)
                 'From BOT to TOP
                 Dim panelDeduct As Double = 0
                 If nameBoxTyp = "PLFix" Then
@@ -273,12 +273,12 @@ Partial Module boxDrawing
                 hoheBoxCountWidth = CInt(cabParameterList.Item(cabParameterActive).cabPlinthOffsetLeft)
 
                 Dim schrauberBoxDistY As Double = (cabWidth - hoheBoxDepth) / (hoheBoxCountDepth - 1)
-                Dim boxDistY As Double = (cabWidth - defPL_Korrektur - defPL_Korrektur - hoheBoxDepth) / (hoheBoxCountDepth - 1)
+                Dim boxDistY As Double = (cabWidth - defPL_Korrektur - defPL_Korrektur - hoheBoxDepth) / Math.Max(hoheBoxCountDepth - 1, 1)
                 If boxRahmen = True Then
-                    boxDistY = (cabWidth - hoheBoxWidth) / (hoheBoxCountDepth - 1)
+                    boxDistY = (cabWidth - hoheBoxDepth) / Math.Max(hoheBoxCountDepth - 1, 1)
                 End If
                 '''' Weitenverteilung: 4 Reihen
-                Dim schrauberBoxDistX As Double = (cabDepth - hoheBoxWidth - hoheBoxDist - hoheBoxDist) / (hoheBoxCountWidth - 1)
+                Dim schrauberBoxDistX As Double = (cabDepth - hoheBoxWidth - hoheBoxDist - hoheBoxDist) / Math.Max(hoheBoxCountWidth - 1, 1)
                 'From BOT to TOP
                 For gibtDepthLine As Integer = 0 To hoheBoxCountDepth - 1
                     If boxRahmen = True Then
@@ -367,8 +367,8 @@ Partial Module boxDrawing
 
             ' Rows are spread so the last one ends at cabDepth. For example, 800 with 3 rows gives
             ' (800-100)/2 = 350.
-            Dim schrauberBoxDistY As Double = (cabDepth - hoheBoxDist) / (hoheBoxCountDepth - 1)
-            Dim schrauberBoxDistX As Double = (cabWidth - hoheBoxDist) / (hoheBoxCountWidth - 1)
+            Dim schrauberBoxDistY As Double = (cabDepth - hoheBoxDist) / Math.Max(hoheBoxCountDepth - 1, 1)
+            Dim schrauberBoxDistX As Double = (cabWidth - hoheBoxDist) / Math.Max(hoheBoxCountWidth - 1, 1)
             Dim boxDistX As Double = (cabWidth - defPL_Korrektur - defPL_Korrektur - hoheBoxDist) / (hoheBoxCountWidth - 1)
             'From BOT to TOP
             For gibtDepthLine As Integer = 0 To hoheBoxCountDepth - 1
@@ -432,7 +432,7 @@ Partial Module boxDrawing
                     End If
 
                     For gibtNails As Integer = 0 To posDrillX.Length - 1
-                        Dim posX As Double = (gibtWidthLine - 1) * schrauberBoxDistX + posDrillX(gibtNails)
+                        Dim posX As Double = (gibtWidthLine - 1) * schrauberBoxDistX + posDrillX(gibtNails) - If(gibtWidthLine = 1, 0, If(gibtWidthLine = hoheBoxCountWidth, defPL_Rutsch, defPL_Rutsch / 2))
                         ' A slot with X offset 0 is unused and creates no drilling.
                         If posDrillX(gibtNails) > 0 Then
                             ' Each nail gets two holes, both panelHeight long and of type 1001.
@@ -528,9 +528,9 @@ Partial Module boxDrawing
             hoheBoxCountDepth = CInt(cabParameterList.Item(cabParameterActive).cabPlinthOffsetLeft)
             hoheBoxCountWidth = CInt(cabParameterList.Item(cabParameterActive).cabPlinthOffsetFront)
 
-            Dim schrauberBoxDistY As Double = (cabDepth - hoheBoxDist) / (hoheBoxCountDepth - 1)
+            Dim schrauberBoxDistY As Double = (cabDepth - hoheBoxDist) / Math.Max(hoheBoxCountDepth - 1, 1)
             Dim boxDistY As Double = (cabDepth - defPL_Korrektur - defPL_Korrektur - hoheBoxDist) / (hoheBoxCountDepth - 1)
-            Dim schrauberBoxDistX As Double = (cabWidth - hoheBoxDist) / (hoheBoxCountWidth - 1)
+            Dim schrauberBoxDistX As Double = (cabWidth - hoheBoxDist) / Math.Max(hoheBoxCountWidth - 1, 1)
             Dim panelDeduct As Double = 0
             If nameBoxTyp = "PLFix" Then
                 panelDeduct = defPL_Korrektur - (cabParameterList.Item(cabParameterActive).partType.Item(7).partTypeThicknessGes)
@@ -588,11 +588,12 @@ Partial Module boxDrawing
                     '''' Langlöcher als Bohrungen
                     For gibtNails As Integer = 0 To posDrillX.Length - 1
                         Dim posX As Double = (gibtWidthLine - 1) * schrauberBoxDistX + posDrillX(gibtNails)
+                        Dim posY As Double = -useCabDepth + gibtDepthLine * schrauberBoxDistY + posDrillZ(gibtNails) - If(gibtDepthLine = 0, 0, If(gibtDepthLine = hoheBoxCountDepth - 1, defPL_Rutsch, defPL_Rutsch / 2))
                         If posDrillX(gibtNails) > 0 Then
                             ' Only one hole per nail is made here, from the top of the blocks up
                             ' through the plinth row, and no CSV entry is written.
                             cabParameterList.Item(cabParameterActive).cabPartList.Item(partActive).partDrillings.Add(
-                        New cabParts.Drilling(posX, -useCabDepth + gibtDepthLine * schrauberBoxDistY + posDrillZ(gibtNails), hoheBoxTopZ, posX, -useCabDepth + gibtDepthLine * schrauberBoxDistY + posDrillZ(gibtNails), hoheBoxTopZ + panelHeight, panelWidth, panelHeight, "namebohrung", 1001))
+                        New cabParts.Drilling(posX, posY, hoheBoxTopZ, posX, posY, hoheBoxTopZ + panelHeight, panelWidth, panelHeight, "namebohrung", 1001))
                         End If
                     Next
                     '''' PANELS in vorderster Reihe (BOT)
