@@ -92,7 +92,7 @@ Partial Module boxDrawing
         If cabParameterList(cabParameterActive).partType(partNr).partTypePanel.panelRawLength > 0 And cabParameterList(cabParameterActive).partType(partNr).partTypePanel.panelRawWidth > 0 Then
             rawLength = cabParameterList(cabParameterActive).partType(partNr).partTypePanel.panelRawLength
             rawWidth = cabParameterList(cabParameterActive).partType(partNr).partTypePanel.panelRawWidth
-        ElseIf lengthRawMat.Length > 2 Then
+        ElseIf lengthRawMat.Length > 3 Then
             rawLength = Val(lengthRawMat(2))
             rawWidth = Val(lengthRawMat(3))
         Else
@@ -219,6 +219,8 @@ Partial Module boxDrawing
         Dim partNr As Integer = 7
         If namePart = cabConstants.nameFachBoden Then
             partNr = 4
+        ElseIf namePart = cabConstants.nameBenchtop Then
+            partNr = 16
         End If
         Dim lengthRawMat() As String = Split(cabParameterList(cabParameterActive).partType(partNr).partTypePanel.panelName, "-")
         Dim rawLength As Double = 0
@@ -295,7 +297,7 @@ Partial Module boxDrawing
         If cabParameterList(cabParameterActive).partType(7).partTypePanel.panelRawLength > 0 And cabParameterList(cabParameterActive).partType(7).partTypePanel.panelRawWidth > 0 Then
             rawLength = cabParameterList(cabParameterActive).partType(7).partTypePanel.panelRawLength
             rawWidth = cabParameterList(cabParameterActive).partType(7).partTypePanel.panelRawWidth
-        ElseIf lengthRawMat.Length > 2 Then
+        ElseIf lengthRawMat.Length > 3 Then
             rawLength = Val(lengthRawMat(2))
             rawWidth = Val(lengthRawMat(3))
         Else
