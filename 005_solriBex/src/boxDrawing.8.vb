@@ -38,7 +38,15 @@ Partial Module boxDrawing
             Dim swork As Double = rawLength - saumMass
             ' On the inner-left side the remainder piece comes first and full boards follow,
             ' because swork is reset to ssave after each piece.
-            If namePart.StartsWith(cabConstants.nameSeiteInnenLinks) Then swork = sest
+            Dim sfehl As Double = 0
+            If namePart.StartsWith(cabConstants.nameSeiteInnenLinks) Then
+                ' A remainder below minLenght is made up from the board after it.
+                If sest < minLenght Then
+                    sfehl = minLenght - sest
+                    sest = minLenght
+                End If
+                swork = sest
+            End If
             For j = 0 To aussch
                 If j = aussch Then
                     swork = sest
@@ -68,8 +76,9 @@ Partial Module boxDrawing
                     ' This runs after the panel's drawPart, so the last cabPartList index is the
                     ' panel and not a connector.
                     cabParameterList_cabAreaList_idBackprop_Add(cabParameterActive, 0, cabParameterList(cabParameterActive).cabPartList.Count - 1)
-                    sest = ssave
+                    sest = ssave - sfehl
                     swork = sest
+                    sfehl = 0
                 Else
                     cabParameterList_cabAreaList_idFrontprop_Add(cabParameterActive, 0, cabParameterList(cabParameterActive).cabPartList.Count - 1)
                 End If
