@@ -61,6 +61,7 @@ Partial Module boxDrawing
         Dim endI As Double = lengthF - endB
         Dim owner As String = "Box"
         Dim idPart As Integer = 0
+        Dim idPartFirst As Integer = 0
         Dim idPartList As Integer = 0
         Dim FeedmTool2 As Double = 6.3
 
@@ -190,6 +191,7 @@ Partial Module boxDrawing
             ' Top and left-side branches pass 1000 and bottom and right-side branches pass 1001.
             ' Keep the pairing when adding a direction.
             cabParameterList(cabParameterActive).cabPartList(idPart).partDrillings.Add(New cabParts.Drilling(posXF + startI / 2 + FeedmTool2, posYF - bDiam, zTop, posXF + startI / 2 + FeedmTool2, posYF - bDiam, zTop - negXF, depth, negXF, owner, 1000))
+            idPartFirst = idPart
             If cabParameterList(cabParameterActive).cabAreaList(0).idTopprop.Count > 1 Then
                 For Each id In cabParameterList(cabParameterActive).cabAreaList(0).idTopprop
                     If cabParameterList(cabParameterActive).cabPartList(id).posXprop <= (posXF + lengthF - startI / 2) And cabParameterList(cabParameterActive).cabPartList(id).posXprop + cabParameterList(cabParameterActive).cabPartList(id).lengthXprop >= (posXF + lengthF - startI / 2) And cabParameterList(cabParameterActive).cabPartList(id).posYprop <= posYF And cabParameterList(cabParameterActive).cabPartList(id).posYprop + cabParameterList(cabParameterActive).cabPartList(id).lengthYprop >= posYF Then
@@ -228,6 +230,7 @@ Partial Module boxDrawing
             End If
             Dim zTop As Double = cabParameterList(cabParameterActive).cabPartList(idPart).posZprop + cabParameterList(cabParameterActive).cabPartList(cabParameterList(cabParameterActive).cabAreaList(0).idTopprop(0)).lengthZprop
             cabParameterList(cabParameterActive).cabPartList(idPart).partDrillings.Add(New cabParts.Drilling(posXF + startI / 2 + FeedmTool2, posYF + bDiam, zTop, posXF + startI / 2 + FeedmTool2, posYF + bDiam, zTop - negXF, depth, negXF, owner, 1000))
+            idPartFirst = idPart
             If cabParameterList(cabParameterActive).cabAreaList(0).idTopprop.Count > 1 Then
                 For Each id In cabParameterList(cabParameterActive).cabAreaList(0).idTopprop
                     If cabParameterList(cabParameterActive).cabPartList(id).posXprop <= (posXF + lengthF - startI / 2) And cabParameterList(cabParameterActive).cabPartList(id).posXprop + cabParameterList(cabParameterActive).cabPartList(id).lengthXprop >= (posXF + lengthF - startI / 2) And cabParameterList(cabParameterActive).cabPartList(id).posYprop <= posYF And cabParameterList(cabParameterActive).cabPartList(id).posYprop + cabParameterList(cabParameterActive).cabPartList(id).lengthYprop >= posYF Then
@@ -527,13 +530,15 @@ Partial Module boxDrawing
             ' -= 160. In the Z-less top branches lengthF is still the caller's value here.
             startB = Int((lengthF - startI / 2 - xCutBoxInax + 5) / 100) * 100 - 5
             ' When the mesh is scaled about its X centre by startB / BoxSize.X, both ends move by
-            ' half the difference. The last two drillings of idPart move inward by the same
+            ' half the difference. The two drillings of this call move inward by the same
             ' amount, so each hole keeps its 6.3 distance from the new ends. For 335 to 295, each
-            ' hole moves 20. This assumes both holes from this call are the last two entries in
-            ' idPart's list.
-            If meshProfile.BoxSize.X <> startB And cabParameterList(cabParameterActive).cabPartList(idPart).partDrillings.Count > 1 Then
-                cabParameterList(cabParameterActive).cabPartList(idPart).partDrillings(cabParameterList(cabParameterActive).cabPartList(idPart).partDrillings.Count - 2).drillPosX -= (startB - meshProfile.BoxSize.X) / 2
-                cabParameterList(cabParameterActive).cabPartList(idPart).partDrillings(cabParameterList(cabParameterActive).cabPartList(idPart).partDrillings.Count - 2).drillPosX1 -= (startB - meshProfile.BoxSize.X) / 2
+            ' hole moves 20. The first hole is the last entry of idPartFirst's list (or the one
+            ' before the second hole when both are on idPart), the second the last of idPart's.
+            If meshProfile.BoxSize.X <> startB And (cabParameterList(cabParameterActive).cabPartList(idPart).partDrillings.Count > 1 Or idPartFirst <> idPart) Then
+                Dim idDrillFirst As Integer = cabParameterList(cabParameterActive).cabPartList(idPartFirst).partDrillings.Count - 1
+                If idPartFirst = idPart Then idDrillFirst -= 1
+                cabParameterList(cabParameterActive).cabPartList(idPartFirst).partDrillings(idDrillFirst).drillPosX -= (startB - meshProfile.BoxSize.X) / 2
+                cabParameterList(cabParameterActive).cabPartList(idPartFirst).partDrillings(idDrillFirst).drillPosX1 -= (startB - meshProfile.BoxSize.X) / 2
                 cabParameterList(cabParameterActive).cabPartList(idPart).partDrillings(cabParameterList(cabParameterActive).cabPartList(idPart).partDrillings.Count - 1).drillPosX += (startB - meshProfile.BoxSize.X) / 2
                 cabParameterList(cabParameterActive).cabPartList(idPart).partDrillings(cabParameterList(cabParameterActive).cabPartList(idPart).partDrillings.Count - 1).drillPosX1 += (startB - meshProfile.BoxSize.X) / 2
                 'scale
