@@ -105,13 +105,13 @@ Partial Module boxDrawing
             Dim plPosX, plPosY, palX As Double
             ' The pitch puts the first side board at the front and the last flush with the back.
             ' With cabDepth 600, a board 40 deep and 3 boards, the pitch is 280, so the boards
-            ' start at 0, 280 and 560 and the last ends at 600. The pitch is only finite for 2 or
-            ' more boards.
-            plPosY = (globalVars.cabDepth - paletteDepth) / (pldStep - 1)
-            plPosX = (globalVars.cabWidth - paletteWidth) / (plxStep - 1)
+            ' start at 0, 280 and 560 and the last ends at 600. With fewer than 2 boards the
+            ' divisor is held at 1.
+            plPosY = (globalVars.cabDepth - paletteDepth) / Math.Max(pldStep - 1, 1)
+            plPosX = (globalVars.cabWidth - paletteWidth) / Math.Max(plxStep - 1, 1)
             palX = (globalVars.cabWidth - rahmenTmp - rahmenTmp - paletteWidth) / (pldStep - 1)
             Dim palbackX As Double
-            palbackX = (globalVars.cabWidth - paletteWidth) / (plhhx - 1)
+            palbackX = (globalVars.cabWidth - paletteWidth) / Math.Max(plhhx - 1, 1)
 
 
             For x1 As Double = 0 To plxStep - 1
@@ -263,11 +263,11 @@ Partial Module boxDrawing
             Dim plPosX, plPosY, palX As Double
             ' Width and depth swap roles here, so each pitch is taken over the other cabinet
             ' dimension.
-            plPosY = (globalVars.cabWidth - paletteDepth) / (pldStep - 1)
-            plPosX = (globalVars.cabDepth - paletteWidth) / (plxStep - 1)
+            plPosY = (globalVars.cabWidth - paletteDepth) / Math.Max(pldStep - 1, 1)
+            plPosX = (globalVars.cabDepth - paletteWidth) / Math.Max(plxStep - 1, 1)
             palX = (globalVars.cabDepth - rahmenTmp - rahmenTmp - paletteWidth) / (pldStep - 1)
             Dim palbackX As Double
-            palbackX = (globalVars.cabDepth - paletteWidth) / (plhhx - 1)
+            palbackX = (globalVars.cabDepth - paletteWidth) / Math.Max(plhhx - 1, 1)
 
 
             For x1 As Double = 0 To plxStep - 1
@@ -370,8 +370,8 @@ Partial Module boxDrawing
             Dim plPosY, plPosX, palX As Double
             ' Here plxStep counts rows along the depth and pldStep counts blocks along the width,
             ' the reverse of the US03 routines.
-            plPosY = (globalVars.cabDepth - modulDepth) / (plxStep - 1)
-            plPosX = (globalVars.cabWidth - modulDepth) / (pldStep - 1)
+            plPosY = (globalVars.cabDepth - modulDepth) / Math.Max(plxStep - 1, 1)
+            plPosX = (globalVars.cabWidth - modulDepth) / Math.Max(pldStep - 1, 1)
             palX = (globalVars.cabWidth - rahmenTmp - rahmenTmp - modulDepth) / (pldStep - 1)
 
             For y1 As Double = 0 To plxStep - 1
@@ -464,8 +464,8 @@ Partial Module boxDrawing
             plxStep = globalVars.cabParameterList(globalVars.cabParameterActive).cabPlinthOffsetLeft
             pldStep = globalVars.cabParameterList(globalVars.cabParameterActive).cabPlinthOffsetFront
             Dim plPosY, plPosX, palX As Double
-            plPosY = (globalVars.cabDepth - modulDepth) / (plxStep - 1)
-            plPosX = (globalVars.cabWidth - modulDepth) / (pldStep - 1)
+            plPosY = (globalVars.cabDepth - modulDepth) / Math.Max(plxStep - 1, 1)
+            plPosX = (globalVars.cabWidth - modulDepth) / Math.Max(pldStep - 1, 1)
             palX = (globalVars.cabWidth - rahmenTmp - rahmenTmp - modulDepth) / (pldStep - 1)
 
             For y1 As Double = 0 To plxStep - 1
@@ -547,8 +547,8 @@ Partial Module boxDrawing
             plxStep = globalVars.cabParameterList(globalVars.cabParameterActive).cabPlinthOffsetLeft
             pldStep = globalVars.cabParameterList(globalVars.cabParameterActive).cabPlinthOffsetFront
             Dim plPosY, plPosX As Double
-            plPosY = (globalVars.cabDepth - modulDepth) / (plxStep - 1)
-            plPosX = (globalVars.cabWidth - modulDepth) / (pldStep - 1)
+            plPosY = (globalVars.cabDepth - modulDepth) / Math.Max(plxStep - 1, 1)
+            plPosX = (globalVars.cabWidth - modulDepth) / Math.Max(pldStep - 1, 1)
             'palettennteil
             Dim rahmenbox As Double = 0
             ' With PLFix the boards overhang by thicknessGes plus rahmenbox, which equals
@@ -585,7 +585,9 @@ Partial Module boxDrawing
                         End If
                     Next
                     'Seitenteile
-                    Call cabDrawing.drawPart((x1 - 1) * plPosX, -useCabDepth, moduleZ, modulDepth, useCabDepth, paletteHeight, cabAreaIn.idCAprop, nameBox, "XY", cabAreaIn.idCAprop, "f0")
+                    If y1 = 0 Then
+                        Call cabDrawing.drawPart((x1 - 1) * plPosX, -useCabDepth, moduleZ, modulDepth, useCabDepth, paletteHeight, cabAreaIn.idCAprop, nameBox, "XY", cabAreaIn.idCAprop, "f0")
+                    End If
 
                 Next
                 'top
