@@ -347,9 +347,9 @@ Public Class cabConnectors
             End If
             If (verticalHole1Part2Diameter > 0) And (orientation = "Z+") Then
                 myCube = Mesh.CreateBox(verticalHole1Part2Diameter, verticalHole1Part2Diameter, verticalHole1Part2Depth)
-                ' For Z+ the minimum corner is posZ plus depth, so the box spans posZ+depth to
-                ' posZ+2*depth; for example, depth 10 at posZ 0 covers z 10 to 20.
-                myCube.Translate(posX + verticalHole1Part2XPos - verticalHole1Part2Diameter / 2, posY - verticalHole1Part2Diameter / 2, posZ + verticalHole1Part2Depth)
+                ' For Z+ the minimum corner is posZ, so the box spans posZ to posZ+depth; for
+                ' example, depth 10 at posZ 0 covers z 0 to 10.
+                myCube.Translate(posX + verticalHole1Part2XPos - verticalHole1Part2Diameter / 2, posY - verticalHole1Part2Diameter / 2, posZ)
                 TelteDex2017.Model1.Entities.Add(myCube, 0, Color.FromArgb(255, 0, 0))
             End If
         ElseIf direction = "X+" Then
@@ -375,7 +375,7 @@ Public Class cabConnectors
             If (verticalHole1Part2Diameter > 0) And (orientation = "Z+") Then
                 myCube = Mesh.CreateBox(verticalHole1Part2Diameter, verticalHole1Part2Diameter, verticalHole1Part2Depth)
                 ' Same Z placement rule as the X- Z+ case, with the X centre at posX minus XPos.
-                myCube.Translate(posX - verticalHole1Part2XPos - verticalHole1Part2Diameter / 2, posY - verticalHole1Part2Diameter / 2, posZ + verticalHole1Part2Depth)
+                myCube.Translate(posX - verticalHole1Part2XPos - verticalHole1Part2Diameter / 2, posY - verticalHole1Part2Diameter / 2, posZ)
                 TelteDex2017.Model1.Entities.Add(myCube, 0, Color.FromArgb(255, 0, 0))
             End If
         End If
