@@ -167,7 +167,7 @@ Module cabConstants
     Public Const nameCubeBLB As String = "cubeULH"
     Public Const nameCubeBRB As String = "cubeURH"
     Public Const nameCubeBMH As String = "cubeUMH"
-    Public Const nameCubeBMR As String = "cubeUMH"
+    Public Const nameCubeBMR As String = "cubeUMR"
     '
     Public Const nameCubeTLF As String = "cubeOLV"
     Public Const nameCubeTRF As String = "cubeORV"
@@ -176,7 +176,7 @@ Module cabConstants
     Public Const nameCubeTLB As String = "cubeOLH"
     Public Const nameCubeTRB As String = "cubeORH"
     Public Const nameCubeTMH As String = "cubeOMH"
-    Public Const nameCubeTMR As String = "cubeOMH"
+    Public Const nameCubeTMR As String = "cubeOMR"
     '
     Public Const nameCubeMLB As String = "cubeMLH"
     ''' <summary>
