@@ -196,6 +196,7 @@ Partial Public Class DrawerDetails
                         TextBoxX7.Text = eDrawer.drawerMinHeight
 
                         currentDrawer.Clear()
+                        holeSelected = -1
                         For Each drawerHole As cncHoles In eDrawer.drawerHoles
                             currentDrawer.Add(drawerHole)
                         Next
