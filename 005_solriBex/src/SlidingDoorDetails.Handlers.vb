@@ -29,6 +29,7 @@ Partial Public Class SlidingDoorDetails
                         If item.ToString.StartsWith(aSlidingDoor.slidingDoorPositionOfGroove & "-") Then ComboBoxEx5.Text = item.ToString
                     Next
                     currentSlidingDoor = New List(Of cncHoles)(aSlidingDoor.slidingDoorHoles)
+                    holeSelected = -1
                     Exit For
                 End If
             Next
