@@ -383,7 +383,7 @@ Public Class ClothRailDetails
         Dim partDetailTemp As partDetails = findPartDetailsUnderMouse(entSelected)
 
 
-        If partDetailTemp Is Nothing Or partDetailTemp.partNameprop.StartsWith("arrow") Or partDetailTemp.partNameprop.StartsWith("detail") Then
+        If partDetailTemp Is Nothing OrElse partDetailTemp.partNameprop.StartsWith("arrow") OrElse partDetailTemp.partNameprop.StartsWith("detail") Then
 
             ' Removes the arrows by range from the first stored index. This works because
             ' drawArrows appends them consecutively.
@@ -781,6 +781,7 @@ Public Class ClothRailDetails
                     TextBoxX9.Text = cabTemp.clothRailDistSide
                     TextBoxX8.Text = cabTemp.clothRailDistTop
                     currentClothRail.Clear()
+                    holeSelected = -1
 
                     For Each chTemp As cncHoles In cabTemp.patternHoles
                         currentClothRail.Add(chTemp)
