@@ -42,13 +42,13 @@ Partial Public Class SettingsArea
         myMesh.EntityData = New partDetails(0, 0, "zb", 0, 0, 0, 0, 0, 0, 0, 0)
         ViewportLayout1.Entities.Add(myMesh, 0, Color.FromArgb(55, Color.Aqua))
         ' Sides are 19 thick and 1019 tall from Z 0; the left covers X 0 to 19, and the right,
-        ' moved to X 1000, covers 1000 to 1019.
+        ' moved to X 1019, covers 1019 to 1038.
         myMesh = Mesh.CreateBox(19, 500, 1019, 8, Mesh.edgeStyleType.Sharp)
         myMesh.Translate(0, 0, 0)
         myMesh.EntityData = New partDetails(0, 0, "sl", 0, 0, 0, 0, 0, 0, 0, 0)
         ViewportLayout1.Entities.Add(myMesh, 0, Color.FromArgb(55, Color.Aqua))
         myMesh = Mesh.CreateBox(19, 500, 1019, 8, Mesh.edgeStyleType.Sharp)
-        myMesh.Translate(1000, 0, 0)
+        myMesh.Translate(1000 + 19, 0, 0)
         myMesh.EntityData = New partDetails(0, 0, "sl", 0, 0, 0, 0, 0, 0, 0, 0)
         ViewportLayout1.Entities.Add(myMesh, 0, Color.FromArgb(55, Color.Aqua))
         ' For i from 0 to 6, each hole centre is at Z 380 + 32i, giving 380, 412, … 572. All of
@@ -115,7 +115,7 @@ Partial Public Class SettingsArea
         myMesh.EntityData = New partDetails(0, 0, "sl", 0, 0, 0, 0, 0, 0, 0, 0)
         ViewportLayout1.Entities.Add(myMesh, 0, Color.FromArgb(55, Color.Aqua))
         myMesh = Mesh.CreateBox(19, 500, 1019, 8, Mesh.edgeStyleType.Sharp)
-        myMesh.Translate(1000, 0, 0)
+        myMesh.Translate(1000 + 19, 0, 0)
         myMesh.EntityData = New partDetails(0, 0, "sl", 0, 0, 0, 0, 0, 0, 0, 0)
         ViewportLayout1.Entities.Add(myMesh, 0, Color.FromArgb(55, Color.Aqua))
         For i As Integer = 0 To 6 Step 1
@@ -166,7 +166,7 @@ Partial Public Class SettingsArea
         myMesh.EntityData = New partDetails(0, 0, "sl", 0, 0, 0, 0, 0, 0, 0, 0)
         ViewportLayout1.Entities.Add(myMesh, 0, Color.FromArgb(55, Color.Aqua))
         myMesh = Mesh.CreateBox(19, 500, 1019, 8, Mesh.edgeStyleType.Sharp)
-        myMesh.Translate(1000, 0, 0)
+        myMesh.Translate(1000 + 19, 0, 0)
         myMesh.EntityData = New partDetails(0, 0, "sl", 0, 0, 0, 0, 0, 0, 0, 0)
         ViewportLayout1.Entities.Add(myMesh, 0, Color.FromArgb(55, Color.Aqua))
         For i As Integer = 0 To 6 Step 1
@@ -225,7 +225,7 @@ Partial Public Class SettingsArea
         myMesh.EntityData = New partDetails(0, 0, "sl", 0, 0, 0, 0, 0, 0, 0, 0)
         ViewportLayout1.Entities.Add(myMesh, 0, Color.FromArgb(55, Color.Aqua))
         myMesh = Mesh.CreateBox(19, 500, 1019, 8, Mesh.edgeStyleType.Sharp)
-        myMesh.Translate(1000, 0, 0)
+        myMesh.Translate(1000 + 19, 0, 0)
         myMesh.EntityData = New partDetails(0, 0, "sl", 0, 0, 0, 0, 0, 0, 0, 0)
         ViewportLayout1.Entities.Add(myMesh, 0, Color.FromArgb(55, Color.Aqua))
         ' The connector body (radius 8, height 13) stays upright along Z. At X 45 - 5 = 40, Y 50
