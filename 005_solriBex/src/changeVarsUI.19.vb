@@ -323,7 +323,7 @@ Partial Public Module changeVarsUI
             ' if that file exists; otherwise the earlier startFileName stays. Zero, empty or
             ' non-numeric values select tcStart.tc3d.
             If Val(indexCab) > 0 Then
-                Dim pathAktuell As String = Application.StartupPath + "\tcStart_" + indexCab + ".tc3d"
+                Dim pathAktuell As String = Application.StartupPath + "\tcStart_" + CStr(Val(indexCab)) + ".tc3d"
                 If File.Exists(pathAktuell) Then
                     startFileName = pathAktuell
                     open3DPath = startFileName
