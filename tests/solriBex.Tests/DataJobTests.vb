@@ -266,4 +266,26 @@ Public Class DataJobTests
         Assert.Equal("30", globalVars.cabCNCDrawersList.Single(Function(d) d.drawerName = "Tandem 500").drawerPrice)
     End Sub
 
+    <Fact>
+    Public Sub SwitchingTheSurchargeViewInTheDrawerCategoryKeepsTheDrawerPrices()
+        If TestRun.RunInOwnProcess(Me) Then Return
+        Start()
+        ConfirmMessages()
+        globalVars.cabPricingList.Clear()
+        MainForm.fillPricing()
+        globalVars.cabCNCDrawersList.Clear()
+        globalVars.cabCNCDrawersList.Add(New cncDrawers With {.drawerName = "Tandem 500", .drawerFamilyName = "Tandem", .drawerPrice = "30"})
+        globalVars.cabCNCDrawersList.Add(New cncDrawers With {.drawerName = "Box 450", .drawerFamilyName = "Box", .drawerPrice = "20"})
+
+        Dim form As Estimating = Global.solriBex.My.MyProject.Forms.Estimating
+        form.Show()
+        form.CheckBoxX2.Checked = True
+        form.CheckBox1.Checked = Not form.CheckBox1.Checked
+        Assert.Equal("Box 450", CStr(form.DataGridView1.Item(0, 0).Value))
+        form.ButtonX1.PerformClick()
+
+        Assert.Equal("20", globalVars.cabCNCDrawersList.Single(Function(d) d.drawerName = "Box 450").drawerPrice)
+        Assert.Equal("30", globalVars.cabCNCDrawersList.Single(Function(d) d.drawerName = "Tandem 500").drawerPrice)
+    End Sub
+
 End Class

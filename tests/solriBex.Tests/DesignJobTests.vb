@@ -87,6 +87,24 @@ Public Class DesignJobTests
     End Sub
 
     <Fact>
+    Public Sub AreaNameIsSavedAsTyped()
+        If TestRun.RunInOwnProcess(Me) Then Return
+        TestRun.StartBehindLicenceCheck()
+        DrawDividedCabinet()
+        MainForm.TreeView1.SelectedNode = MainForm.TreeView1.Nodes.Find("1_1", True)(0)
+        globalVars.hotspotAreaSelected = 1
+        globalVars.hotspotSelected = "cubeArea1"
+        Dim dialog As SettingsArea = Global.solriBex.My.MyProject.Forms.SettingsArea
+        dialog.Show()
+        Application.DoEvents()
+        GridRow(dialog.DataGridView1, cabConstants.SettingsAreaText_NameBereichConst).Cells(1).Value = "Links"
+        dialog.ButtonX1.PerformClick()
+
+        Dim area As cabArea = globalVars.cabParameterList(0).cabAreaList.First(Function(a) a.cabAreaParameters.areaIDString = "1_1")
+        Assert.Equal("Links", area.cabAreaParameters.areaNameString)
+    End Sub
+
+    <Fact>
     Public Sub FreePatternDialogKeepsANewPatternInTheHardwareLibrary()
         If TestRun.RunInOwnProcess(Me) Then Return
         TestRun.StartBehindLicenceCheck()

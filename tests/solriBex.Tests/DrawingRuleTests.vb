@@ -249,4 +249,23 @@ Public Class DrawingRuleTests
         IO.Directory.Delete(folder, True)
     End Sub
 
+    <Fact>
+    Public Sub ALidHoleAt10Point5AboveTheFrontTopIsDrilledThere()
+        If TestRun.RunInOwnProcess(Me) Then Return
+        TestRun.StartBehindLicenceCheck()
+        ' "Lift 1", the cabinet's lid fitting: one hole 10 deep into the lid front, its Z the
+        ' formula "=10.5" from the front top (reference 1), as the lid window stores it.
+        Dim lid As New cncLid("Lift 1") With {.lidDescription = "0", .lidPrice = "0"}
+        lid.patternHoles.Add(New cncHoles(50, 0, 0, 10, 5, New vec3DTC(0, 1, 0), 0, 0, 1) With {.holePosZEval = "=10.5"})
+        globalVars.cabCNCLidList.Add(lid)
+        Dim cab As cabParameter = Draw("600", "0", "0", False)
+        cab.cabHingeOnlayNameLid = "Lift 1"
+        AddFront(cab, "1", New cabAreaParameter.front(30))
+        cab = globalVars.cabParameterList(0)
+        Dim front As cabParts = Assert.Single(cab.cabPartList, Function(p) p.partName = "frontLIDo\1_f1")
+        Dim hole As cabParts.Drilling = Assert.Single(front.partDrillings, Function(d) d.drillPatternName = "Lift 1_0")
+        ' The lift lid (front 108 to 714) drills it 10.5 above its top, not "=1" & half its height.
+        Assert.Equal({714.0, 724.5}, {front.posZprop + front.lengthZprop, hole.drillPosZ})
+    End Sub
+
 End Class

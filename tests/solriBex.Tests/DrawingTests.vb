@@ -38,4 +38,50 @@ Public Class DrawingTests
         Assert.True(Draw("1200", "2000", "560", "1", "2", 6, 6) > 0, "diagonal")
     End Sub
 
+
+    <Fact>
+    Public Sub PalletsWithOneRowOfBoardsLieAtPlainPositions()
+        If TestRun.RunInOwnProcess(Me) Then Return
+        TestRun.StartBehindLicenceCheck()
+        globalVars.cabParameterList.Clear()
+        globalVars.cabParameterActive = 0
+        cabDrawing.addCabinetParameters("1200", "720", "800", "0", "0", False, 0)
+        MainForm.drawCabinetLocal(0)
+        Dim cab As cabParameter = globalVars.cabParameterList(0)
+        ' One cross board row in depth and three block columns (type 1), one runner and three side
+        ' boards (type 1000).
+        cab.partType(7).partTypePanel = New Panels() With {.panelName = "19-Box-2800-2070", .panelRawLength = 2800, .panelRawWidth = 2070}
+        cab.cabPlinthOffsetLeft = 1
+        cab.cabPlinthOffsetFront = 3
+        For Each type As Integer In {1, 1000}
+            cab.cabPlinthType = type
+            cab.cabPartList.Clear()
+            MainForm.Model1.Entities.Clear()
+            If type = 1 Then boxDrawing.drawboxPalette01(cab.cabAreaList(0)) Else boxDrawing.drawboxPalette0US03(cab.cabAreaList(0))
+            Dim pallet As List(Of cabParts) = cab.cabPartList.Where(Function(p) p.partName = cabConstants.nameSockel).ToList()
+            Assert.NotEmpty(pallet)
+            Assert.All(pallet, Sub(p) Assert.False(Double.IsNaN(p.posXprop) Or Double.IsNaN(p.posYprop), "type " & type & ": " & p.posXprop & ", " & p.posYprop))
+        Next
+    End Sub
+
+    <Fact>
+    Public Sub SplitInnerSidePanelsMakeUpTheirFullLength()
+        If TestRun.RunInOwnProcess(Me) Then Return
+        TestRun.StartBehindLicenceCheck()
+        globalVars.cabParameterList.Clear()
+        globalVars.cabParameterActive = 0
+        cabDrawing.addCabinetParameters("600", "720", "560", "0", "0", False, 0)
+        MainForm.drawCabinetLocal(0)
+        Dim cab As cabParameter = globalVars.cabParameterList(0)
+        ' A 1250 board (1230 usable) for a 1300 side: the remainder 68 is raised to 250, taken from
+        ' the board after it.
+        cab.partType(7).partTypePanel = New Panels() With {.panelName = "19-Box-1250-1250", .panelRawLength = 1250, .panelRawWidth = 1250}
+        cab.cabPartList.Clear()
+        MainForm.Model1.Entities.Clear()
+        Dim name As String = cabConstants.nameSeiteInnenLinks & "9"
+        boxDrawing.drawPanelsLeftRight(0, -1300, 0, 0, 1300, 500, cab.cabAreaList(0), name)
+        Dim pieces As List(Of cabParts) = cab.cabPartList.Where(Function(p) p.partName = name).OrderBy(Function(p) p.posYprop).ToList()
+        Assert.Equal({250.0, 1048.0}, pieces.Select(Function(p) Math.Round(p.lengthYprop, 3)))
+        Assert.Equal(-1300.0 + 252.0, pieces(1).posYprop, 3)
+    End Sub
 End Class

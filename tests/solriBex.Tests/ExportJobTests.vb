@@ -280,4 +280,22 @@ Public Class ExportJobTests
         Assert.True(solids.Count >= Boards().Count, solids.Count & " solids for " & Boards().Count & " boards")
     End Sub
 
+    <Fact>
+    Public Sub PlanOfTheSecondCabinetHoldsOnlyItsOwnDrawing()
+        If TestRun.RunInOwnProcess(Me) Then Return
+        TestRun.StartBehindLicenceCheck()
+        ' Two cabinets of the same size, drawn; no 2D viewer is installed.
+        globalVars.cabParameterList.Clear()
+        cabDrawing.addCabinetParameters("800", "720", "560", "1", "1", False, 0)
+        cabDrawing.addCabinetParameters("800", "720", "560", "1", "1", False, 0)
+        MainForm.Model1.Entities.Clear()
+        MainForm.drawCabinetLocal(0)
+
+        Click("ButtonItem288_Click")
+
+        ' Each plan holds the model and its own cabinet's flat views, so both hold as many entities.
+        Dim entities = Function(name As String) File.ReadAllLines(Path.Combine(Application.StartupPath, name)).Count(Function(l) l.Trim = "0")
+        Assert.Equal(entities("2DPlan_1.dxf"), entities("2DPlan_2.dxf"))
+    End Sub
+
 End Class

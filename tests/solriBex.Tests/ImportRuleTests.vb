@@ -118,4 +118,36 @@ Public Class ImportRuleTests
         Assert.Single(globalVars.cabParameterList)
     End Sub
 
+    <Fact>
+    Public Sub T3dgImportKeepsTheGlassShelfCount()
+        If TestRun.RunInOwnProcess(Me) Then Return
+        Start()
+        globalVars.lastCabCheckStr = MainForm.createCheckStr()
+        ' One undivided cabinet with three glass shelves.
+        Dim file As String = Path.Combine(Application.StartupPath, "glass.t3dg")
+        IO.File.WriteAllLines(file, {"field:Root", "bottomLeftX:0", "bottomLeftY:0", "topRightX:1000", "topRightY:2000", "depth:600", "mainCount:1",
+                                     "item:InnerDivider", "id:1", "position:1", "name:ShelfItem::Glas", "quantity:3", "end"})
+
+        allImports.importT3DG(file)
+
+        Assert.Equal(3, globalVars.cabAreaParameterBackupList.Single(Function(a) a.areaIDString = "1").noHDividerInterior)
+    End Sub
+
+    <Fact>
+    Public Sub T3dgImportKeepsTheSecondCabinetsPositions()
+        If TestRun.RunInOwnProcess(Me) Then Return
+        Start()
+        globalVars.lastCabCheckStr = MainForm.createCheckStr()
+        ' An undivided cabinet, then one of two compartments whose second compartment has two shelves.
+        Dim file As String = Path.Combine(Application.StartupPath, "two.t3dg")
+        IO.File.WriteAllLines(file, {"field:Root", "bottomLeftX:0", "bottomLeftY:0", "topRightX:1000", "topRightY:2000", "depth:600", "mainCount:1", "item:Front",
+                                     "field:Root", "bottomLeftX:1000", "bottomLeftY:0", "topRightX:2000", "topRightY:2000", "depth:600", "mainCount:2", "item:Front",
+                                     "field:Inner", "bottomLeftX:1500", "bottomLeftY:0", "topRightX:2000", "topRightY:2000", "position:1_2", "dividerCount:2",
+                                     "dividerOrientation:Horizontal", "dividerDivision:Structural", "item:Front", "end"})
+
+        allImports.importT3DG(file)
+
+        Assert.Equal({"1_1_2"}, globalVars.cabAreaParameterBackupList.Where(Function(a) a.noHDivider = 2).Select(Function(a) a.areaIDString))
+    End Sub
+
 End Class

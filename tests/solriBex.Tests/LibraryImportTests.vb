@@ -357,4 +357,65 @@ Public Class LibraryImportTests
         Assert.Equal({-32.0, 8.0, -1.0, 1.0}, {added.holePosZ, added.holeDiameter, added.holeDirection.y, CDbl(added.holeReferenceID)})
     End Sub
 
+    <Fact>
+    Public Sub DeletingALegTakesItFromTheChosenFamilyOnly()
+        If TestRun.RunInOwnProcess(Me) Then Return
+        Start()
+        AnswerMessages("Yes")
+        ' Two families with a leg of the same name; the one chosen for deletion comes first.
+        globalVars.cabCNCPlinthLegList.Clear()
+        globalVars.cabCNCPlinthLegList.Add(New cncPlinthLeg With {.legName = "Leg 100", .legFamilyName = "Steel"})
+        globalVars.cabCNCPlinthLegList.Add(New cncPlinthLeg With {.legName = "Leg 100", .legFamilyName = "Plastic"})
+        changeVarsUI.saveHardware()
+
+        Dim legs As PlinthLegDetails = Global.solriBex.My.MyProject.Forms.PlinthLegDetails
+        legs.Show()
+        legs.fillPlinthLeg()
+        legs.ComboBoxEx3.Text = "Steel"
+        legs.ComboBoxEx4.Text = "Leg 100"
+        legs.ButtonX1.PerformClick()
+
+        Assert.Equal("Plastic", globalVars.cabCNCPlinthLegList.Single().legFamilyName)
+    End Sub
+
+    <Fact>
+    Public Sub ChoosingADrawerBeforeASizeUsesTheTypedSize()
+        If TestRun.RunInOwnProcess(Me) Then Return
+        Start()
+        Dim box As New cncDrawers With {.drawerName = "Box", .drawerFamilyName = "Box", .drawerMinDepth = 450, .drawerMinHeight = 90}
+        box.drawerHoles.Add(New cncHoles(37, 0, 32, 13, 5, New vec3DTC(0, -1, 0), 2, 0, 2))
+        globalVars.cabCNCDrawersList.Add(box)
+        Dim form As VerticalDetails = Global.solriBex.My.MyProject.Forms.VerticalDetails
+        form.Show()
+        GetType(VerticalDetails).GetMethod("ButtonItem11_Click", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(form, {form, EventArgs.Empty})
+
+        ' No size picked in the size list; depth and height typed into their boxes, then the drawer chosen.
+        form.ComboBoxEx4.Text = ""
+        form.TextBoxX8.Text = "450" : form.TextBoxX7.Text = "90"
+        form.ComboBoxEx5.SelectedItem = "Box"
+
+        Assert.Equal(1, form.ViewportLayout1.Entities.Where(Function(en) TryCast(en.EntityData, partDetails)?.partNameprop = "hole").Count())
+    End Sub
+
+    <Fact>
+    Public Sub PanelCsvImportWithoutATextureColumnImportsTheRow()
+        If TestRun.RunInOwnProcess(Me) Then Return
+        Dim folder As String = Start()
+        AnswerMessages()
+        changeVarsUI.saveMaterial()
+        ' The texture column switched off (-1, the import's own "no column").
+        INI.Schreiben("ImportPanelCSV", "posTextur", "-1", globalVars.iniTelteDex)
+        Dim fields As String() = Enumerable.Repeat("", 30).ToArray()
+        fields(0) = "Oak 19" : fields(2) = "Oak" : fields(19) = "2800" : fields(21) = "2070" : fields(23) = "19"
+        Dim csv As String = Path.Combine(folder, "Artikel.csv")
+        File.WriteAllText(csv, String.Join(";", fields) & vbCrLf)
+        INI.Schreiben("ImportPanelCSV", "fileToImport", csv, globalVars.iniTelteDex)
+
+        allImports.importPanelsCSV()
+
+        globalVars.cabPanelList.Clear()
+        changeVarsUI.loadMaterial()
+        Assert.Equal(19.0, globalVars.cabPanelList.Single(Function(p) p.panelName = "Oak 19").panelThickness)
+    End Sub
+
 End Class

@@ -91,4 +91,23 @@ Public Class PathTests
         Assert.Equal({"Alles ok!"}, Messages.ToArray())
     End Sub
 
+    <Fact>
+    Public Sub MaterialSetWithoutPanelGetsTheDefaultColour()
+        If TestRun.RunInOwnProcess(Me) Then Return
+        TestRun.StartBehindLicenceCheck()
+        AnswerMessages()
+        ' A red board, then a set with no panel and no colour of its own (any layer may be Nothing).
+        globalVars.cabMaterialsetList.Clear()
+        globalVars.cabMaterialsetList.Add(New Materialsets("A red board", New Panels("Red board", 19, "", 1, Drawing.Color.Red), New Veneers, New Veneers, New Surfaces, New Surfaces, New Edges, New Edges, New Edges, New Edges))
+        globalVars.cabMaterialsetList.Add(New Materialsets("B no panel", Nothing, New Veneers, New Veneers, New Surfaces, New Surfaces, New Edges, New Edges, New Edges, New Edges))
+        globalVars.valSVVersion = 202200
+        MainForm.ListView1.Items.Clear()
+
+        MainForm.fillViewportMaterial(MainForm.Model1, True, True)
+
+        Assert.Equal({"A red board", "B no panel"}, MainForm.ListView1.Items.Cast(Of ListViewItem).Select(Function(i) i.Text).ToArray())
+        ' The second set takes the default dark grey, not the red of the set before it.
+        Assert.Equal(1, MainForm.getMatByName(MainForm.Model1, "ARGB_255_55_55_55").Count)
+    End Sub
+
 End Class

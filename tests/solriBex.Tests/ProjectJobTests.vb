@@ -108,4 +108,29 @@ Public Class ProjectJobTests
         Assert.Equal(900.0, globalVars.cabParameterList(0).cabParaWidthprop)
     End Sub
 
+    <Fact>
+    Public Sub TwoRedosAfterTwoUndosReachTheLastState()
+        If TestRun.RunInOwnProcess(Me) Then Return
+        TestRun.StartBehindLicenceCheck()
+
+        MainForm.session = New Session(New DataModel(False))
+        MainForm.stopUndoRedo = False
+        StartWithCabinet("Redo", "800", "700", "500")
+        For Each width As Double In {800.0, 900.0, 1000.0}
+            globalVars.cabParameterList(0).cabParaWidthprop = width
+            globalVars.lastUndoWritten = Date.MinValue
+            MainForm.drawCabinetLocal(0)
+        Next
+
+        Assert.True(MainForm.session.Undo())
+        Assert.True(MainForm.session.Undo())
+        Assert.Equal(800.0, globalVars.cabParameterList(0).cabParaWidthprop)
+        ' The redraw after a redo comes later than the undo interval.
+        globalVars.lastUndoWritten = Date.MinValue
+        Assert.True(MainForm.session.Redo())
+        Assert.Equal(900.0, globalVars.cabParameterList(0).cabParaWidthprop)
+        Assert.True(MainForm.session.Redo())
+        Assert.Equal(1000.0, globalVars.cabParameterList(0).cabParaWidthprop)
+    End Sub
+
 End Class
