@@ -371,7 +371,7 @@ Public Class LidDetails
             ' inner width 500 - 2 × 19.
             If c.holePosXEval.StartsWith("=") Then
                 If Not (c.holePosXEval.Contains("$")) Then
-                    holeX = cabMath.solveEquation(System.Text.RegularExpressions.Regex.Replace(c.holePosXEval, "(?<![\d.])0\.5(?!\d)", "250"))
+                    holeX = cabMath.solveEquation(cabMath.standaloneHalf.Replace(c.holePosXEval, "250"))
                 Else
                     holeX = cabMath.solveEquation(Replace(c.holePosXEval, "$LX$", "462"))
                 End If
@@ -380,7 +380,7 @@ Public Class LidDetails
             End If
             If c.holePosYEval.StartsWith("=") Then
                 If Not (c.holePosYEval.Contains("$")) Then
-                    holeY = cabMath.solveEquation(System.Text.RegularExpressions.Regex.Replace(c.holePosYEval, "(?<![\d.])0\.5(?!\d)", "250"))
+                    holeY = cabMath.solveEquation(cabMath.standaloneHalf.Replace(c.holePosYEval, "250"))
                 Else
                     holeY = cabMath.solveEquation(c.holePosYEval)
                 End If
@@ -396,13 +396,13 @@ Public Class LidDetails
                 ' half-lid height; $PLZ$ or $LZ$ on the upper half lid becomes 250.
                 If c.holeReferenceID = 2 Or c.holeReferenceID = 22 Then
                     If Not (tmpEquation.Contains("$")) Then
-                        holeZ = cabMath.solveEquation(System.Text.RegularExpressions.Regex.Replace(tmpEquation, "(?<![\d.])0\.5(?!\d)", "117.5"))
+                        holeZ = cabMath.solveEquation(cabMath.standaloneHalf.Replace(tmpEquation, "117.5"))
                     Else
                         holeZ = cabMath.solveEquation(tmpEquation)
                     End If
                 ElseIf c.holeReferenceID = 3 Or c.holeReferenceID = 23 Then
                     If Not (tmpEquation.Contains("$")) Then
-                        holeZ = cabMath.solveEquation(System.Text.RegularExpressions.Regex.Replace(tmpEquation, "(?<![\d.])0\.5(?!\d)", "117.5"))
+                        holeZ = cabMath.solveEquation(cabMath.standaloneHalf.Replace(tmpEquation, "117.5"))
                     Else
                         If tmpEquation.Contains("$PLZ$") Then
                             holeZ = cabMath.solveEquation(Replace(tmpEquation, "$PLZ$", "250"))
@@ -413,19 +413,19 @@ Public Class LidDetails
                     End If
                 ElseIf c.holeReferenceID = 4 Or c.holeReferenceID = 24 Then
                     If Not (tmpEquation.Contains("$")) Then
-                        holeZ = cabMath.solveEquation(System.Text.RegularExpressions.Regex.Replace(tmpEquation, "(?<![\d.])0\.5(?!\d)", "250"))
+                        holeZ = cabMath.solveEquation(cabMath.standaloneHalf.Replace(tmpEquation, "250"))
                     Else
                         holeZ = cabMath.solveEquation(tmpEquation)
                     End If
                 ElseIf c.holeReferenceID = 5 Or c.holeReferenceID = 25 Then
                     If Not (tmpEquation.Contains("$")) Then
-                        holeZ = cabMath.solveEquation(System.Text.RegularExpressions.Regex.Replace(tmpEquation, "(?<![\d.])0\.5(?!\d)", "250"))
+                        holeZ = cabMath.solveEquation(cabMath.standaloneHalf.Replace(tmpEquation, "250"))
                     Else
                         holeZ = cabMath.solveEquation(tmpEquation)
                     End If
                 Else
                     If Not (tmpEquation.Contains("$")) Then
-                        holeZ = cabMath.solveEquation(System.Text.RegularExpressions.Regex.Replace(tmpEquation, "(?<![\d.])0\.5(?!\d)", "250"))
+                        holeZ = cabMath.solveEquation(cabMath.standaloneHalf.Replace(tmpEquation, "250"))
                     Else
                         holeZ = cabMath.solveEquation(tmpEquation)
                     End If

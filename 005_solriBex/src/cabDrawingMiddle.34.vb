@@ -190,10 +190,10 @@ Partial Module cabDrawingMiddle
                     ' added to the front top. Example: front 400 to 700, so "0.5" becomes "150".
                     ' If the expression then yields -150, Z1 is 550, the middle of the front.
                     If holes.holePosZEval.StartsWith("=") Then
-                        If Not holes.holePosZEval.Contains("$") And Not System.Text.RegularExpressions.Regex.IsMatch(holes.holePosZEval, "(?<![\d.])0\.5(?!\d)") Then
+                        If Not holes.holePosZEval.Contains("$") And Not standaloneHalf.IsMatch(holes.holePosZEval) Then
 
-                        ElseIf Not holes.holePosZEval.Contains("$") And System.Text.RegularExpressions.Regex.IsMatch(holes.holePosZEval, "(?<![\d.])0\.5(?!\d)") Then
-                            referencePosZ1 = globalVars.cabParameterList(globalVars.cabParameterActive).cabPartList(idF).posZprop + globalVars.cabParameterList(globalVars.cabParameterActive).cabPartList(idF).lengthZprop + solveEquation(System.Text.RegularExpressions.Regex.Replace(holes.holePosZEval, "(?<![\d.])0\.5(?!\d)", CStr(globalVars.cabParameterList(globalVars.cabParameterActive).cabPartList(idF).lengthZprop / 2)))
+                        ElseIf Not holes.holePosZEval.Contains("$") And standaloneHalf.IsMatch(holes.holePosZEval) Then
+                            referencePosZ1 = globalVars.cabParameterList(globalVars.cabParameterActive).cabPartList(idF).posZprop + globalVars.cabParameterList(globalVars.cabParameterActive).cabPartList(idF).lengthZprop + solveEquation(standaloneHalf.Replace(holes.holePosZEval, CStr(globalVars.cabParameterList(globalVars.cabParameterActive).cabPartList(idF).lengthZprop / 2)))
 
                         Else
                             ' $CLZ$ and $PDZ$ values are measured from the area top; any other
@@ -214,7 +214,7 @@ Partial Module cabDrawingMiddle
 
                     If holes.holePosZEval.StartsWith("=") Then
                         If Not holes.holePosZEval.Contains("$") Then
-                            referencePosZ1 = globalVars.cabParameterList(globalVars.cabParameterActive).cabPartList(idF).posZprop + globalVars.cabParameterList(globalVars.cabParameterActive).cabPartList(idF).lengthZprop + solveEquation(System.Text.RegularExpressions.Regex.Replace(holes.holePosZEval, "(?<![\d.])0\.5(?!\d)", CStr(globalVars.cabParameterList(globalVars.cabParameterActive).cabPartList(idF).lengthZprop / 2)))
+                            referencePosZ1 = globalVars.cabParameterList(globalVars.cabParameterActive).cabPartList(idF).posZprop + globalVars.cabParameterList(globalVars.cabParameterActive).cabPartList(idF).lengthZprop + solveEquation(standaloneHalf.Replace(holes.holePosZEval, CStr(globalVars.cabParameterList(globalVars.cabParameterActive).cabPartList(idF).lengthZprop / 2)))
 
                         Else
                             referencePosZ1 = globalVars.cabParameterList(globalVars.cabParameterActive).cabPartList(idF).posZprop + globalVars.cabParameterList(globalVars.cabParameterActive).cabPartList(idF).lengthZprop + solveEquation(replaceVarInString(holes.holePosZEval, cabAreaIn.idCAprop, globalVars.cabParameterActive, idF))
@@ -228,7 +228,7 @@ Partial Module cabDrawingMiddle
                     referencePosX2 = globalVars.cabParameterList(globalVars.cabParameterActive).cabPartList(idF).posXprop + globalVars.cabParameterList(globalVars.cabParameterActive).cabPartList(idF).lengthXprop
                     If holes.holePosZEval.StartsWith("=") Then
                         If Not holes.holePosZEval.Contains("$") Then
-                            referencePosZ1 = globalVars.cabParameterList(globalVars.cabParameterActive).cabPartList(idF).posZprop + solveEquation(System.Text.RegularExpressions.Regex.Replace(holes.holePosZEval, "(?<![\d.])0\.5(?!\d)", CStr(globalVars.cabParameterList(globalVars.cabParameterActive).cabPartList(idF).lengthZprop / 2)))
+                            referencePosZ1 = globalVars.cabParameterList(globalVars.cabParameterActive).cabPartList(idF).posZprop + solveEquation(standaloneHalf.Replace(holes.holePosZEval, CStr(globalVars.cabParameterList(globalVars.cabParameterActive).cabPartList(idF).lengthZprop / 2)))
                         Else
                             referencePosZ1 = globalVars.cabParameterList(globalVars.cabParameterActive).cabPartList(idF).posZprop + solveEquation(replaceVarInString(holes.holePosZEval, cabAreaIn.idCAprop, globalVars.cabParameterActive, idF))
                         End If
@@ -244,7 +244,7 @@ Partial Module cabDrawingMiddle
                     referencePosX2 = globalVars.cabParameterList(globalVars.cabParameterActive).cabPartList(idF).posXprop + globalVars.cabParameterList(globalVars.cabParameterActive).cabPartList(idF).lengthXprop
                     If holes.holePosZEval.StartsWith("=") Then
                         If Not holes.holePosXEval.Contains("$") Then
-                            referencePosZ1 = globalVars.cabParameterList(globalVars.cabParameterActive).cabPartList(idF).posZprop + solveEquation(System.Text.RegularExpressions.Regex.Replace(holes.holePosZEval, "(?<![\d.])0\.5(?!\d)", CStr(globalVars.cabParameterList(globalVars.cabParameterActive).cabPartList(idF).lengthZprop / 2)))
+                            referencePosZ1 = globalVars.cabParameterList(globalVars.cabParameterActive).cabPartList(idF).posZprop + solveEquation(standaloneHalf.Replace(holes.holePosZEval, CStr(globalVars.cabParameterList(globalVars.cabParameterActive).cabPartList(idF).lengthZprop / 2)))
                         Else
                             referencePosZ1 = globalVars.cabParameterList(globalVars.cabParameterActive).cabPartList(idF).posZprop + solveEquation(replaceVarInString(holes.holePosZEval, cabAreaIn.idCAprop, globalVars.cabParameterActive, idF))
                         End If
@@ -298,7 +298,7 @@ Partial Module cabDrawingMiddle
                     End If
                     If holes.holePosZEval.StartsWith("=") Then
                         If Not holes.holePosZEval.Contains("$") Then
-                            referencePosZ1 = globalVars.cabParameterList(globalVars.cabParameterActive).cabPartList(idF).posZprop + solveEquation(System.Text.RegularExpressions.Regex.Replace(holes.holePosZEval, "(?<![\d.])0\.5(?!\d)", CStr(globalVars.cabParameterList(globalVars.cabParameterActive).cabPartList(idF).lengthZprop / 2)))
+                            referencePosZ1 = globalVars.cabParameterList(globalVars.cabParameterActive).cabPartList(idF).posZprop + solveEquation(standaloneHalf.Replace(holes.holePosZEval, CStr(globalVars.cabParameterList(globalVars.cabParameterActive).cabPartList(idF).lengthZprop / 2)))
                         Else
                             ' Without "=" or with a "$" the Z base comes from checkID, the last
                             ' front as stored, not from the frame-adjusted idF. Only the "0.5"
@@ -316,7 +316,7 @@ Partial Module cabDrawingMiddle
 
                     If holes.holePosZEval.StartsWith("=") Then
                         If Not holes.holePosZEval.Contains("$") Then
-                            referencePosZ2 = globalVars.cabParameterList(globalVars.cabParameterActive).cabPartList(idF).posZprop + solveEquation(System.Text.RegularExpressions.Regex.Replace(holes.holePosZEval, "(?<![\d.])0\.5(?!\d)", CStr(globalVars.cabParameterList(globalVars.cabParameterActive).cabPartList(idF).lengthZprop / 2)))
+                            referencePosZ2 = globalVars.cabParameterList(globalVars.cabParameterActive).cabPartList(idF).posZprop + solveEquation(standaloneHalf.Replace(holes.holePosZEval, CStr(globalVars.cabParameterList(globalVars.cabParameterActive).cabPartList(idF).lengthZprop / 2)))
                         Else
                             referencePosZ2 = globalVars.cabParameterList(globalVars.cabParameterActive).cabPartList(idF).posZprop + solveEquation(replaceVarInString(holes.holePosZEval, cabAreaIn.idCAprop, globalVars.cabParameterActive, idF))
                         End If
@@ -342,7 +342,7 @@ Partial Module cabDrawingMiddle
                     referencePosX2 = cabAreaIn.posXprop + cabAreaIn.widthprop
                     If holes.holePosZEval.StartsWith("=") Then
                         If Not holes.holePosZEval.Contains("$") Then
-                            referencePosZ1 = globalVars.cabParameterList(globalVars.cabParameterActive).cabPartList(idF).posZprop + globalVars.cabParameterList(globalVars.cabParameterActive).cabPartList(idF).lengthZprop + solveEquation(System.Text.RegularExpressions.Regex.Replace(holes.holePosZEval, "(?<![\d.])0\.5(?!\d)", CStr(globalVars.cabParameterList(globalVars.cabParameterActive).cabPartList(idF).lengthZprop / 2)))
+                            referencePosZ1 = globalVars.cabParameterList(globalVars.cabParameterActive).cabPartList(idF).posZprop + globalVars.cabParameterList(globalVars.cabParameterActive).cabPartList(idF).lengthZprop + solveEquation(standaloneHalf.Replace(holes.holePosZEval, CStr(globalVars.cabParameterList(globalVars.cabParameterActive).cabPartList(idF).lengthZprop / 2)))
                         Else
                             ' $CLZ$ here is measured from the cabinet's Z position, not from the
                             ' front or area.
@@ -361,7 +361,7 @@ Partial Module cabDrawingMiddle
                     referencePosX2 = cabAreaIn.posXprop + cabAreaIn.widthprop
                     If holes.holePosZEval.StartsWith("=") Then
                         If Not holes.holePosZEval.Contains("$") Then
-                            referencePosZ1 = globalVars.cabParameterList(globalVars.cabParameterActive).cabPartList(idF).posZprop + globalVars.cabParameterList(globalVars.cabParameterActive).cabPartList(idF).lengthZprop + solveEquation(System.Text.RegularExpressions.Regex.Replace(holes.holePosZEval, "(?<![\d.])0\.5(?!\d)", CStr(globalVars.cabParameterList(globalVars.cabParameterActive).cabPartList(idF).lengthZprop / 2)))
+                            referencePosZ1 = globalVars.cabParameterList(globalVars.cabParameterActive).cabPartList(idF).posZprop + globalVars.cabParameterList(globalVars.cabParameterActive).cabPartList(idF).lengthZprop + solveEquation(standaloneHalf.Replace(holes.holePosZEval, CStr(globalVars.cabParameterList(globalVars.cabParameterActive).cabPartList(idF).lengthZprop / 2)))
                         Else
                             If Not holes.holePosZEval.Contains("$CLZ$") Then
                                 referencePosZ1 = globalVars.cabParameterList(globalVars.cabParameterActive).cabPartList(idF).posZprop + globalVars.cabParameterList(globalVars.cabParameterActive).cabPartList(idF).lengthZprop + solveEquation(replaceVarInString(holes.holePosZEval, cabAreaIn.idCAprop, globalVars.cabParameterActive, idF))
@@ -382,7 +382,7 @@ Partial Module cabDrawingMiddle
                     referencePosX2 = (cabAreaIn.posXprop + cabAreaIn.widthprop) - moveBaseX
                     If holes.holePosZEval.StartsWith("=") Then
                         If Not holes.holePosZEval.Contains("$") Then
-                            referencePosZ1 = globalVars.cabParameterList(globalVars.cabParameterActive).cabPartList(idF).posZprop + globalVars.cabParameterList(globalVars.cabParameterActive).cabPartList(idF).lengthZprop + solveEquation(System.Text.RegularExpressions.Regex.Replace(holes.holePosZEval, "(?<![\d.])0\.5(?!\d)", CStr(globalVars.cabParameterList(globalVars.cabParameterActive).cabPartList(idF).lengthZprop / 2)))
+                            referencePosZ1 = globalVars.cabParameterList(globalVars.cabParameterActive).cabPartList(idF).posZprop + globalVars.cabParameterList(globalVars.cabParameterActive).cabPartList(idF).lengthZprop + solveEquation(standaloneHalf.Replace(holes.holePosZEval, CStr(globalVars.cabParameterList(globalVars.cabParameterActive).cabPartList(idF).lengthZprop / 2)))
                         Else
                             If Not holes.holePosZEval.Contains("$CLZ$") Then
                                 referencePosZ1 = globalVars.cabParameterList(globalVars.cabParameterActive).cabPartList(idF).posZprop + globalVars.cabParameterList(globalVars.cabParameterActive).cabPartList(idF).lengthZprop + solveEquation(replaceVarInString(holes.holePosZEval, cabAreaIn.idCAprop, globalVars.cabParameterActive, idF))

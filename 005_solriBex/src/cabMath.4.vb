@@ -452,6 +452,12 @@ Partial Module cabMath
     End Function
 
     ''' <summary>
+    ''' A 0.5 standing alone in a hole formula, which stands for half a length; the 0.5 inside
+    ''' another number such as 10.5 does not match.
+    ''' </summary>
+    Public ReadOnly standaloneHalf As New System.Text.RegularExpressions.Regex("(?<![\d.])0\.5(?!\d)")
+
+    ''' <summary>
     ''' Evaluates a formula string with DataTable.Compute. Nothing or "0" gives 0. Results that are
     ''' not numbers come back as codes: -9999.9999 for an error or an empty formula, -9999.9998 for
     ''' an empty result from a non empty formula, -99991 for True and -99992 for False.
