@@ -55,9 +55,8 @@ Partial Public Class TelteDex2017
                     ' like an empty entry and resets the offset to the standard value.
                     Dim cdm2 As String = InputBox(cdm, "", "0")
                     Dim cdm1() As String = Split(cdu.partIDStr, infoTrenner)
-                    Dim cdn, cdo As String
+                    Dim cdn As String
                     cdn = ""
-                    cdo = ""
                     If cdu.partIDStr.EndsWith("TB") Then
                         Dim cdm0 As String = cdm1.Last
                         ' The first field holds 1-based cabinet and part numbers, so 1 is
@@ -132,19 +131,10 @@ Partial Public Class TelteDex2017
                                         End If
                                         cdn &= infoTrenner & cabParameterList(cabParameterActive).cabPartList(cdm6).idPartStr & infoTrenner & cabParameterList(cabParameterActive).cabPartList(cdm7).idPartStr
                                         cdn &= infoTrenner & cabParameterList(cabParameterActive).cabPartList(cdm6).idParentAreaprop & infoTrenner & cabParameterList(cabParameterActive).cabPartList(cdm7).idParentAreaprop
-
-                                        ' cdo holds only the part-pair suffix, without the hole
-                                        ' fields. An empty entry removes every backup entry whose
-                                        ' ID starts with the full key in cdn.
-                                        cdo &= infoTrenner & cabParameterList(cabParameterActive).cabPartList(cdm6).idPartStr & infoTrenner & cabParameterList(cabParameterActive).cabPartList(cdm7).idPartStr
-                                        cdo &= infoTrenner & cabParameterList(cabParameterActive).cabPartList(cdm6).idParentAreaprop & infoTrenner & cabParameterList(cabParameterActive).cabPartList(cdm7).idParentAreaprop
                                     Else
                                         cdn = cdm4(0) & infoTrenner & cdm4(1)
                                         cdn &= infoTrenner & cabParameterList(cabParameterActive).cabPartList(cdm6).idPartStr & infoTrenner & cabParameterList(cabParameterActive).cabPartList(cdm7).idPartStr
                                         cdn &= infoTrenner & cabParameterList(cabParameterActive).cabPartList(cdm6).idParentAreaprop & infoTrenner & cabParameterList(cabParameterActive).cabPartList(cdm7).idParentAreaprop
-
-                                        cdo &= infoTrenner & cabParameterList(cabParameterActive).cabPartList(cdm6).idPartStr & infoTrenner & cabParameterList(cabParameterActive).cabPartList(cdm7).idPartStr
-                                        cdo &= infoTrenner & cabParameterList(cabParameterActive).cabPartList(cdm6).idParentAreaprop & infoTrenner & cabParameterList(cabParameterActive).cabPartList(cdm7).idParentAreaprop
 
                                     End If
                                 End If
