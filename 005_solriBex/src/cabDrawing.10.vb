@@ -69,7 +69,7 @@ Partial Module cabDrawing
                     str111 = x(0).Nodes.Find((string1 & "_" & hbText), True)
                 End If
 
-                If str111(0).Nodes.Find((string1 & "_" & hbText & "_" & IDLeft), True).Length = 0 And IDLeft >= 0 Then
+                If str111(0).Nodes.Find((string1 & "_" & hbText & "_" & IDLeft & "p"), True).Length = 0 And IDLeft >= 0 Then
                     str111(0).Nodes.Add(string1 & "_" & hbText & "_" & IDLeft & "p", cabParameterList(cabActive).cabPartList(IDLeft).partName & " (" & IDLeft & ")")
                 Else
                     ' When the lookup finds a match, the id is stored but not spread to other
@@ -110,7 +110,7 @@ Partial Module cabDrawing
 
         ' When the next area is a sub-area (10 or more) and this one is not, the left part is
         ' copied into every area with idSubAreaprop of 20 or more, but only where it is missing.
-        If cabParameterList(cabActive).cabAreaList.Count > IDArea + 1 AndAlso (cabParameterList(cabActive).cabAreaList(IDArea + 1).idSubAreaprop >= 10 And cabParameterList(cabActive).cabAreaList(IDArea).idSubAreaprop < 10) Then
+        If IDLeft >= 0 AndAlso cabParameterList(cabActive).cabAreaList.Count > IDArea + 1 AndAlso (cabParameterList(cabActive).cabAreaList(IDArea + 1).idSubAreaprop >= 10 And cabParameterList(cabActive).cabAreaList(IDArea).idSubAreaprop < 10) Then
 
             Dim lstCabArea As List(Of cabArea) = cabParameterList(cabActive).cabAreaList.Where(Function(a) a.idSubAreaprop >= 20).ToList
             If lstCabArea.Count > 0 Then
@@ -193,7 +193,7 @@ Partial Module cabDrawing
                     str111 = x(0).Nodes.Find((string1 & "_" & hbText), True)
                 End If
 
-                Dim str1111 As TreeNode() = str111(0).Nodes.Find((string1 & "_" & hbText & "_" & IDRight), True)
+                Dim str1111 As TreeNode() = str111(0).Nodes.Find((string1 & "_" & hbText & "_" & IDRight & "p"), True)
 
                 If IDRight >= 0 Then
                     If str1111.Length = 0 Then
@@ -312,7 +312,7 @@ Partial Module cabDrawing
                         str111 = x(0).Nodes.Find((string1 & "_" & hbText), True)
                     End If
 
-                    If str111(0).Nodes.Find((string1 & "_" & hbText & "_" & IDBottom), True).Length = 0 Then
+                    If str111(0).Nodes.Find((string1 & "_" & hbText & "_" & IDBottom & "p"), True).Length = 0 Then
                         str111(0).Nodes.Add(string1 & "_" & hbText & "_" & IDBottom & "p", cabParameterList(cabActive).cabPartList(IDBottom).partName & " (" & IDBottom & ")")
                     Else
                         cabParameterList(cabActive).cabAreaList(IDArea).idBottomprop.Add(IDBottom)
@@ -387,7 +387,9 @@ Partial Module cabDrawing
 
             Dim hsText As String = "Con"
             Dim hbText As String = "Top"
-            If Not movingMouse Then
+            ' A part rotated about Y in an unrotated cabinet gets a tree node only where it is stored.
+            Dim topLinked As Boolean = Not (cabParameterList(cabActive).cabPartList(IDTop).rotateYprop <> 0 And cabParameterList(cabActive).cabAngleZprop = 0) OrElse (cabParameterList(cabActive).cabAreaList(IDArea).posXprop < cabParameterList(cabActive).cabPartList(IDTop).partPolygonBottom(1).x And cabParameterList(cabActive).cabAreaList(IDArea).posXprop + cabParameterList(cabActive).cabAreaList(IDArea).widthprop > cabParameterList(cabActive).cabPartList(IDTop).partPolygonBottom(0).x)
+            If Not movingMouse AndAlso topLinked Then
                 Dim string1 As String = cabParameterList(cabActive).cabAreaList(IDArea).cabAreaParameters.areaIDString & "_" & hsText
                 Dim x As TreeNode() = TelteDex2017.TreeView1.Nodes.Find(cabParameterList(cabActive).cabAreaList(IDArea).cabAreaParameters.areaIDString, True)
 
@@ -404,7 +406,7 @@ Partial Module cabDrawing
                         str111 = x(0).Nodes.Find((string1 & "_" & hbText), True)
                     End If
 
-                    If str111(0).Nodes.Find((string1 & "_" & hbText & "_" & IDTop), True).Length = 0 Then
+                    If str111(0).Nodes.Find((string1 & "_" & hbText & "_" & IDTop & "p"), True).Length = 0 Then
                         str111(0).Nodes.Add(string1 & "_" & hbText & "_" & IDTop & "p", cabParameterList(cabActive).cabPartList(IDTop).partName & " (" & IDTop & ")")
                     Else
                         cabParameterList(cabActive).cabAreaList(IDArea).idTopprop.Add(IDTop)
@@ -467,7 +469,7 @@ Partial Module cabDrawing
                     str111 = x(0).Nodes.Find((string1 & "_" & hbText), True)
                 End If
 
-                Dim str1111 As TreeNode() = str111(0).Nodes.Find((string1 & "_" & hbText & "_" & IDBack), True)
+                Dim str1111 As TreeNode() = str111(0).Nodes.Find((string1 & "_" & hbText & "_" & IDBack & "p"), True)
 
                 If IDBack >= 0 Then
                     If str1111.Length = 0 Then
@@ -525,7 +527,7 @@ Partial Module cabDrawing
                     str111 = x(0).Nodes.Find((string1 & "_" & hbText), True)
                 End If
 
-                Dim str1111 As TreeNode() = str111(0).Nodes.Find((string1 & "_" & hbText & "_" & IDFront), True)
+                Dim str1111 As TreeNode() = str111(0).Nodes.Find((string1 & "_" & hbText & "_" & IDFront & "p"), True)
 
                 If IDFront >= 0 Then
                     If str1111.Length = 0 Then
