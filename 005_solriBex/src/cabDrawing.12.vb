@@ -70,15 +70,17 @@ Partial Module cabDrawing
             End If
         End If
 
+        Dim part1XSOrig As Double = part1XS
         For Each idPart2Part As Integer In idPart2
             ' A negative id ends the whole method, so ids listed after it are not handled either.
             If idPart2Part < 0 Then Exit Sub
+            part1XS = part1XSOrig
 
             isLeftCabinet = 0
-            ' The count check keeps partID1, used here as an index into cab2's parts, within
-            ' range.
-            If globalVars.cabParameterList(cab2ID).cabPartList.Count > partID1 Then
-                If Not globalVars.cabParameterList(cab2ID).cabPartList(partID1).angleLeftprop = 0 And Not globalVars.cabParameterList(cab2ID).cabPartList(partID1).angleLeftprop = 90 Then
+            ' isLeftCabinet marks a left angle of part1 (active cabinet) other than 0 or 90, as in
+            ' the sibling cab-to-cab routines.
+            If globalVars.cabParameterList(globalVars.cabParameterActive).cabPartList.Count > partID1 Then
+                If Not globalVars.cabParameterList(globalVars.cabParameterActive).cabPartList(partID1).angleLeftprop = 0 And Not globalVars.cabParameterList(globalVars.cabParameterActive).cabPartList(partID1).angleLeftprop = 90 Then
                     isLeftCabinet = 1
                 End If
             End If
@@ -96,9 +98,8 @@ Partial Module cabDrawing
             part2YE = globalVars.cabParameterList(cab2ID).cabPartList(idPart2Part).posYprop + globalVars.cabParameterList(cab2ID).cabPartList(idPart2Part).lengthYprop
             part2ZE = globalVars.cabParameterList(cab2ID).cabPartList(idPart2Part).posZprop + globalVars.cabParameterList(cab2ID).cabPartList(idPart2Part).lengthZprop
 
-            ' Only this first test reads cab2's rotation. The 270 test and the fallback read the
-            ' active cabinet's.
-            If globalVars.cabParameterList(cab2ID).cabAngleZprop = 90 Then
+            ' The clip follows the active cabinet's rotation, like its clamp values.
+            If globalVars.cabParameterList(globalVars.cabParameterActive).cabAngleZprop = 90 Then
                 ' With inside-back connections, part2 is clipped where it would pass the inner
                 ' back plane. Example: roomWidth 3000, cabDepth 600, depthprop 560, yDiffFront 0
                 ' and cabPosY 0 give 2960, then 2941 with offsetParts 19.
@@ -268,7 +269,7 @@ Partial Module cabDrawing
 
                             Dim connAreaTmp = New connectionAreas(part1XS, part1YS, startZ, part1XS, part1YE, endZ, partID1, globalVars.cabParameterList(globalVars.cabParameterActive).partType(globalVars.cabParameterList(globalVars.cabParameterActive).cabPartList(partID1).partType).partTypeThickness,
                                                      globalVars.cabParameterList(globalVars.cabParameterActive).cabPartList(partID1).rotateYprop,
-                                                     idPart2Part, globalVars.cabParameterList(globalVars.cabParameterActive).partType(globalVars.cabParameterList(cab2ID).cabPartList(idPart2Part).partType).partTypeThickness,
+                                                     idPart2Part, globalVars.cabParameterList(cab2ID).partType(globalVars.cabParameterList(cab2ID).cabPartList(idPart2Part).partType).partTypeThickness,
                                                      globalVars.cabParameterList(cab2ID).cabPartList(idPart2Part).rotateYprop, tmpRotate, 0, moveConn, "ZX", endZ - startZ, partType1, 0, isLeftCabinet)
 
                             ' Areas towards another cabinet also carry its id.
@@ -288,6 +289,7 @@ Partial Module cabDrawing
 
                         ElseIf startZ < part2ZE And startZ >= part2ZS Then
 
+                            Dim idConnArea As Integer = globalVars.cabParameterList(globalVars.cabParameterActive).cabConnectionAreas.Count
                             ' When the Y overlap equals the full thickness within 0.01, connectors
                             ' move and the Z overlap is passed as the size.
                             If Math.Abs((endY - startY - globalVars.cabParameterList(globalVars.cabParameterActive).partType(globalVars.cabParameterList(globalVars.cabParameterActive).cabPartList(partID1).partType).partTypeThicknessGes)) < 0.01 Then
@@ -296,7 +298,7 @@ Partial Module cabDrawing
                                 Dim connAreaTmp = New connectionAreas(part1XS, startY, startZ, part1XS, endY, minWert(part1ZE, part2ZE), partID1,
                                                             globalVars.cabParameterList(globalVars.cabParameterActive).partType(globalVars.cabParameterList(globalVars.cabParameterActive).cabPartList(partID1).partType).partTypeThickness,
                                                              globalVars.cabParameterList(globalVars.cabParameterActive).cabPartList(partID1).rotateYprop,
-                                                             idPart2Part, globalVars.cabParameterList(globalVars.cabParameterActive).partType(globalVars.cabParameterList(cab2ID).cabPartList(idPart2Part).partType).partTypeThickness,
+                                                             idPart2Part, globalVars.cabParameterList(cab2ID).partType(globalVars.cabParameterList(cab2ID).cabPartList(idPart2Part).partType).partTypeThickness,
                                                              globalVars.cabParameterList(cab2ID).cabPartList(idPart2Part).rotateYprop, tmpRotate, connNo, moveConn, "XY", minWert(part1ZE, part2ZE) - startZ,
                                                              endY - startY, 0, isLeftCabinet)
                                 If cab2ID <> globalVars.cabParameterActive Then
@@ -308,10 +310,12 @@ Partial Module cabDrawing
                                 Call changeVarsUI.cabParameterList_cabConnectionAreas_AddCab2ID(globalVars.cabParameterActive, connAreaTmp, cab2ID)
                             Else
 
+                                partType1 = globalVars.cabParameterList(globalVars.cabParameterActive).partType(globalVars.cabParameterList(globalVars.cabParameterActive).cabPartList(partID1).partType).partTypeThickness
+
                                 Dim connAreaTmp = New connectionAreas(part1XS, startY, startZ, part1XS, endY, minWert(part1ZE, part2ZE), partID1,
                                                             globalVars.cabParameterList(globalVars.cabParameterActive).partType(globalVars.cabParameterList(globalVars.cabParameterActive).cabPartList(partID1).partType).partTypeThickness,
                                                              globalVars.cabParameterList(globalVars.cabParameterActive).cabPartList(partID1).rotateYprop,
-                                                             idPart2Part, globalVars.cabParameterList(globalVars.cabParameterActive).partType(globalVars.cabParameterList(cab2ID).cabPartList(idPart2Part).partType).partTypeThickness,
+                                                             idPart2Part, globalVars.cabParameterList(cab2ID).partType(globalVars.cabParameterList(cab2ID).cabPartList(idPart2Part).partType).partTypeThickness,
                                                              globalVars.cabParameterList(cab2ID).cabPartList(idPart2Part).rotateYprop, tmpRotate, connNo, moveConn, "XY", endY - startY,
                                                              partType1, 0, isLeftCabinet)
                                 If cab2ID <> globalVars.cabParameterActive Then
@@ -325,8 +329,10 @@ Partial Module cabDrawing
                             End If
 
 
-                            ' Turns whichever area is last in the list after either add above.
-                            Call rotateConnectionAreaToWall(globalVars.cabParameterList(globalVars.cabParameterActive).cabConnectionAreas.Count - 1)
+                            ' Turns the new area only when either add above appended one.
+                            If idConnArea < globalVars.cabParameterList(globalVars.cabParameterActive).cabConnectionAreas.Count Then
+                                Call rotateConnectionAreaToWall(globalVars.cabParameterList(globalVars.cabParameterActive).cabConnectionAreas.Count - 1)
+                            End If
 
                         End If
 
