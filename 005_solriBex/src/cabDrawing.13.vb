@@ -24,14 +24,16 @@ Partial Module cabDrawing
         If globalVars.cabParameterList(globalVars.cabParameterActive).cabAngleZprop = 0 Then
             If Math.Abs(part1YE - part1YS - thicknessPart1) > 0.01 Then thicknessPart1 = part1YE - part1YS
         End If
+        Dim part1XSOrig As Double = part1XS
         For Each partTemp2 As Integer In foundParts
             ' A negative index ends the whole sub rather than skipping that part.
             If partTemp2 < 0 Then Exit Sub
+            part1XS = part1XSOrig
             Dim handleMode As Integer = 0
-            ' The guard keeps index partID1 inside the cab2 part list before its left angle is
-            ' read. handleMode 1 marks a left angle other than 0 or 90.
-            If globalVars.cabParameterList(cab2ID).cabPartList.Count - 1 > partID1 Then
-                If (globalVars.cabParameterList(cab2ID).cabPartList(partID1).angleLeftprop <> 0) And (globalVars.cabParameterList(cab2ID).cabPartList(partID1).angleLeftprop <> 90) Then
+            ' handleMode 1 marks a left angle of part1 (active cab) other than 0 or 90, as in the
+            ' sibling cab-to-cab routines.
+            If globalVars.cabParameterList(globalVars.cabParameterActive).cabPartList.Count > partID1 Then
+                If (globalVars.cabParameterList(globalVars.cabParameterActive).cabPartList(partID1).angleLeftprop <> 0) And (globalVars.cabParameterList(globalVars.cabParameterActive).cabPartList(partID1).angleLeftprop <> 90) Then
                     handleMode = 1
                 End If
             End If
@@ -44,7 +46,7 @@ Partial Module cabDrawing
             Dim part2ZS As Double = globalVars.cabParameterList(cab2ID).cabPartList(partTemp2).posZprop
             Dim part2ZE As Double = globalVars.cabParameterList(cab2ID).cabPartList(partTemp2).posZprop + globalVars.cabParameterList(cab2ID).cabPartList(partTemp2).lengthZprop
             'If part has rotateY then move to wall
-            If globalVars.cabParameterList(cab2ID).cabAngleZprop = 90 Then
+            If globalVars.cabParameterList(globalVars.cabParameterActive).cabAngleZprop = 90 Then
                 ' Only with useCabConnectionInsideBack: an end lying beyond the wall-side limit is
                 ' pulled back to sit behind the part. A positive offsetParts of the parent area
                 ' shortens it further.
@@ -136,7 +138,7 @@ Partial Module cabDrawing
                                 Dim part1Thickness As Double = globalVars.cabParameterList(globalVars.cabParameterActive).partType(globalVars.cabParameterList(globalVars.cabParameterActive).cabPartList(partID1).partType).partTypeThickness
                                 ' The count before adding shows whether the add grew the list.
                                 Dim connAreasCount As Integer = globalVars.cabParameterList(globalVars.cabParameterActive).cabConnectionAreas.Count
-                                Dim newConnectAreaDummy As New connectionAreas(part1XE, part1YS, part2ZSRotated, part1XE, part1YE, part2ZERotated, partID1, globalVars.cabParameterList(globalVars.cabParameterActive).partType(globalVars.cabParameterList(globalVars.cabParameterActive).cabPartList(partID1).partType).partTypeThickness, globalVars.cabParameterList(globalVars.cabParameterActive).cabPartList(partID1).rotateYprop, partTemp2, globalVars.cabParameterList(globalVars.cabParameterActive).partType(globalVars.cabParameterList(cab2ID).cabPartList(partTemp2).partType).partTypeThickness, globalVars.cabParameterList(cab2ID).cabPartList(partTemp2).rotateYprop, rotateAngleY, 0, noConnector, "ZX", part2ZERotated - part2ZSRotated, part1Thickness, 0, handleMode)
+                                Dim newConnectAreaDummy As New connectionAreas(part1XE, part1YS, part2ZSRotated, part1XE, part1YE, part2ZERotated, partID1, globalVars.cabParameterList(globalVars.cabParameterActive).partType(globalVars.cabParameterList(globalVars.cabParameterActive).cabPartList(partID1).partType).partTypeThickness, globalVars.cabParameterList(globalVars.cabParameterActive).cabPartList(partID1).rotateYprop, partTemp2, globalVars.cabParameterList(cab2ID).partType(globalVars.cabParameterList(cab2ID).cabPartList(partTemp2).partType).partTypeThickness, globalVars.cabParameterList(cab2ID).cabPartList(partTemp2).rotateYprop, rotateAngleY, 0, noConnector, "ZX", part2ZERotated - part2ZSRotated, part1Thickness, 0, handleMode)
                                 ' The second cab id is only set when it is a different cab.
                                 If cab2ID <> globalVars.cabParameterActive Then newConnectAreaDummy.connectionAreaCabID2 = cab2ID
                                 changeVarsUI.cabParameterList_cabConnectionAreas_AddCab2ID(globalVars.cabParameterActive, newConnectAreaDummy, cab2ID)
@@ -151,17 +153,18 @@ Partial Module cabDrawing
                                     Dim part1Thickness As Double = globalVars.cabParameterList(cab2ID).partType(globalVars.cabParameterList(cab2ID).cabPartList(partTemp2).partType).partTypeThickness
                                     ' When the overlap equals the total thickness of part1 within
                                     ' 0.01, the area sits at part1XE; otherwise at part1XS.
+                                    Dim connAreasCount As Integer = globalVars.cabParameterList(globalVars.cabParameterActive).cabConnectionAreas.Count
                                     If Math.Abs(connectAreaMaxX - connectAreaMinX - globalVars.cabParameterList(globalVars.cabParameterActive).partType(globalVars.cabParameterList(globalVars.cabParameterActive).cabPartList(partID1).partType).partTypeThicknessGes) < 0.01 Then
-                                        Dim newConnectAreaDummy As New connectionAreas(part1XE, connectAreaMinX, part2ZSRotated, part1XE, connectAreaMaxX, cabMath.minWert(part1ZE, part2ZE), partID1, globalVars.cabParameterList(globalVars.cabParameterActive).partType(globalVars.cabParameterList(globalVars.cabParameterActive).cabPartList(partID1).partType).partTypeThickness, globalVars.cabParameterList(globalVars.cabParameterActive).cabPartList(partID1).rotateYprop, partTemp2, globalVars.cabParameterList(globalVars.cabParameterActive).partType(globalVars.cabParameterList(cab2ID).cabPartList(partTemp2).partType).partTypeThickness, globalVars.cabParameterList(cab2ID).cabPartList(partTemp2).rotateYprop, rotateAngleY, idRotation, noConnector, "XY", cabMath.minWert(part1ZE, part2ZE) - part2ZSRotated, connectAreaMaxX - connectAreaMinX, 0, handleMode)
+                                        Dim newConnectAreaDummy As New connectionAreas(part1XE, connectAreaMinX, part2ZSRotated, part1XE, connectAreaMaxX, cabMath.minWert(part1ZE, part2ZE), partID1, globalVars.cabParameterList(globalVars.cabParameterActive).partType(globalVars.cabParameterList(globalVars.cabParameterActive).cabPartList(partID1).partType).partTypeThickness, globalVars.cabParameterList(globalVars.cabParameterActive).cabPartList(partID1).rotateYprop, partTemp2, globalVars.cabParameterList(cab2ID).partType(globalVars.cabParameterList(cab2ID).cabPartList(partTemp2).partType).partTypeThickness, globalVars.cabParameterList(cab2ID).cabPartList(partTemp2).rotateYprop, rotateAngleY, idRotation, noConnector, "XY", cabMath.minWert(part1ZE, part2ZE) - part2ZSRotated, connectAreaMaxX - connectAreaMinX, 0, handleMode)
                                         If cab2ID <> globalVars.cabParameterActive Then newConnectAreaDummy.connectionAreaCabID2 = cab2ID
                                         changeVarsUI.cabParameterList_cabConnectionAreas_AddCab2ID(globalVars.cabParameterActive, newConnectAreaDummy, cab2ID)
                                     Else
-                                        Dim newConnectAreaDummy As New connectionAreas(part1XS, connectAreaMinX, part2ZSRotated, part1XS, connectAreaMaxX, cabMath.minWert(part1ZE, part2ZE), partID1, globalVars.cabParameterList(globalVars.cabParameterActive).partType(globalVars.cabParameterList(globalVars.cabParameterActive).cabPartList(partID1).partType).partTypeThickness, globalVars.cabParameterList(globalVars.cabParameterActive).cabPartList(partID1).rotateYprop, partTemp2, globalVars.cabParameterList(globalVars.cabParameterActive).partType(globalVars.cabParameterList(cab2ID).cabPartList(partTemp2).partType).partTypeThickness, globalVars.cabParameterList(cab2ID).cabPartList(partTemp2).rotateYprop, rotateAngleY, idRotation, noConnector, "XY", connectAreaMaxX - connectAreaMinX, part1Thickness, 0, handleMode)
+                                        Dim newConnectAreaDummy As New connectionAreas(part1XS, connectAreaMinX, part2ZSRotated, part1XS, connectAreaMaxX, cabMath.minWert(part1ZE, part2ZE), partID1, globalVars.cabParameterList(globalVars.cabParameterActive).partType(globalVars.cabParameterList(globalVars.cabParameterActive).cabPartList(partID1).partType).partTypeThickness, globalVars.cabParameterList(globalVars.cabParameterActive).cabPartList(partID1).rotateYprop, partTemp2, globalVars.cabParameterList(cab2ID).partType(globalVars.cabParameterList(cab2ID).cabPartList(partTemp2).partType).partTypeThickness, globalVars.cabParameterList(cab2ID).cabPartList(partTemp2).rotateYprop, rotateAngleY, idRotation, noConnector, "XY", connectAreaMaxX - connectAreaMinX, part1Thickness, 0, handleMode)
                                         If cab2ID <> globalVars.cabParameterActive Then newConnectAreaDummy.connectionAreaCabID2 = cab2ID
                                         changeVarsUI.cabParameterList_cabConnectionAreas_AddCab2ID(globalVars.cabParameterActive, newConnectAreaDummy, cab2ID)
                                     End If
-                                    ' Expects the new area to be the last entry of the list.
-                                    rotateConnectionAreaToWall(globalVars.cabParameterList(globalVars.cabParameterActive).cabConnectionAreas.Count - 1)
+                                    ' Rotates only when a new area was actually appended.
+                                    If connAreasCount < globalVars.cabParameterList(globalVars.cabParameterActive).cabConnectionAreas.Count Then rotateConnectionAreaToWall(globalVars.cabParameterList(globalVars.cabParameterActive).cabConnectionAreas.Count - 1)
                                 End If
                             End If
                         End If
