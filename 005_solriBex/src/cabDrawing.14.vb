@@ -53,6 +53,7 @@ Partial Module cabDrawing
                 sideMaterial = part1YE - part1YS
             End If
 
+            Dim part1XSOrig As Double = part1XS
             For Each propertyPositionNr As Integer In propertyList
                 ' A negative index ends the whole Sub, so no side part listed after it is
                 ' checked.
@@ -60,10 +61,11 @@ Partial Module cabDrawing
                 Else
                     Exit Sub
                 End If
+                part1XS = part1XSOrig
                 calcDirection = 0
                 ' calcDirection becomes 1 only for a left angle other than 0 or 90. The second
                 ' test runs afterwards and forces 0 again when cab2 is turned to 90 or 270.
-                If globalVars.cabParameterList(cab2ID).cabPartList(partID1).angleLeftprop <> 0 And globalVars.cabParameterList(cab2ID).cabPartList(partID1).angleLeftprop <> 90 Then
+                If globalVars.cabParameterList(globalVars.cabParameterActive).cabPartList(partID1).angleLeftprop <> 0 And globalVars.cabParameterList(globalVars.cabParameterActive).cabPartList(partID1).angleLeftprop <> 90 Then
                     calcDirection = 1
                 End If
                 If globalVars.cabParameterList(cab2ID).cabAngleZprop = 90 Or globalVars.cabParameterList(cab2ID).cabAngleZprop = 270 Then
@@ -81,7 +83,7 @@ Partial Module cabDrawing
 
 
                 'Wenn Richtung Wandposition unten Wandmitte, muss die connectionArea gespiegelt werden und entsprechend positioniert werden
-                If globalVars.cabParameterList(cab2ID).cabAngleZprop = 90 Then
+                If globalVars.cabParameterList(globalVars.cabParameterActive).cabAngleZprop = 90 Then
                     ' In inside-back mode, when the side part reaches past the inner back
                     ' face, its start is clamped to that face. The face is moved inward by the
                     ' parent area's offsetParts when that value is positive.
@@ -215,7 +217,7 @@ Partial Module cabDrawing
                                 Dim tempCab3DGroups As New connectionAreas(part1XE, part1YS, part2ZS2, part1XE, part1YE, part2ZE2, partID1,
                                                     globalVars.cabParameterList(globalVars.cabParameterActive).partType(globalVars.cabParameterList(globalVars.cabParameterActive).cabPartList(partID1).partType).partTypeThickness,
                                                     globalVars.cabParameterList(globalVars.cabParameterActive).cabPartList(partID1).rotateYprop,
-                                                    propertyPositionNr, globalVars.cabParameterList(globalVars.cabParameterActive).partType(globalVars.cabParameterList(cab2ID).cabPartList(propertyPositionNr).partType).partTypeThickness,
+                                                    propertyPositionNr, globalVars.cabParameterList(cab2ID).partType(globalVars.cabParameterList(cab2ID).cabPartList(propertyPositionNr).partType).partTypeThickness,
                                                     globalVars.cabParameterList(cab2ID).cabPartList(propertyPositionNr).rotateYprop, support, 0,
                                                    connectionAreaToFront, "ZX", part2ZE2 - part2ZS2, part1WidthFront, 0, calcDirection)
 
@@ -232,6 +234,7 @@ Partial Module cabDrawing
                             Else
                                 ' The panel's Z start must lie inside the side part's Z range.
                                 If part2ZS2 < part2ZE And part2ZS2 >= part2ZS Then
+                                    Dim connectionAreaCountBefore As Integer = globalVars.cabParameterList(globalVars.cabParameterActive).cabConnectionAreas.Count
                                     ' If the Y overlap equals the total part thickness within
                                     ' 0.01, the area uses the Z overlap as height and the Y
                                     ' overlap as width. Otherwise it uses the Y overlap and
@@ -240,7 +243,7 @@ Partial Module cabDrawing
                                         Dim tempCab3DGroups As New connectionAreas(part1XE, part2YS2, part2ZS2, part1XE, part2YE2, cabMath.minWert(part1ZE, part2ZE), partID1,
                                                     globalVars.cabParameterList(globalVars.cabParameterActive).partType(globalVars.cabParameterList(globalVars.cabParameterActive).cabPartList(partID1).partType).partTypeThickness,
                                                     globalVars.cabParameterList(globalVars.cabParameterActive).cabPartList(partID1).rotateYprop,
-                                                    propertyPositionNr, globalVars.cabParameterList(globalVars.cabParameterActive).partType(globalVars.cabParameterList(cab2ID).cabPartList(propertyPositionNr).partType).partTypeThickness,
+                                                    propertyPositionNr, globalVars.cabParameterList(cab2ID).partType(globalVars.cabParameterList(cab2ID).cabPartList(propertyPositionNr).partType).partTypeThickness,
                                                     globalVars.cabParameterList(cab2ID).cabPartList(propertyPositionNr).rotateYprop, support, ctypeListRCounter,
                                                     connectionAreaToFront, "XY", cabMath.minWert(part1ZE, part2ZE) - part2ZS2, part2YE2 - part2YS2, 0, calcDirection)
                                         If cab2ID <> globalVars.cabParameterActive Then
@@ -248,10 +251,11 @@ Partial Module cabDrawing
                                         End If
                                         changeVarsUI.cabParameterList_cabConnectionAreas_AddCab2ID(globalVars.cabParameterActive, tempCab3DGroups, cab2ID)
                                     Else
+                                        part1WidthFront = globalVars.cabParameterList(globalVars.cabParameterActive).partType(globalVars.cabParameterList(globalVars.cabParameterActive).cabPartList(partID1).partType).partTypeThickness
                                         Dim tempCab3DGroups As New connectionAreas(part1XE, part2YS2, part2ZS2, part1XE, part2YE2, cabMath.minWert(part1ZE, part2ZE), partID1,
                                                     globalVars.cabParameterList(globalVars.cabParameterActive).partType(globalVars.cabParameterList(globalVars.cabParameterActive).cabPartList(partID1).partType).partTypeThickness,
                                                     globalVars.cabParameterList(globalVars.cabParameterActive).cabPartList(partID1).rotateYprop,
-                                                    propertyPositionNr, globalVars.cabParameterList(globalVars.cabParameterActive).partType(globalVars.cabParameterList(cab2ID).cabPartList(propertyPositionNr).partType).partTypeThickness,
+                                                    propertyPositionNr, globalVars.cabParameterList(cab2ID).partType(globalVars.cabParameterList(cab2ID).cabPartList(propertyPositionNr).partType).partTypeThickness,
                                                     globalVars.cabParameterList(cab2ID).cabPartList(propertyPositionNr).rotateYprop, support, ctypeListRCounter,
                                                     connectionAreaToFront, "XY", part2YE2 - part2YS2, part1WidthFront, 0, calcDirection)
                                         If cab2ID <> globalVars.cabParameterActive Then
@@ -259,8 +263,10 @@ Partial Module cabDrawing
                                         End If
                                         changeVarsUI.cabParameterList_cabConnectionAreas_AddCab2ID(globalVars.cabParameterActive, tempCab3DGroups, cab2ID)
                                     End If
-                                    ' Rotates whichever connection area is last in the list.
-                                    rotateConnectionAreaToWall(globalVars.cabParameterList(globalVars.cabParameterActive).cabConnectionAreas.Count - 1)
+                                    ' Rotates the new last area only when the add grew the list.
+                                    If connectionAreaCountBefore < globalVars.cabParameterList(globalVars.cabParameterActive).cabConnectionAreas.Count Then
+                                        rotateConnectionAreaToWall(globalVars.cabParameterList(globalVars.cabParameterActive).cabConnectionAreas.Count - 1)
+                                    End If
                                 End If
                             End If
                         End If
