@@ -52,6 +52,7 @@ Partial Module cabDrawing
             End If
         End If
 
+        Dim part1XSOrig As Double = part1XS
         For Each connectorCabFrontID As Integer In connectorCabFrontList
 
             ' A negative id ends the whole routine, so the panels after it are skipped too,
@@ -59,11 +60,12 @@ Partial Module cabDrawing
             If connectorCabFrontID < 0 Then
                 Exit Sub
             End If
+            part1XS = part1XSOrig
 
             connectorHorizontal = 0
             ' 0 rectangle, 1 triangle
-            If cabParameterList(cab2ID).cabPartList(partID1).angleLeftprop <> 0 And _
-                cabParameterList(cab2ID).cabPartList(partID1).angleLeftprop <> 90 Then
+            If cabParameterList(cabParameterActive).cabPartList(partID1).angleLeftprop <> 0 And _
+                cabParameterList(cabParameterActive).cabPartList(partID1).angleLeftprop <> 90 Then
                 connectorHorizontal = 1
             End If
             ' Cab2 turned to 90 or 270 forces 0 whatever the left angle is.
@@ -79,7 +81,7 @@ Partial Module cabDrawing
             part2YE = cabParameterList(cab2ID).cabPartList(connectorCabFrontID).posYprop + cabParameterList(cab2ID).cabPartList(connectorCabFrontID).lengthYprop
             part2ZE = cabParameterList(cab2ID).cabPartList(connectorCabFrontID).posZprop + cabParameterList(cab2ID).cabPartList(connectorCabFrontID).lengthZprop
 
-            If cabParameterList(cab2ID).cabAngleZprop = 90 Then ' part2 Front 
+            If cabParameterList(cabParameterActive).cabAngleZprop = 90 Then ' part2 Front 
                 ' part1 , back 
                 If useCabConnectionInsideBack And part2XE - cabParameterList(cabParameterActive).cabPosYprop > roomWidth - (cabDepth - cabParameterList(cabParameterActive).cabAreaList(0).depthprop) Then
                     part2XE = roomWidth - (cabDepth - cabParameterList(cabParameterActive).cabAreaList(0).cabAreaParameters.yDiffFront - cabParameterList(cabParameterActive).cabAreaList(0).depthprop) + cabParameterList(cabParameterActive).cabPosYprop
@@ -212,7 +214,7 @@ Partial Module cabDrawing
                         connectorDepth = cabParameterList(cabParameterActive).partType(cabParameterList(cabParameterActive).cabPartList(partID1).partType).partTypeThickness
                         Dim connNum As Integer = cabParameterList(cabParameterActive).cabConnectionAreas.Count
                         Dim newareas As New connectionAreas(part1XE, part1YS, areaMinz2,
-                        part1XE, part1YE, areaMaxZ2, partID1, cabParameterList(cabParameterActive).partType(cabParameterList(cabParameterActive).cabPartList(partID1).partType).partTypeThickness, cabParameterList(cabParameterActive).cabPartList(partID1).rotateYprop, connectorCabFrontID, cabParameterList(cabParameterActive).partType(cabParameterList(cab2ID).cabPartList(connectorCabFrontID).partType).partTypeThickness, cabParameterList(cab2ID).cabPartList(connectorCabFrontID).rotateYprop, rotationPartAngle, 0, part1NoConnectors, "ZX", areaMaxZ2 - areaMinz2, connectorDepth, 0, connectorHorizontal)
+                        part1XE, part1YE, areaMaxZ2, partID1, cabParameterList(cabParameterActive).partType(cabParameterList(cabParameterActive).cabPartList(partID1).partType).partTypeThickness, cabParameterList(cabParameterActive).cabPartList(partID1).rotateYprop, connectorCabFrontID, cabParameterList(cab2ID).partType(cabParameterList(cab2ID).cabPartList(connectorCabFrontID).partType).partTypeThickness, cabParameterList(cab2ID).cabPartList(connectorCabFrontID).rotateYprop, rotationPartAngle, 0, part1NoConnectors, "ZX", areaMaxZ2 - areaMinz2, connectorDepth, 0, connectorHorizontal)
                         ' The neighbour id is only recorded when the area joins two different
                         ' cabinets.
                         If cab2ID <> cabParameterActive Then newareas.connectionAreaCabID2 = cab2ID
@@ -224,6 +226,7 @@ Partial Module cabDrawing
                             rotateConnectionAreaToWall(cabParameterList(cabParameterActive).cabConnectionAreas.Count - 1)
                         End If
                     ElseIf areaMinz2 < part2ZE And areaMinz2 >= part2Z Then
+                        Dim connNum As Integer = cabParameterList(cabParameterActive).cabConnectionAreas.Count
                         ' When the width matches the total part thickness within 0.01, the two
                         ' size arguments are passed as (height, width). Otherwise they are passed
                         ' as (width, part height).
@@ -232,7 +235,7 @@ Partial Module cabDrawing
                             part1XE, areaMinY2, areaMinz2, part1XE, areaMaxy2, minWert(part1ZE, part2ZE), partID1,
                             cabParameterList(cabParameterActive).partType(cabParameterList(cabParameterActive).cabPartList(partID1).partType).partTypeThickness,
                             cabParameterList(cabParameterActive).cabPartList(partID1).rotateYprop, connectorCabFrontID,
-                            cabParameterList(cabParameterActive).partType(cabParameterList(cab2ID).cabPartList(connectorCabFrontID).partType).partTypeThickness,
+                            cabParameterList(cab2ID).partType(cabParameterList(cab2ID).cabPartList(connectorCabFrontID).partType).partTypeThickness,
                             cabParameterList(cab2ID).cabPartList(connectorCabFrontID).rotateYprop, rotationPartAngle, connectorSize, part1NoConnectors, "XY", minWert(part1ZE, part2ZE) - areaMinz2,
                                     areaMaxy2 - areaMinY2, 0, connectorHorizontal)
                             If cab2ID <> cabParameterActive Then newareas.connectionAreaCabID2 = cab2ID
@@ -243,14 +246,16 @@ Partial Module cabDrawing
                           part1XE, areaMinY2, areaMinz2, part1XE, areaMaxy2, minWert(part1ZE, part2ZE), partID1,
                           cabParameterList(cabParameterActive).partType(cabParameterList(cabParameterActive).cabPartList(partID1).partType).partTypeThickness,
                           cabParameterList(cabParameterActive).cabPartList(partID1).rotateYprop, connectorCabFrontID,
-                          cabParameterList(cabParameterActive).partType(cabParameterList(cab2ID).cabPartList(connectorCabFrontID).partType).partTypeThickness,
+                          cabParameterList(cab2ID).partType(cabParameterList(cab2ID).cabPartList(connectorCabFrontID).partType).partTypeThickness,
                           cabParameterList(cab2ID).cabPartList(connectorCabFrontID).rotateYprop, rotationPartAngle, connectorSize, part1NoConnectors, "XY", areaMaxy2 - areaMinY2,
                           part1ZE - part1ZS, 0, connectorHorizontal)
                             If cab2ID <> cabParameterActive Then newareas.connectionAreaCabID2 = cab2ID
 
                             cabParameterList_cabConnectionAreas_AddCab2ID(cabParameterActive, newareas, cab2ID)
                         End If
-                        rotateConnectionAreaToWall(cabParameterList(cabParameterActive).cabConnectionAreas.Count - 1)
+                        If connNum < cabParameterList(cabParameterActive).cabConnectionAreas.Count Then
+                            rotateConnectionAreaToWall(cabParameterList(cabParameterActive).cabConnectionAreas.Count - 1)
+                        End If
                     End If
                 End If
 
