@@ -33,17 +33,19 @@ Partial Module cabDrawing
                     part1ThicknessActive = part1YE - part1YS
                 End If
             End If
+            Dim part1XSOrig As Double = part1XS
             For Each idPart2 In idFrontList
                 ' A negative id ends the whole method, not just this pass, so ids listed after it
                 ' are never processed.
                 If idPart2 < 0 Then
                     Exit Sub
                 End If
+                part1XS = part1XSOrig
                 ' This is set to 1 only for a left angle other than 0 or 90, and forced back to 0
                 ' when cab2 is turned 90 or 270 degrees. It is passed as the last constructor
                 ' argument.
                 Dim abstandErster As Integer = 0
-                If globalVars.cabParameterList(cab2ID).cabPartList(partID1).angleLeftprop <> 0 And globalVars.cabParameterList(cab2ID).cabPartList(partID1).angleLeftprop <> 90 Then
+                If globalVars.cabParameterList(globalVars.cabParameterActive).cabPartList(partID1).angleLeftprop <> 0 And globalVars.cabParameterList(globalVars.cabParameterActive).cabPartList(partID1).angleLeftprop <> 90 Then
                     abstandErster = 1
                 End If
                 If globalVars.cabParameterList(cab2ID).cabAngleZprop = 90 Or globalVars.cabParameterList(cab2ID).cabAngleZprop = 270 Then
@@ -187,7 +189,7 @@ Partial Module cabDrawing
                                 Dim countConnectionAreas As Integer = globalVars.cabParameterList(globalVars.cabParameterActive).cabConnectionAreas.Count
                                 ' This area uses part1's full Y range, not the overlap, on the
                                 ' plane of part1's X end.
-                                Dim connectionAreaZX As New connectionAreas(part1XE, part1YS, part1ZS1, part1XE, part1YE, part1ZE1, partID1, globalVars.cabParameterList(globalVars.cabParameterActive).partType(globalVars.cabParameterList(globalVars.cabParameterActive).cabPartList(partID1).partType).partTypeThickness, globalVars.cabParameterList(globalVars.cabParameterActive).cabPartList(partID1).rotateYprop, idPart2, globalVars.cabParameterList(globalVars.cabParameterActive).partType(globalVars.cabParameterList(cab2ID).cabPartList(idPart2).partType).partTypeThickness, globalVars.cabParameterList(cab2ID).cabPartList(idPart2).rotateYprop, angelYRot, 0, connectorNoConnector, "ZX", part1ZE1 - part1ZS1, part1Thickness, 0, abstandErster)
+                                Dim connectionAreaZX As New connectionAreas(part1XE, part1YS, part1ZS1, part1XE, part1YE, part1ZE1, partID1, globalVars.cabParameterList(globalVars.cabParameterActive).partType(globalVars.cabParameterList(globalVars.cabParameterActive).cabPartList(partID1).partType).partTypeThickness, globalVars.cabParameterList(globalVars.cabParameterActive).cabPartList(partID1).rotateYprop, idPart2, globalVars.cabParameterList(cab2ID).partType(globalVars.cabParameterList(cab2ID).cabPartList(idPart2).partType).partTypeThickness, globalVars.cabParameterList(cab2ID).cabPartList(idPart2).rotateYprop, angelYRot, 0, connectorNoConnector, "ZX", part1ZE1 - part1ZS1, part1Thickness, 0, abstandErster)
                                 ' The second cabinet id is recorded only when cab2 is a different
                                 ' cabinet.
                                 If cab2ID <> globalVars.cabParameterActive Then
@@ -201,25 +203,28 @@ Partial Module cabDrawing
                                     rotateConnectionAreaToWall(globalVars.cabParameterList(globalVars.cabParameterActive).cabConnectionAreas.Count - 1)
                                 End If
                             ElseIf part1ZS1 < part2ZE And part1ZS1 >= part2ZS Then
+                                Dim countConnectionAreas As Integer = globalVars.cabParameterList(globalVars.cabParameterActive).cabConnectionAreas.Count
                                 ' If the Y overlap matches the part type's total thickness within
                                 ' 0.01, a flat XY area is placed at part1's X end. Otherwise the
                                 ' area sits at its X start, turned 90 degrees, with width and
                                 ' height swapped.
                                 If Math.Abs(part1YEtmp - part1YStmp - globalVars.cabParameterList(globalVars.cabParameterActive).partType(globalVars.cabParameterList(globalVars.cabParameterActive).cabPartList(partID1).partType).partTypeThicknessGes) < 0.01 Then
-                                    Dim connectionAreaXY As New connectionAreas(part1XE, part1YStmp, part1ZS1, part1XE, part1YEtmp, minWert(part1ZE, part2ZE), partID1, globalVars.cabParameterList(globalVars.cabParameterActive).partType(globalVars.cabParameterList(globalVars.cabParameterActive).cabPartList(partID1).partType).partTypeThickness, globalVars.cabParameterList(globalVars.cabParameterActive).cabPartList(partID1).rotateYprop, idPart2, globalVars.cabParameterList(globalVars.cabParameterActive).partType(globalVars.cabParameterList(cab2ID).cabPartList(idPart2).partType).partTypeThickness, globalVars.cabParameterList(cab2ID).cabPartList(idPart2).rotateYprop, angelYRot, countDrawedParts, connectorNoConnector, "XY", minWert(part1ZE, part2ZE) - part1ZS1, part1YEtmp - part1YStmp, 0, abstandErster)
+                                    Dim connectionAreaXY As New connectionAreas(part1XE, part1YStmp, part1ZS1, part1XE, part1YEtmp, minWert(part1ZE, part2ZE), partID1, globalVars.cabParameterList(globalVars.cabParameterActive).partType(globalVars.cabParameterList(globalVars.cabParameterActive).cabPartList(partID1).partType).partTypeThickness, globalVars.cabParameterList(globalVars.cabParameterActive).cabPartList(partID1).rotateYprop, idPart2, globalVars.cabParameterList(cab2ID).partType(globalVars.cabParameterList(cab2ID).cabPartList(idPart2).partType).partTypeThickness, globalVars.cabParameterList(cab2ID).cabPartList(idPart2).rotateYprop, angelYRot, countDrawedParts, connectorNoConnector, "XY", minWert(part1ZE, part2ZE) - part1ZS1, part1YEtmp - part1YStmp, 0, abstandErster)
                                     If cab2ID <> globalVars.cabParameterActive Then
                                         connectionAreaXY.connectionAreaCabID2 = cab2ID
                                     End If
                                     changeVarsUI.cabParameterList_cabConnectionAreas_AddCab2ID(globalVars.cabParameterActive, connectionAreaXY, cab2ID)
                                 Else
                                     angelYRot = 90
-                                    Dim connectionAreaXY90 As New connectionAreas(part1XS, part1YStmp, part1ZS1, part1XS, part1YEtmp, minWert(part1ZE, part2ZE), partID1, globalVars.cabParameterList(globalVars.cabParameterActive).partType(globalVars.cabParameterList(globalVars.cabParameterActive).cabPartList(partID1).partType).partTypeThickness, globalVars.cabParameterList(globalVars.cabParameterActive).cabPartList(partID1).rotateYprop, idPart2, globalVars.cabParameterList(globalVars.cabParameterActive).partType(globalVars.cabParameterList(cab2ID).cabPartList(idPart2).partType).partTypeThickness, globalVars.cabParameterList(cab2ID).cabPartList(idPart2).rotateYprop, angelYRot, countDrawedParts, connectorNoConnector, "XY", part1YEtmp - part1YStmp, part1ZE - part1ZS, 0, abstandErster)
+                                    Dim connectionAreaXY90 As New connectionAreas(part1XS, part1YStmp, part1ZS1, part1XS, part1YEtmp, minWert(part1ZE, part2ZE), partID1, globalVars.cabParameterList(globalVars.cabParameterActive).partType(globalVars.cabParameterList(globalVars.cabParameterActive).cabPartList(partID1).partType).partTypeThickness, globalVars.cabParameterList(globalVars.cabParameterActive).cabPartList(partID1).rotateYprop, idPart2, globalVars.cabParameterList(cab2ID).partType(globalVars.cabParameterList(cab2ID).cabPartList(idPart2).partType).partTypeThickness, globalVars.cabParameterList(cab2ID).cabPartList(idPart2).rotateYprop, angelYRot, countDrawedParts, connectorNoConnector, "XY", part1YEtmp - part1YStmp, part1ZE - part1ZS, 0, abstandErster)
                                     If cab2ID <> globalVars.cabParameterActive Then
                                         connectionAreaXY90.connectionAreaCabID2 = cab2ID
                                     End If
                                     changeVarsUI.cabParameterList_cabConnectionAreas_AddCab2ID(globalVars.cabParameterActive, connectionAreaXY90, cab2ID)
                                 End If
-                                rotateConnectionAreaToWall(globalVars.cabParameterList(globalVars.cabParameterActive).cabConnectionAreas.Count - 1)
+                                If countConnectionAreas < globalVars.cabParameterList(globalVars.cabParameterActive).cabConnectionAreas.Count Then
+                                    rotateConnectionAreaToWall(globalVars.cabParameterList(globalVars.cabParameterActive).cabConnectionAreas.Count - 1)
+                                End If
                             End If
                         End If
                     End If
@@ -344,12 +349,15 @@ Partial Module cabDrawing
                     ownAngelYRot = 0
                     ' The area lies flat at part2's top, over part1's X range and the Y overlap.
                     ' Its height is the part's own partThickness.
-                    Dim connectionAreaXY As New connectionAreas(part1XS, part1YS1, part2ZE, part1XE, part1YE1, part2ZE, partID1, globalVars.cabParameterList(globalVars.cabParameterActive).partType(globalVars.cabParameterList(globalVars.cabParameterActive).cabPartList(partID1).partType).partTypeThickness, globalVars.cabParameterList(globalVars.cabParameterActive).cabPartList(partID1).rotateYprop, idPart2, globalVars.cabParameterList(globalVars.cabParameterActive).partType(globalVars.cabParameterList(cab2ID).cabPartList(idPart2).partType).partTypeThickness, globalVars.cabParameterList(cab2ID).cabPartList(idPart2).rotateYprop, angelYRot, ownAngelYRot, connectorNoConnector, "XY", part1YE1 - part1YS1, part1Thickness, 0, abstandErster)
+                    Dim connectionAreaXY As New connectionAreas(part1XS, part1YS1, part2ZE, part1XE, part1YE1, part2ZE, partID1, globalVars.cabParameterList(globalVars.cabParameterActive).partType(globalVars.cabParameterList(globalVars.cabParameterActive).cabPartList(partID1).partType).partTypeThickness, globalVars.cabParameterList(globalVars.cabParameterActive).cabPartList(partID1).rotateYprop, idPart2, globalVars.cabParameterList(cab2ID).partType(globalVars.cabParameterList(cab2ID).cabPartList(idPart2).partType).partTypeThickness, globalVars.cabParameterList(cab2ID).cabPartList(idPart2).rotateYprop, angelYRot, ownAngelYRot, connectorNoConnector, "XY", part1YE1 - part1YS1, part1Thickness, 0, abstandErster)
                     If cab2ID <> globalVars.cabParameterActive Then
                         connectionAreaXY.connectionAreaCabID2 = cab2ID
                     End If
+                    Dim countConnectionAreas As Integer = globalVars.cabParameterList(globalVars.cabParameterActive).cabConnectionAreas.Count
                     changeVarsUI.cabParameterList_cabConnectionAreas_AddCab2ID(globalVars.cabParameterActive, connectionAreaXY, cab2ID)
-                    rotateConnectionAreaToWall(globalVars.cabParameterList(globalVars.cabParameterActive).cabConnectionAreas.Count - 1)
+                    If countConnectionAreas < globalVars.cabParameterList(globalVars.cabParameterActive).cabConnectionAreas.Count Then
+                        rotateConnectionAreaToWall(globalVars.cabParameterList(globalVars.cabParameterActive).cabConnectionAreas.Count - 1)
+                    End If
                 End If
             Next
         End If
