@@ -412,7 +412,7 @@ nextWallAreaPanel3:
 
                 Dim connectionCount2 = globalVars.cabParameterList(globalVars.cabParameterActive).cabConnectionAreas.Count
 
-                changeVarsUI.cabParameterList_cabConnectionAreas_Add(globalVars.cabParameterActive, New connectionAreas(part1XE, startY, part1ZS, part1XE, endY2, part1ZE,
+                changeVarsUI.cabParameterList_cabConnectionAreas_Add(globalVars.cabParameterActive, New connectionAreas(part1XS, startY, part1ZS, part1XS, endY2, part1ZE,
                                                                        partID1, globalVars.cabParameterList(globalVars.cabParameterActive).partType(globalVars.cabParameterList(globalVars.cabParameterActive).cabPartList(partID1).partType).partTypeThickness, globalVars.cabParameterList(globalVars.cabParameterActive).cabPartList(partID1).rotateYprop,
                                                                        part3idPart, globalVars.cabParameterList(globalVars.cabParameterActive).partType(globalVars.cabParameterList(globalVars.cabParameterActive).cabPartList(part3idPart).partType).partTypeThickness, globalVars.cabParameterList(globalVars.cabParameterActive).cabPartList(part3idPart).rotateYprop, 0,
                                                                        -globalVars.cabParameterList(globalVars.cabParameterActive).cabPartList(partID1).angleRightprop,
