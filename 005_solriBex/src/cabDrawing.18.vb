@@ -178,8 +178,8 @@ Partial Module cabDrawing
                 ' Universalwinkel.
                 If gapWidth >= 12 Or Not connector Then
                     changeVarsUI.cabParameterList_cabConnectionAreas_Add(cabParameterActive, New connectionAreas(part1XS, part2YS, connectorPosX1, part2XE, part2YS, connectorPosX2, idw, cabParameterList(cabParameterActive).partType(cabParameterList(cabParameterActive).cabPartList(idw).partType).partTypeThickness, cabParameterList(cabParameterActive).cabPartList(idw).rotateYprop, partID1, cabParameterList(cabParameterActive).partType(cabParameterList(cabParameterActive).cabPartList(partID1).partType).partTypeThickness, cabParameterList(cabParameterActive).cabPartList(partID1).rotateYprop, connectionAngle, 0, panelToWall, "XZ", connectorPosX2 - connectorPosX1, gapWidth, 0, connectorID))
+                    rotateConnectionAreaToWall(cabParameterList(cabParameterActive).cabConnectionAreas.Count - 1)
                 End If
-                rotateConnectionAreaToWall(cabParameterList(cabParameterActive).cabConnectionAreas.Count - 1)
             ElseIf Math.Abs(part1YS - part2YE) < 1 And part1XE > part2XS And part1XS < part2XE Then
                 ' Mirror case: the panel's front face meets the side's back face. Here the angle
                 ' is always 270.
@@ -205,8 +205,8 @@ Partial Module cabDrawing
                 connectionAngle = 270
                 If gapWidth >= 12 Or Not connector Then
                     changeVarsUI.cabParameterList_cabConnectionAreas_Add(cabParameterActive, New connectionAreas(part1XS, part2YE, connectorPosX1, part2XE, part2YE, connectorPosX2, idw, cabParameterList(cabParameterActive).partType(cabParameterList(cabParameterActive).cabPartList(idw).partType).partTypeThickness, cabParameterList(cabParameterActive).cabPartList(idw).rotateYprop, partID1, cabParameterList(cabParameterActive).partType(cabParameterList(cabParameterActive).cabPartList(partID1).partType).partTypeThickness, cabParameterList(cabParameterActive).cabPartList(partID1).rotateYprop, connectionAngle, 0, panelToWall, "XZ", connectorPosX2 - connectorPosX1, gapWidth, 0, connectorID))
+                    rotateConnectionAreaToWall(cabParameterList(cabParameterActive).cabConnectionAreas.Count - 1)
                 End If
-                rotateConnectionAreaToWall(cabParameterList(cabParameterActive).cabConnectionAreas.Count - 1)
             ElseIf Math.Abs(part1XS - part2XE) < 1 And part1YS >= part2YS And part1YE < part2YE Then
                 ' The side part's end meets the panel's start, and the panel's Y depth lies within
                 ' the side's. The panel is listed first, and noConnectors is not applied.
@@ -279,8 +279,8 @@ Partial Module cabDrawing
                     End If
                     If gapWidth >= 12 Or Not connector Then
                         changeVarsUI.cabParameterList_cabConnectionAreas_Add(cabParameterActive, New connectionAreas(part2XS, part2YS, connectorPosX1, cabMath.minWert(part2XE, part1XE), part2YS, connectorPosX2, idw, cabParameterList(cabParameterActive).partType(cabParameterList(cabParameterActive).cabPartList(idw).partType).partTypeThickness, cabParameterList(cabParameterActive).cabPartList(idw).rotateYprop, partID1, cabParameterList(cabParameterActive).partType(cabParameterList(cabParameterActive).cabPartList(partID1).partType).partTypeThickness, cabParameterList(cabParameterActive).cabPartList(partID1).rotateYprop, connectionAngle, 0, panelToWall, "XZ", connectorPosX2 - connectorPosX1, gapWidth, 0, connectorID))
+                        rotateConnectionAreaToWall(cabParameterList(cabParameterActive).cabConnectionAreas.Count - 1)
                     End If
-                    rotateConnectionAreaToWall(cabParameterList(cabParameterActive).cabConnectionAreas.Count - 1)
                 ElseIf Math.Abs(part1YS - part2YE) < 1 And part1XE > part2XS And part1XS < part2XE Then
                     If panelNameUsed = cabConstants.nameRW Then
                         panelToWall = True
@@ -309,8 +309,8 @@ Partial Module cabDrawing
                     connectionAngle = 270
                     If gapWidth >= 12 Or Not connector Then
                         changeVarsUI.cabParameterList_cabConnectionAreas_Add(cabParameterActive, New connectionAreas(part2XS, part2YE, connectorPosX1, cabMath.minWert(part2XE, part1XE), part2YE, connectorPosX2, idw, cabParameterList(cabParameterActive).partType(cabParameterList(cabParameterActive).cabPartList(idw).partType).partTypeThickness, cabParameterList(cabParameterActive).cabPartList(idw).rotateYprop, partID1, cabParameterList(cabParameterActive).partType(cabParameterList(cabParameterActive).cabPartList(partID1).partType).partTypeThickness, cabParameterList(cabParameterActive).cabPartList(partID1).rotateYprop, connectionAngle, 0, panelToWall, "XZ", connectorPosX2 - connectorPosX1, gapWidth, 0, connectorID))
+                        rotateConnectionAreaToWall(cabParameterList(cabParameterActive).cabConnectionAreas.Count - 1)
                     End If
-                    rotateConnectionAreaToWall(cabParameterList(cabParameterActive).cabConnectionAreas.Count - 1)
                 ElseIf Math.Abs(part1XE - part2XS) < 1 And part1YS >= part2YS And part1YE < part2YE Then
                     ' The panel's end meets the right part's start, and the panel's Y depth lies
                     ' within the part's. The panel is listed first, and noConnectors is not
@@ -396,9 +396,9 @@ Partial Module cabDrawing
                         'test if part is corpbody then don't create connectorarea
                         If cabParameterList(cabParameterActive).cabPartList(idw).partOrientation <> "XZ" Then
                             changeVarsUI.cabParameterList_cabConnectionAreas_Add(cabParameterActive, New connectionAreas(connectorPosX1, part2YS, part2ZS, connectorPosX2, part2YS, part2ZS + gapWidth, idw, cabParameterList(cabParameterActive).partType(cabParameterList(cabParameterActive).cabPartList(idw).partType).partTypeThickness, cabParameterList(cabParameterActive).cabPartList(idw).rotateYprop, partID1, cabParameterList(cabParameterActive).partType(cabParameterList(cabParameterActive).cabPartList(partID1).partType).partTypeThickness, cabParameterList(cabParameterActive).cabPartList(partID1).rotateYprop, connectionAngle, 0, panelToWall, "XY", connectorPosX2 - connectorPosX1, gapWidth, 0, connectorID))
+                            rotateConnectionAreaToWall(cabParameterList(cabParameterActive).cabConnectionAreas.Count - 1)
                         End If
                     End If
-                    rotateConnectionAreaToWall(cabParameterList(cabParameterActive).cabConnectionAreas.Count - 1)
                 ElseIf Math.Abs(part1YS - part2YE) < 1 And part1XE > part2XS And part1XS < part2XE And cabParameterList(cabParameterActive).cabAreaList(cabPart.idParentAreaprop).idSubAreaprop >= 10 Then
                     ' Back-face contact with a top part is only used when the parent area's
                     ' idSubAreaprop is at least 10.
