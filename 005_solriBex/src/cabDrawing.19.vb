@@ -59,7 +59,7 @@ Partial Module cabDrawing
                 Dim connectorThickness = globalVars.cabParameterList(globalVars.cabParameterActive).partType(globalVars.cabParameterList(globalVars.cabParameterActive).cabPartList(partID1).partType).partTypeThickness
                 ' Overlaps shorter than 2 * 8 = 16 get no connection area, so 682 passes and 12
                 ' does not.
-                If Abs(connectorEndX - connectorStartX) < 2 * 8 Then
+                If connectorEndX - connectorStartX < 2 * 8 Then
                     'connector is very small > should not be added
                 Else
                     ' A neighbour counts as touching only when its end X lies within 1 of the
@@ -168,7 +168,7 @@ Partial Module cabDrawing
                 Dim connectorStartX As Double = cabMath.maxWert(part1ZS, part2ZS)
                 Dim connectorEndX As Double = cabMath.minWert(part1ZE, part2ZE)
                 Dim connectorThickness = globalVars.cabParameterList(globalVars.cabParameterActive).partType(globalVars.cabParameterList(globalVars.cabParameterActive).cabPartList(partID1).partType).partTypeThickness
-                If Abs(connectorEndX - connectorStartX) < 2 * 8 Then
+                If connectorEndX - connectorStartX < 2 * 8 Then
                     'connector is very small > should not be added
                 Else
                     ' This mirrors the right-hand test: the panel's end X must lie within 1 of the
@@ -265,7 +265,7 @@ Partial Module cabDrawing
                 Dim connectorStartX As Double = cabMath.maxWert(part1XS, part2XS)
                 Dim connectorEndX As Double = cabMath.minWert(part1XE, part2XE)
                 Dim connectorThickness = globalVars.cabParameterList(globalVars.cabParameterActive).partType(globalVars.cabParameterList(globalVars.cabParameterActive).cabPartList(partID1).partType).partTypeThickness
-                If Abs(connectorEndX - connectorStartX) < 2 * 8 Then
+                If connectorEndX - connectorStartX < 2 * 8 Then
                     'connector is very small > should not be added
                 Else
                     ' The panel's bottom Z must lie within 1 of the neighbour's top Z.
