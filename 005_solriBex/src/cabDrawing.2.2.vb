@@ -134,7 +134,7 @@ Partial Module cabDrawing
             Dim cabAreaL = cabParameterList(cabParameterActive).cabAreaList(0)
             If cabParameterList(cabParameterActive).cabRowOfHolesType = 1 And cabAreaL.cabAreaParameters.cabIDCI = 0 And cabParameterList(cabParameterActive).lastAreaIDRight >= 0 Then
                 drawRowOfHoles(cabAreaL, 1, -1, -1)
-            ElseIf cabParameterList(cabParameterActive).lastAreaIDLeft = -1 And cabAreaL.cabAreaParameters.cabIDCI = 0 Then
+            ElseIf cabParameterList(cabParameterActive).lastAreaIDRight = -1 And cabAreaL.cabAreaParameters.cabIDCI = 0 Then
                 If cabParameterList(cabParameterActive).cabRowOfHolesType <> 0 Then
                     If cabParameterList(cabParameterActive).cabRowOfHolesType = 1 Or cabParameterList(cabParameterActive).cabParaNoHDprop = 0 Then
                         drawRowOfHoles(cabParameterList(cabParameterActive).cabAreaList(cabAreaL.idParentCAprop), 1, -1, -1)
@@ -162,7 +162,7 @@ Partial Module cabDrawing
         End If
 
         drawEinzelteil()
-        Dim timeDiff As Long = DateDiff("S", Now, timerstart0)
+        Dim timeDiff As Long = DateDiff("S", timerstart0, Now)
         changeVarsUI.addToTimeStr(timeDiff.ToString() & "  : CalcConnection")
         ' Connector areas are recalculated only while the mouse is not moving. Part types 998 and
         ' above are left out.
@@ -382,7 +382,7 @@ Partial Module cabDrawing
                     connNa = cabParameterList(cabParameterActive).cabConnectionDrawerBottom
                 End If
             ElseIf (cabParameterList(cabParameterActive).cabConnectionMitre <> "" Or cabParameterList(cabParameterActive).cabConnectionDS <> "") And cabParameterList(cabParameterActive).cabPartList(cactie.ca.connectionAreaPartID1).partType = 1 And cabParameterList(cabParaID).cabPartList(cactie.ca.connectionAreaPartID2).partType = 1 Then
-                If cabParameterList(cabParameterActive).cabPartList(cactie.ca.connectionAreaPartID1).rotateYprop = 0 And cabParameterList(cabParameterActive).cabPartList(cactie.ca.connectionAreaPartID2).rotateYprop = 0 Then
+                If cabParameterList(cabParameterActive).cabPartList(cactie.ca.connectionAreaPartID1).rotateYprop = 0 And cabParameterList(cabParaID).cabPartList(cactie.ca.connectionAreaPartID2).rotateYprop = 0 Then
                     connNa = connNa
                 ElseIf cabParameterList(cabParameterActive).cabConnectionMitre <> "" Then
                     connNa = cabParameterList(cabParameterActive).cabConnectionMitre
@@ -486,7 +486,7 @@ Partial Module cabDrawing
 
                 ' For a back panel against a type 6 part in a cabinet turned 270, an area angle of
                 ' 360 is taken as 270.
-                If cabParameterList(cabParaID).cabPartList(cactie.ca.connectionAreaPartID2).partType = 9 And cabParameterList(cabParaID).cabPartList(cactie.ca.connectionAreaPartID1).partType = 6 And cabParameterList(cabParameterActive).cabAngleZprop = 270 Then
+                If cabParameterList(cabParaID).cabPartList(cactie.ca.connectionAreaPartID2).partType = 9 And cabParameterList(cabParameterActive).cabPartList(cactie.ca.connectionAreaPartID1).partType = 6 And cabParameterList(cabParameterActive).cabAngleZprop = 270 Then
                     If cactie.ca.connectionAreaAngle = 360 Then
                         cactie.ca.connectionAreaAngle = 270
                     End If
@@ -571,13 +571,13 @@ Partial Module cabDrawing
                         ElseIf cabEBL(0).newConnectorsRight = "---" Then
                             connNa = ""
                         End If
-                    ElseIf cabEBL.Count > 0 And Math.Abs(cabParameterList(cabParameterActive).cabPartList(cactie.ca.connectionAreaPartID1).posXprop + cabParameterList(cabParameterActive).cabPartList(cactie.ca.connectionAreaPartID1).lengthXprop - cactie.ca.connectionAreaPSX) < 0.01 And cabParameterList(cabParaID).cabPartList(cactie.ca.connectionAreaPartID1).partType = 28 And cactie.ca.connectionAreaAngle = 270 Then
+                    ElseIf cabEBL.Count > 0 And Math.Abs(cabParameterList(cabParameterActive).cabPartList(cactie.ca.connectionAreaPartID1).posXprop + cabParameterList(cabParameterActive).cabPartList(cactie.ca.connectionAreaPartID1).lengthXprop - cactie.ca.connectionAreaPSX) < 0.01 And cabParameterList(cabParameterActive).cabPartList(cactie.ca.connectionAreaPartID1).partType = 28 And cactie.ca.connectionAreaAngle = 270 Then
                         If cabEBL(0).newConnectorsRight IsNot Nothing And cabEBL(0).newConnectorsRight <> "---" And cabEBL(0).newConnectorsRight <> "" Then
                             connNa = cabEBL(0).newConnectorsRight
                         ElseIf cabEBL(0).newConnectorsRight = "---" Then
                             connNa = ""
                         End If
-                    ElseIf cabEBL.Count > 0 And Math.Abs(cabParameterList(cabParameterActive).cabPartList(cactie.ca.connectionAreaPartID1).posXprop - cactie.ca.connectionAreaPSX) < 0.01 And cabParameterList(cabParaID).cabPartList(cactie.ca.connectionAreaPartID1).partType = 28 And cactie.ca.connectionAreaAngle = 90 Then
+                    ElseIf cabEBL.Count > 0 And Math.Abs(cabParameterList(cabParameterActive).cabPartList(cactie.ca.connectionAreaPartID1).posXprop - cactie.ca.connectionAreaPSX) < 0.01 And cabParameterList(cabParameterActive).cabPartList(cactie.ca.connectionAreaPartID1).partType = 28 And cactie.ca.connectionAreaAngle = 90 Then
                         If cabEBL(0).newConnectorsLeft IsNot Nothing And cabEBL(0).newConnectorsLeft <> "---" And cabEBL(0).newConnectorsLeft <> "" Then
                             connNa = cabEBL(0).newConnectorsLeft
                         ElseIf cabEBL(0).newConnectorsLeft = "---" Then
@@ -694,7 +694,7 @@ Partial Module cabDrawing
             End If
             cai = cai + 1
         Next
-        timeDiff = DateDiff("S", Now, timerstart0)
+        timeDiff = DateDiff("S", timerstart0, Now)
         changeVarsUI.addToTimeStr(timeDiff.ToString() & "  : Cubes")
         ' The cabinet cube is placed at the cabinet position, with Y reduced by cabDepth.
         TelteDex2017.drawCubeTCCabinet(cabParameterList(cabParameterActive).cabPosXprop, cabParameterList(cabParameterActive).cabPosYprop - cabDepth, cabParameterList(cabParameterActive).cabPosZprop, 150, 0, 0, 0, "cubeCabinet", -10)
@@ -846,11 +846,11 @@ Partial Module cabDrawing
                         End If
 
                         If einzelER.Count > 0 Then
-                            cabParameterList(cabParameterActive).partType(kpt).partTypeEdgeRight.edgeThickness = einzelER(0).edgeThickness
+                            cabParameterList(cabParameterActive).partType(kpt).partTypeEdgeLeft.edgeThickness = einzelER(0).edgeThickness
                         End If
 
                         If einzelEU.Count > 0 Then
-                            cabParameterList(cabParameterActive).partType(kpt).partTypeEdgeLeft.edgeThickness = einzelEU(0).edgeThickness
+                            cabParameterList(cabParameterActive).partType(kpt).partTypeEdgeRight.edgeThickness = einzelEU(0).edgeThickness
                         End If
 
                         ' A texture is set only when a catalogue edge matched and the name is not
