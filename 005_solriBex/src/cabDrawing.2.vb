@@ -285,7 +285,7 @@ Partial Module cabDrawing
                         If polygonListTop.Item(i + 1).x > cabXPos Then
 
                             'Insert new point
-                            polygonListTop.Insert(i + 1, New vec3DTC(cabXPos, polygonListTop.Item(i).y + (polygonListTop.Item(i + 1).y - polygonListTop.Item(i).y) / ((cabXPos - polygonListTop.Item(i).x) / (polygonListTop.Item(i + 1).x - polygonListTop.Item(i).x)), polygonListTop.Item(i + 1).z, polygonListTop.Item(i + 1).edgePosition))
+                            polygonListTop.Insert(i + 1, New vec3DTC(cabXPos, polygonListTop.Item(i).y + (polygonListTop.Item(i + 1).y - polygonListTop.Item(i).y) * ((cabXPos - polygonListTop.Item(i).x) / (polygonListTop.Item(i + 1).x - polygonListTop.Item(i).x)), polygonListTop.Item(i + 1).z, polygonListTop.Item(i + 1).edgePosition))
                             ' The inserted point takes its y from the segment ends. On an edge of
                             ' constant y it keeps that y. Example: ends at x 0 and 1000, both with
                             ' y 0, and cabXPos 400 give the point (400, 0). The top point takes
@@ -309,7 +309,7 @@ Partial Module cabDrawing
                         If polygonListTop.Item(i + 1).x < cabXPos Then
                             polygonListTop.Item(i + 1).z = cabMath.maxHeightatXLeft(polygonListTop.Item(i + 1).x, polygonListTop.Item(i + 1).x, polygonListTop.Item(i + 1).y, cabDimensions.DtR, cabDimensions.slSZ, cabDimensions.slA)
 
-                            polygonListTop.Insert(i + 1, New vec3DTC(cabXPos, polygonListTop.Item(i).y + (polygonListTop.Item(i + 1).y - polygonListTop.Item(i).y) / ((cabXPos - polygonListTop.Item(i).x) / (polygonListTop.Item(i + 1).x - polygonListTop.Item(i).x)), polygonListTop.Item(i).z, polygonListTop.Item(i).edgePosition))
+                            polygonListTop.Insert(i + 1, New vec3DTC(cabXPos, polygonListTop.Item(i).y + (polygonListTop.Item(i + 1).y - polygonListTop.Item(i).y) * ((cabXPos - polygonListTop.Item(i).x) / (polygonListTop.Item(i + 1).x - polygonListTop.Item(i).x)), polygonListTop.Item(i).z, polygonListTop.Item(i).edgePosition))
                             polygonListBottom.Insert(i + 1, New vec3DTC(cabXPos, polygonListTop.Item(i).y + (polygonListTop.Item(i + 1).y - polygonListTop.Item(i).y) / ((cabXPos - polygonListTop.Item(i).x) / (polygonListTop.Item(i + 1).x - polygonListTop.Item(i).x)), polygonListTop.Item(i).z - partThickness, polygonListTop.Item(i).edgePosition))
 
                             stopindex = i + 1
@@ -347,7 +347,7 @@ Partial Module cabDrawing
                     If polygonListTop.Item(i + 1).x < cabXPos Then
                         polygonListTop.Item(i + 1).z = cabMath.maxHeightatXLeft(polygonListTop.Item(i + 1).x, polygonListTop.Item(i + 1).x, polygonListTop.Item(i + 1).y, cabDimensions.DtR, cabDimensions.slSZ, cabDimensions.slA)
 
-                        polygonListTop.Insert(i + 1, New vec3DTC(cabXPos, polygonListTop.Item(i).y + (polygonListTop.Item(i + 1).y - polygonListTop.Item(i).y) / ((cabXPos - polygonListTop.Item(i).x) / (polygonListTop.Item(i + 1).x - polygonListTop.Item(i).x)), polygonListTop.Item(i).z, polygonListTop.Item(i).edgePosition))
+                        polygonListTop.Insert(i + 1, New vec3DTC(cabXPos, polygonListTop.Item(i).y + (polygonListTop.Item(i + 1).y - polygonListTop.Item(i).y) * ((cabXPos - polygonListTop.Item(i).x) / (polygonListTop.Item(i + 1).x - polygonListTop.Item(i).x)), polygonListTop.Item(i).z, polygonListTop.Item(i).edgePosition))
                         polygonListBottom.Insert(i + 1, New vec3DTC(cabXPos, polygonListTop.Item(i).y + (polygonListTop.Item(i + 1).y - polygonListTop.Item(i).y) / ((cabXPos - polygonListTop.Item(i).x) / (polygonListTop.Item(i + 1).x - polygonListTop.Item(i).x)), polygonListTop.Item(i).z - partThickness, polygonListTop.Item(i).edgePosition))
 
                         stopindex = i + 1
