@@ -146,9 +146,9 @@ Partial Module cabDrawing
                 areaMinY12 = maxWert(part1ZS, part2ZS)
                 areaMaxY12 = minWert(part1ZE, part2ZE)
                 areaHeight12 = cabParameterList(cabParameterActive).partType(cabParameterList(cabParameterActive).cabPartList(partID1).partType).partTypeThickness
-                ' Mirror of the left test: part1XE against part2XS. Here part1YE is compared
-                ' unrounded.
-                If Math.Abs(part1XE - part2XS) < deltaMax And part1YS >= part2YS And part1YE <= Math.Round(part2YE, 2) Then
+                ' Mirror of the left test: part1XE against part2XS. The far ends are rounded the
+                ' same way.
+                If Math.Abs(part1XE - part2XS) < deltaMax And part1YS >= part2YS And Math.Round(part1YE, 2) <= Math.Round(part2YE, 2) Then
                     '"Side Right":
 
                     If cabParameterList(cabParameterActive).cabPartList(part2).partName = cabConstants.nameSeiteLinks Or cabParameterList(cabParameterActive).cabPartList(part2).partName = cabConstants.nameSeiteRechts Or cabParameterList(cabParameterActive).cabPartList(part2).partName = cabConstants.nameSeiteInnenLinks Or cabParameterList(cabParameterActive).cabPartList(part2).partName = cabConstants.nameSeiteInnenRechts Then
@@ -228,10 +228,10 @@ Partial Module cabDrawing
                 areaMaxY12 = minWert(part1XE, part2BetweenXE)
                 areaHeight12 = cabParameterList(cabParameterActive).partType(cabParameterList(cabParameterActive).cabPartList(partID1).partType).partTypeThickness
                 ' "Between" case: the plinth top (part1ZE) must meet the bottom panel's underside
-                ' within deltaMax, and top plinth connectors must be switched on. The absolute X
-                ' overlap must be at least 16. Example: plinth X 0..600 and bottom X 18..582 give
+                ' within deltaMax, and top plinth connectors must be switched on. The X overlap
+                ' must be at least 16. Example: plinth X 0..600 and bottom X 18..582 give
                 ' 18..582, so 564 passes.
-                If Math.Abs(areaMaxY12 - areaMinY12) >= 16 AndAlso (Math.Abs(part1ZE - part2BetweenZS) < deltaMax And cabParameterList(cabParameterActive).cabPlinthConnectorsTop) Then
+                If (areaMaxY12 - areaMinY12) >= 16 AndAlso (Math.Abs(part1ZE - part2BetweenZS) < deltaMax And cabParameterList(cabParameterActive).cabPlinthConnectorsTop) Then
                     '"Between":
                     'manchmal passt auch keine line da, dann wird keine line erstellt
                     If part2BetweenYE - part1YE > 150 And cabParameterList(cabParameterActive).cabAngleZprop = 0 Then
@@ -389,12 +389,12 @@ Partial Module cabDrawing
                 x3 = cabParameterList(cabParameterActive).cabSideLeftPolygonInside(ii + 1).x
                 y3 = cabParameterList(cabParameterActive).cabSideLeftPolygonInside(ii + 1).y
 
-                ' Edge angle measured from the Y axis, in radians. Atan keeps it between -90 and
-                ' 90 degrees, so an edge and its reverse get the same angle. Example: from (0,0)
+                ' Edge angle measured from the Y axis, in radians. Atan2 keeps the edge direction,
+                ' between -180 and 180 degrees. Example: from (0,0)
                 ' to (100,100) gives Atan(1), which is 45 degrees, and a length of 141.42. An edge
                 ' with dy = 0 gives plus or minus 90 degrees, and two equal consecutive points
-                ' give NaN.
-                Dim drehung As Double = Math.Atan((x3 - x1) / (y3 - y1))
+                ' give 0.
+                Dim drehung As Double = Math.Atan2(x3 - x1, y3 - y1)
                 Dim laenge As Double = Math.Sqrt((x3 - x1) * (x3 - x1) + (y3 - y1) * (y3 - y1))
                 ' The area is first laid straight along +Y from the first vertex with the edge's
                 ' length, then turned by the edge angle below. In the example it runs from y1 to
