@@ -10,6 +10,7 @@ Partial Module cabDrawing
         Dim polyX1, polyX2, polyY1, polyY2, polyZ1, polyZ2 As Double
         Dim chimX1, chimX2, chimY1, chimY2, chimZ1, chimZ2 As Double
         Dim pID2, hbh01 As Integer
+        Dim notchX1, notchX2, notchY2 As Double
         ' partThicknessCabTop is both the clearance cut around each notch and the thickness of
         ' every cover-up drawn below, so each cover-up exactly fills its clearance.
         Dim partThicknessCabTop = cabParameterList(cabParameterActive).partType(40).partTypeThickness
@@ -109,6 +110,7 @@ Partial Module cabDrawing
             ' in the cover-up section below produce cover-ups. It is reset for each obstacle.
             ' When several edges match, the last one wins, and 0 means no cover-ups.
             hbh01 = 0
+            partThicknessCutout = partThicknessCabTop
             chimX1 = chimneyListTemp(i2).chimneyPosX
             chimX2 = chimneyListTemp(i2).chimneyPosX + chimneyListTemp(i2).chimneyLX
             ' For wallID 3, chimneyPosY is the obstacle's far Y border and its extent runs
@@ -242,8 +244,8 @@ Partial Module cabDrawing
                         ' included only when the obstacle's Z range misses the edge.
                         If panelName = cabConstants.nameBodenOben Or panelName = cabConstants.nameBodenUnten Or (panelName = cabConstants.nameZwischenBoden And (chimZ1 > polyZ2 Or chimZ2 < polyZ1)) Or panelName = cabConstants.nameBenchtop Or panelName = cabConstants.nameDrawerboxBottom Then
                             ' Once set to 0 here, the clearance stays 0 for every later edge
-                            ' and every later obstacle in this call. Nothing sets it back to
-                            ' partThicknessCabTop; the sokelTemp branch below only undoes its
+                            ' of this obstacle. It is set back to partThicknessCabTop when the
+                            ' next obstacle starts; the sokelTemp branch below only undoes its
                             ' own change.
                             partThicknessCutout = 0
                         End If
@@ -314,6 +316,8 @@ Partial Module cabDrawing
                             polygonBottomList.Insert(i + 2, New vec3DTC(chimX1 - partThicknessCutout, polyY2, polygonBottomList(i).z, polygonTopList(i).edgePosition))
                             If panelName = cabConstants.nameBodenOben Or panelName = cabConstants.nameBodenUnten Or panelName = cabConstants.nameZwischenBoden Then
                                 hbh01 = 2
+                                notchX1 = polyX1
+                                notchY2 = polyY2
                             End If
                             partThicknessCutout = sokelTemp
                             '------------panelnotleft cs---------------
@@ -439,6 +443,7 @@ Partial Module cabDrawing
                             End If
                             If panelName = cabConstants.nameBodenOben Or panelName = cabConstants.nameBodenUnten Or panelName = cabConstants.nameZwischenBoden Then
                                 hbh01 = 6
+                                notchX2 = polyX2
                             End If
                         End If
                         '---partOrientationTyp <> partOrientation----
@@ -834,8 +839,8 @@ Partial Module cabDrawing
                                 ' At 90° the room X and Y are turned into the cabinet's frame.
                                 ' The X argument is -chimY1 and the Y argument is measured
                                 ' back from roomWidth.
-                                drawPart(-chimY1, -(roomWidth - chimX1), polygonTopList(0).z, partThicknessCabTop, polyX1 - chimX1, panelHeightTemp02, panelAreaID, cabConstants.nameCoverUp, "YZ", panelAreaID, "", 0, 0, 0, 0, 0, 0)
-                                drawPart(-polyY2, -(roomWidth - chimX1) - partThicknessCabTop, polygonTopList(0).z, -(posX + chimY1) + partThicknessCabTop, partThicknessCabTop, panelHeightTemp02, panelAreaID, cabConstants.nameCoverUp, "XZ", panelAreaID, "", 0, 0, 0, 0, 0, 0)
+                                drawPart(-chimY1, -(roomWidth - chimX1), polygonTopList(0).z, partThicknessCabTop, notchX1 - chimX1, panelHeightTemp02, panelAreaID, cabConstants.nameCoverUp, "YZ", panelAreaID, "", 0, 0, 0, 0, 0, 0)
+                                drawPart(-notchY2, -(roomWidth - chimX1) - partThicknessCabTop, polygonTopList(0).z, -(posX + chimY1) + partThicknessCabTop, partThicknessCabTop, panelHeightTemp02, panelAreaID, cabConstants.nameCoverUp, "XZ", panelAreaID, "", 0, 0, 0, 0, 0, 0)
                             ElseIf polygonTopList(0).z + cabParameterList(cabParameterActive).cabAreaList(panelAreaID).heightprop <= cabParameterList(cabParameterActive).cabAreaList(0).posZprop + cabParameterList(cabParameterActive).cabAreaList(0).heightprop Then
                                 ' With the bottom removed in area 1, the cover-ups run from
                                 ' the panel up to the top of area 0 rather than for the area
@@ -896,7 +901,7 @@ Partial Module cabDrawing
                                         drawPart(posX, -1 * (chimX2 - chimX1) - partThicknessCabTop, polygonTopList(0).z, roomDepth1 + chimY2 - posX + partThicknessCabTop, partThicknessCabTop, panelHeightTemp02, panelAreaID, cabConstants.nameCoverUp, "XZ", panelAreaID, "", 0, 0, 0, 0, 0, 0)
                                     Else
                                         drawPart(roomDepth1 + chimY1 - partThicknessCabTop, -chimX2, polygonTopList(0).z, partThicknessCabTop, chimX2 - chimX1 + (posY + panelLY), panelHeightTemp02, panelAreaID, cabConstants.nameCoverUp, "YZ", panelAreaID, "", 0, 0, 0, 0, 0, 0)
-                                        drawPart(roomDepth1 + chimY1 - partThicknessCabTop, posY + panelLY - chimX2 - chimX1 - partThicknessCabTop - (posY + panelLY), polygonTopList(0).z, -1 * (roomDepth1 - (posX + panelLX)) - chimY1 + partThicknessCabTop, partThicknessCabTop, panelHeightTemp02, panelAreaID, cabConstants.nameCoverUp, "XZ", panelAreaID, "", 0, 0, 0, 0, 0, 0)
+                                        drawPart(roomDepth1 + chimY1 - partThicknessCabTop, posY + panelLY - (chimX2 - chimX1) - partThicknessCabTop - (posY + panelLY), polygonTopList(0).z, -1 * (roomDepth1 - (posX + panelLX)) - chimY1 + partThicknessCabTop, partThicknessCabTop, panelHeightTemp02, panelAreaID, cabConstants.nameCoverUp, "XZ", panelAreaID, "", 0, 0, 0, 0, 0, 0)
                                     End If
                                 ElseIf polygonTopList(0).z + panelHeightTemp02 < cabParameterList(cabParameterActive).cabPosZprop + cabParameterList(cabParameterActive).cabParaHeightprop Then
                                     Dim hDiff = 0.0
@@ -980,7 +985,7 @@ Partial Module cabDrawing
                             ' Otherwise there is a side cover-up at chimX1 from posY to chimY2
                             ' and one along chimY2 to the panel's high-X side.
                             If cabParameterList(cabParameterActive).cabAngleZprop = 90 Then
-                                drawPart(-chimY2 - partThicknessCabTop, -(roomWidth - chimX1), polygonTopList(0).z, partThicknessCabTop, polyX2 - chimX1, panelHeightTemp02, panelAreaID, cabConstants.nameCoverUp, "YZ", panelAreaID, "", 0, 0, 0, 0, 0, 0)
+                                drawPart(-chimY2 - partThicknessCabTop, -(roomWidth - chimX1), polygonTopList(0).z, partThicknessCabTop, notchX2 - chimX1, panelHeightTemp02, panelAreaID, cabConstants.nameCoverUp, "YZ", panelAreaID, "", 0, 0, 0, 0, 0, 0)
                                 drawPart(-chimY2 - partThicknessCabTop, -(roomWidth - chimX1) - partThicknessCabTop, polygonTopList(0).z, posX + panelLX + chimY2 + partThicknessCabTop, partThicknessCabTop, panelHeightTemp02, panelAreaID, cabConstants.nameCoverUp, "XZ", panelAreaID, "", 0, 0, 0, 0, 0, 0)
                             Else
                                 drawPart(chimX1 - partThicknessCabTop, posY, polygonTopList(0).z, partThicknessCabTop, chimY2 - posY, panelHeightTemp02, panelAreaID, cabConstants.nameCoverUp, "YZ", panelAreaID, "", 0, 0, 0, 0, 0, 0)
@@ -989,9 +994,9 @@ Partial Module cabDrawing
                         ElseIf calcOrientation = "XYZ" And partOrientation = "XY" And polygonBottomList.Count > 4 And hbh01 = 7 And panelName <> cabConstants.nameBodenOben And cabParameterList(cabParameterActive).cabWall <> 2 Then
                             ' A cover-up across the notch in the clearance before chimX1, plus
                             ' two along the notch's Y faces reaching to posX + panelLX.
-                            drawPart(chimX1 - partThicknessCabTop, chimY1 - partThicknessCabTop, polygonTopList(0).z, partThicknessCabTop, chimY2 - chimY1 + partThicknessCabTop + partThicknessCabTop, cabParameterList(cabParameterActive).cabAreaList(panelAreaID).heightprop, panelAreaID, cabConstants.nameCoverUp, "XZ", panelAreaID, "", 0, 0, 0, 0, 0, 0)
-                            drawPart(chimX1, chimY1 - partThicknessCabTop, polygonTopList(0).z, posX + panelLX - chimX1, partThicknessCabTop, cabParameterList(cabParameterActive).cabAreaList(panelAreaID).heightprop, panelAreaID, cabConstants.nameCoverUp, "YZ", panelAreaID, "", 0, 0, 0, 0, 0, 0)
-                            drawPart(chimX1, chimY2, polygonTopList(0).z, posX + panelLX - chimX1, partThicknessCabTop, cabParameterList(cabParameterActive).cabAreaList(panelAreaID).heightprop, panelAreaID, cabConstants.nameCoverUp, "YZ", panelAreaID, "", 0, 0, 0, 0, 0, 0)
+                            drawPart(chimX1 - partThicknessCabTop, chimY1 - partThicknessCabTop, polygonTopList(0).z, partThicknessCabTop, chimY2 - chimY1 + partThicknessCabTop + partThicknessCabTop, cabParameterList(cabParameterActive).cabAreaList(panelAreaID).heightprop, panelAreaID, cabConstants.nameCoverUp, "YZ", panelAreaID, "", 0, 0, 0, 0, 0, 0)
+                            drawPart(chimX1, chimY1 - partThicknessCabTop, polygonTopList(0).z, posX + panelLX - chimX1, partThicknessCabTop, cabParameterList(cabParameterActive).cabAreaList(panelAreaID).heightprop, panelAreaID, cabConstants.nameCoverUp, "XZ", panelAreaID, "", 0, 0, 0, 0, 0, 0)
+                            drawPart(chimX1, chimY2, polygonTopList(0).z, posX + panelLX - chimX1, partThicknessCabTop, cabParameterList(cabParameterActive).cabAreaList(panelAreaID).heightprop, panelAreaID, cabConstants.nameCoverUp, "XZ", panelAreaID, "", 0, 0, 0, 0, 0, 0)
                         ElseIf calcOrientation = "XYZ" And partOrientation = "XY" And polygonBottomList.Count > 4 And hbh01 = 7 And panelName <> cabConstants.nameBodenOben And cabParameterList(cabParameterActive).cabWall = 2 Then
                             Dim panelHeightTemp02 = cabParameterList(cabParameterActive).cabAreaList(panelAreaID).heightprop
                             If panelName = cabConstants.nameBodenUnten AndAlso cabParameterList(cabParameterActive).cabAreaList(panelAreaID).cabAreaParameters.noHDivider > 0 Then
