@@ -246,8 +246,8 @@ Partial Module cabDrawing
                             ' the x ratio is exactly 1 and the bottom vertex takes that vertex's
                             ' y, sitting partThickness below it. On an edge of constant y, both
                             ' new vertices keep y(i).
-                            polygonListTop.Insert(i + 1, New vec3DTC(cutx, polygonListTop(i).y + (polygonListTop(i + 1).y - polygonListTop(i).y) / ((cutx - polygonListTop(i).x) / (polygonListTop(i + 1).x - polygonListTop(i).x)), polygonListTop(i + 0).z, polygonListTop(i + 0).edgePosition))
-                            polygonListBottom.Insert(i + 1, New vec3DTC(cutx, polygonListTop(i).y + (polygonListTop(i + 1).y - polygonListTop(i).y) / ((cutx - polygonListTop(i).x) / (polygonListTop(i + 1).x - polygonListTop(i).x)), polygonListTop(i + 0).z - partThickness, polygonListTop(i + 0).edgePosition))
+                            polygonListTop.Insert(i + 1, New vec3DTC(cutx, polygonListTop(i).y + (polygonListTop(i + 1).y - polygonListTop(i).y) * ((cutx - polygonListTop(i).x) / (polygonListTop(i + 1).x - polygonListTop(i).x)), polygonListTop(i + 0).z, polygonListTop(i + 0).edgePosition))
+                            polygonListBottom.Insert(i + 1, New vec3DTC(cutx, polygonListTop(i).y + (polygonListTop(i + 1).y - polygonListTop(i).y) * ((cutx - polygonListTop(i).x) / (polygonListTop(i + 1).x - polygonListTop(i).x)), polygonListTop(i + 0).z - partThickness, polygonListTop(i + 0).edgePosition))
                             px = i + 1
                         ElseIf polygonListTop(i + 1).x = cutx Then
                             px = i + 1
@@ -259,8 +259,8 @@ Partial Module cabDrawing
                         polygonListTop(i).z = maxHeightatXRight(polygonListTop(i).x, polygonListTop(i).x, polygonListTop(i).y, DtR, srSZ, srA)
                         If polygonListTop(i + 1).x < cutx Then
                             polygonListTop(i + 1).z = polygonListTop(i + 1).z
-                            polygonListTop.Insert(i + 1, New vec3DTC(cutx, polygonListTop(i).y + (polygonListTop(i + 1).y - polygonListTop(i).y) / ((cutx - polygonListTop(i).x) / (polygonListTop(i + 1).x - polygonListTop(i).x)), polygonListTop(i + 1).z, polygonListTop(i + 1).edgePosition))
-                            polygonListBottom.Insert(i + 1, New vec3DTC(cutx, polygonListTop(i).y + (polygonListTop(i + 1).y - polygonListTop(i).y) / ((cutx - polygonListTop(i).x) / (polygonListTop(i + 1).x - polygonListTop(i).x)), polygonListTop(i + 1).z - partThickness, polygonListTop(i + 1).edgePosition))
+                            polygonListTop.Insert(i + 1, New vec3DTC(cutx, polygonListTop(i).y + (polygonListTop(i + 1).y - polygonListTop(i).y) * ((cutx - polygonListTop(i).x) / (polygonListTop(i + 1).x - polygonListTop(i).x)), polygonListTop(i + 1).z, polygonListTop(i + 1).edgePosition))
+                            polygonListBottom.Insert(i + 1, New vec3DTC(cutx, polygonListTop(i).y + (polygonListTop(i + 1).y - polygonListTop(i).y) * ((cutx - polygonListTop(i).x) / (polygonListTop(i + 1).x - polygonListTop(i).x)), polygonListTop(i + 1).z - partThickness, polygonListTop(i + 1).edgePosition))
                             pxi = i + 1
                         ElseIf polygonListTop(i + 1).x = cutx Then
                             pxi = i + 1
