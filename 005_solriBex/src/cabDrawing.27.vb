@@ -24,6 +24,8 @@ Partial Module cabDrawing
         Dim abstand As Double
         Dim ho As Double
         Dim winckelSumme As Double
+        Dim windowTopCut As Boolean
+        Dim doorTopCut As Boolean
 
         ' Both gates must pass or nothing is changed or saved: the checkbox must be ticked and the
         ' area must be on level 1. Every other level keeps whatever zDiff values it already has.
@@ -52,10 +54,10 @@ Partial Module cabDrawing
                     wallID = 31
                 End If
 
-                ' Openings are visited in ascending windowPosX order, and each one writes zDiffTop
-                ' or zDiffBottom again. The state after the loop therefore comes from the last
-                ' opening in that order. An empty list, or a wallID other than 2, 21, 1, 3 or 31,
-                ' leaves the area untouched and unsaved.
+                ' Openings are visited in ascending windowPosX order, and each overlapping one
+                ' writes zDiffTop or zDiffBottom again. An opening that misses the area keeps a
+                ' top cut set earlier in this pass. An empty list, or a wallID other than 2, 21,
+                ' 1, 3 or 31, leaves the area untouched and unsaved.
                 For Each window1 In (From x In roomwindows Order By x.windowPosX).ToList
                     ' On wall 2 both the area and the opening run along X. The two tests below
                     ' together catch any overlap: the opening starts inside the area, or the area
@@ -72,6 +74,7 @@ Partial Module cabDrawing
                                 ' the cabinet height. For example, cabParaHeight 2400 and
                                 ' windowPosZ 900 give zDiffTop -1500.
                                 areaC.cabAreaParameters.zDiffTop = -1 * (cabParameterList(cabParameterActive).cabParaHeightprop - window1.windowPosZ)
+                                windowTopCut = True
                             ElseIf cabParameterList(cabParameterActive).cabPosZprop + cabHeight > window1.windowPosZ + window1.windowLZ + furnitureTopLimitA And window1.windowPosZ + window1.windowLZ > cabParameterList(cabParameterActive).cabPosZprop Then
                                 ' Reached when the cabinet top clears the opening's top edge by
                                 ' more than the limit, and the opening's top is above the
@@ -96,6 +99,7 @@ Partial Module cabDrawing
                             ' the opening's right edge does not overlap.
                             If window1.windowPosZ > furnitureTopLimitA And window1.windowPosZ < cabHeight Then
                                 areaC.cabAreaParameters.zDiffTop = -1 * (cabParameterList(cabParameterActive).cabParaHeightprop - window1.windowPosZ)
+                                windowTopCut = True
                             ElseIf cabParameterList(cabParameterActive).cabPosZprop + cabHeight > window1.windowPosZ + window1.windowLZ + furnitureTopLimitA And window1.windowPosZ + window1.windowLZ > cabParameterList(cabParameterActive).cabPosZprop Then
                                 areaC.cabAreaParameters.zDiffBottom = window1.windowPosZ + window1.windowLZ - areaC.posZprop + ho
                             Else
@@ -104,10 +108,10 @@ Partial Module cabDrawing
                             areaC.cabAreaParameters.typeOfTop = 1
                             cabParameterBackup(areaC.idCAprop, cabParameterList(cabParameterActive).cabAreaList(areaC.idCAprop).idColumnprop, cabParameterList(cabParameterActive).cabAreaList(areaC.idCAprop).idRowprop, Nothing, cabParameterList(cabParameterActive).cabAreaList(areaC.idCAprop).idSubAreaprop, cabParameterList(cabParameterActive).cabAreaList(areaC.idCAprop).idLevelprop, cabParameterList(cabParameterActive).cabAreaList(areaC.idCAprop).cabAreaParameters.areaIDString)
                         Else
-                            ' No overlap along the wall, yet the top is still reset and the area
-                            ' saved. An opening later in the order that misses the area therefore
-                            ' clears a top cut set by an earlier one.
-                            areaC.cabAreaParameters.zDiffTop = 0
+                            ' No overlap along the wall. The top is reset only while no earlier
+                            ' opening in this pass has cut it, and the area is saved.
+                            ' A top cut set by an earlier opening is kept.
+                            If Not windowTopCut Then areaC.cabAreaParameters.zDiffTop = 0
                             areaC.cabAreaParameters.typeOfTop = 1
                             cabParameterBackup(areaC.idCAprop, cabParameterList(cabParameterActive).cabAreaList(areaC.idCAprop).idColumnprop, cabParameterList(cabParameterActive).cabAreaList(areaC.idCAprop).idRowprop, Nothing, cabParameterList(cabParameterActive).cabAreaList(areaC.idCAprop).idSubAreaprop, cabParameterList(cabParameterActive).cabAreaList(areaC.idCAprop).idLevelprop, cabParameterList(cabParameterActive).cabAreaList(areaC.idCAprop).cabAreaParameters.areaIDString)
                         End If
@@ -121,6 +125,7 @@ Partial Module cabDrawing
                         If copyPositionfu <= window1.windowPosY And copyPositionfu + areaC.widthprop > window1.windowPosY And window1.windowPosZ < cabHeight Then
                             If window1.windowPosZ > furnitureTopLimitA And window1.windowPosZ < cabHeight Then
                                 areaC.cabAreaParameters.zDiffTop = -1 * (cabParameterList(cabParameterActive).cabParaHeightprop - window1.windowPosZ)
+                                windowTopCut = True
                             ElseIf cabParameterList(cabParameterActive).cabPosZprop + cabHeight > window1.windowPosZ + window1.windowLZ + furnitureTopLimitA And window1.windowPosZ + window1.windowLZ > cabParameterList(cabParameterActive).cabPosZprop Then
                                 areaC.cabAreaParameters.zDiffBottom = window1.windowPosZ + window1.windowLZ - areaC.posZprop + ho
                             Else
@@ -131,6 +136,7 @@ Partial Module cabDrawing
                         ElseIf copyPositionfu > window1.windowPosY And copyPositionfu < window1.windowPosY + window1.windowLY And window1.windowPosZ < cabHeight Then
                             If window1.windowPosZ > furnitureTopLimitA And window1.windowPosZ < cabHeight Then
                                 areaC.cabAreaParameters.zDiffTop = -1 * (cabParameterList(cabParameterActive).cabParaHeightprop - window1.windowPosZ)
+                                windowTopCut = True
                             ElseIf cabParameterList(cabParameterActive).cabPosZprop + cabHeight > window1.windowPosZ + window1.windowLZ + furnitureTopLimitA And window1.windowPosZ + window1.windowLZ > cabParameterList(cabParameterActive).cabPosZprop Then
                                 areaC.cabAreaParameters.zDiffBottom = window1.windowPosZ + window1.windowLZ - areaC.posZprop + ho
                             Else
@@ -139,7 +145,7 @@ Partial Module cabDrawing
                             areaC.cabAreaParameters.typeOfTop = 1
                             cabParameterBackup(areaC.idCAprop, cabParameterList(cabParameterActive).cabAreaList(areaC.idCAprop).idColumnprop, cabParameterList(cabParameterActive).cabAreaList(areaC.idCAprop).idRowprop, Nothing, cabParameterList(cabParameterActive).cabAreaList(areaC.idCAprop).idSubAreaprop, cabParameterList(cabParameterActive).cabAreaList(areaC.idCAprop).idLevelprop, cabParameterList(cabParameterActive).cabAreaList(areaC.idCAprop).cabAreaParameters.areaIDString)
                         Else
-                            areaC.cabAreaParameters.zDiffTop = 0
+                            If Not windowTopCut Then areaC.cabAreaParameters.zDiffTop = 0
                             areaC.cabAreaParameters.typeOfTop = 1
                             cabParameterBackup(areaC.idCAprop, cabParameterList(cabParameterActive).cabAreaList(areaC.idCAprop).idColumnprop, cabParameterList(cabParameterActive).cabAreaList(areaC.idCAprop).idRowprop, Nothing, cabParameterList(cabParameterActive).cabAreaList(areaC.idCAprop).idSubAreaprop, cabParameterList(cabParameterActive).cabAreaList(areaC.idCAprop).idLevelprop, cabParameterList(cabParameterActive).cabAreaList(areaC.idCAprop).cabAreaParameters.areaIDString)
                         End If
@@ -152,6 +158,7 @@ Partial Module cabDrawing
                         If areaC.posYprop <= window1.windowPosY And areaC.posYprop + areaC.depthprop > window1.windowPosY And window1.windowPosZ < cabHeight Then
                             If window1.windowPosZ > furnitureTopLimitA And window1.windowPosZ < cabHeight Then
                                 areaC.cabAreaParameters.zDiffTop = -1 * (cabParameterList(cabParameterActive).cabParaHeightprop - window1.windowPosZ)
+                                windowTopCut = True
                             ElseIf cabParameterList(cabParameterActive).cabPosZprop + cabHeight > window1.windowPosZ + window1.windowLZ + furnitureTopLimitA And window1.windowPosZ + window1.windowLZ > cabParameterList(cabParameterActive).cabPosZprop Then
                                 areaC.cabAreaParameters.zDiffBottom = window1.windowPosZ + window1.windowLZ - areaC.posZprop + ho
                             Else
@@ -162,6 +169,7 @@ Partial Module cabDrawing
                         ElseIf areaC.posYprop > window1.windowPosY And areaC.posYprop < window1.windowPosY + window1.windowLY And window1.windowPosZ < cabHeight Then
                             If window1.windowPosZ > furnitureTopLimitA And window1.windowPosZ < cabHeight Then
                                 areaC.cabAreaParameters.zDiffTop = -1 * (cabParameterList(cabParameterActive).cabParaHeightprop - window1.windowPosZ)
+                                windowTopCut = True
                             ElseIf cabParameterList(cabParameterActive).cabPosZprop + cabHeight > window1.windowPosZ + window1.windowLZ + furnitureTopLimitA And window1.windowPosZ + window1.windowLZ > cabParameterList(cabParameterActive).cabPosZprop Then
                                 areaC.cabAreaParameters.zDiffBottom = window1.windowPosZ + window1.windowLZ - areaC.posZprop + ho
                             Else
@@ -170,7 +178,7 @@ Partial Module cabDrawing
                             areaC.cabAreaParameters.typeOfTop = 1
                             cabParameterBackup(areaC.idCAprop, cabParameterList(cabParameterActive).cabAreaList(areaC.idCAprop).idColumnprop, cabParameterList(cabParameterActive).cabAreaList(areaC.idCAprop).idRowprop, Nothing, cabParameterList(cabParameterActive).cabAreaList(areaC.idCAprop).idSubAreaprop, cabParameterList(cabParameterActive).cabAreaList(areaC.idCAprop).idLevelprop, cabParameterList(cabParameterActive).cabAreaList(areaC.idCAprop).cabAreaParameters.areaIDString)
                         Else
-                            areaC.cabAreaParameters.zDiffTop = 0
+                            If Not windowTopCut Then areaC.cabAreaParameters.zDiffTop = 0
                             areaC.cabAreaParameters.typeOfTop = 1
                             cabParameterBackup(areaC.idCAprop, cabParameterList(cabParameterActive).cabAreaList(areaC.idCAprop).idColumnprop, cabParameterList(cabParameterActive).cabAreaList(areaC.idCAprop).idRowprop, Nothing, cabParameterList(cabParameterActive).cabAreaList(areaC.idCAprop).idSubAreaprop, cabParameterList(cabParameterActive).cabAreaList(areaC.idCAprop).idLevelprop, cabParameterList(cabParameterActive).cabAreaList(areaC.idCAprop).cabAreaParameters.areaIDString)
                         End If
@@ -181,6 +189,7 @@ Partial Module cabDrawing
                         If areaC.posYprop <= window1.windowPosY - window1.windowLY And areaC.posYprop + areaC.depthprop > window1.windowPosY - window1.windowLY Then
                             If window1.windowPosZ > furnitureTopLimitA And window1.windowPosZ < cabHeight Then
                                 areaC.cabAreaParameters.zDiffTop = -1 * (cabParameterList(cabParameterActive).cabParaHeightprop - window1.windowPosZ)
+                                windowTopCut = True
                             ElseIf cabParameterList(cabParameterActive).cabPosZprop + cabHeight > window1.windowPosZ + window1.windowLZ + furnitureTopLimitA And window1.windowPosZ + window1.windowLZ > cabParameterList(cabParameterActive).cabPosZprop Then
                                 areaC.cabAreaParameters.zDiffBottom = window1.windowPosZ + window1.windowLZ - areaC.posZprop + ho
                             Else
@@ -191,6 +200,7 @@ Partial Module cabDrawing
                         ElseIf areaC.posYprop > window1.windowPosY - window1.windowLY And areaC.posYprop < window1.windowPosY Then
                             If window1.windowPosZ > furnitureTopLimitA And window1.windowPosZ < cabHeight Then
                                 areaC.cabAreaParameters.zDiffTop = -1 * (cabParameterList(cabParameterActive).cabParaHeightprop - window1.windowPosZ)
+                                windowTopCut = True
                             ElseIf cabParameterList(cabParameterActive).cabPosZprop + cabHeight > window1.windowPosZ + window1.windowLZ + furnitureTopLimitA And window1.windowPosZ + window1.windowLZ > cabParameterList(cabParameterActive).cabPosZprop Then
                                 areaC.cabAreaParameters.zDiffBottom = window1.windowPosZ + window1.windowLZ - areaC.posZprop + ho
                             Else
@@ -199,7 +209,7 @@ Partial Module cabDrawing
                             areaC.cabAreaParameters.typeOfTop = 1
                             cabParameterBackup(areaC.idCAprop, cabParameterList(cabParameterActive).cabAreaList(areaC.idCAprop).idColumnprop, cabParameterList(cabParameterActive).cabAreaList(areaC.idCAprop).idRowprop, Nothing, cabParameterList(cabParameterActive).cabAreaList(areaC.idCAprop).idSubAreaprop, cabParameterList(cabParameterActive).cabAreaList(areaC.idCAprop).idLevelprop, cabParameterList(cabParameterActive).cabAreaList(areaC.idCAprop).cabAreaParameters.areaIDString)
                         Else
-                            areaC.cabAreaParameters.zDiffTop = 0
+                            If Not windowTopCut Then areaC.cabAreaParameters.zDiffTop = 0
                             areaC.cabAreaParameters.typeOfTop = 1
                             cabParameterBackup(areaC.idCAprop, cabParameterList(cabParameterActive).cabAreaList(areaC.idCAprop).idColumnprop, cabParameterList(cabParameterActive).cabAreaList(areaC.idCAprop).idRowprop, Nothing, cabParameterList(cabParameterActive).cabAreaList(areaC.idCAprop).idSubAreaprop, cabParameterList(cabParameterActive).cabAreaList(areaC.idCAprop).idLevelprop, cabParameterList(cabParameterActive).cabAreaList(areaC.idCAprop).cabAreaParameters.areaIDString)
                         End If
@@ -211,6 +221,7 @@ Partial Module cabDrawing
                         If copyPositionfu >= window1.windowPosY And copyPositionfu - areaC.widthprop < window1.windowPosY Then
                             If window1.windowPosZ > furnitureTopLimitA And window1.windowPosZ < cabHeight Then
                                 areaC.cabAreaParameters.zDiffTop = -1 * (cabParameterList(cabParameterActive).cabParaHeightprop - window1.windowPosZ)
+                                windowTopCut = True
                             ElseIf cabParameterList(cabParameterActive).cabPosZprop + cabHeight > window1.windowPosZ + window1.windowLZ + furnitureTopLimitA And window1.windowPosZ + window1.windowLZ > cabParameterList(cabParameterActive).cabPosZprop Then
                                 areaC.cabAreaParameters.zDiffBottom = window1.windowPosZ + window1.windowLZ - areaC.posZprop + ho
                             Else
@@ -221,6 +232,7 @@ Partial Module cabDrawing
                         ElseIf copyPositionfu < window1.windowPosY And copyPositionfu > window1.windowPosY - window1.windowLY Then
                             If window1.windowPosZ > furnitureTopLimitA And window1.windowPosZ < cabHeight Then
                                 areaC.cabAreaParameters.zDiffTop = -1 * (cabParameterList(cabParameterActive).cabParaHeightprop - window1.windowPosZ)
+                                windowTopCut = True
                             ElseIf cabParameterList(cabParameterActive).cabPosZprop + cabHeight > window1.windowPosZ + window1.windowLZ + furnitureTopLimitA And window1.windowPosZ + window1.windowLZ > cabParameterList(cabParameterActive).cabPosZprop Then
                                 areaC.cabAreaParameters.zDiffBottom = window1.windowPosZ + window1.windowLZ - areaC.posZprop + ho
                             Else
@@ -229,7 +241,7 @@ Partial Module cabDrawing
                             areaC.cabAreaParameters.typeOfTop = 1
                             cabParameterBackup(areaC.idCAprop, cabParameterList(cabParameterActive).cabAreaList(areaC.idCAprop).idColumnprop, cabParameterList(cabParameterActive).cabAreaList(areaC.idCAprop).idRowprop, Nothing, cabParameterList(cabParameterActive).cabAreaList(areaC.idCAprop).idSubAreaprop, cabParameterList(cabParameterActive).cabAreaList(areaC.idCAprop).idLevelprop, cabParameterList(cabParameterActive).cabAreaList(areaC.idCAprop).cabAreaParameters.areaIDString)
                         Else
-                            areaC.cabAreaParameters.zDiffTop = 0
+                            If Not windowTopCut Then areaC.cabAreaParameters.zDiffTop = 0
                             areaC.cabAreaParameters.typeOfTop = 1
                             cabParameterBackup(areaC.idCAprop, cabParameterList(cabParameterActive).cabAreaList(areaC.idCAprop).idColumnprop, cabParameterList(cabParameterActive).cabAreaList(areaC.idCAprop).idRowprop, Nothing, cabParameterList(cabParameterActive).cabAreaList(areaC.idCAprop).idSubAreaprop, cabParameterList(cabParameterActive).cabAreaList(areaC.idCAprop).idLevelprop, cabParameterList(cabParameterActive).cabAreaList(areaC.idCAprop).cabAreaParameters.areaIDString)
                         End If
@@ -243,8 +255,8 @@ Partial Module cabDrawing
                 If areaC.cabAreaParameters.zDiffTop = 0 Then
 
                     ' Doors go through the same per-wall tests and the same top and bottom rules
-                    ' as windows, in ascending doorPosX order. As with windows, later doors
-                    ' overwrite earlier results.
+                    ' as windows, in ascending doorPosX order. As with windows, later overlapping
+                    ' doors overwrite earlier results, and a door that misses keeps a top cut.
                     For Each door1 In (From x In roomdoors Order By x.doorPosX).ToList
                         If wallID = 2 Then
                             ' Wall 2 doors: the door's left edge lies in [posX, posX + width).
@@ -252,6 +264,7 @@ Partial Module cabDrawing
                             If areaC.posXprop <= door1.doorPosX And areaC.posXprop + areaC.widthprop > door1.doorPosX Then
                                 If door1.doorPosZ > furnitureTopLimitA And door1.doorPosZ < cabHeight Then
                                     areaC.cabAreaParameters.zDiffTop = -1 * (cabParameterList(cabParameterActive).cabParaHeightprop - door1.doorPosZ)
+                                    doorTopCut = True
                                 ElseIf cabParameterList(cabParameterActive).cabPosZprop + cabHeight > door1.doorPosZ + door1.doorLZ + furnitureTopLimitA And door1.doorPosZ + door1.doorLZ > cabParameterList(cabParameterActive).cabPosZprop Then
                                     areaC.cabAreaParameters.zDiffBottom = door1.doorPosZ + door1.doorLZ - areaC.posZprop + ho
                                 Else
@@ -263,6 +276,7 @@ Partial Module cabDrawing
                             ElseIf areaC.posXprop > door1.doorPosX And areaC.posXprop < door1.doorPosX + door1.doorLX And door1.doorPosZ < cabHeight Then
                                 If door1.doorPosZ > furnitureTopLimitA And door1.doorPosZ < cabHeight Then
                                     areaC.cabAreaParameters.zDiffTop = -1 * (cabParameterList(cabParameterActive).cabParaHeightprop - door1.doorPosZ)
+                                    doorTopCut = True
                                 ElseIf cabParameterList(cabParameterActive).cabPosZprop + cabHeight > door1.doorPosZ + door1.doorLZ + furnitureTopLimitA And door1.doorPosZ + door1.doorLZ > cabParameterList(cabParameterActive).cabPosZprop Then
                                     ' Typical floor-standing door: PosZ 0, LZ 2000 and area posZ 0
                                     ' give zDiffBottom 2050. This applies only while the cabinet
@@ -274,7 +288,7 @@ Partial Module cabDrawing
                                 areaC.cabAreaParameters.typeOfTop = 1
                                 cabParameterBackup(areaC.idCAprop, cabParameterList(cabParameterActive).cabAreaList(areaC.idCAprop).idColumnprop, cabParameterList(cabParameterActive).cabAreaList(areaC.idCAprop).idRowprop, Nothing, cabParameterList(cabParameterActive).cabAreaList(areaC.idCAprop).idSubAreaprop, cabParameterList(cabParameterActive).cabAreaList(areaC.idCAprop).idLevelprop, cabParameterList(cabParameterActive).cabAreaList(areaC.idCAprop).cabAreaParameters.areaIDString)
                             Else
-                                areaC.cabAreaParameters.zDiffTop = 0
+                                If Not doorTopCut Then areaC.cabAreaParameters.zDiffTop = 0
                                 areaC.cabAreaParameters.typeOfTop = 1
                                 cabParameterBackup(areaC.idCAprop, cabParameterList(cabParameterActive).cabAreaList(areaC.idCAprop).idColumnprop, cabParameterList(cabParameterActive).cabAreaList(areaC.idCAprop).idRowprop, Nothing, cabParameterList(cabParameterActive).cabAreaList(areaC.idCAprop).idSubAreaprop, cabParameterList(cabParameterActive).cabAreaList(areaC.idCAprop).idLevelprop, cabParameterList(cabParameterActive).cabAreaList(areaC.idCAprop).cabAreaParameters.areaIDString)
                             End If
@@ -285,6 +299,7 @@ Partial Module cabDrawing
                             If copyPositionfu <= door1.doorPosY And copyPositionfu + areaC.widthprop > door1.doorPosY And door1.doorPosZ < cabHeight Then
                                 If door1.doorPosZ > furnitureTopLimitA And door1.doorPosZ < cabHeight Then
                                     areaC.cabAreaParameters.zDiffTop = -1 * (cabParameterList(cabParameterActive).cabParaHeightprop - door1.doorPosZ)
+                                    doorTopCut = True
                                 ElseIf cabParameterList(cabParameterActive).cabPosZprop + cabHeight > door1.doorPosZ + door1.doorLZ + furnitureTopLimitA And door1.doorPosZ + door1.doorLZ > cabParameterList(cabParameterActive).cabPosZprop Then
                                     areaC.cabAreaParameters.zDiffBottom = door1.doorPosZ + door1.doorLZ - areaC.posZprop + ho
                                 Else
@@ -296,6 +311,7 @@ Partial Module cabDrawing
                             ElseIf copyPositionfu > door1.doorPosY And copyPositionfu < door1.doorPosY + door1.doorLY And door1.doorPosZ < cabHeight Then
                                 If door1.doorPosZ > furnitureTopLimitA And door1.doorPosZ < cabHeight Then
                                     areaC.cabAreaParameters.zDiffTop = -1 * (cabParameterList(cabParameterActive).cabParaHeightprop - door1.doorPosZ)
+                                    doorTopCut = True
                                 ElseIf cabParameterList(cabParameterActive).cabPosZprop + cabHeight > door1.doorPosZ + door1.doorLZ + furnitureTopLimitA And door1.doorPosZ + door1.doorLZ > cabParameterList(cabParameterActive).cabPosZprop Then
                                     areaC.cabAreaParameters.zDiffBottom = door1.doorPosZ + door1.doorLZ - areaC.posZprop + ho
                                 Else
@@ -304,7 +320,7 @@ Partial Module cabDrawing
                                 areaC.cabAreaParameters.typeOfTop = 1
                                 cabParameterBackup(areaC.idCAprop, cabParameterList(cabParameterActive).cabAreaList(areaC.idCAprop).idColumnprop, cabParameterList(cabParameterActive).cabAreaList(areaC.idCAprop).idRowprop, Nothing, cabParameterList(cabParameterActive).cabAreaList(areaC.idCAprop).idSubAreaprop, cabParameterList(cabParameterActive).cabAreaList(areaC.idCAprop).idLevelprop, cabParameterList(cabParameterActive).cabAreaList(areaC.idCAprop).cabAreaParameters.areaIDString)
                             Else
-                                areaC.cabAreaParameters.zDiffTop = 0
+                                If Not doorTopCut Then areaC.cabAreaParameters.zDiffTop = 0
                                 areaC.cabAreaParameters.typeOfTop = 1
                                 cabParameterBackup(areaC.idCAprop, cabParameterList(cabParameterActive).cabAreaList(areaC.idCAprop).idColumnprop, cabParameterList(cabParameterActive).cabAreaList(areaC.idCAprop).idRowprop, Nothing, cabParameterList(cabParameterActive).cabAreaList(areaC.idCAprop).idSubAreaprop, cabParameterList(cabParameterActive).cabAreaList(areaC.idCAprop).idLevelprop, cabParameterList(cabParameterActive).cabAreaList(areaC.idCAprop).cabAreaParameters.areaIDString)
                             End If
@@ -316,6 +332,7 @@ Partial Module cabDrawing
                             If areaC.posYprop <= door1.doorPosY And areaC.posYprop + areaC.depthprop > door1.doorPosY And door1.doorPosZ < cabHeight Then
                                 If door1.doorPosZ > furnitureTopLimitA And door1.doorPosZ < cabHeight Then
                                     areaC.cabAreaParameters.zDiffTop = -1 * (cabParameterList(cabParameterActive).cabParaHeightprop - door1.doorPosZ)
+                                    doorTopCut = True
                                 ElseIf cabParameterList(cabParameterActive).cabPosZprop + cabHeight > door1.doorPosZ + door1.doorLZ + furnitureTopLimitA And door1.doorPosZ + door1.doorLZ > cabParameterList(cabParameterActive).cabPosZprop Then
                                     areaC.cabAreaParameters.zDiffBottom = door1.doorPosZ + door1.doorLZ - areaC.posZprop + ho
                                 Else
@@ -326,6 +343,7 @@ Partial Module cabDrawing
                             ElseIf areaC.posYprop > door1.doorPosY And areaC.posYprop < door1.doorPosY + door1.doorLY And door1.doorPosZ < cabHeight Then
                                 If door1.doorPosZ > furnitureTopLimitA And door1.doorPosZ < cabHeight Then
                                     areaC.cabAreaParameters.zDiffTop = -1 * (cabParameterList(cabParameterActive).cabParaHeightprop - door1.doorPosZ)
+                                    doorTopCut = True
                                 ElseIf cabParameterList(cabParameterActive).cabPosZprop + cabHeight > door1.doorPosZ + door1.doorLZ + furnitureTopLimitA And door1.doorPosZ + door1.doorLZ > cabParameterList(cabParameterActive).cabPosZprop Then
                                     areaC.cabAreaParameters.zDiffBottom = door1.doorPosZ + door1.doorLZ - areaC.posZprop + ho
                                 Else
@@ -334,7 +352,7 @@ Partial Module cabDrawing
                                 areaC.cabAreaParameters.typeOfTop = 1
                                 cabParameterBackup(areaC.idCAprop, cabParameterList(cabParameterActive).cabAreaList(areaC.idCAprop).idColumnprop, cabParameterList(cabParameterActive).cabAreaList(areaC.idCAprop).idRowprop, Nothing, cabParameterList(cabParameterActive).cabAreaList(areaC.idCAprop).idSubAreaprop, cabParameterList(cabParameterActive).cabAreaList(areaC.idCAprop).idLevelprop, cabParameterList(cabParameterActive).cabAreaList(areaC.idCAprop).cabAreaParameters.areaIDString)
                             Else
-                                areaC.cabAreaParameters.zDiffTop = 0
+                                If Not doorTopCut Then areaC.cabAreaParameters.zDiffTop = 0
                                 areaC.cabAreaParameters.typeOfTop = 1
                                 cabParameterBackup(areaC.idCAprop, cabParameterList(cabParameterActive).cabAreaList(areaC.idCAprop).idColumnprop, cabParameterList(cabParameterActive).cabAreaList(areaC.idCAprop).idRowprop, Nothing, cabParameterList(cabParameterActive).cabAreaList(areaC.idCAprop).idSubAreaprop, cabParameterList(cabParameterActive).cabAreaList(areaC.idCAprop).idLevelprop, cabParameterList(cabParameterActive).cabAreaList(areaC.idCAprop).cabAreaParameters.areaIDString)
                             End If
@@ -344,6 +362,7 @@ Partial Module cabDrawing
                             If areaC.posYprop <= door1.doorPosY - door1.doorLY And areaC.posYprop + areaC.depthprop > door1.doorPosY - door1.doorLY Then
                                 If door1.doorPosZ > furnitureTopLimitA And door1.doorPosZ < cabHeight Then
                                     areaC.cabAreaParameters.zDiffTop = -1 * (cabParameterList(cabParameterActive).cabParaHeightprop - door1.doorPosZ)
+                                    doorTopCut = True
                                 ElseIf cabParameterList(cabParameterActive).cabPosZprop + cabHeight > door1.doorPosZ + door1.doorLZ + furnitureTopLimitA And door1.doorPosZ + door1.doorLZ > cabParameterList(cabParameterActive).cabPosZprop Then
                                     areaC.cabAreaParameters.zDiffBottom = door1.doorPosZ + door1.doorLZ - areaC.posZprop + ho
                                 Else
@@ -354,6 +373,7 @@ Partial Module cabDrawing
                             ElseIf areaC.posYprop > door1.doorPosY - door1.doorLY And areaC.posYprop < door1.doorPosY Then
                                 If door1.doorPosZ > furnitureTopLimitA And door1.doorPosZ < cabHeight Then
                                     areaC.cabAreaParameters.zDiffTop = -1 * (cabParameterList(cabParameterActive).cabParaHeightprop - door1.doorPosZ)
+                                    doorTopCut = True
                                 ElseIf cabParameterList(cabParameterActive).cabPosZprop + cabHeight > door1.doorPosZ + door1.doorLZ + furnitureTopLimitA And door1.doorPosZ + door1.doorLZ > cabParameterList(cabParameterActive).cabPosZprop Then
                                     areaC.cabAreaParameters.zDiffBottom = door1.doorPosZ + door1.doorLZ - areaC.posZprop + ho
                                 Else
@@ -362,7 +382,7 @@ Partial Module cabDrawing
                                 areaC.cabAreaParameters.typeOfTop = 1
                                 cabParameterBackup(areaC.idCAprop, cabParameterList(cabParameterActive).cabAreaList(areaC.idCAprop).idColumnprop, cabParameterList(cabParameterActive).cabAreaList(areaC.idCAprop).idRowprop, Nothing, cabParameterList(cabParameterActive).cabAreaList(areaC.idCAprop).idSubAreaprop, cabParameterList(cabParameterActive).cabAreaList(areaC.idCAprop).idLevelprop, cabParameterList(cabParameterActive).cabAreaList(areaC.idCAprop).cabAreaParameters.areaIDString)
                             Else
-                                areaC.cabAreaParameters.zDiffTop = 0
+                                If Not doorTopCut Then areaC.cabAreaParameters.zDiffTop = 0
                                 areaC.cabAreaParameters.typeOfTop = 1
                                 cabParameterBackup(areaC.idCAprop, cabParameterList(cabParameterActive).cabAreaList(areaC.idCAprop).idColumnprop, cabParameterList(cabParameterActive).cabAreaList(areaC.idCAprop).idRowprop, Nothing, cabParameterList(cabParameterActive).cabAreaList(areaC.idCAprop).idSubAreaprop, cabParameterList(cabParameterActive).cabAreaList(areaC.idCAprop).idLevelprop, cabParameterList(cabParameterActive).cabAreaList(areaC.idCAprop).cabAreaParameters.areaIDString)
                             End If
@@ -374,6 +394,7 @@ Partial Module cabDrawing
                             If copyPositionfu >= door1.doorPosY And copyPositionfu - areaC.widthprop < door1.doorPosY Then
                                 If door1.doorPosZ > furnitureTopLimitA And door1.doorPosZ < cabHeight Then
                                     areaC.cabAreaParameters.zDiffTop = -1 * (cabParameterList(cabParameterActive).cabParaHeightprop - door1.doorPosZ)
+                                    doorTopCut = True
                                 ElseIf cabParameterList(cabParameterActive).cabPosZprop + cabHeight > door1.doorPosZ + door1.doorLZ + furnitureTopLimitA And door1.doorPosZ + door1.doorLZ > cabParameterList(cabParameterActive).cabPosZprop Then
                                     areaC.cabAreaParameters.zDiffBottom = door1.doorPosZ + door1.doorLZ - areaC.posZprop + ho
                                 Else
@@ -384,6 +405,7 @@ Partial Module cabDrawing
                             ElseIf copyPositionfu < door1.doorPosY And copyPositionfu > door1.doorPosY - door1.doorLY Then
                                 If door1.doorPosZ > furnitureTopLimitA And door1.doorPosZ < cabHeight Then
                                     areaC.cabAreaParameters.zDiffTop = -1 * (cabParameterList(cabParameterActive).cabParaHeightprop - door1.doorPosZ)
+                                    doorTopCut = True
                                 ElseIf cabParameterList(cabParameterActive).cabPosZprop + cabHeight > door1.doorPosZ + door1.doorLZ + furnitureTopLimitA And door1.doorPosZ + door1.doorLZ > cabParameterList(cabParameterActive).cabPosZprop Then
                                     areaC.cabAreaParameters.zDiffBottom = door1.doorPosZ + door1.doorLZ - areaC.posZprop + ho
                                 Else
@@ -392,9 +414,9 @@ Partial Module cabDrawing
                                 areaC.cabAreaParameters.typeOfTop = 1
                                 cabParameterBackup(areaC.idCAprop, cabParameterList(cabParameterActive).cabAreaList(areaC.idCAprop).idColumnprop, cabParameterList(cabParameterActive).cabAreaList(areaC.idCAprop).idRowprop, Nothing, cabParameterList(cabParameterActive).cabAreaList(areaC.idCAprop).idSubAreaprop, cabParameterList(cabParameterActive).cabAreaList(areaC.idCAprop).idLevelprop, cabParameterList(cabParameterActive).cabAreaList(areaC.idCAprop).cabAreaParameters.areaIDString)
                             Else
-                                ' As with windows, a door that misses the area resets zDiffTop,
-                                ' sets typeOfTop and saves the area.
-                                areaC.cabAreaParameters.zDiffTop = 0
+                                ' As with windows, a door that misses the area resets zDiffTop
+                                ' unless an earlier door cut it, sets typeOfTop and saves the area.
+                                If Not doorTopCut Then areaC.cabAreaParameters.zDiffTop = 0
                                 areaC.cabAreaParameters.typeOfTop = 1
                                 cabParameterBackup(areaC.idCAprop, cabParameterList(cabParameterActive).cabAreaList(areaC.idCAprop).idColumnprop, cabParameterList(cabParameterActive).cabAreaList(areaC.idCAprop).idRowprop, Nothing, cabParameterList(cabParameterActive).cabAreaList(areaC.idCAprop).idSubAreaprop, cabParameterList(cabParameterActive).cabAreaList(areaC.idCAprop).idLevelprop, cabParameterList(cabParameterActive).cabAreaList(areaC.idCAprop).cabAreaParameters.areaIDString)
                             End If
