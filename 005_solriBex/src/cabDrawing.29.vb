@@ -86,7 +86,7 @@ Partial Module cabDrawing
             End If
 
             ' A dummy panel name, compared upper-cased, never overwrites a part's panel material.
-            If ms.materialPanel.panelName.ToUpper = globalVars.m3DummyStr Then
+            If Not ms Is Nothing AndAlso ms.materialPanel.panelName.ToUpper = globalVars.m3DummyStr Then
                 materialSetPanel = False
             End If
 
