@@ -44,8 +44,8 @@ Partial Module cabDrawing
 
         If startBox And cabParameterList(cabParameterActive).cabPlinthType <> 0 Then
             If cabParameterList(cabParameterActive).cabPlinthType = 4 Then
-                ' The control text is converted implicitly to Double, so it must hold a number.
-                cabParameterList(cabParameterActive).cabPlinthHeight = TelteDex2017.TextBoxItem128.Text
+                ' The control text is used only when it holds a number; otherwise the stored height stays.
+                If IsNumeric(TelteDex2017.TextBoxItem128.Text) Then cabParameterList(cabParameterActive).cabPlinthHeight = CDbl(TelteDex2017.TextBoxItem128.Text)
             ElseIf cabParameterList(cabParameterActive).cabPlinthType = 5 Then
                 cabParameterList(cabParameterActive).cabPlinthHeight = 131
             ElseIf cabParameterList(cabParameterActive).cabPlinthType = 7 Then
@@ -401,6 +401,7 @@ Partial Module cabDrawing
 
             'Länge L7-Region
             If cabParameterList(cabParameterActive).cabEndRightNoVerticalsprop > 0 And cabParameterList(cabParameterActive).cabEndRightLengthCornerCabinet > cabD Then
+                lengthL7 = -cabParameterList(cabParameterActive).cabEndRightLengthCornerCabinet + cabParameterList(cabParameterActive).partType(8).partTypeThicknessGes
             ElseIf cabParameterList(cabParameterActive).cabEndRightNoVerticalsprop = 1 And cabParameterList(cabParameterActive).cabEndRightLengthCornerCabinet = 0 Then
                 ' This has the same write-back of 900 as on the left side.
                 cabParameterList(cabParameterActive).cabEndRightLengthCornerCabinet = 900
@@ -448,7 +449,7 @@ Partial Module cabDrawing
         Dim majorMDMaj As List(Of cabArea)
         Dim tmpList As List(Of cabArea)
 
-        addToTimeStr(DateDiff("S", Now, timerstart0).ToString & "  : Areas")
+        addToTimeStr(DateDiff("S", timerstart0, Now).ToString & "  : Areas")
         'NOTE 1/1 Areas Unterteilung  
         'Unterteilung Vertikal in 2 Teile bei Mittelsegment und geteiltes Top
         If hFirst = True And startBox = False Then
