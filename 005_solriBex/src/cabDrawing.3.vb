@@ -115,9 +115,12 @@ Partial Module cabDrawing
                     If slA > 89.0 Then slA = 89.0
 
                     ' Inverse of the angle formula: roomHeight 2500, slSZ 1500 and slA 45 give
-                    ' tan(45) = 1, so slSX becomes 1000. The limits of the length branch are not
-                    ' applied here.
+                    ' tan(45) = 1, so slSX becomes 1000. The limits of the length branch are then
+                    ' applied and the angle follows the limited length.
                     slSX = (roomHeight - slSZ) / Math.Tan(slA / 180.0 * Math.PI)
+                    If Not (slSX > 5.0) Then slSX = 5
+                    If slSX > roomWidth - srSX Then slSX = roomWidth - srSX
+                    slA = Math.Atan((roomHeight - slSZ) / slSX) / Math.PI * 180.0
 
                     redrawActiveOnly = 0
                     Exit Sub
@@ -152,6 +155,9 @@ Partial Module cabDrawing
                     If srA > 89.0 Then srA = 89.0
 
                     srSX = (roomHeight - srSZ) / Math.Tan(srA / 180.0 * Math.PI)
+                    If Not (srSX > 5.0) Then srSX = 5
+                    If srSX > roomWidth - slSX Then srSX = roomWidth - slSX
+                    srA = Math.Atan((roomHeight - srSZ) / srSX) / Math.PI * 180.0
 
                     redrawActiveOnly = 0
                     Exit Sub
