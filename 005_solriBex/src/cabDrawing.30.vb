@@ -74,6 +74,10 @@ Partial Module cabDrawing
                     TelteDex2017.TreeView1.Nodes.Add(areaIDstr, areaIDstr)
                     TelteDex2017.TreeView1.Nodes.Find(areaIDstr, True)(0).Nodes.Add(caNameDisplay, treeviewConnectedParts)
                 End If
+            Else
+                If idSub >= 10 And Split(areaIDstr, "_").Length > 2 And Not areaIDstr.EndsWith(CStr(idSub)) Then
+                    areaIDstr = areaIDstr & idSub
+                End If
             End If
             ' The new area's index is the list count before the add, so an area's id always equals
             ' its position in cabAreaList. Lookups such as cabAreaList(idCAParentc) and
@@ -416,7 +420,7 @@ Partial Module cabDrawing
                     End If
                     If cabParameterList(cabParameterActive).cabTrimFlushToFront And cabParameterList(cabParameterActive).cabTrimLeftType = 2 Then
                         cabParameterList(cabParameterActive).cabAreaList(cabParameterList(cabParameterActive).cabAreaList.Count - 1).cabAreaParameters.FrontAreaXMinOn =
-                            cabParameterList(cabParameterActive).cabAreaList(cabParameterList(cabParameterActive).cabAreaList.Count - 1).cabAreaParameters.FrontAreaXMinOn -
+                            cabParameterList(cabParameterActive).cabAreaList(cabParameterList(cabParameterActive).cabAreaList.Count - 1).cabAreaParameters.FrontAreaXMinOn +
                             cabParameterList(cabParameterActive).partType(5).partTypeThickness / 2
                     End If
                     ' A flush right trim of type 2 moves the right edge in by half the right panel
