@@ -240,7 +240,7 @@ Partial Module cabDrawing
         '------------------------------------------------
         If cabAreaIn.posZprop > cabParameterList(cabParameterActive).cabAreaList(0).posZprop And checkVersionOK(202316) And cabParameterList(cabParameterActive).cabRowOfHolesStayInDist Then
             topFirstArea = cabParameterList(cabParameterActive).cabAreaList(0).posZprop + abstandUnten
-            Dim anz As Double = Int((startHEinreihen - topFirstArea) / 32.0)
+            Dim anz As Double = Int((startHEinreihen - topFirstArea) / abstandHE)
             startHEinreihen = topFirstArea + abstandHE * anz
         End If
         '------------------------------------------------
@@ -913,9 +913,9 @@ Partial Module cabDrawing
                 End If
 
                 ' For types 1 and 2, the start is placed above zMaxV by the remainder of the
-                ' distance modulo 32. Start 437 and zMaxV 400 give 405.
+                ' distance modulo the pitch. Start 437, zMaxV 400 and pitch 32 give 405.
                 If cabParameterList(cabParameterActive).cabRowOfHolesType < 3 Then
-                    Dim rst2 As Double = Abs(startHEinreihen - zMaxV) Mod 32
+                    Dim rst2 As Double = Abs(startHEinreihen - zMaxV) Mod abstandHE
                     startHEinreihen = zMaxV + rst2
                 End If
                 ' There is no 0.1 tolerance here. A span of 639.9999 with pitch 32 gives 20 holes,
@@ -1281,7 +1281,7 @@ Partial Module cabDrawing
 
 
             '##############################################################################################################
-            If Not (cabAreaIn.lastInRowprop And Not cabAreaIn.lastInRowprop And cabParameterList(cabParameterActive).cabRowOfHolesType = 1) Then
+            If Not (cabAreaIn.lastInRowprop And Not cabAreaIn.firstInRowprop And cabParameterList(cabParameterActive).cabRowOfHolesType = 1 And cabAreaIn.idLevelprop > 1) Then
                 If Not (cabAreaIn.directionDividersprop = 2 And cabParameterList(cabParameterActive).cabRowOfHolesType = 1) Then
                     'right fenster
                     If cabAreaIn.idRightprop.Count <> 0 AndAlso Not (cabAreaIn.idBackprop.Count = 0 And cabAreaIn.idFrontprop.Count = 0 And cabParameterList(cabParameterActive).cabRowOfHolesType <> 0 And cabParameterList(cabParameterActive).cabAreaList(cabAreaIn.idCAprop - 1).idBackprop.Count = 0 And cabIDLevel0 = 0) Then 'Kommt davon wenn es kein Regalfach gibt und das Regal nur oben reinschiebt, dann gibt es immer noch das Bodenregal
@@ -1384,7 +1384,7 @@ Partial Module cabDrawing
                     idFrontAt = cabParameterList(cabParameterActive).cabAreaList(cabAreaIn.idCAprop - 1).idBackprop.Last
                 ElseIf cabParameterList(cabParameterActive).cabAreaList(cabAreaIn.idParentCAprop).idFrontprop.Count > 0 Then
                     idFrontAt = cabParameterList(cabParameterActive).cabAreaList(cabAreaIn.idParentCAprop).idFrontprop.First
-                ElseIf cabParameterList(cabParameterActive).cabAreaList(cabParameterList(cabParameterActive).firstAreaIDLeft).idFrontprop.Count > 0 Then
+                ElseIf cabParameterList(cabParameterActive).firstAreaIDLeft >= 0 AndAlso cabParameterList(cabParameterActive).cabAreaList(cabParameterList(cabParameterActive).firstAreaIDLeft).idFrontprop.Count > 0 Then
                     idFrontAt = cabParameterList(cabParameterActive).cabAreaList(cabParameterList(cabParameterActive).firstAreaIDLeft).idFrontprop.First
                 End If
             End If
@@ -1581,7 +1581,7 @@ Partial Module cabDrawing
                         End If
                         anzWerte = Int((endHE - startHEinreihen) / abstandHE) + 1
                         Dim seite4zahlhöhe As Double = maxHeightatXRight(zwicheneY, zwicheneZ, 1, 0.0, srSZ, srA) - abstandOben
-                        If slA > 0.0 And seite4zahlhöhe < endHE Then
+                        If srA > 0.0 And seite4zahlhöhe < endHE Then
                             anzWerte = Int((seite4zahlhöhe - startHEinreihen) / abstandHE)
                         End If
 
@@ -1627,7 +1627,7 @@ Partial Module cabDrawing
                             zBinneZ = minWert(cabAreaIn.posXprop + cabAreaIn.widthprop, cabParameterList(cabParameterActive).cabPartList(cabAreaIn.idBackprop(0)).posXprop + cabParameterList(cabParameterActive).cabPartList(cabAreaIn.idBackprop(0)).lengthXprop) - abstandBackHE1
                             ' The same cut for the back-part rows, using the right-side height.
                             Dim seite3zahlhöhe As Double = maxHeightatXRight(zBinneY, zBinneZ, 1, 0.0, srSZ, srA) - abstandOben
-                            If slA > 0.0 And seite3zahlhöhe < endHE Then
+                            If srA > 0.0 And seite3zahlhöhe < endHE Then
                                 anzWerte = Int((seite3zahlhöhe - startHEinreihen) / abstandHE)
                             End If
                             cabParameterList(cabParameterActive).cabPartList(cabAreaIn.idBackprop(0)).partDrillings.Add(New Drilling(zBinneY, posRechts, startRechts + 0 * abstandHE, zBinneY, posRechts + tiefeHE, startRechts + 0 * abstandHE, durchmesserHE, tiefeHE, "RowOfHole", 0, 0, anzWerte, 0, 0, abstandHE, 0))
