@@ -105,8 +105,9 @@ Partial Module cabDrawing
                     ' for the active cabinet.
                     If ca.connectionPatternTypeNeeded <> 0 And Not ca.connectionPatternTypeNeeded = 180 And oPattern.patternType = 0 Then
 
-                        ' Each branch clears the replacement first, so a name that is not Minifix
-                        ' leaves it empty for this pattern.
+                        ' The replacement is cleared before the branches, so a name that is not
+                        ' Minifix, or an area no branch applies to, leaves it empty for this pattern.
+                        listOfCNCConnectionsSorted(backConnSet).connectionReplaceAngular = Nothing
                         If Not ca.connectionAreaTiltY = 0 And Not globalVars.cabParameterList(globalVars.cabParameterActive).cabConnectionMitre = "" And partTypePartToDrill <> 1 Then
                             'schneiden der Seitefl
 
@@ -245,7 +246,7 @@ Partial Module cabDrawing
                                 connectorForDrillingName = "DoppelWinkelMinifix24"
                             End If
 
-                            globalVars.priceDV(globalVars.cabParameterActive).dv_verbinder_korpus_stk_schraeg.valueDV += 1
+                            If globalVars.priceDV.Count > globalVars.cabParameterActive Then globalVars.priceDV(globalVars.cabParameterActive).dv_verbinder_korpus_stk_schraeg.valueDV += 1
                         End If
                     ElseIf globalVars.priceDV.Count > globalVars.cabParameterActive Then
                         globalVars.priceDV(globalVars.cabParameterActive).dv_verbinder_korpus_stk_gerade.valueDV += 1
@@ -722,7 +723,7 @@ Partial Module cabDrawing
                                 (partTypePartToDrill = 6 And partTypeParentPart = 2 And globalVars.cabParameterList(globalVars.cabParameterActive).cabDetailBottomRightprop = 3) Or
                                 (partTypePartToDrill = 29 And partTypeParentPart = 2 And globalVars.cabParameterList(globalVars.cabParameterActive).cabDetailBottomLeftprop = 3) Or
                                 (partTypePartToDrill = 30 And partTypeParentPart = 2 And globalVars.cabParameterList(globalVars.cabParameterActive).cabDetailBottomRightprop = 3) Or
-                                (partTypePartToDrill = 7 And partTypeParentPart = 2 And globalVars.cabParameterList(globalVars.cabParameterActive).cabDetailTopRightprop = 3) Or
+                                (partTypePartToDrill = 7 And partTypeParentPart = 2 And globalVars.cabParameterList(globalVars.cabParameterActive).cabDetailBottomRightprop = 3) Or
                                 (partTypePartToDrill = 8 And partTypeParentPart = 1 And globalVars.cabParameterList(globalVars.cabParameterActive).cabDetailTopLeftprop = 3 And ca.connectionAreaTiltY = -45)) And
                                 globalVars.cabParameterList(globalVars.cabParameterActive).cabAngleZprop = 0 Then
 
@@ -1261,7 +1262,7 @@ Partial Module cabDrawing
                             End If
 
                             'change side drill on angle
-                            If cp And Not hy = 0 And oHole.holeDiameter >= 4 Then
+                            If cp And Not hy = 0 And Not ca.connectionAreaTiltY = 0 And oHole.holeDiameter >= 4 Then
                                 ' Only the case where the first part is not angled uses the shift,
                                 ' so it reduces to hy / tan(-|tilt|). Example: a tilt of 45 and hy
                                 ' -4.75 give tan(-45°) = -1, so the shift is 4.75, applied in the
@@ -1446,7 +1447,7 @@ Partial Module cabDrawing
                                 Or (partTypePartToDrill = 30 And partTypeParentPart = 1 And globalVars.cabParameterList(globalVars.cabParameterActive).cabDetailTopRightprop = 3) _
                                 Or (partTypePartToDrill = 5 And partTypeParentPart = 2 And globalVars.cabParameterList(globalVars.cabParameterActive).cabDetailBottomLeftprop = 3) _
                                 Or (partTypePartToDrill = 6 And partTypeParentPart = 2 And globalVars.cabParameterList(globalVars.cabParameterActive).cabDetailBottomRightprop = 3) _
-                                Or (partTypePartToDrill = 7 And partTypeParentPart = 2 And globalVars.cabParameterList(globalVars.cabParameterActive).cabDetailTopRightprop = 3)) Then
+                                Or (partTypePartToDrill = 7 And partTypeParentPart = 2 And globalVars.cabParameterList(globalVars.cabParameterActive).cabDetailBottomRightprop = 3)) Then
 
                                 If oHole.holePartDrilled = 1 Then
                                     ' Drilling names are connector, patternIndex, hole number
