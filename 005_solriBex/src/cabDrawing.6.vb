@@ -92,7 +92,7 @@ Partial Module cabDrawing
 
             grooveLength = (ccPEZ - ccPSZ)
 
-        ElseIf partOrientation = "YZ" And globalVars.cabParameterList(globalVars.cabParameterActive).cabPartList(ca.connectionAreaPartID2).posYprop + globalVars.cabParameterList(globalVars.cabParameterActive).cabPartList(ca.connectionAreaPartID2).lengthYprop - ccPSY < 0.01 And globalVars.cabParameterList(globalVars.cabParameterActive).cabAngleZprop = 270 Then
+        ElseIf partOrientation = "YZ" And Math.Abs(globalVars.cabParameterList(globalVars.cabParameterActive).cabPartList(ca.connectionAreaPartID2).posYprop + globalVars.cabParameterList(globalVars.cabParameterActive).cabPartList(ca.connectionAreaPartID2).lengthYprop - ccPSY) < 0.01 And globalVars.cabParameterList(globalVars.cabParameterActive).cabAngleZprop = 270 Then
 
             grooveRB3D = New vec3DTC(0, -1, 0, "")
 
