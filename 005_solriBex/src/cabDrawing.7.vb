@@ -543,11 +543,11 @@ Partial Module cabDrawing
                         midvertex2 = cabMath.rotateVertexX(midvertex2a, connectorRotateX, New vec3DTC(1, 0, 0, ""))
 
                         'Now check for connections where connection-rotation is 90° or 270°
-                        If Math.Abs(connectorRotateX) = 90 Then
+                        If Math.Abs(connectorRotateX) = 90 Or Math.Abs(connectorRotateX) = 270 Then
                             ' since y and x is rotated, swap x and y 
                             actualConnectionPoint1YPos = actualConnectionPoint1ZPos
-                            ' Only ±90 degrees moves the along-line offset into Z. 270 is not
-                            ' handled here, unlike the XY case.
+                            ' Both 90 and 270 degrees move the along-line offset into Z, as in
+                            ' the XY case.
                             actualConnectionPoint1ZPos = 0
                         End If
 
