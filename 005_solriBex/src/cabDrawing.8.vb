@@ -134,7 +134,7 @@ Partial Module cabDrawing
                                                                                                                                                    posX2 - globalVars.cabParameterList(globalVars.cabParameterActive).cabPartList(partIDPart1).posXprop,
                                                                                                                                                    posY2 - globalVars.cabParameterList(globalVars.cabParameterActive).cabPartList(partIDPart1).posYprop,
                                                                                                                                                    posZ2 - globalVars.cabParameterList(globalVars.cabParameterActive).cabPartList(partIDPart1).posZprop,
-                                                                                                                                                   hole.holeDiameter, hole.holeDepth,
+                                                                                                                                                   hole.holeDiameter, connectorDrillD,
                                                                                                                                                    connectionPPatterns.patternName & "_" & holeIndex,
                                                                                                                                                    drillDiameter))
                     ElseIf hole.holePartDrilled = 1 Then
@@ -144,7 +144,7 @@ Partial Module cabDrawing
                                                                                                                                                    posX2 - globalVars.cabParameterList(globalVars.cabParameterActive).cabPartList(partIDPart2).posXprop,
                                                                                                                                                    posY2 - globalVars.cabParameterList(globalVars.cabParameterActive).cabPartList(partIDPart2).posYprop,
                                                                                                                                                    posZ2 - globalVars.cabParameterList(globalVars.cabParameterActive).cabPartList(partIDPart2).posZprop,
-                                                                                                                                                   hole.holeDiameter, hole.holeDepth,
+                                                                                                                                                   hole.holeDiameter, connectorDrillD,
                                                                                                                                                    connectionPPatterns.patternName & "_" & holeIndex,
                                                                                                                                                    drillDiameter))
                     End If
