@@ -136,7 +136,8 @@ Partial Module cabDrawing
                 End If
                 ' A shelf lying on the plinth is kept in the bottom-panel list. When the list
                 ' already holds entries, the shelf is inserted before the first panel that starts
-                ' further right, so the list stays ordered by X. The sub then ends.
+                ' further right, or appended when none does, so the list stays ordered by X. The
+                ' sub then ends.
                 If cabParameterList(cabParameterActive).cabPartList(prtID).posZprop = cabParameterList(cabParameterActive).cabPlinthHeight Then
                     If cabParameterList(cabParameterActive).cabIDsBottomPanel.Count = 0 Then
                         If cabParameterList(cabParameterActive).cabPartList(prtID).partOrientation = "XY" Then cabParameterList(cabParameterActive).cabIDsBottomPanel.Add(prtID)
@@ -147,6 +148,7 @@ Partial Module cabDrawing
                                 Exit For
                             End If
                         Next
+                        If Not cabParameterList(cabParameterActive).cabIDsBottomPanel.Contains(prtID) Then cabParameterList(cabParameterActive).cabIDsBottomPanel.Add(prtID)
                         Exit Sub
                     End If
                 End If
