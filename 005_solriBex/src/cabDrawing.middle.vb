@@ -118,6 +118,7 @@ Partial Module cabDrawingMiddle
                     If cabParameterList(cabParameterActive).cabAreaList(cabAreaC.idCAprop - 1).cabAreaParameters.openArea Or cabParameterList(cabParameterActive).cabAreaList(cabAreaC.idCAprop - 1).cabAreaParameters.zDiffBottom <> 0 _
                             Or (cabParameterList(cabParameterActive).cabAreaList(cabAreaC.idCAprop - 1).cabAreaParameters.typeOfBottom = 0 And (cabParameterList(cabParameterActive).cabDivideBottom Or cabParameterList(cabParameterActive).cabDividePlinth)) Then
                         legPosX = cabAreaC.posXprop + cabOffsetLeft - legDiameter / 2
+                        legPosXOrigin = cabAreaC.posXprop + cabOffsetLeft
                     Else
                         If cabAreaC.lastInRowprop = False Then
                             ' If the entry after this area breaks the bottom, the right legs are
@@ -177,7 +178,7 @@ Partial Module cabDrawingMiddle
             ' Only the drawn leg moves here. offsetFrontLStandard, which feeds the hole positions,
             ' keeps its earlier value.
             If cabAreaC.idLevelprop = 1 And cabAreaC.firstInRowprop = True And cabParameterList(cabParameterActive).cabEndLeftprop > 0 And cabParameterList(cabParameterActive).cabEndLeftprop < 5 Then
-                offsetFrontL = offsetFrontL + cabParameterList(cabParameterActive).cabEndRightAngleDistDepthprop
+                offsetFrontL = offsetFrontL + cabParameterList(cabParameterActive).cabEndLeftAngleDistDepthprop
             End If
             If cabParameterList(cabParameterActive).cabPlinthLegsFrontLeft = True Then
                 drawPart(legPosX, offsetFrontL + cabOffsetFront + offsetLeftMiddle - legDiameter / 2, cabParameterList(cabParameterActive).cabPosZprop, legDiameter, legDiameter, cabParameterList(cabParameterActive).cabPlinthHeight, cabAreaC.idCAprop, "Sockelfuss", "XY", cabAreaC.idCAprop, 0, 0, 0, 0, 0, 0, 0)
@@ -191,7 +192,7 @@ Partial Module cabDrawingMiddle
                     ' the corner-end legs outward by that amount.
                     Dim trimThickness As Double = legDiameter / 2 - cabParameterList(cabParameterActive).partType(5).partTypeThickness
                     drawPart(legPosX, cabParameterList(cabParameterActive).cabPosYprop - cabParameterList(cabParameterActive).cabEndLeftLengthprop + cabOffsetLeft - trimThickness, cabParameterList(cabParameterActive).cabPosZprop, legDiameter, legDiameter, cabParameterList(cabParameterActive).cabPlinthHeight, cabAreaC.idCAprop, "Sockelfuss", "XY", cabAreaC.idCAprop, 0, 0, 0, 0, 0, 0, 0)
-                    drawPlinthLegHolesMiddle(cabAreaC, cncPlinthLegList(0), cabParameterList(cabParameterActive).cabPlinthHeight, cabParameterList(cabParameterActive).cabPlinthHeight, cabParameterList(cabParameterActive).cabPlinthHeight, cabParameterList(cabParameterActive).cabPlinthHeight, cabParameterList(cabParameterActive).cabPosYprop - cabParameterList(cabParameterActive).cabEndLeftLengthprop + cabOffsetLeft + cabParameterList(cabParameterActive).partType(5).partTypeThickness, cabAreaC.posXprop + cabOffsetBack, 8)
+                    drawPlinthLegHolesMiddle(cabAreaC, cncPlinthLegList(0), cabParameterList(cabParameterActive).cabPlinthHeight, cabParameterList(cabParameterActive).cabPlinthHeight, cabParameterList(cabParameterActive).cabPlinthHeight, cabParameterList(cabParameterActive).cabPlinthHeight, cabParameterList(cabParameterActive).cabPosYprop - cabParameterList(cabParameterActive).cabEndLeftLengthprop + cabOffsetLeft + cabParameterList(cabParameterActive).partType(5).partTypeThickness, legPosXOrigin, 8)
                     ' A third leg along the left end is added only for end depths over 300.
                     If cabParameterList(cabParameterActive).cabEndLeftDepthprop > 300 Then
                         drawPart(cabParameterList(cabParameterActive).cabPosXprop + cabParameterList(cabParameterActive).cabEndLeftDepthprop - cabOffsetFront - legDiameter / 2, cabParameterList(cabParameterActive).cabPosYprop - cabParameterList(cabParameterActive).cabEndLeftLengthprop + cabOffsetLeft - trimThickness, 0, legDiameter, legDiameter, cabParameterList(cabParameterActive).cabPlinthHeight, cabAreaC.idCAprop, "Sockelfuss", "XY", cabAreaC.idCAprop, 0, 0, 0, 0, 0, 0, 0)
@@ -235,7 +236,7 @@ Partial Module cabDrawingMiddle
                     legPosX = legPosX + cabParameterList(cabParameterActive).cabPlinthLegsDistMS
                 End If
                 drawPart(legPosX, offsetLBottom + cabParameterList(cabParameterActive).cabAreaList(0).depthprop / 2 - legDiameter / 2, cabParameterList(cabParameterActive).cabPosZprop, legDiameter, legDiameter, cabParameterList(cabParameterActive).cabPlinthHeight, cabAreaC.idCAprop, "Sockelfuss", "XY", cabAreaC.idCAprop, 0, 0, 0, 0, 0, 0, 0)
-                drawPlinthLegHolesMiddle(cabAreaC, cncPlinthLegList(0), cabParameterList(cabParameterActive).cabPlinthHeight, cabParameterList(cabParameterActive).cabPlinthHeight, cabParameterList(cabParameterActive).cabPlinthHeight, cabParameterList(cabParameterActive).cabPlinthHeight, offsetLBottom + cabAreaC.depthprop / 2, legPosX + legDiameter / 2, 4)
+                drawPlinthLegHolesMiddle(cabAreaC, cncPlinthLegList(0), cabParameterList(cabParameterActive).cabPlinthHeight, cabParameterList(cabParameterActive).cabPlinthHeight, cabParameterList(cabParameterActive).cabPlinthHeight, cabParameterList(cabParameterActive).cabPlinthHeight, offsetLBottom + cabParameterList(cabParameterActive).cabAreaList(0).depthprop / 2, legPosX + legDiameter / 2, 4)
             ElseIf cabParameterList(cabParameterActive).cabPlinthLegsCenterFrom < 0 And Math.Abs(cabParameterList(cabParameterActive).cabPlinthLegsCenterFrom) < cabAreaC.widthprop And checkVersionOK(202305) Then
                 legPosX = cabAreaC.posXprop + cabAreaC.widthprop / 2 - legDiameter / 2
                 If cabAreaC.cabAreaParameters.noVDivider = 1 Then
