@@ -209,9 +209,9 @@ Partial Module cabDrawing
                             rotateYdeg = 90
                         End If
                         changeVarsUI.cabParameterList_cabConnectionAreas_Add(cabParameterActive, New connectionAreas(connectorAreaStart, part1YS, part1ZS, connectorAreaEnd, part1YS, zMax, connectorAreaID, cabParameterList(cabParameterActive).partType(cabParameterList(cabParameterActive).cabPartList(connectorAreaID).partType).partTypeThickness, cabParameterList(cabParameterActive).cabPartList(connectorAreaID).rotateYprop, partID1, cabParameterList(cabParameterActive).partType(cabParameterList(cabParameterActive).cabPartList(partID1).partType).partTypeThickness, cabParameterList(cabParameterActive).cabPartList(partID1).rotateYprop, rotateYdeg, 0, drawConnectorPart, "XY", connectorAreaEnd - connectorAreaStart, zMax - part1ZS, 0, partID2))
+                        Call rotateConnectionAreaToWall(cabParameterList(cabParameterActive).cabConnectionAreas.Count - 1)
                     End If
 
-                    Call rotateConnectionAreaToWall(cabParameterList(cabParameterActive).cabConnectionAreas.Count - 1)
                 End If
                 'connector at wall left
             ElseIf (zMax > part1ZS And zMax < part1ZE And (Math.Abs(part1YS - yMax) < 1)) Then
@@ -356,11 +356,11 @@ Partial Module cabDrawing
                             ' that same reach xMax - part1XS as width.
                             changeVarsUI.cabParameterList_cabConnectionAreas_Add(cabParameterActive, New connectionAreas(part1XS, part1YS, connectorAreaStart, xMax, part1YS, connectorAreaEnd, connectorAreaID, cabParameterList(cabParameterActive).partType(cabParameterList(cabParameterActive).cabPartList(connectorAreaID).partType).partTypeThickness, cabParameterList(cabParameterActive).cabPartList(connectorAreaID).rotateYprop, partID1, cabParameterList(cabParameterActive).partType(cabParameterList(cabParameterActive).cabPartList(partID1).partType).partTypeThickness, cabParameterList(cabParameterActive).cabPartList(partID1).rotateYprop, rotateYdeg, 0, drawConnectorPart, "YZ", connectorAreaEnd - connectorAreaStart, xMax - part1XS, 0, partID2))
 
+                            Call rotateConnectionAreaToWall(cabParameterList(cabParameterActive).cabConnectionAreas.Count - 1)
                         End If
                     End If
-                    Call rotateConnectionAreaToWall(cabParameterList(cabParameterActive).cabConnectionAreas.Count - 1)
 
-                ElseIf xMax > part1XS And xMin <= xMin And Math.Abs(part1YS - yMax) < 1 Then
+                ElseIf xMax > part1XS And xMin <= part1XS And Math.Abs(part1YS - yMax) < 1 Then
                     Dim partIDleft As Integer = partID1 'front panel
                     Dim partIDright As Integer = connectorAreaID 'connector area left/bottom
                     ' Flush case: the part's rear face is within 1 of part1YS and it reaches past
@@ -484,8 +484,8 @@ Partial Module cabDrawing
                         End If
                     End If
 
-                    Call rotateConnectionAreaToWall(cabParameterList(cabParameterActive).cabConnectionAreas.Count - 1)
-                ElseIf xMin < part1XE And xMax >= xMax And Math.Abs(part1YS - yMax) < 1 Then
+                    If cabParameterList(cabParameterActive).cabAreaList(cabPart.idParentAreaprop).idSubAreaprop = 1 Or cabParameterList(cabParameterActive).cabAreaList(cabPart.idParentAreaprop).idSubAreaprop = 2 Or cabParameterList(cabParameterActive).cabDetailBack = 2 Then Call rotateConnectionAreaToWall(cabParameterList(cabParameterActive).cabConnectionAreas.Count - 1)
+                ElseIf xMin < part1XE And xMax >= part1XE And Math.Abs(part1YS - yMax) < 1 Then
                     Dim partIDleft As Integer = partID1 'front panel
                     Dim partIDright As Integer = connectorAreaID 'connector area left/bottom
                     ' Flush case on the right: the width is the X overlap; nameRW draws unless the
@@ -797,6 +797,7 @@ Partial Module cabDrawing
                         If cabParameterList(cabParameterActive).cabAngleZprop <> 90 Then
                             rotateYdegCA = 270
                         End If
+                        Dim CAlistCountTop As Integer = cabParameterList(cabParameterActive).cabConnectionAreas.Count
                         ' A rotated panel in a cabinet whose angle isn't 0 adds no face here.
                         If (Not cabParameterList(cabParameterActive).cabPartList(partID1).rotateYprop = 0) And (Not cabParameterList(cabParameterActive).cabAngleZprop = 0) Then
                             connectorAreaEnd = connectorAreaEnd 'due to angle the width of a side is xMax-xMin=width
@@ -813,7 +814,7 @@ Partial Module cabDrawing
                             changeVarsUI.cabParameterList_cabConnectionAreas_Add(cabParameterActive, New connectionAreas(connectorAreaStart, part1YS, zMin, connectorAreaEnd, part1YS, zMin + cabParameterList(cabParameterActive).partType(cabParameterList(cabParameterActive).cabPartList(partID1).partType).partTypeThickness, connectorAreaID, cabParameterList(cabParameterActive).partType(cabParameterList(cabParameterActive).cabPartList(connectorAreaID).partType).partTypeThickness, cabParameterList(cabParameterActive).cabPartList(connectorAreaID).rotateYprop, partID1, cabParameterList(cabParameterActive).partType(cabParameterList(cabParameterActive).cabPartList(partID1).partType).partTypeThickness, cabParameterList(cabParameterActive).cabPartList(partID1).rotateYprop, rotateYdegCA, 0, drawConnectorPart, "XZ", connectorAreaEnd - connectorAreaStart, connectorAreaWidth, 0, partID2))
 
                         End If
-                        Call rotateConnectionAreaToWall(cabParameterList(cabParameterActive).cabConnectionAreas.Count - 1)
+                        If CAlistCountTop < cabParameterList(cabParameterActive).cabConnectionAreas.Count Then Call rotateConnectionAreaToWall(cabParameterList(cabParameterActive).cabConnectionAreas.Count - 1)
 
                     ElseIf xMax > part1XS And xMin <= part1XE And Math.Abs(part1YS - yMax) < 1 Then
                         Dim partIDleft As Integer = partID1 'front panel
@@ -988,7 +989,7 @@ Partial Module cabDrawing
                             End If
                         End If
                     End If
-                    Call rotateConnectionAreaToWall(cabParameterList(cabParameterActive).cabConnectionAreas.Count - 1)
+                    If cabParameterList(cabParameterActive).cabPartList(connectorAreaID).rotateYprop <> 0 Or cabParameterList(cabParameterActive).cabDetailBack = 2 Then Call rotateConnectionAreaToWall(cabParameterList(cabParameterActive).cabConnectionAreas.Count - 1)
                 ElseIf zMin < part1ZE And zMax >= part1ZE And Math.Abs(part1YS - yMax) < 1 Then
                     Dim partIDleft As Integer = partID1 'front panel
                     Dim partIDright As Integer = connectorAreaID 'connector area left/bottom
@@ -1303,7 +1304,7 @@ Partial Module cabDrawing
                         End If
 
                         Call rotateConnectionAreaToWall(cabParameterList(cabParameterActive).cabConnectionAreas.Count - 1)
-                    ElseIf xMin < part1XE And xMax >= xMax And Math.Abs(part1YS - yMax) < 1 Then
+                    ElseIf xMin < part1XE And xMax >= part1XE And Math.Abs(part1YS - yMax) < 1 Then
                         Dim partIDleft As Integer = partID1 'front panel
                         Dim partIDright As Integer = connectorAreaID 'connector area left/bottom
                         Dim positionCAx As Double = maxWert(xMin, part1XS)
@@ -1407,7 +1408,7 @@ Partial Module cabDrawing
                         End If
 
                         Call rotateConnectionAreaToWall(cabParameterList(cabParameterActive).cabConnectionAreas.Count - 1)
-                    ElseIf xMin < part1XE And xMax >= xMax And Math.Abs(part1YS - yMax) < 1 Then
+                    ElseIf xMin < part1XE And xMax >= part1XE And Math.Abs(part1YS - yMax) < 1 Then
                         Dim partIDleft As Integer = partID1 'front panel
                         Dim partIDright As Integer = connectorAreaID 'connector area left/bottom
                         Dim positionCAx As Double = maxWert(xMin, part1XS)
@@ -1606,9 +1607,11 @@ Partial Module cabDrawing
                                 drawConnectorPart = False
                             End If
                             changeVarsUI.cabParameterList_cabPartList_partGrooves_Add(snapCabID, connectorAreaID, New cabParts.Groove(cabDimensions.roomWidth + part1YS, -1 * xMax, connectorAreaStart, cabDimensions.roomWidth + yAreaMax, -1 * xMax, connectorAreaEnd, xMax - part1XS, connectorAreaWidth, part1ZE - part1ZS, "groove", New vec3DTC(-1, 0, 0)))
-                        ElseIf xMax > part1XS And xMin <= xMin And Math.Abs(part1YS - yMax) < 1 Then
+                        ElseIf xMax > part1XS And xMin <= part1XS And Math.Abs(part1YS - yMax) < 1 Then
                             Dim partIDleft As Integer = partID1 'front panel
                             Dim partIDright As Integer = connectorAreaID 'connector area left/bottom
+                            Dim cabIDleft As Integer = cabParameterActive
+                            Dim cabIDright As Integer = snapCabID
                             ' Flush case: the face goes into the snapped cabinet's
                             ' cabConnectionAreas with the fixed orientation 270; nameRW takes xMax
                             ' - part1XS as width, nameSichtRückwand the X overlap.
@@ -1619,11 +1622,15 @@ Partial Module cabDrawing
                                 connectorAreaWidth = xMax - part1XS
                                 partIDleft = connectorAreaID
                                 partIDright = partID1
+                                cabIDleft = snapCabID
+                                cabIDright = cabParameterActive
                             ElseIf panelNameUsed = nameSichtRückwand Then
                                 drawConnectorPart = True
                                 connectorAreaWidth = positionCAxE - positionCAx
                                 partIDleft = connectorAreaID
                                 partIDright = partID1
+                                cabIDleft = snapCabID
+                                cabIDright = cabParameterActive
                             Else
                                 drawConnectorPart = False
                             End If
@@ -1632,7 +1639,7 @@ Partial Module cabDrawing
                                 drawConnectorPart = False
                                 connectorAreaWidth = positionCAxE - positionCAx
                             End If
-                            changeVarsUI.cabParameterList_cabConnectionAreas_Add(snapCabID, New connectionAreas(positionCAx, part1YS, connectorAreaStart, positionCAxE, part1YS, connectorAreaEnd, partIDleft, thickConnector, cabParameterList(snapCabID).cabPartList(partIDleft).rotateYprop, partIDright, cabParameterList(snapCabID).partType(cabParameterList(snapCabID).cabPartList(partIDright).partType).partTypeThickness, cabParameterList(snapCabID).cabPartList(partIDright).rotateYprop, 270, 0, drawConnectorPart, "XZ", connectorAreaEnd - connectorAreaStart, connectorAreaWidth, 0, partID2))
+                            changeVarsUI.cabParameterList_cabConnectionAreas_Add(snapCabID, New connectionAreas(positionCAx, part1YS, connectorAreaStart, positionCAxE, part1YS, connectorAreaEnd, partIDleft, thickConnector, cabParameterList(cabIDleft).cabPartList(partIDleft).rotateYprop, partIDright, cabParameterList(cabIDright).partType(cabParameterList(cabIDright).cabPartList(partIDright).partType).partTypeThickness, cabParameterList(cabIDright).cabPartList(partIDright).rotateYprop, 270, 0, drawConnectorPart, "XZ", connectorAreaEnd - connectorAreaStart, connectorAreaWidth, 0, partID2))
                             Call rotateConnectionAreaToWall(cabParameterList(snapCabID).cabConnectionAreas.Count - 1)
                         ElseIf part1ZS < zMax And part1ZE > zMin And snapTop Then
                             ' Top snap: a part whose Z range meets the panel's gets a groove at Z
