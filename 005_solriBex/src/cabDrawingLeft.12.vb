@@ -62,7 +62,7 @@ Partial Module cabDrawingLeft
                 If Dir(name1) = "" Or name1 = "" Then
                     ' The handle is centred on hposHandleZMax unless its top would pass
                     ' hposHandleZMin. In that case it hangs from hposHandleZMin instead.
-                    If hposHandleZMax + hsizeHandleLength / 2 + hsizeHandleLength / 2 > hposHandleZMin Then
+                    If hposHandleZMax + hsizeHandleLength / 2 > hposHandleZMin Then
                         drawPart(hfrontYPos, hposXSFront, hposHandleZMin - hdistHandleVertical - hsizeHandleLength - hsizeHandleOffsetZ, hsizeHandleDepth, hsizeHandleThickness, hsizeHandleLength + hsizeHandleOffsetZ + hsizeHandleOffsetZ, hcabAreaInidCAprop, hName, "XZ", hcabAreaInidCAprop, 0, rotAngle, rotAxisX, rotAxisY, rotAxisZ, 0, 0)
                     Else
                         drawPart(hfrontYPos, hposXSFront, hposHandleZMax - hsizeHandleLength / 2 - hsizeHandleOffsetZ, hsizeHandleDepth, hsizeHandleThickness, hsizeHandleLength + hsizeHandleOffsetZ + hsizeHandleOffsetZ, hcabAreaInidCAprop, hName, "XZ", hcabAreaInidCAprop, 0, rotAngle, rotAxisX, rotAxisY, rotAxisZ, 0, 0)
