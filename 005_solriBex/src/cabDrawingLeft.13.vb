@@ -229,7 +229,7 @@ Partial Module cabDrawingLeft
         End If
 
         ' Outside startPelraTo, the fitting is always listed once with length 0.
-        If Not startPelraTo Then
+        If Not startPelraTo AndAlso cabAreaIn.cabAreaParameters.interiors(0).typeID <> 3 Then
             cabDrawing.addHWtoPartList(createHinge.clothRailName, createHinge.clothRailPrice, createHinge.clothRailDescription, 0, "", False)
         End If
         If cabAreaIn.cabAreaParameters.interiors(0).typeID = 3 Then
@@ -263,7 +263,7 @@ Partial Module cabDrawingLeft
             If Math.Abs(itemhole.holeDirection.x) = 1 Then
                 If itemhole.holeDirection.x = 1 Then
                     direction = 1000
-                    changeVarsUI.cabParameterList_cabPartList_partDrillings_Add(cabParameterActive, partRight, New cabParts.Drilling(referencePosX1 + itemhole.holePosX, refY + itemhole.holePosY, refZL + itemhole.holePosZ, referencePosX1 + itemhole.holePosX - itemhole.holeDirection.x * itemhole.holeDepth, refY + itemhole.holePosY, refZL + itemhole.holePosZ, itemhole.holeDiameter, itemhole.holeDepth, createHinge.clothRailName & "_" & countH, direction))
+                    changeVarsUI.cabParameterList_cabPartList_partDrillings_Add(cabParameterActive, partRight, New cabParts.Drilling(refY + itemhole.holePosY, referencePosX1 + itemhole.holePosX, refZL + itemhole.holePosZ, refY + itemhole.holePosY, referencePosX1 + itemhole.holePosX + itemhole.holeDirection.x * itemhole.holeDepth, refZL + itemhole.holePosZ, itemhole.holeDiameter, itemhole.holeDepth, createHinge.clothRailName & "_" & countH, direction))
                 ElseIf itemhole.holeDirection.x = -1 Then
                     direction = 1001
                     changeVarsUI.cabParameterList_cabPartList_partDrillings_Add(cabParameterActive, partLeft, New cabParts.Drilling(refY + itemhole.holePosY, referencePosX1 + itemhole.holePosX, refZL + itemhole.holePosZ, refY + itemhole.holePosY, referencePosX1 + itemhole.holePosX + itemhole.holeDirection.x * itemhole.holeDepth, refZL + itemhole.holePosZ, itemhole.holeDiameter, itemhole.holeDepth, createHinge.clothRailName & "_" & countH, direction))
