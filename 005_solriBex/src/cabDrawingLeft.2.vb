@@ -205,7 +205,7 @@ Partial Module cabDrawingLeft
                     ' corect the offset of double-back panels in bottom area
                     tabOffsetDBBottom = (globalVars.cabParameterList(globalVars.cabParameterActive).partType(3).partTypeThicknessGes - dblRemovalInside) / 2
                 End If
-                If (tabOffset > 0) And (cabAreaIn.posZprop + cabAreaIn.heightprop < globalVars.cabParameterList(globalVars.cabParameterActive).cabAreaList(globalVars.cabParameterList(globalVars.cabParameterActive).firstAreaIDLeft).posZprop + globalVars.cabParameterList(globalVars.cabParameterActive).cabAreaList(0).heightprop) Then
+                If (tabOffset > 0) And (cabAreaIn.posZprop + cabAreaIn.heightprop < globalVars.cabParameterList(globalVars.cabParameterActive).cabAreaList(globalVars.cabParameterList(globalVars.cabParameterActive).firstAreaIDLeft).posZprop + globalVars.cabParameterList(globalVars.cabParameterActive).cabAreaList(globalVars.cabParameterList(globalVars.cabParameterActive).firstAreaIDLeft).heightprop) Then
                     ' corect the offset of double-back panels in top area
                     tabOffsetDBTop = (globalVars.cabParameterList(globalVars.cabParameterActive).partType(3).partTypeThicknessGes - dblRemovalInside) / 2
                 End If
