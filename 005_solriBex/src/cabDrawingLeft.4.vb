@@ -328,9 +328,15 @@ Partial Module cabDrawingLeft
             ' When the area above is last in its row, it takes the parent's first front, back and
             ' top parts, and this part as its bottom.
             If globalVars.cabParameterList(globalVars.cabParameterActive).cabAreaList(cabAreaIn.idCAprop + 2).lastInRowprop = True Then
-                cabDrawing.cabParameterList_cabAreaList_idFrontprop_Add(globalVars.cabParameterActive, cabAreaIn.idCAprop + 2, globalVars.cabParameterList(globalVars.cabParameterActive).cabAreaList(cabAreaIn.idParentCAprop).idFrontprop(0))
-                cabDrawing.cabParameterList_cabAreaList_idBackprop_Add(globalVars.cabParameterActive, cabAreaIn.idCAprop + 2, globalVars.cabParameterList(globalVars.cabParameterActive).cabAreaList(cabAreaIn.idParentCAprop).idBackprop(0))
-                cabDrawing.cabParameterList_cabAreaList_idTopprop_Add(globalVars.cabParameterActive, cabAreaIn.idCAprop + 2, globalVars.cabParameterList(globalVars.cabParameterActive).cabAreaList(cabAreaIn.idParentCAprop).idTopprop(0))
+                If globalVars.cabParameterList(globalVars.cabParameterActive).cabAreaList(cabAreaIn.idParentCAprop).idFrontprop.Count > 0 Then
+                    cabDrawing.cabParameterList_cabAreaList_idFrontprop_Add(globalVars.cabParameterActive, cabAreaIn.idCAprop + 2, globalVars.cabParameterList(globalVars.cabParameterActive).cabAreaList(cabAreaIn.idParentCAprop).idFrontprop(0))
+                End If
+                If globalVars.cabParameterList(globalVars.cabParameterActive).cabAreaList(cabAreaIn.idParentCAprop).idBackprop.Count > 0 Then
+                    cabDrawing.cabParameterList_cabAreaList_idBackprop_Add(globalVars.cabParameterActive, cabAreaIn.idCAprop + 2, globalVars.cabParameterList(globalVars.cabParameterActive).cabAreaList(cabAreaIn.idParentCAprop).idBackprop(0))
+                End If
+                If globalVars.cabParameterList(globalVars.cabParameterActive).cabAreaList(cabAreaIn.idParentCAprop).idTopprop.Count > 0 Then
+                    cabDrawing.cabParameterList_cabAreaList_idTopprop_Add(globalVars.cabParameterActive, cabAreaIn.idCAprop + 2, globalVars.cabParameterList(globalVars.cabParameterActive).cabAreaList(cabAreaIn.idParentCAprop).idTopprop(0))
+                End If
                 cabDrawing.cabParameterList_cabAreaList_idBottomprop_Add(globalVars.cabParameterActive, cabAreaIn.idCAprop + 2, globalVars.cabParameterList(globalVars.cabParameterActive).cabPartList.Count - 1)
                 Exit Sub
             End If
