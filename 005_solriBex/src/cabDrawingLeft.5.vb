@@ -54,8 +54,8 @@ Partial Module cabDrawingLeft
                     yDiffFront = cabParameterList(cabParameterActive).cabAreaList(x).cabAreaParameters.yDiffFront
 
                     yDiffBack = cabParameterList(cabParameterActive).cabAreaList(x).cabAreaParameters.yDiffBack
-                    yDiffTop = cabParameterList(cabParameterActive).cabAreaList(x).cabAreaParameters.yDiffTopFront
-                    If yDiffTop > 0 Then yDiffTop = 0
+                    yDiffTopFront = cabParameterList(cabParameterActive).cabAreaList(x).cabAreaParameters.yDiffTopFront
+                    If yDiffTopFront > 0 Then yDiffTopFront = 0
                     modifyZMin = modifyZMin + yDiffBack
                     modifyXLength = modifyXLength - yDiffBack
                     msThroughTop = cabParameterList(cabParameterActive).cabAreaList(x).cabAreaParameters.msThroughTop
@@ -74,6 +74,7 @@ Partial Module cabDrawingLeft
                         yDiffBackNext = cabParameterList(cabParameterActive).cabAreaList(x + 1).cabAreaParameters.yDiffBack
                         yDiffTop = cabParameterList(cabParameterActive).cabAreaList(x + 1).cabAreaParameters.yDiffTopFront
                     End If
+                    If yDiffTop > 0 Then yDiffTop = 0
 
                     If msThroughTop = True Then
                         drawOneTopPart = True
@@ -267,7 +268,7 @@ Partial Module cabDrawingLeft
             ' width.
             yltop = cabParameterList(cabParameterActive).partType(28).partTypeThickness
             If yltop > 0 Then
-                drawPart(xstop, ystop - yltop + yltopSpeicher + modifyYMin, cabAreaIn.posZprop + cabAreaIn.heightprop - railBackWidth + cabParameterList(cabParameterActive).partType(28).partTypeThickness,
+                drawPart(xstop, ystop - yltop + yltopSpeicher + modifyYMin + ydifftopFront1, cabAreaIn.posZprop + cabAreaIn.heightprop - railBackWidth + cabParameterList(cabParameterActive).partType(28).partTypeThickness,
                      xltop, yltop, railBackWidth,
                      cabAreaIn.idCAprop, nameRail, "XY", areaID, "f0")
             End If
