@@ -150,7 +150,7 @@ Partial Module cabDrawingLeft
                             x1i = x1i + bottomBackIn
                             wi = wi - bottomFrontIn - bottomBackIn
                             drawPart(x1i, y1i, globalVars.cabParameterList(globalVars.cabParameterActive).cabAreaList(CAi).posZprop -
-                                     globalVars.cabParameterList(globalVars.cabParameterActive).partType(cabConstants.bottompanel).partTypeThickness, wi, hi + backX, globalVars.cabParameterList(globalVars.cabParameterActive).partType(cabConstants.bottompanel).partTypeThickness,
+                                     globalVars.cabParameterList(globalVars.cabParameterActive).partType(cabConstants.bottompanel).partTypeThickness, wi, hi, globalVars.cabParameterList(globalVars.cabParameterActive).partType(cabConstants.bottompanel).partTypeThickness,
                                      0, cabConstants.nameBodenUnten, "XY", 0, "f0", 0, 0, 0, 0, 0, 0)
                         Else
                             wi = wi - globalVars.cabParameterList(globalVars.cabParameterActive).cabAreaList(CAi).cabAreaParameters.offsetBack
