@@ -19,11 +19,11 @@ Partial Module cabDrawingLeft
 
         For Each value In globalVars.cabParameterList(globalVars.cabParameterActive).cabIDsBottomPanel
             ' Only bottom panels whose parent area ID contains "a" add to this outline.
-            If Not globalVars.cabParameterList(globalVars.cabParameterActive).cabAreaList(globalVars.cabParameterList(globalVars.cabParameterActive).cabPartList(value).idParentAreaprop).cabAreaParameters.areaIDString.Contains("a") Then Continue For
+            If Not globalVars.cabParameterList(globalVars.cabParameterActive).cabAreaList(globalVars.cabParameterList(globalVars.cabParameterActive).cabPartList(value).idParentAreaprop).cabAreaParameters.areaIDString.Contains("a") Then posc = posc + 1 : Continue For
 
             ' While pointc is still 1, only a bottom panel whose first bottom point lies at plinth
             ' height can open the outline; panels at other heights are skipped.
-            If globalVars.cabParameterList(globalVars.cabParameterActive).cabPartList(value).partPolygonBottom(0).z <> globalVars.cabParameterList(globalVars.cabParameterActive).cabPlinthHeight And pointc > 0 Then Continue For
+            If globalVars.cabParameterList(globalVars.cabParameterActive).cabPartList(value).partPolygonBottom(0).z <> globalVars.cabParameterList(globalVars.cabParameterActive).cabPlinthHeight And pointc > 0 Then posc = posc + 1 : Continue For
 
             If posc = 0 Or pointc > 0 Then
 
@@ -224,8 +224,10 @@ Partial Module cabDrawingLeft
         For i = 0 To cabArea.cabAreaParameters.interiors.Count - 1
             interiorID = cabArea.cabAreaParameters.areaIDString & "_i" & i + 1
             ' Interiors are drawn 20 shallower than the area's depth.
-            drawcabInteriorLeft(cabArea, cabArea.cabAreaParameters.interiors(i), heightCABInterior, cabArea.cabAreaParameters.interiors(i).heightRatio * heightRatioCounterMM, cabArea.depthprop - plusDepthBack, interiorID)
-            heightCABInterior = heightCABInterior + cabArea.cabAreaParameters.interiors(i).heightRatio * heightRatioCounterMM + cabArea.cabAreaParameters.gapInside
+            Dim heightInterior As Double = cabArea.cabAreaParameters.interiors(i).heightRatio * heightRatioCounterMM
+            If cabArea.cabAreaParameters.interiors(i).heightFix <> 0 Then heightInterior = cabArea.cabAreaParameters.interiors(i).heightFix
+            drawcabInteriorLeft(cabArea, cabArea.cabAreaParameters.interiors(i), heightCABInterior, heightInterior, cabArea.depthprop - plusDepthBack, interiorID)
+            heightCABInterior = heightCABInterior + heightInterior + cabArea.cabAreaParameters.gapInterior
         Next
     End Sub
 
