@@ -102,9 +102,9 @@ Partial Module cabDrawingLeft
                     If createHole.holeDirection.x = -1 Then
                         holeTyp = 1000
                         ' The first block may already have replaced -1 with idRight, so idRight
-                        ' also sends the mirrored hole to the back part. A hole on an explicit
-                        ' panel stays on that panel.
-                        If idPartReference = -1 Or idPartReference = idRight Then
+                        ' from a reference without a panel also sends the mirrored hole to the
+                        ' back part. A hole on an explicit panel stays on that panel.
+                        If idPartReference = -1 Or (idPartReference = idRight And (createHole.holeReferenceID < 21 Or createHole.holeReferenceID > 25)) Then
                             idPartReference = idLeft
                         End If
                         ' Mirrored from the right reference and drilled the opposite way. Example:
