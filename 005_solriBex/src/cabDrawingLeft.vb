@@ -552,7 +552,7 @@ Partial Module cabDrawingLeft
             End If
 
             cabInteriorAreaListAdd(idCAItemp + 1, idCAc, idCAParent, idLevelp, 0, 2, firstColumn, lastColumn, posXp, posYp, vpZT, posXR, depthC, widthC, idColumnp, idRowp, 1, caIDString)
-            vpZT = vpZT + cabParameterList(cabParameterActive).partType(3).partTypeThickness + widthC
+            vpZT = vpZT + vpZ(idCAItemp) + widthC
             firstColumn = False
         Next
 
