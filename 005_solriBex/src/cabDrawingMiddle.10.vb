@@ -152,6 +152,7 @@ Partial Module cabDrawingMiddle
 
                     '            'Last Poly
 
+                    If idEndPartsAreas >= idStartPartsAreas Then
                     If globalVars.cabParameterList(globalVars.cabParameterActive).cabSideLeftPolygon.Last.x = globalVars.cabParameterList(globalVars.cabParameterActive).cabSideRightPolygon.Last.x Then
 
                         ' With equal end x the closing point mixes x of corner 1 with y of corner
@@ -159,6 +160,7 @@ Partial Module cabDrawingMiddle
                         globalVars.cabParameterList(globalVars.cabParameterActive).cabSideLeftPolygonInside.Add(New vec3DTC(globalVars.cabParameterList(globalVars.cabParameterActive).cabPartList(idEndPartsAreas).partPolygonBottom(1).x, globalVars.cabParameterList(globalVars.cabParameterActive).cabPartList(idEndPartsAreas).partPolygonBottom(3).y, 0))
                     Else
                         globalVars.cabParameterList(globalVars.cabParameterActive).cabSideLeftPolygonInside.Add(New vec3DTC(globalVars.cabParameterList(globalVars.cabParameterActive).cabPartList(idEndPartsAreas).partPolygonBottom(2).x, globalVars.cabParameterList(globalVars.cabParameterActive).cabPartList(idEndPartsAreas).partPolygonBottom(2).y, 0))
+                    End If
                     End If
                 Next
 
