@@ -162,7 +162,9 @@ Partial Module cabDrawingMiddle
 
                         Next 'i with parts
                         'last add  global for length dimension
-                        globalvars.cabParameterList(globalvars.cabParameterActive).cabSideRightPolygonInside.Add(New vec3DTC(globalvars.cabParameterList(globalvars.cabParameterActive).cabPartList(lastPartListID).partPolygonBottom(2).x, globalvars.cabParameterList(globalvars.cabParameterActive).cabPartList(lastPartListID).partPolygonBottom(2).y, 0))
+                        If lastPartListID >= firstPartListID Then
+                            globalvars.cabParameterList(globalvars.cabParameterActive).cabSideRightPolygonInside.Add(New vec3DTC(globalvars.cabParameterList(globalvars.cabParameterActive).cabPartList(lastPartListID).partPolygonBottom(2).x, globalvars.cabParameterList(globalvars.cabParameterActive).cabPartList(lastPartListID).partPolygonBottom(2).y, 0))
+                        End If
 
                     Next 'CAsiede
                     ' Ends here so the standard side below is not drawn as well.
@@ -501,8 +503,8 @@ Partial Module cabDrawingMiddle
                         End If
                     Else
                         'alone or rear
-                        If cabMiddlePosYAdd2 < 0 Then
-                            drawPart(globalvars.cabParameterList(globalvars.cabParameterActive).cabPosXprop + (globalvars.cabParameterList(globalvars.cabParameterActive).cabParaWidthprop - globalvars.cabParameterList(globalvars.cabParameterActive).cabEndRightDepthprop), cabAreaIn.posYprop + cabMiddlePosYAdd2 + cabMiddlePosYAdd, cabAreaIn.posZprop - partThickness, globalvars.cabParameterList(globalvars.cabParameterActive).cabEndRightDepthprop, globalvars.cabParameterList(globalvars.cabParameterActive).partType(6).partTypeThickness, cabAreaIn.heightprop + partThickness + partBottomHeightAdd, cabAreaIn.idCAprop, nameSeiteRechts, "XZ", cabAreaIn.idCAprop, "f0", 0, 0, 0, 0, 0, 0) 'drawcabinterDiv beides Pods
+                        If cabMiddlePosYAdd2roof < 0 Then
+                            drawPart(globalvars.cabParameterList(globalvars.cabParameterActive).cabPosXprop + (globalvars.cabParameterList(globalvars.cabParameterActive).cabParaWidthprop - globalvars.cabParameterList(globalvars.cabParameterActive).cabEndRightDepthprop), cabAreaIn.posYprop + cabMiddlePosYAdd2roof + cabMiddlePosYAdd, cabAreaIn.posZprop - partThickness, globalvars.cabParameterList(globalvars.cabParameterActive).cabEndRightDepthprop, globalvars.cabParameterList(globalvars.cabParameterActive).partType(6).partTypeThickness, cabAreaIn.heightprop + partThickness + partBottomHeightAdd, cabAreaIn.idCAprop, nameSeiteRechts, "XZ", cabAreaIn.idCAprop, "f0", 0, 0, 0, 0, 0, 0) 'drawcabinterDiv beides Pods
                         Else
                             ' The divider spans one partType(6) thickness in front of the side's
                             ' front Y.
