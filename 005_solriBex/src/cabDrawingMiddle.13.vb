@@ -166,8 +166,11 @@ Partial Module cabDrawingMiddle
             Next
 
         Else
-            ' j is still 0 on this path, so the front shift is taken from area 0.
-            Dim yDiffTopFront As Double = cabParameterList(cabParameterActive).cabAreaList(j).cabAreaParameters.yDiffTopFront
+            ' The front shift is taken from cabAreaIn; a negative value is treated as 0.
+            Dim yDiffTopFront As Double = cabAreaIn.cabAreaParameters.yDiffTopFront
+            If yDiffTopFront < 0 Then
+                yDiffTopFront = 0
+            End If
             msInsertX = cabAreaIn.posXprop
             msInsertHeight = cabAreaIn.widthprop
             msInsertY = cabAreaIn.posYprop
