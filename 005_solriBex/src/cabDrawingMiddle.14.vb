@@ -114,7 +114,7 @@ Partial Module cabDrawingMiddle
                         ' When the next list entry is a sub-area, the depth is derived from
                         ' cabDepth and from how far yPos lies from cabPosYprop. Example: cabDepth
                         ' 560, yPos -560, cabPosYprop 0, backBottomDistance 16 give 544.
-                        yDepth = cabDepth + (cabDepth + yPos - cabParameterList(cabParameterActive).cabPosYprop) - backBottomDistance
+                        yDepth = cabDepth - (cabDepth + yPos - cabParameterList(cabParameterActive).cabPosYprop) - backBottomDistance
                     End If
 
                     zHeightDiff = cabParameterList(cabParameterActive).cabAreaList(idArea).cabAreaParameters.zDiffTop
@@ -180,7 +180,7 @@ Partial Module cabDrawingMiddle
                             ElseIf (cabParameterList(cabParameterActive).cabAreaList(idArea + 1).cabAreaParameters.shapeID > 1) And (cabParameterList(cabParameterActive).cabAreaList(idArea + 1).cabAreaParameters.shapeID < 11) Then
                                 xEndPos = cabParameterList(cabParameterActive).cabAreaList(idArea).posXprop + cabParameterList(cabParameterActive).cabAreaList(idArea).widthprop
                                 bDrawPart = True
-                            ElseIf zHeightDiff <> zHeight Or yPosDiff <> yPosNext Or yPosDiffBack <> yPosOut Or zOverlapTopNext <> zOverlapTop Then
+                            ElseIf zHeightDiff <> zHeight Or yPosDiff <> yPosNext Or yPosDiffBack <> yPosOut Or Math.Max(zOverlapTopNext, 0) <> Math.Max(cabParameterList(cabParameterActive).cabAreaList(idArea).cabAreaParameters.yDiffTopFront, 0) Then
                                 xEndPos = cabParameterList(cabParameterActive).cabAreaList(idArea).posXprop + cabParameterList(cabParameterActive).cabAreaList(idArea).widthprop
                                 areaIsNotDrawed = True
                                 bDrawPart = True
@@ -235,7 +235,7 @@ Partial Module cabDrawingMiddle
                             ' cabDistanceEdgeAutomatics wins over the front edge thickness.
                             ' Example: posYprop 0, depth 560, edge 2 give yPos 2 and yDepth 558.
                             If offsetOverlapFront = 0 And Math.Abs(cabParameterList(cabParameterActive).cabAreaList(0).widthprop - xWidth) < 0.01 And cabParameterList(cabParameterActive).cabDetailEdgeAutomatics = True Then
-                                Dim edgeAdd As Double = cabParameterList(cabParameterActive).partType(5).partTypeEdgeFront.edgeThickness
+                                Dim edgeAdd As Double = If(cabParameterList(cabParameterActive).partType(5).partTypeEdgeFront IsNot Nothing, cabParameterList(cabParameterActive).partType(5).partTypeEdgeFront.edgeThickness, 0)
                                 If cabParameterList(cabParameterActive).cabDistanceEdgeAutomatics > 0 Then
                                     edgeAdd = cabParameterList(cabParameterActive).cabDistanceEdgeAutomatics
                                 End If
@@ -418,8 +418,8 @@ Partial Module cabDrawingMiddle
                     ' backBottomDistance.
                     If (cabAreaIn.cabAreaParameters.offsetBack > 0 And i = 0 And cabParameterList(cabParameterActive).bottomBehindBack = False) Or cabParameterList(cabParameterActive).cabDetailBack = 0 Then
                         'change if a area bevel at back
-                        yDepth = cabParameterList(cabParameterActive).cabParaDepthprop - (cabParameterList(cabParameterActive).cabParaDepthprop + cabParameterList(cabParameterActive).cabAreaList(idArea).posYprop - cabParameterList(cabParameterActive).cabPosYprop) - backBottomDistance
-                        If idArea = 0 Then
+                        yDepth = cabParameterList(cabParameterActive).cabParaDepthprop - (cabParameterList(cabParameterActive).cabParaDepthprop + cabAreaIn.posYprop - cabParameterList(cabParameterActive).cabPosYprop) - backBottomDistance
+                        If cabAreaIn.idCAprop = 0 Then
                             yDepth -= cabParameterList(cabParameterActive).cabAreaList(0).cabAreaParameters.offsetParts
                         End If
                     End If
