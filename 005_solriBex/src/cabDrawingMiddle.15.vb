@@ -78,11 +78,11 @@ Partial Module cabDrawingMiddle
             If yltop > 0 Then
                 drawPart(xstop, ystop + modifyYMin + ydifftopFront1, posZstop + posXbandl, xltop, yltop, cabParameterList(cabParameterActive).partType(28).partTypeThickness, cabParameterList(cabParameterActive).cabAreaList(ac).idCAprop, partNameFrontRail, "XY", areaID, "f0", 0, 0, 0, 0, 0, 0)
                 ' The extra rail runs along the end panel only for section 0 or the first section
-                ' in the row. Because of ElseIf, when the left condition holds the right one is
-                ' not checked.
+                ' in the row. The left and right conditions are checked independently.
                 If cabParameterList(cabParameterActive).cabEndLeftprop = 5 And (cabAreaIn.idCAprop = 0 Or (cabAreaIn.idLevelprop = 1 And cabAreaIn.firstInRowprop)) Then
                     drawPart(cabParameterList(cabParameterActive).cabPosXprop + cabParameterList(cabParameterActive).cabEndLeftDepthprop - railFrontWidth, cabParameterList(cabParameterActive).cabPosYprop - cabParameterList(cabParameterActive).cabEndLeftLengthprop + cabParameterList(cabParameterActive).partType(5).partTypeThickness, posZstop, railFrontWidth, -cabParameterList(cabParameterActive).cabPosYprop + cabParameterList(cabParameterActive).cabEndLeftLengthprop - cabParameterList(cabParameterActive).partType(5).partTypeThickness - (-ystop - modifyYMin - ydifftopFront1), cabParameterList(cabParameterActive).partType(28).partTypeThickness, cabParameterList(cabParameterActive).cabAreaList(ac).idCAprop, nameRail, "XY", areaID, "f0", 0, 0, 0, 0, 0, 0)
-                ElseIf cabParameterList(cabParameterActive).cabEndRightprop = 5 And (cabAreaIn.idCAprop = 0 Or (cabAreaIn.idLevelprop = 1 And cabAreaIn.lastInRowprop)) Then
+                End If
+                If cabParameterList(cabParameterActive).cabEndRightprop = 5 And (cabAreaIn.idCAprop = 0 Or (cabAreaIn.idLevelprop = 1 And cabAreaIn.lastInRowprop)) Then
                     drawPart(cabParameterList(cabParameterActive).cabPosXprop + cabParameterList(cabParameterActive).cabParaWidthprop - cabParameterList(cabParameterActive).cabEndRightDepthprop, cabParameterList(cabParameterActive).cabPosYprop - cabParameterList(cabParameterActive).cabEndRightLengthprop + cabParameterList(cabParameterActive).partType(6).partTypeThickness, posZstop, railFrontWidth, -cabParameterList(cabParameterActive).cabPosYprop + cabParameterList(cabParameterActive).cabEndRightLengthprop - cabParameterList(cabParameterActive).partType(6).partTypeThickness - (-ystop - modifyYMin - ydifftopFront1), cabParameterList(cabParameterActive).partType(28).partTypeThickness, cabParameterList(cabParameterActive).cabAreaList(ac).idCAprop, nameRail, "XY", areaID, "f0", 0, 0, 0, 0, 0, 0)
                 End If
             ElseIf cabMath.checkVersionOK(202305) Then
@@ -276,6 +276,7 @@ Partial Module cabDrawingMiddle
                     heightdiffFront = cabParameterList(cabParameterActive).cabAreaList(iSearch + 1).cabAreaParameters.zDiffTop
                     ydiffprev1 = cabParameterList(cabParameterActive).cabAreaList(iSearch + 1).cabAreaParameters.yDiffFront
                     ydiffprev2 = cabParameterList(cabParameterActive).cabAreaList(iSearch + 1).cabAreaParameters.yDiffBack
+                    posYdiff = cabParameterList(cabParameterActive).cabAreaList(iSearch).cabAreaParameters.yDiffTopFront
                     posYdifftopFront = cabParameterList(cabParameterActive).cabAreaList(iSearch + 1).cabAreaParameters.yDiffTopFront
                 End If
 
@@ -342,8 +343,8 @@ Partial Module cabDrawingMiddle
             Next
             Exit Sub
         End If
-        ' i is never assigned, so this always reads yDiffTopFront of section 0.
-        posYdiff = cabParameterList(cabParameterActive).cabAreaList(i).cabAreaParameters.yDiffTopFront
+        ' This reads yDiffTopFront of the section the panel is drawn over.
+        posYdiff = cabAreaIn.cabAreaParameters.yDiffTopFront
         posXstop = cabAreaIn.posXprop
         posXltop = cabAreaIn.widthprop
         posYstop = cabAreaIn.posYprop
