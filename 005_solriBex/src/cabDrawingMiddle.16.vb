@@ -208,7 +208,7 @@ Partial Module cabDrawingMiddle
         End If
 
         If cabAreaIn.idSubAreaprop = 0 Then
-            yDiffTopFront = globalVars.cabParameterList(globalVars.cabParameterActive).cabAreaList(c).cabAreaParameters.yDiffTopFront
+            yDiffTopFront = cabAreaIn.cabAreaParameters.yDiffTopFront
             xpos = cabAreaIn.posXprop
             widthPanels = cabAreaIn.widthprop
             ypos = cabAreaIn.posYprop
