@@ -175,9 +175,9 @@ Partial Module cabDrawingMiddle
                             ' The idStart2ndArea + 1 read in this branch's condition is in
                             ' range because the last area never reaches the Else.
                             drawSingle = True
-                            ' lastSingleSocle is never cleared inside the loop, so from here
-                            ' on the last area draws nothing.
-                            lastSingleSocle = True
+                            ' lastSingleSocle is set only when the shaped area is the last
+                            ' one, so only then does the last area draw nothing.
+                            lastSingleSocle = (idStart2ndArea + 1 = idEndArea)
 
                         ElseIf zDiff <> zDiffNext Then  ' bottom plate has different height as the one of the next cab
 
