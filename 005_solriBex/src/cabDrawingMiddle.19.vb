@@ -262,7 +262,7 @@ Partial Module cabDrawingMiddle
                     ElseIf cabParameterList(cabParameterActive).cabTrimLeftType = 3 Then
                         xLeft = cabParameterList(cabParameterActive).cabPosXprop
                         drawPart(xLeft, cabParameterList(cabParameterActive).cabPosYprop - cabDepth + cabParameterList(cabParameterActive).cabEndLeftAngleDistWidthprop - cabParameterList(cabParameterActive).cabTrimPanelLeftOverlapFront, cabParameterList(cabParameterActive).cabPosZprop - cabParameterList(cabParameterActive).cabTrimPanelLeftOverlapBottom,
-                                  cabParameterList(cabParameterActive).partType(49).partTypeThickness, cabDepth - cabParameterList(cabParameterActive).cabEndLeftAngleDistWidthBackprop + cabParameterList(cabParameterActive).cabTrimPanelLeftOverlapFront + cabParameterList(cabParameterActive).cabTrimPanelLeftOverlapBack, cabHeight + cabParameterList(cabParameterActive).cabTrimPanelLeftOverlapBottom + cabParameterList(cabParameterActive).cabTrimPanelLeftOverlapTop,
+                                  cabParameterList(cabParameterActive).partType(49).partTypeThickness, cabDepth - cabParameterList(cabParameterActive).cabEndLeftAngleDistWidthprop - cabParameterList(cabParameterActive).cabEndLeftAngleDistWidthBackprop + cabParameterList(cabParameterActive).cabTrimPanelLeftOverlapFront + cabParameterList(cabParameterActive).cabTrimPanelLeftOverlapBack, cabHeight + cabParameterList(cabParameterActive).cabTrimPanelLeftOverlapBottom + cabParameterList(cabParameterActive).cabTrimPanelLeftOverlapTop,
                                   0, nameSichtseiteLinks, "YZ", 0, "f0", 0, 0, 0, 0, 0, 0)
                     ElseIf cabParameterList(cabParameterActive).cabTrimLeftType = 2 And cabParameterList(cabParameterActive).cabTrimLeftHeight + cabParameterList(cabParameterActive).cabTrimLeftOverlapLeft > 0 Then
                         gapToDeduct = cabParameterList(cabParameterActive).partType(5).partTypeThickness / 2 - cabParameterList(cabParameterActive).cabGapInsideprop / 2
@@ -304,7 +304,7 @@ Partial Module cabDrawingMiddle
                             deduct = 0
                         End If
                         drawPart(xLeft, cabParameterList(cabParameterActive).cabPosYprop - cabDepth + deduct - cabParameterList(cabParameterActive).cabTrimPanelRightOverlapFront, cabParameterList(cabParameterActive).cabPosZprop - cabParameterList(cabParameterActive).cabTrimPanelRightOverlapBottom,
-                                    cabParameterList(cabParameterActive).partType(50).partTypeThickness, cabDepth - cabParameterList(cabParameterActive).cabEndRightAngleDistWidthBackprop + cabParameterList(cabParameterActive).cabTrimPanelRightOverlapFront + cabParameterList(cabParameterActive).cabTrimPanelRightOverlapBack, cabHeight + cabParameterList(cabParameterActive).cabTrimPanelRightOverlapBottom + cabParameterList(cabParameterActive).cabTrimPanelRightOverlapTop,
+                                    cabParameterList(cabParameterActive).partType(50).partTypeThickness, cabDepth - deduct - cabParameterList(cabParameterActive).cabEndRightAngleDistWidthBackprop + cabParameterList(cabParameterActive).cabTrimPanelRightOverlapFront + cabParameterList(cabParameterActive).cabTrimPanelRightOverlapBack, cabHeight + cabParameterList(cabParameterActive).cabTrimPanelRightOverlapBottom + cabParameterList(cabParameterActive).cabTrimPanelRightOverlapTop,
                                     0, nameSichtseiteRechts, "YZ", 0, "f0", 0, 0, 0, 0, 0, 0)
                         Exit Sub
                     ElseIf cabParameterList(cabParameterActive).cabTrimRightType = 2 And cabParameterList(cabParameterActive).cabTrimRightHeight + cabParameterList(cabParameterActive).cabTrimRightOverlapRight > 0 Then
@@ -573,7 +573,7 @@ Partial Module cabDrawingMiddle
                                         If cabParameterList(cabParameterActive).cabTrimTopType = 1 Or (cabParameterList(cabParameterActive).cabTrimRightType = 0 And cabParameterList(cabParameterActive).cabOverlapTopRight >= cabParameterList(cabParameterActive).cabTrimTopHeight) Then
                                             tempXRight -= cabParameterList(cabParameterActive).partType(6).partTypeThickness
                                         End If
-                                        drawTopTrim(cabEndLeftAngleDistDepthProp, xLeft, xRight, cabParameterList(cabParameterActive).cabPosYprop - cabParameterList(cabParameterActive).partType(10).partTypeThickness - cabParameterList(cabParameterActive).cabTrimTopOffsetFront, cabParameterList(cabParameterActive).cabTrimTopHeight)
+                                        drawTopTrim(cabEndLeftAngleDistDepthProp, tempXLeft, tempXRight, cabParameterList(cabParameterActive).cabPosYprop - cabParameterList(cabParameterActive).partType(10).partTypeThickness - cabParameterList(cabParameterActive).cabTrimTopOffsetFront, cabParameterList(cabParameterActive).cabTrimTopHeight)
                                     End If
                                     If cabParameterList(cabParameterActive).cabTrimTopPanelFront And cabParameterList(cabParameterActive).cabTrimTopType > 0 Then
                                         If cabParameterList(cabParameterActive).cabTrimTopType = 1 Then
@@ -665,7 +665,7 @@ Partial Module cabDrawingMiddle
                                             tempWidth -= cabParameterList(cabParameterActive).partType(49).partTypeThickness
                                         End If
                                         If cabParameterList(cabParameterActive).cabTrimRightType = 3 Then
-                                            tempWidth -= cabParameterList(cabParameterActive).partType(49).partTypeThickness
+                                            tempWidth -= cabParameterList(cabParameterActive).partType(50).partTypeThickness
                                         End If
                                         drawPart(tempPosX, cabParameterList(cabParameterActive).cabPosYprop - cabDepth + cabParameterList(cabParameterActive).cabTrimTopOffsetFront, cabParameterList(cabParameterActive).cabPosZprop + cabParameterList(cabParameterActive).cabParaHeightprop - cabParameterList(cabParameterActive).cabTrimTopHeight, tempWidth, cabParameterList(cabParameterActive).partType(10).partTypeThickness, cabParameterList(cabParameterActive).cabTrimTopHeight,
                                          0, nameBlendeOben, "XZ", 0, "f0", 0, 0, 0, 0, 0, 0)
