@@ -273,9 +273,9 @@ Module cabDrawingMiddle
                         Abload = Abload + Zuneu
                     End If
 
-                    ' The remainder is taken modulo 32 from Abload. Below Abload it is negative,
+                    ' The remainder is taken modulo the hole pitch from Abload. Below Abload it is negative,
                     ' so the shelf then moves up instead of down.
-                    Dim restAbload As Double = (zs + addValue - Abload) Mod 32
+                    Dim restAbload As Double = (zs + addValue - Abload) Mod cabParameterList(cabParameterActive).cabRowOfHolesDist
 
                     addValue = addValue - addDrillingToLine - restAbload + cabParameterList(cabParameterActive).cabRowOfHolesDiameter / 2
                     ' The same shift goes into linearSum, so the heights computed for the
