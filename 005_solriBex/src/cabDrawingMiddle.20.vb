@@ -59,9 +59,9 @@ Partial Module cabDrawingMiddle
             If cabParameterList(cabParameterActive).cabTrimRightOnPlinth And cabParameterList(cabParameterActive).cabTrimLeftType <> 3 And cabParameterList(cabParameterActive).cabTrimTopType <> 1 Then
                 trimXE = cabParameterList(cabParameterActive).cabPosXprop + cabWidth
             End If
-            ' This mirrors the left-side rule at the right end, using its own front-offset
+            ' This mirrors the left-side rule at the right end, using the same front-offset
             ' threshold.
-            If cabParameterList(cabParameterActive).cabTrimRightType = 3 And cabParameterList(cabParameterActive).cabTrimPanelRightOverlapTop >= -1 * cabParameterList(cabParameterActive).cabTrimTopHeight And Not cabParameterList(cabParameterActive).cabTrimTopOffsetFront < 10 Then
+            If cabParameterList(cabParameterActive).cabTrimRightType = 3 And cabParameterList(cabParameterActive).cabTrimPanelRightOverlapTop >= -1 * cabParameterList(cabParameterActive).cabTrimTopHeight And Not cabParameterList(cabParameterActive).cabTrimTopOffsetFront < 0 Then
                 If trimXE <> cabParameterList(cabParameterActive).cabPosXprop + cabWidth - cabParameterList(cabParameterActive).partType(49).partTypeThickness Then
                     trimXE = trimXE - cabParameterList(cabParameterActive).partType(49).partTypeThickness
                 End If
@@ -263,13 +263,11 @@ Partial Module cabDrawingMiddle
                         End If
                     End If
 
-                    ' Only the partner's type is checked against 900. The rotation call below runs
-                    ' whether or not an area was added.
+                    ' Only the partner's type is checked against 900.
                     If cabParameterList(cabParameterActive).cabPartList(newCounter).partType < 900 Then
                         cabParameterList_cabConnectionAreas_Add(cabParameterActive, New connectionAreas(pStartX, pStartY, pStartZ, pEndX, pStartY, pEndZ, newCounter1, cabParameterList(cabParameterActive).partType(cabParameterList(cabParameterActive).cabPartList(newCounter1).partType).partTypeThickness, cabParameterList(cabParameterActive).cabPartList(newCounter1).rotateYprop, newCounter, cabParameterList(cabParameterActive).partType(cabParameterList(cabParameterActive).cabPartList(newCounter).partType).partTypeThickness, cabParameterList(cabParameterActive).cabPartList(newCounter).rotateYprop, rotateZ, 0, rotateOK, "XZ", pEndX - pStartX, pEndZ - pStartZ, 0, countCoverBottom))
+                        rotateConnectionAreaToWall(cabParameterList(cabParameterActive).cabConnectionAreas.Count - 1)
                     End If
-
-                    rotateConnectionAreaToWall(cabParameterList(cabParameterActive).cabConnectionAreas.Count - 1)
                 ElseIf cabParameterList(cabParameterActive).cabTrimTopType = 1 And cabParameterList(cabParameterActive).cabIDsTopPanel.Count = 1 And cabParameterList(cabParameterActive).cabTrimTopOverlapBottom > 0 Then
                     Dim pStartX As Double = trimXS
                     Dim pStartY As Double = posYTrim + cabParameterList(cabParameterActive).partType(10).partTypeThickness
@@ -297,8 +295,8 @@ Partial Module cabDrawingMiddle
 
                     If cabParameterList(cabParameterActive).cabPartList(newCounter).partType < 900 Then
                         cabParameterList_cabConnectionAreas_Add(cabParameterActive, New connectionAreas(pStartX, pStartY, pStartZ, pEndX, pStartY, pEndZ, newCounter1, cabParameterList(cabParameterActive).partType(cabParameterList(cabParameterActive).cabPartList(newCounter1).partType).partTypeThickness, cabParameterList(cabParameterActive).cabPartList(newCounter1).rotateYprop, newCounter, cabParameterList(cabParameterActive).partType(cabParameterList(cabParameterActive).cabPartList(newCounter).partType).partTypeThickness, cabParameterList(cabParameterActive).cabPartList(newCounter).rotateYprop, rotateZ, 0, rotateOK, "XZ", pEndX - pStartX, pEndZ - pStartZ, 0, countCoverBottom))
+                        rotateConnectionAreaToWall(cabParameterList(cabParameterActive).cabConnectionAreas.Count - 1)
                     End If
-                    rotateConnectionAreaToWall(cabParameterList(cabParameterActive).cabConnectionAreas.Count - 1)
                 Else
                     If cabParameterList(cabParameterActive).cabTrimConnection IsNot Nothing Then
                         ' Applies only without a connection panel and when the connection name
