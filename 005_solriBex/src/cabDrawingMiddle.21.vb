@@ -184,7 +184,7 @@ Partial Module cabDrawingMiddle
 
                             Dim y1 As Double = cabParameterList(cabParameterActive).cabPartList(endID).posYprop + cabParameterList(cabParameterActive).cabPartList(endID).lengthYprop
                             changeVarsUI.cabParameterList_cabPartList_partGrooves_Add(cabParameterActive, lenBeforeTrim, New cabParts.Groove(x, y1 - GRWidth - GRAdd / 2, z, x, y1 + GRAdd / 2, x2, GRDepth, GRWidth + GRAdd, x2 - z, "groove", New vec3DTC(0, -1, 0)))
-                            changeVarsUI.cabParameterList_cabPartList_partGrooves_Add(cabParameterActive, startID, New cabParts.Groove(x, y, z, x, y + GRWidth, x2, y1 - y - GRWidth, GRDepth1, x2 - z, "rebate", New vec3DTC(0, 0, 1)))
+                            changeVarsUI.cabParameterList_cabPartList_partGrooves_Add(cabParameterActive, startID, New cabParts.Groove(x, y, z, x, y1 - GRWidth, x2, y1 - y - GRWidth, GRDepth1, x2 - z, "rebate", New vec3DTC(0, 0, 1)))
                         Else
                             changeVarsUI.cabParameterList_cabPartList_partGrooves_Add(cabParameterActive, lenBeforeTrim, New cabParts.Groove(x - GRAdd / 2, y, z, x + GRWidth + GRAdd / 2, y, x2, GRDepth, GRWidth + GRAdd, x2 - z, "groove", New vec3DTC(0, -1, 0)))
                             ' The rebate covers the rest of the thickness beside the tongue.
@@ -294,7 +294,7 @@ Partial Module cabDrawingMiddle
                     x = -1 * (cabParameterList(cabParameterActive).cabPartList(startID).posYprop + cabParameterList(cabParameterActive).cabPartList(startID).lengthYprop)
                     x1 = -1 * cabParameterList(cabParameterActive).cabPartList(startID).posYprop
                 End If
-                changeVarsUI.cabParameterList_cabConnectionAreas_Add(cabParameterActive, New connectionAreas(x, y, z, x1, y, x2, startID, cabParameterList(cabParameterActive).partType(cabParameterList(cabParameterActive).cabPartList(endID).partType).partTypeThickness, cabParameterList(cabParameterActive).cabPartList(endID).rotateYprop, endID, cabParameterList(cabParameterActive).partType(cabParameterList(cabParameterActive).cabPartList(startID).partType).partTypeThickness, cabParameterList(cabParameterActive).cabPartList(startID).rotateYprop, rotVal, 0, rotTrim, "XZ", x2 - z, x1 - x, 0, conAngle))
+                changeVarsUI.cabParameterList_cabConnectionAreas_Add(cabParameterActive, New connectionAreas(x, y, z, x1, y, x2, startID, cabParameterList(cabParameterActive).partType(cabParameterList(cabParameterActive).cabPartList(startID).partType).partTypeThickness, cabParameterList(cabParameterActive).cabPartList(startID).rotateYprop, endID, cabParameterList(cabParameterActive).partType(cabParameterList(cabParameterActive).cabPartList(endID).partType).partTypeThickness, cabParameterList(cabParameterActive).cabPartList(endID).rotateYprop, rotVal, 0, rotTrim, "XZ", x2 - z, x1 - x, 0, conAngle))
 
                 rotateConnectionAreaToWall(cabParameterList(cabParameterActive).cabConnectionAreas.Count - 1)
             End If
