@@ -100,8 +100,8 @@ Partial Module cabDrawingMiddle
             If cabArea.cabAreaParameters.interiors(i).heightRatio = 0 Then
                 cabArea.cabAreaParameters.interiors(i).heightRatio = 1
             End If
-            ' For ratio 1 this gives unit * (i + 1), e.g. unit 100 at i = 2 gives 300.
-            If cabArea.cabAreaParameters.interiors(i).heightRatio = 1 Then calcHeight = calcHeightAlt + ((cabArea.cabAreaParameters.interiors(i).heightRatio * calcHeightAlt) * i)
+            ' For ratio 1 this gives one unit, e.g. unit 100 at i = 2 gives 100.
+            If cabArea.cabAreaParameters.interiors(i).heightRatio = 1 Then calcHeight = calcHeightAlt
 
             tmpVal = panelDepth
             If cabArea.cabAreaParameters.interiors(i).drawerHeight = 0 And cabArea.cabAreaParameters.interiors(i).heightRatio <= 1 Then
