@@ -230,10 +230,10 @@ Partial Module cabDrawingMiddle
                 Next
             End If
 
-            ' Right-hand check: the subarea is matched inside the loop. The door overlap test here
-            ' uses no tolerance.
+            ' Right-hand check: only areas in the same subarea are taken. The door overlap test
+            ' here uses no tolerance.
             Dim elementsNext3List As List(Of cabArea) = _
-                globalVars.cabParameterList(globalVars.cabParameterActive).cabAreaList.Where(Function(elem) elem.idRightprop.Count > 0).ToList
+                globalVars.cabParameterList(globalVars.cabParameterActive).cabAreaList.Where(Function(elem) elem.idRightprop.Count > 0 AndAlso elem.idSubAreaprop = cabAreaIn.idSubAreaprop).ToList
             If elementsNext3List.Count > 0 Then
                 For Each elementnext2 In elementsNext3List
                     For Each frontsNext2 As cabAreaParameter.front In elementnext2.cabAreaParameters.fronts
@@ -807,9 +807,9 @@ Partial Module cabDrawingMiddle
                             For vH As Integer = 0 To drawerHeightsArr.Length - 1
                                 If drawerHeightMore > valFromString(drawerHeightsArr(vH)) Then drawerHeightsID = vH
                             Next
-                            ' Exit Sub here returns before partDividedStr is cleared at the end of
-                            ' the routine.
-                            If drawerHeightsID < 0 Then Exit Sub
+                            ' Exit Sub here clears partDividedStr first, as the end of the routine
+                            ' would.
+                            If drawerHeightsID < 0 Then globalVars.partDividedStr = "" : Exit Sub
                             drawerHeightMore = valFromString(drawerHeightsArr(drawerHeightsID))
                         End If
                     ElseIf checkVersionOK(202619) Then
@@ -822,7 +822,7 @@ Partial Module cabDrawingMiddle
                             For vH As Integer = 0 To drawerHeightsArr.Length - 1
                                 If drawerHeightMore > valFromString(drawerHeightsArr(vH)) Then drawerHeightsID = vH
                             Next
-                            If drawerHeightsID < 0 Then Exit Sub
+                            If drawerHeightsID < 0 Then globalVars.partDividedStr = "" : Exit Sub
                             drawerHeightMore = valFromString(drawerHeightsArr(drawerHeightsID))
                         End If
                     End If
@@ -2117,10 +2117,10 @@ Partial Module cabDrawingMiddle
                                     ' name starts with the pattern name minus its last three
                                     ' characters are flagged as too big, renamed and given an
                                     ' empty list length. Example: pattern "ABC_12" matches names
-                                    ' starting with "ABC". Patterns shorter than 3 characters are
+                                    ' starting with "ABC". Patterns of 3 characters or fewer are
                                     ' skipped.
                                     For drawerRiemen As Integer = drawerID To globalVars.cabParameterList(globalVars.cabParameterActive).cabPartList.Count - 1
-                                        If holeFront.drillPatternName.Length >= 3 Then
+                                        If holeFront.drillPatternName.Length > 3 Then
                                             If globalVars.cabParameterList(globalVars.cabParameterActive).cabPartList(drawerRiemen).partName.StartsWith(Mid(holeFront.drillPatternName, 1, Len(holeFront.drillPatternName) - 3)) Then
                                                 globalVars.cabParameterList(globalVars.cabParameterActive).cabPartList(drawerRiemen).partIsTooBig = True
                                                 globalVars.cabParameterList(globalVars.cabParameterActive).cabPartList(drawerRiemen).partNameFull = "Ungültig"
