@@ -58,7 +58,9 @@ Partial Module cabDrawingMiddle
             End If
             ' Val gives 0 for a non-numeric frontPartID. An index at or past the end falls back to
             ' the first front.
-            If Val(frontPartID) >= cabAreaIn.idFrontprop.Count Then
+            If cabAreaIn.idFrontprop.Count = 0 Then
+                idPanelOrg = idPanelDrawerFront
+            ElseIf Val(frontPartID) >= cabAreaIn.idFrontprop.Count Then
                 idPanelOrg = cabAreaIn.idFrontprop(0)
             Else
                 idPanelOrg = cabAreaIn.idFrontprop(Val(frontPartID))
@@ -801,10 +803,12 @@ Partial Module cabDrawingMiddle
                         End If
                         ' Three cases end with idPanelSecond 0 and no hole. The first is a
                         ' back-referenced hole that landed on the drawer front while there is no
-                        ' back panel and drillingsPosZ is false.
+                        ' back panel and drillingsPosZ is false. The second is a 24/26 hole outside
+                        ' its panel's X range, tested at 0 degrees only: rotated cabinets hold the
+                        ' hole X in the wall frame, not in the part's.
                         If idPanelSecond = idPanelOrg And (drill.holeReferenceID = 23 Or drill.holeReferenceID = 3) And idPanelBack = -1 And Not drillingsPosZ Then
                             idPanelSecond = 0 'kein drilling erstellen
-                        ElseIf idPanelSecond = 0 And (drill.holeReferenceID = 24 Or drill.holeReferenceID = 26) And referencePosXL - drill.holePosX = referencePosXL - drill.holePosX And (idPanelSecond > globalVars.cabParameterList(globalVars.cabParameterActive).cabPartList(idPanelSecond).posXprop + globalVars.cabParameterList(globalVars.cabParameterActive).cabPartList(idPanelSecond).lengthXprop Or idPanelSecond < globalVars.cabParameterList(globalVars.cabParameterActive).cabPartList(idPanelSecond).posXprop) Then
+                        ElseIf idPanelSecond >= 0 And globalVars.cabParameterList(globalVars.cabParameterActive).cabAngleZprop = 0 And (drill.holeReferenceID = 24 Or drill.holeReferenceID = 26) And (posXdrill > globalVars.cabParameterList(globalVars.cabParameterActive).cabPartList(idPanelSecond).posXprop + globalVars.cabParameterList(globalVars.cabParameterActive).cabPartList(idPanelSecond).lengthXprop Or posXdrill < globalVars.cabParameterList(globalVars.cabParameterActive).cabPartList(idPanelSecond).posXprop) Then
                             idPanelSecond = 0 'kein drilling erstellen
                         ElseIf cabAreaIn.idCI = 1 And idPanelOrg = 0 And Not idPanelSecond = idPanelBack Then
                             'wenn die schubkastenfront weg ist
@@ -890,10 +894,10 @@ Partial Module cabDrawingMiddle
                         Dim posDrillY As Double = drill.holeDirection.y
                         If Not drillPosZeval Is Nothing AndAlso drillPosZeval.StartsWith("=") Then
                             drillPosZeval = Val(Replace(cabMath.solveEquation(drillPosZeval).ToString, ",", "."))
-                            drillZoffset = Val(drillPosZeval)
+                            drillZoffset = referencePosZ + Val(drillPosZeval)
                             drillYoffset = drill.holeDiameter / 2
                         End If
-                        changeVarsUI.cabParameterList_cabPartList_partDrillings_Add(globalVars.cabParameterActive, idPanelSecond, New cabParts.Drilling(drillXoffset, referencePosY + drill.holePosY, referencePosZ + drill.holePosZ, drillXoffset, referencePosY + drill.holePosY + posDrillY * drill.holeDepth, referencePosZ + drill.holePosZ, drill.holeDiameter, drill.holeDepth, createDrawer.drawerName & "_" & drilZ, drillActiveID))
+                        changeVarsUI.cabParameterList_cabPartList_partDrillings_Add(globalVars.cabParameterActive, idPanelSecond, New cabParts.Drilling(drillXoffset, referencePosY + drill.holePosY, drillZoffset, drillXoffset, referencePosY + drill.holePosY + posDrillY * drill.holeDepth, drillZoffset, drill.holeDiameter, drill.holeDepth, createDrawer.drawerName & "_" & drilZ, drillActiveID))
                     End If
                 ElseIf Math.Abs(drill.holeDirection.z) = 1 Then
                     'Top oder bottom flat
@@ -1075,7 +1079,7 @@ Partial Module cabDrawingMiddle
                             End If
                             If idPanelSecond = idPanelOrg And (drill.holeReferenceID = 23 Or drill.holeReferenceID = 3) And idPanelBack = -1 And Not drillingsPosZ Then
                                 idPanelSecond = 0 'kein drilling erstellen
-                            ElseIf idPanelSecond = 0 And (drill.holeReferenceID = 24 Or drill.holeReferenceID = 26) And referencePosXR - drill.holePosX = referencePosXR - drill.holePosX And (idPanelSecond > globalVars.cabParameterList(globalVars.cabParameterActive).cabPartList(idPanelSecond).posXprop + globalVars.cabParameterList(globalVars.cabParameterActive).cabPartList(idPanelSecond).lengthXprop Or idPanelSecond < globalVars.cabParameterList(globalVars.cabParameterActive).cabPartList(idPanelSecond).posXprop) Then
+                            ElseIf idPanelSecond >= 0 And globalVars.cabParameterList(globalVars.cabParameterActive).cabAngleZprop = 0 And (drill.holeReferenceID = 24 Or drill.holeReferenceID = 26) And (posXdrill > globalVars.cabParameterList(globalVars.cabParameterActive).cabPartList(idPanelSecond).posXprop + globalVars.cabParameterList(globalVars.cabParameterActive).cabPartList(idPanelSecond).lengthXprop Or posXdrill < globalVars.cabParameterList(globalVars.cabParameterActive).cabPartList(idPanelSecond).posXprop) Then
                                 idPanelSecond = 0 'kein drilling erstellen
                             ElseIf cabAreaIn.idCI = 1 And idPanelOrg = 0 And Not idPanelSecond = idPanelBack Then
                                 'wenn die schubkastenfront weg ist
@@ -1206,14 +1210,18 @@ Partial Module cabDrawingMiddle
             idPanelFront = idPanelOrg + 1
             ' For wooden type 0, type 1 drawers outside startPelraTo, idPanelFront moves to the
             ' first nameDrawerBox part after the drawer front, so the FrontFix below drills that
-            ' part. The search stops at the end of the part list.
-            If Not globalVars.cabParameterList(globalVars.cabParameterActive).cabPartList(idPanelFront).partName = cabConstants.nameDrawerBox Then
+            ' part. The search stops at the end of the part list; without a match idPanelFront
+            ' becomes -1 and the FrontFix is skipped.
+            If idPanelFront < globalVars.cabParameterList(globalVars.cabParameterActive).cabPartList.Count AndAlso Not globalVars.cabParameterList(globalVars.cabParameterActive).cabPartList(idPanelFront).partName = cabConstants.nameDrawerBox Then
                 Do Until globalVars.cabParameterList(globalVars.cabParameterActive).cabPartList(idPanelFront).partName = cabConstants.nameDrawerBox
                     idPanelFront = idPanelFront + 1
                     If cabParameterList(globalVars.cabParameterActive).cabPartList.Count <= idPanelFront Then
                         Exit Do
                     End If
                 Loop
+            End If
+            If globalVars.cabParameterList(globalVars.cabParameterActive).cabPartList.Count <= idPanelFront Then
+                idPanelFront = -1
             End If
         End If
 
