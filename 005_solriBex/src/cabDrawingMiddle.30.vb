@@ -35,11 +35,11 @@ Partial Module cabDrawingMiddle
         If sawDiameter = 0 Or iniCornerContourBack <> "True" Then
             sawDiameter = 0
         Else
-            ' Chord half-length where a saw of this diameter cuts to the overlap depth, sqrt(D² -
-            ' (D - t)²); e.g. D = 100, t = 10 gives sqrt(1900) ≈ 43.59. Abs keeps the root real
-            ' when t is negative or above 2D.
-            sb = Math.Sqrt(Math.Abs(sawDiameter * sawDiameter - (sawDiameter - rwCabDrawerTop) * (sawDiameter - rwCabDrawerTop)))
-            sa = Math.Sqrt(Math.Abs(sawDiameter * sawDiameter - (sawDiameter - lwCabDrawerTop) * (sawDiameter - lwCabDrawerTop)))
+            ' Chord half-length where a saw of this diameter cuts to the overlap depth, sqrt(r² -
+            ' (r - t)²) with r = D / 2; e.g. D = 100, t = 10 gives sqrt(900) = 30. Abs keeps the root real
+            ' when t is negative or above D.
+            sb = Math.Sqrt(Math.Abs((sawDiameter / 2) * (sawDiameter / 2) - (sawDiameter / 2 - rwCabDrawerTop) * (sawDiameter / 2 - rwCabDrawerTop)))
+            sa = Math.Sqrt(Math.Abs((sawDiameter / 2) * (sawDiameter / 2) - (sawDiameter / 2 - lwCabDrawerTop) * (sawDiameter / 2 - lwCabDrawerTop)))
 
             ' A negative overlap gives a length of 0.
             If lwCabDrawerTop < 0 Then sa = Math.Sqrt(Math.Abs(sawDiameter * sawDiameter - sawDiameter * sawDiameter))
