@@ -53,7 +53,7 @@ Partial Module cabDrawingMiddle
         If doorHingePos = 1 Then
             If cabAreaIn.idLeftprop.Count = 0 Then Exit Sub
             Dim routedFront As Boolean = False
-            If globalVars.cabParameterList(globalVars.cabParameterActive).cabPartList(cabAreaIn.idLeftprop.Item(0)).angleFrontprop <> 0.0 Then routedFront = True
+            If cabAreaIn.idLeftprop.Item(0) >= 0 AndAlso globalVars.cabParameterList(globalVars.cabParameterActive).cabPartList(cabAreaIn.idLeftprop.Item(0)).angleFrontprop <> 0.0 Then routedFront = True
             ' A negative id gives no part to measure, so the full cabinet height applies.
             If cabAreaIn.idLeftprop.Item(0) >= 0 Then
                 ' Height of the left part's top above the door bottom. Example: part at 100 with
@@ -99,10 +99,10 @@ globalVars.cabParameterList(globalVars.cabParameterActive).cabPartList(cabAreaIn
                 If cabAreaIn.cabAreaParameters.areaHingeHalfOnlayName <> "" Then hingeUsedIn = cabAreaIn.cabAreaParameters.areaHingeHalfOnlayName
                 onlayKapp = 2
             ElseIf doorPosX1 > cabAreaIn.posXprop And frontUsed.typeID > 10 Then
-                If cabAreaIn.cabAreaParameters.areaHingeHalfOnlayName <> "" Then hingeUsedIn = cabAreaIn.cabAreaParameters.areaHingeOnlayName
+                If cabAreaIn.cabAreaParameters.areaHingeOnlayName <> "" Then hingeUsedIn = cabAreaIn.cabAreaParameters.areaHingeOnlayName
                 onlayKapp = 6
             ElseIf doorPosX1 > cabAreaIn.posXprop And globalVars.cabParameterList(globalVars.cabParameterActive).cabTrimFaceFrame = True Then
-                If cabAreaIn.cabAreaParameters.areaHingeHalfOnlayName <> "" Then hingeUsedIn = cabAreaIn.cabAreaParameters.areaHingeOnlayName
+                If cabAreaIn.cabAreaParameters.areaHingeOnlayName <> "" Then hingeUsedIn = cabAreaIn.cabAreaParameters.areaHingeOnlayName
                 onlayKapp = 6
                 ' Use the last part, skipping one trailing filling, for the door's Y. X and Y come
                 ' from the part list depending on the cabinet angle; any angle other than 0, 90 or
@@ -130,7 +130,7 @@ globalVars.cabParameterList(globalVars.cabParameterActive).cabPartList(cabAreaIn
             If cabAreaIn.idRightprop.Count = 0 Then Exit Sub
             Dim routedFront As Boolean = False
             If cabAreaIn.idRightprop.Count <> 0 Then
-                If globalVars.cabParameterList(globalVars.cabParameterActive).cabPartList(cabAreaIn.idRightprop.Item(0)).angleFrontprop <> 0.0 Then routedFront = True
+                If cabAreaIn.idRightprop.Item(0) >= 0 AndAlso globalVars.cabParameterList(globalVars.cabParameterActive).cabPartList(cabAreaIn.idRightprop.Item(0)).angleFrontprop <> 0.0 Then routedFront = True
             End If
 
             If cabAreaIn.idRightprop.Count = 0 Then
@@ -166,12 +166,12 @@ globalVars.cabParameterList(globalVars.cabParameterActive).cabPartList(cabAreaIn
 
             ' bodySideLeft and bodySideRight both describe the right side panel. They are its
             ' counterparts to leftSidePart and hingeIn.
-            If globalVars.cabParameterList(globalVars.cabParameterActive).cabPartList(cabAreaIn.idRightprop.Item(0)).partName = nameSeiteRechts And
+            If cabAreaIn.idRightprop.Item(0) >= 0 AndAlso globalVars.cabParameterList(globalVars.cabParameterActive).cabPartList(cabAreaIn.idRightprop.Item(0)).partName = nameSeiteRechts And
             globalVars.cabParameterList(globalVars.cabParameterActive).cabPartList(cabAreaIn.idRightprop.Item(0)).posZprop + globalVars.cabParameterList(globalVars.cabParameterActive).cabPartList(cabAreaIn.idRightprop.Item(0)).lengthZprop < doorPosZ + doorHeight Then
                 bodySideLeft = True
             End If
 
-            If globalVars.cabParameterList(globalVars.cabParameterActive).cabPartList(cabAreaIn.idRightprop.Item(0)).partName = nameSeiteRechts And
+            If cabAreaIn.idRightprop.Item(0) >= 0 AndAlso globalVars.cabParameterList(globalVars.cabParameterActive).cabPartList(cabAreaIn.idRightprop.Item(0)).partName = nameSeiteRechts And
             globalVars.cabParameterList(globalVars.cabParameterActive).cabPartList(cabAreaIn.idRightprop.Item(0)).posZprop > doorPosZ Then
                 bodySideRight = True
             End If
@@ -192,8 +192,8 @@ globalVars.cabParameterList(globalVars.cabParameterActive).cabPartList(cabAreaIn
             ElseIf doorPosX2 < cabAreaIn.posXprop + cabAreaIn.widthprop And frontUsed.typeID > 10 And frontUsed.typeID <> 53 Then
                 If cabAreaIn.cabAreaParameters.areaHingeOnlayName <> "" Then hingeUsedIn = cabAreaIn.cabAreaParameters.areaHingeOnlayName
                 onlayKapp = 6
-            ElseIf doorPosX1 > cabAreaIn.posXprop And globalVars.cabParameterList(globalVars.cabParameterActive).cabTrimFaceFrame = True Then
-                If cabAreaIn.cabAreaParameters.areaHingeHalfOnlayName <> "" Then hingeUsedIn = cabAreaIn.cabAreaParameters.areaHingeOnlayName
+            ElseIf doorPosX2 < cabAreaIn.posXprop + cabAreaIn.widthprop And globalVars.cabParameterList(globalVars.cabParameterActive).cabTrimFaceFrame = True Then
+                If cabAreaIn.cabAreaParameters.areaHingeOnlayName <> "" Then hingeUsedIn = cabAreaIn.cabAreaParameters.areaHingeOnlayName
                 onlayKapp = 6
                 Dim posCalc As Integer = globalVars.cabParameterList(globalVars.cabParameterActive).cabPartList.Count - 1
                 If globalVars.cabParameterList(globalVars.cabParameterActive).cabPartList(posCalc).partName = nameFilling Then
@@ -784,11 +784,11 @@ globalVars.cabParameterList(globalVars.cabParameterActive).cabPartList(cabAreaIn
 
                         For Each item In hingeUsed(0).hingeHoles
                             ' Vertical extent of the hinge's hole pattern, from the lowest hole
-                            ' minus its diameter to the highest plus its diameter. Example: holes
-                            ' at -22.5 and 22.5, diameter 8, give 61. With all holes at 0 it stays
-                            ' 32.
-                            If item.holePosZ > sumThicknessUp Then sumThicknessUp = item.holePosZ + item.holeDiameter
-                            If item.holePosZ < sumThickness Then sumThickness = item.holePosZ - item.holeDiameter
+                            ' below 0 minus its diameter to the highest hole above 0 plus its
+                            ' diameter. Example: holes at -22.5 and 22.5, diameter 8, give 61.
+                            ' With all holes at 0 it stays 32.
+                            If item.holePosZ > 0.0 And item.holePosZ + item.holeDiameter > sumThicknessUp Then sumThicknessUp = item.holePosZ + item.holeDiameter
+                            If item.holePosZ < 0.0 And item.holePosZ - item.holeDiameter < sumThickness Then sumThickness = item.holePosZ - item.holeDiameter
                         Next
 
                         If Not sumThickness = 0.0 Or Not sumThicknessUp = 0.0 Then
