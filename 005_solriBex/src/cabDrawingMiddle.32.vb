@@ -291,7 +291,7 @@ exitHere:
         End If
         ' Position 91 reads index 1, so the area must hold at least two front parts. It drills
         ' front 0 and uses front 1 as the back part.
-        If doorHingePos = 91 And cabAreaIn.idFrontprop.Count > 0 Then
+        If doorHingePos = 91 And cabAreaIn.idFrontprop.Count > 1 Then
             drillPartID = cabAreaIn.idFrontprop(0)
             drillBackPartID = cabAreaIn.idFrontprop(1)
         End If
@@ -387,18 +387,18 @@ exitHere:
                 '####Referenz zu gesamte cabArea
                 If hingeTypeUsed = 6 Then
                     'Top Mount
+                    ' With no back part, the part before the drill part in the list becomes the
+                    ' back part. Because the IDs are restored after each hole, this lasts only for
+                    ' the current hole.
+                    If drillBackPartID = -1 Then
+                        drillBackPartID = drillPartID - 1
+                    End If
                     If doorHingePos = 1 Then
                         drillXPosL = cabParameterList(cabParameterActive).cabPartList(drillPartID).posXprop
                         drillXPosR = cabParameterList(cabParameterActive).cabPartList(drillBackPartID).posXprop + cabParameterList(cabParameterActive).cabPartList(drillBackPartID).lengthXprop
                     Else
                         drillXPosL = cabParameterList(cabParameterActive).cabPartList(drillBackPartID).posXprop + cabParameterList(cabParameterActive).cabPartList(drillBackPartID).lengthXprop
                         drillXPosR = cabParameterList(cabParameterActive).cabPartList(drillPartID).posXprop + cabParameterList(cabParameterActive).cabPartList(drillPartID).lengthXprop
-                    End If
-                    ' With no back part, the part before the drill part in the list becomes the
-                    ' back part. Because the IDs are restored after each hole, this lasts only for
-                    ' the current hole.
-                    If drillBackPartID = -1 Then
-                        drillBackPartID = drillPartID - 1
                     End If
                     ' For position 2, both X positions collapse onto the rotated back-part corner,
                     ' so left and right holes share one X.
