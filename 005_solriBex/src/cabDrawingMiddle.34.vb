@@ -243,7 +243,7 @@ Partial Module cabDrawingMiddle
                     referencePosX1 = globalVars.cabParameterList(globalVars.cabParameterActive).cabPartList(idF).posXprop
                     referencePosX2 = globalVars.cabParameterList(globalVars.cabParameterActive).cabPartList(idF).posXprop + globalVars.cabParameterList(globalVars.cabParameterActive).cabPartList(idF).lengthXprop
                     If holes.holePosZEval.StartsWith("=") Then
-                        If Not holes.holePosXEval.Contains("$") Then
+                        If Not holes.holePosZEval.Contains("$") Then
                             referencePosZ1 = globalVars.cabParameterList(globalVars.cabParameterActive).cabPartList(idF).posZprop + solveEquation(standaloneHalf.Replace(holes.holePosZEval, CStr(globalVars.cabParameterList(globalVars.cabParameterActive).cabPartList(idF).lengthZprop / 2)))
                         Else
                             referencePosZ1 = globalVars.cabParameterList(globalVars.cabParameterActive).cabPartList(idF).posZprop + solveEquation(replaceVarInString(holes.holePosZEval, cabAreaIn.idCAprop, globalVars.cabParameterActive, idF))
@@ -285,7 +285,7 @@ Partial Module cabDrawingMiddle
                         ElseIf globalVars.cabParameterList(globalVars.cabParameterActive).cabTrimRightType = 3 Then
                             roomGeneralX -= globalVars.cabParameterList(globalVars.cabParameterActive).partType(50).partTypeThickness
                         End If
-                        referencePosX1 = globalVars.cabParameterList(globalVars.cabParameterActive).cabPosXprop + (globalVars.cabParameterList(globalVars.cabParameterActive).cabPosXprop + roomGeneralX + globalVars.cabParameterList(globalVars.cabParameterActive).cabPartList(idF).posYprop)
+                        referencePosX1 = 0 + (globalVars.cabParameterList(globalVars.cabParameterActive).cabPosXprop + roomGeneralX + globalVars.cabParameterList(globalVars.cabParameterActive).cabPartList(idF).posYprop)
                         referencePosX2 = referencePosX1 + globalVars.cabParameterList(globalVars.cabParameterActive).cabPartList(idF).lengthYprop
                         If globalVars.cabParameterList(globalVars.cabParameterActive).cabTrimLeftType = 2 Then
                             referencePosX1 += globalVars.cabParameterList(globalVars.cabParameterActive).cabTrimLeftHeight
@@ -508,7 +508,7 @@ Partial Module cabDrawingMiddle
                                     hTyp = 1000
                                     Dim hX = holes.holePosX
                                     If holes.holePosXEval.StartsWith("=") Then
-                                        hX = solveEquation(holes.holePosXEval)
+                                        hX = solveEquation(replaceVarInString(holes.holePosXEval, cabAreaIn.idCAprop, globalVars.cabParameterActive, idF))
                                     End If
                                     Dim dpt = holes.holeDepth
                                     ' A depth greater than 0 and at most 1 is read as a fraction
