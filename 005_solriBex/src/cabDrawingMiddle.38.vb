@@ -188,9 +188,9 @@ Partial Module cabDrawingMiddle
                 If hUkFront > hposHandleZMax - hsizeHandleLength Then
                     handlePosHandleZ = hUkFront + hdistHandleVertical
                 Else
-                    ' hposHandleZMax + length/2 + length/2 is the handle top when it is centred on
-                    ' the limit, i.e. the limit plus one full length.
-                    If hposHandleZMax + hsizeHandleLength / 2.0 + hsizeHandleLength / 2.0 > heightHandleTopFront Then
+                    ' hposHandleZMax + length/2 is the handle top when it is centred on the
+                    ' limit.
+                    If hposHandleZMax + hsizeHandleLength / 2.0 > heightHandleTopFront Then
                         handlePosHandleZ = heightHandleTopFront - hdistHandleVertical - hsizeHandleLength
                     Else
                         handlePosHandleZ = hposHandleZMax - hsizeHandleLength / 2.0
@@ -360,7 +360,7 @@ Partial Module cabDrawingMiddle
                                 End If
 
                                 handleposHandleZ = heightHandleTopFront - hdistHandleVertical - hsizeHandleLength
-                                cabDrawing.drawPart(handlepposX - zBottom, hfrontYPos - hsizeHandleDepth, handleposHandleZ - zTop, hsizeHandleThickness + zBottom + zBottom, hsizeHandleDepth, hsizeHandleLength + zTop + zTop, hcabAreaInidCAprop, hName, "XZ", hcabAreaInidCAprop, 0, rotAngle, rotAxisX, rotAxisY, rotAxisZ, 0, 0)
+                                cabDrawing.drawPart(handlepposX - zBottom, hfrontYPos - hsizeHandleDepth, handleposHandleZ - zTop, hsizeHandleThickness + zBottom + zBottom, hsizeHandleDepth, hsizeHandleLength + zTop + zTop, hcabAreaInidCAprop, hName, "XZ", hcabAreaInidCAprop, 0, 0, 0, rotAngle, rotAxisX, rotAxisY, rotAxisZ)
                             Else
 
                                 handlepposX = hposXSFront - hsizeHandleThickness / 2.0
@@ -498,7 +498,7 @@ Partial Module cabDrawingMiddle
                                 End If
                             End If
 
-                            cabDrawing.drawPart(handlepposX - zBottom, hfrontYPos - hsizeHandleDepth, handleposHandleZ - zTop, hsizeHandleThickness + zBottom + zBottom, hsizeHandleDepth, hsizeHandleLength + zTop + zTop, hcabAreaInidCAprop, hName, "XZ", hcabAreaInidCAprop, 0, rotAngle, rotAxisX, rotAxisY, rotAxisZ, 0, 0)
+                            cabDrawing.drawPart(handlepposX - zBottom, hfrontYPos - hsizeHandleDepth, handleposHandleZ - zTop, hsizeHandleThickness + zBottom + zBottom, hsizeHandleDepth, hsizeHandleLength + zTop + zTop, hcabAreaInidCAprop, hName, "XZ", hcabAreaInidCAprop, 0, 0, 0, rotAngle, rotAxisX, rotAxisY, rotAxisZ)
                             ' With a face frame, hposXSFront becomes the handle centre, so the
                             ' front search below uses it.
                             If globalVars.cabParameterList(globalVars.cabParameterActive).cabTrimFaceFrame Then
@@ -522,7 +522,7 @@ Partial Module cabDrawingMiddle
                                     End If
                                 End If
                                 handleposHandleZ = heightHandleTopFront - hdistHandleVertical - hsizeHandleLength
-                                cabDrawing.drawPart(handlepposX - zBottom, hfrontYPos - hsizeHandleDepth, handleposHandleZ - zTop, hsizeHandleThickness + zBottom + zBottom, hsizeHandleDepth, hsizeHandleLength + zTop + zTop, hcabAreaInidCAprop, hName, "XZ", hcabAreaInidCAprop, 0, rotAngle, rotAxisX, rotAxisY, rotAxisZ, 0, 0)
+                                cabDrawing.drawPart(handlepposX - zBottom, hfrontYPos - hsizeHandleDepth, handleposHandleZ - zTop, hsizeHandleThickness + zBottom + zBottom, hsizeHandleDepth, hsizeHandleLength + zTop + zTop, hcabAreaInidCAprop, hName, "XZ", hcabAreaInidCAprop, 0, 0, 0, rotAngle, rotAxisX, rotAxisY, rotAxisZ)
                             Else
                                 handlepposX = hposXSFront - hsizeHandleThickness / 2.0
                                 ' Handles under 10 long: a square one is centred on the limit, any
@@ -642,7 +642,7 @@ Partial Module cabDrawingMiddle
                         End If
                         ' Low handles lie along X: length along X and thickness along Z, with the
                         ' padding on X.
-                        cabDrawing.drawPart(handlepposX - zTop, hfrontYPos - hsizeHandleDepth, handleposHandleZ, hsizeHandleLength + zTop + zTop, hsizeHandleDepth, hsizeHandleThickness, hcabAreaInidCAprop, hName, "XZ", hcabAreaInidCAprop, 0, rotAngle, rotAxisX, rotAxisY, rotAxisZ, 0, 0)
+                        cabDrawing.drawPart(handlepposX - zTop, hfrontYPos - hsizeHandleDepth, handleposHandleZ, hsizeHandleLength + zTop + zTop, hsizeHandleDepth, hsizeHandleThickness, hcabAreaInidCAprop, hName, "XZ", hcabAreaInidCAprop, 0, 0, 0, rotAngle, rotAxisX, rotAxisY, rotAxisZ)
                     End If
                     ' Type 1 gets a single centre hole. Other low handles get a second hole one
                     ' length to the right, at the handle's Z centre.
@@ -659,13 +659,13 @@ Partial Module cabDrawingMiddle
 
                     handlepposX = hposXSFront
                     handleposHandleZ = hposHandleZMax
-                    cabDrawing.drawPart(handlepposX - 20, hfrontYPos - 5, handleposHandleZ - globalVars.cabParameterList(globalVars.cabParameterActive).cabHandleDiaHole, 40, 5, globalVars.cabParameterList(globalVars.cabParameterActive).cabHandleDiaHole + 50, hcabAreaInidCAprop, hName, "XZ", hcabAreaInidCAprop, 0, rotAngle, rotAxisX, rotAxisY, rotAxisZ, 0, 0)
-                    cabDrawing.drawPart(handlepposX, hfrontYPos - 40, handleposHandleZ, 20, 40, 20, hcabAreaInidCAprop, hName, "XZ", hcabAreaInidCAprop, 0, rotAngle, rotAxisX, rotAxisY, rotAxisZ, 0, 0)
+                    cabDrawing.drawPart(handlepposX - 20, hfrontYPos - 5, handleposHandleZ - globalVars.cabParameterList(globalVars.cabParameterActive).cabHandleDiaHole, 40, 5, globalVars.cabParameterList(globalVars.cabParameterActive).cabHandleDiaHole + 50, hcabAreaInidCAprop, hName, "XZ", hcabAreaInidCAprop, 0, 0, 0, rotAngle, rotAxisX, rotAxisY, rotAxisZ)
+                    cabDrawing.drawPart(handlepposX, hfrontYPos - 40, handleposHandleZ, 20, 40, 20, hcabAreaInidCAprop, hName, "XZ", hcabAreaInidCAprop, 0, 0, 0, rotAngle, rotAxisX, rotAxisY, rotAxisZ)
 
                     If leftDoor Then
-                        cabDrawing.drawPart(handlepposX - globalVars.cabParameterList(globalVars.cabParameterActive).cabHandleDepthHole + 10, hfrontYPos - 40, handleposHandleZ, globalVars.cabParameterList(globalVars.cabParameterActive).cabHandleDepthHole, 20, 20, hcabAreaInidCAprop, hName, "XZ", hcabAreaInidCAprop, 0, rotAngle, rotAxisX, rotAxisY, rotAxisZ, 0, 0)
+                        cabDrawing.drawPart(handlepposX - globalVars.cabParameterList(globalVars.cabParameterActive).cabHandleDepthHole + 10, hfrontYPos - 40, handleposHandleZ, globalVars.cabParameterList(globalVars.cabParameterActive).cabHandleDepthHole, 20, 20, hcabAreaInidCAprop, hName, "XZ", hcabAreaInidCAprop, 0, 0, 0, rotAngle, rotAxisX, rotAxisY, rotAxisZ)
                     Else
-                        cabDrawing.drawPart(handlepposX - 10, hfrontYPos - 40, handleposHandleZ, globalVars.cabParameterList(globalVars.cabParameterActive).cabHandleDepthHole, 20, 20, hcabAreaInidCAprop, hName, "XZ", hcabAreaInidCAprop, 0, rotAngle, rotAxisX, rotAxisY, rotAxisZ, 0, 0)
+                        cabDrawing.drawPart(handlepposX - 10, hfrontYPos - 40, handleposHandleZ, globalVars.cabParameterList(globalVars.cabParameterActive).cabHandleDepthHole, 20, 20, hcabAreaInidCAprop, hName, "XZ", hcabAreaInidCAprop, 0, 0, 0, rotAngle, rotAxisX, rotAxisY, rotAxisZ)
                     End If
 
                 End If
@@ -911,7 +911,7 @@ Partial Module cabDrawingMiddle
                             Else
                                 If idepth < 0 Then
 
-                                    changeVarsUI.cabParameterList_cabPartList_partDrillings_Add(globalVars.cabParameterActive, testID, New cabParts.Drilling(hposXSFrontFirst, hfrontYPos, heightHandleTopFirst, hposXSFrontFirst, hfrontYPos + idepth, heightHandleTopFirst, idiaHole, -1 * idepth, cabConstants.nameHandle & "1", 0, 0, 1, 0, 0, 0, cDrill))
+                                    changeVarsUI.cabParameterList_cabPartList_partDrillings_Add(globalVars.cabParameterActive, testID, New cabParts.Drilling(hposXSFrontFirst, hfrontYPos, heightHandleTopFirst, hposXSFrontFirst, hfrontYPos + idepth, heightHandleTopFirst, idiaHole, -1 * idepth, cabConstants.nameHandle & "2", 0, 0, 1, 0, 0, 0, cDrill))
                                 Else
                                     changeVarsUI.cabParameterList_cabPartList_partDrillings_Add(globalVars.cabParameterActive, testID, New cabParts.Drilling(hposXSFrontFirst, hfrontYPos, heightHandleTopFirst, hposXSFrontFirst, hfrontYPos + idepth, heightHandleTopFirst, idiaHole, idepth, cabConstants.nameHandle & "2", 0, 0, 1, 0, 0, 0, cDrill))
                                 End If
