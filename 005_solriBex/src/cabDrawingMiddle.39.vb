@@ -35,8 +35,8 @@ Partial Module cabDrawingMiddle
                         Dim depthUse As Double = hfrontYPos + frontPartThickness - pufferDepth
                         Dim depth As Double = pufferDepth
                         ' posY, depthUse, depth and boreBuild are set once here and changed in
-                        ' place by the branches below. They are not reset between holes, so a
-                        ' value set for one hole stays for the next hole in the same branch.
+                        ' place by the branches below. Before each further hole they are set
+                        ' back to their start values.
                         ' boreBuild starts at 1000 and becomes 90 for reverse bores and 1001 for
                         ' sub-areas from 10 up.
                         Dim boreBuild As Integer = 1000
@@ -61,6 +61,8 @@ Partial Module cabDrawingMiddle
                         ' change.
                         posY += openFrontTrans
                         depthUse += openFrontTrans
+                        Dim posYStart As Double = posY
+                        Dim depthUseStart As Double = depthUse
 
                         ' frontPartID is reassigned further down (filling offsets and the choice
                         ' among idFrontprop). The type 13 lower buffer needs the id as it was
@@ -319,6 +321,7 @@ Partial Module cabDrawingMiddle
 
                                 '222er Frontbohrungen nicht AUF schublade drauf, sondern knapp unter normale Schublade gedrueckt
 
+                                Call resetPufferBore(posY, depthUse, depth, boreBuild, posYStart, depthUseStart, pufferDepth)
                                 partID = findIDPartHitByHole(cabAreaIn, bohrPosHandleX1, bohrPosHandleZ1)
                                 If Not partID = -1 And pufferDepth < 0 Then '==================reverse
                                     depth = 0 - pufferDepth
@@ -496,6 +499,7 @@ Partial Module cabDrawingMiddle
                                     End If
                                 End If
 
+                                Call resetPufferBore(posY, depthUse, depth, boreBuild, posYStart, depthUseStart, pufferDepth)
                                 partID = findIDPartHitByHole(cabAreaIn, bohrPosHandleX1, bohrPosHandleZ1)
                                 If Not partID = -1 And pufferDepth < 0 Then '==================reverse
                                     depth = 0 - pufferDepth
@@ -616,6 +620,7 @@ Partial Module cabDrawingMiddle
                                     End If
                                 End If
 
+                                Call resetPufferBore(posY, depthUse, depth, boreBuild, posYStart, depthUseStart, pufferDepth)
                                 partID = findIDPartHitByHole(cabAreaIn, bohrPosHandleX2, bohrPosHandleZ2)
 
                                 If Not partID = -1 And pufferDepth < 0 Then '==================reverse
@@ -650,7 +655,7 @@ Partial Module cabDrawingMiddle
                                             partTopZ = cabParameterList(cabParameterActive).cabPartList(frontPartID).partPolygonBottom(2).z
                                             If cabParameterList(cabParameterActive).cabPartList(frontPartID).partPolygonBottom.Count > 3 Then
                                                 Dim deltaXZ = (cabParameterList(cabParameterActive).cabPartList(frontPartID).partPolygonBottom(3).z - cabParameterList(cabParameterActive).cabPartList(frontPartID).partPolygonBottom(2).z) / _
-                                                    (cabParameterList(cabParameterActive).cabPartList(frontPartID).partPolygonBottom(3).x - cabParameterList(cabParameterActive).cabPartList(frontPartID).partPolygonBottom(2).x) * (bohrPosHandleX2 - cabParameterList(cabParameterActive).cabPartList(frontPartID).partPolygonBottom(2).x)
+                                                    (cabParameterList(cabParameterActive).cabPartList(frontPartID).partPolygonBottom(3).x - cabParameterList(cabParameterActive).cabPartList(frontPartID).partPolygonBottom(2).x) * (bohrPosHandleX1 - cabParameterList(cabParameterActive).cabPartList(frontPartID).partPolygonBottom(2).x)
                                                 If Not Double.IsNaN(deltaXZ) Then
                                                     bohrPosHandleZ2 += deltaXZ
                                                 End If
@@ -665,6 +670,7 @@ Partial Module cabDrawingMiddle
                                     End If
                                 End If
 
+                                Call resetPufferBore(posY, depthUse, depth, boreBuild, posYStart, depthUseStart, pufferDepth)
                                 partID = findIDPartHitByHole(cabAreaIn, bohrPosHandleX1, bohrPosHandleZ2)
 
                                 If Not partID = -1 And pufferDepth < 0 Then '==================reverse
@@ -696,6 +702,7 @@ Partial Module cabDrawingMiddle
                                 End If
 
 
+                                Call resetPufferBore(posY, depthUse, depth, boreBuild, posYStart, depthUseStart, pufferDepth)
                                 partID = findIDPartHitByHole(cabAreaIn, bohrPosHandleX1, bohrPosHandleZ2)
 
                                 If Not partID = -1 And pufferDepth < 0 Then '==================reverse
@@ -772,6 +779,7 @@ Partial Module cabDrawingMiddle
                                         End If
                                     End If
 
+                                    Call resetPufferBore(posY, depthUse, depth, boreBuild, posYStart, depthUseStart, pufferDepth)
                                     partID = findIDPartHitByHole(cabAreaIn, bohrPosHandleX2, bohrPosHandleZ2)
 
                                     If Not partID = -1 And pufferDepth < 0 Then '==================reverse
@@ -803,6 +811,7 @@ Partial Module cabDrawingMiddle
                                     bohrPosHandleZ2 = cabParameterList(cabParameterActive).cabPartList(frontPartID).posZprop + cabParameterList(cabParameterActive).cabPartList(frontPartID).lengthZprop - pufferY
 
 
+                                    Call resetPufferBore(posY, depthUse, depth, boreBuild, posYStart, depthUseStart, pufferDepth)
                                     partID = findIDPartHitByHole(cabAreaIn, bohrPosHandleX1, bohrPosHandleZ2)
 
                                     If Not partID = -1 And pufferDepth < 0 Then '==================reverse
@@ -837,6 +846,7 @@ Partial Module cabDrawingMiddle
                                         End If
                                     End If
 
+                                    Call resetPufferBore(posY, depthUse, depth, boreBuild, posYStart, depthUseStart, pufferDepth)
                                     partID = findIDPartHitByHole(cabAreaIn, bohrPosHandleX1, bohrPosHandleZ2)
 
                                     If Not partID = -1 And pufferDepth < 0 Then '==================reverse
@@ -865,6 +875,14 @@ Partial Module cabDrawingMiddle
             End If
         End If
 
+    End Sub
+
+    Private Sub resetPufferBore(ByRef posY As Double, ByRef depthUse As Double, ByRef depth As Double, ByRef boreBuild As Integer, _
+                                ByVal posYStart As Double, ByVal depthUseStart As Double, ByVal pufferDepth As Double)
+        posY = posYStart
+        depthUse = depthUseStart
+        depth = pufferDepth
+        boreBuild = 1000
     End Sub
 
 End Module
