@@ -1004,7 +1004,7 @@ Partial Module cabDrawingMiddle
                             globalVars.cabParameterList(globalVars.cabParameterActive).cabPosZprop + trimOnPlinth - globalVars.cabParameterList(globalVars.cabParameterActive).cabTrimPanelRightOverlapBottom,
                             globalVars.cabParameterList(globalVars.cabParameterActive).cabEndRightDepthprop - globalVars.cabParameterList(globalVars.cabParameterActive).cabEndRightAngleDistWidthRightprop + globalVars.cabParameterList(globalVars.cabParameterActive).cabTrimPanelRightOverlapFront + globalVars.cabParameterList(globalVars.cabParameterActive).cabTrimPanelRightOverlapBack,
                             globalVars.cabParameterList(globalVars.cabParameterActive).partType(50).partTypeThickness,
-                            globalVars.cabHeight + globalVars.cabParameterList(globalVars.cabParameterActive).cabTrimPanelRightOverlapBottom + globalVars.cabParameterList(globalVars.cabParameterActive).cabTrimPanelRightOverlapTop, 0, cabConstants.nameSichtseiteRechts, "XZ", 0, "f0")
+                            globalVars.cabHeight + globalVars.cabParameterList(globalVars.cabParameterActive).cabTrimPanelRightOverlapBottom + globalVars.cabParameterList(globalVars.cabParameterActive).cabTrimPanelRightOverlapTop - trimOnPlinth, 0, cabConstants.nameSichtseiteRechts, "XZ", 0, "f0")
 
             ElseIf globalVars.cabParameterList(globalVars.cabParameterActive).cabTrimRightType = 3 Then
 
@@ -1014,7 +1014,7 @@ Partial Module cabDrawingMiddle
                         globalVars.cabParameterList(globalVars.cabParameterActive).cabPosYprop - globalVars.cabDepth + trimRightAngleDistDepthRight - globalVars.cabParameterList(globalVars.cabParameterActive).cabTrimPanelRightOverlapFront,
                         globalVars.cabParameterList(globalVars.cabParameterActive).cabPosZprop + trimOnPlinth - globalVars.cabParameterList(globalVars.cabParameterActive).cabTrimPanelRightOverlapBottom,
                         globalVars.cabParameterList(globalVars.cabParameterActive).partType(50).partTypeThickness,
-                        globalVars.cabDepth - globalVars.cabParameterList(globalVars.cabParameterActive).cabEndRightAngleDistWidthBackprop + globalVars.cabParameterList(globalVars.cabParameterActive).cabTrimPanelRightOverlapFront + globalVars.cabParameterList(globalVars.cabParameterActive).cabTrimPanelRightOverlapBack,
+                        globalVars.cabDepth - trimRightAngleDistDepthRight - globalVars.cabParameterList(globalVars.cabParameterActive).cabEndRightAngleDistWidthBackprop + globalVars.cabParameterList(globalVars.cabParameterActive).cabTrimPanelRightOverlapFront + globalVars.cabParameterList(globalVars.cabParameterActive).cabTrimPanelRightOverlapBack,
                         trimRightHeight2, 0, cabConstants.nameSichtseiteRechts, "YZ", 0, "f0")
 
             End If
@@ -1119,6 +1119,7 @@ Partial Module cabDrawingMiddle
 
             ' Top-trim profile: part type 10 thick, cabTrimTopHeight tall, starting at the top
             ' front offset.
+            pointsHelper = New List(Of vec3DTC)
             pointsHelper.Add(New vec3DTC(globalVars.cabParameterList(globalVars.cabParameterActive).cabTrimTopOffsetFront, 0, 0))
             pointsHelper.Add(New vec3DTC(globalVars.cabParameterList(globalVars.cabParameterActive).cabTrimTopOffsetFront + globalVars.cabParameterList(globalVars.cabParameterActive).partType(10).partTypeThickness, 0, 0))
             pointsHelper.Add(New vec3DTC(globalVars.cabParameterList(globalVars.cabParameterActive).cabTrimTopOffsetFront + globalVars.cabParameterList(globalVars.cabParameterActive).partType(10).partTypeThickness, 0, globalVars.cabParameterList(globalVars.cabParameterActive).cabTrimTopHeight))
