@@ -597,7 +597,7 @@ Partial Module cabDrawingMiddle
                 Dim nameFrontO = Replace(Replace(namefront, "front", cabConstants.nameFrame & "O"), "blind", cabConstants.nameFrame & "O")
                 Dim nameFrontL = Replace(Replace(namefront, "front", cabConstants.nameFrame & "L"), "blind", cabConstants.nameFrame & "L")
                 Dim nameFrontR = Replace(Replace(namefront, "front", cabConstants.nameFrame & "R"), "blind", cabConstants.nameFrame & "R")
-                Dim nameFrontU = Replace(Replace(namefront, "front", cabConstants.nameFrame & "5U"), "blind", cabConstants.nameFrame & "U")
+                Dim nameFrontU = Replace(Replace(namefront, "front", cabConstants.nameFrame & "U"), "blind", cabConstants.nameFrame & "U")
                 If globalVars.cabParameterList(globalVars.cabParameterActive).cabFrontFrameType < 5 Then
                     ' For DOR\ fronts the right stile is drawn first, which changes which stile
                     ' sits at addPlus-3.
@@ -893,7 +893,7 @@ Partial Module cabDrawingMiddle
                     faktorM = drawThicknessBlen
                     globalVars.cabParameterList(globalVars.cabParameterActive).partType(31).partTypeMaterialName = drawTextureBlen
                     '31 für Profilfront
-                    Call addHWtoPartList(cabConstants.nameProfile & "_" & posWidthFront.ToString, 0, "", 0, "", False)
+                    Call addHWtoPartList(cabConstants.nameProfile & "_" & heightFront.ToString, 0, "", 0, "", False)
                     Call drawPart(posXSFront - drawThicknessBlen, posYSFront, ukFront, drawThicknessBlen, drawThicknessMid, heightFront, cabAreaidCAprop, profileType & "\" & profileID, orientationFront, cabAreaidCAprop, frontC.ToString, 31, 0, 0, 0, 0, 0)
                     If globalVars.cabParameterList(globalVars.cabParameterActive).cabAreaList(cabAreaidCAprop).idSubAreaprop < 10 Then
                         Call drawPart(posXSFront - drawThicknessBlen, posYSFront - drawThicknessMid, ukFront + faktorPosM, faktorM, drawThicknessMid, heightFront - faktorPosM - faktorPosM, cabAreaidCAprop, profileType & "\" & profileID, orientationFront, cabAreaidCAprop, frontC.ToString, 31, 0, 0, 0, 0, 0)
