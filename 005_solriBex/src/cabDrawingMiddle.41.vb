@@ -244,7 +244,7 @@ Partial Module cabDrawingMiddle
                 bohrGehrung = bohr.holeDepth
                 ' A depth in (0, 1] is a fraction of the bottom thickness, e.g. 0.5 on a 19 thick
                 ' panel drills 9.5. Larger values are absolute depths.
-                If bohrGehrung > 0.0 And bohrGehrung <= 1.0 Then bohrGehrung = bohrGehrung * cabParameterList(cabParameterActive).cabPartList(idBottom).partThickness
+                If idBottom >= 0 AndAlso bohrGehrung > 0.0 And bohrGehrung <= 1.0 Then bohrGehrung = bohrGehrung * cabParameterList(cabParameterActive).cabPartList(idBottom).partThickness
                 If bohr.holeDirection.z = 1.0 And idBottom >= 0 Then
                     ' Upward holes of reference 5 go into a side panel instead of the bottom: the
                     ' left side for leg positions 1 and 4, the right side for 2 and 3.
@@ -371,7 +371,7 @@ Partial Module cabDrawingMiddle
 
                 If bohr.holeDirection.x = 1.0 Then
                     bohrAdd = 1000
-                    changeVarsUI.cabParameterList_cabPartList_partDrillings_Add(cabParameterActive, idRight, New Drilling(referencePosX1 + bohr.holePosX, positionY + bohr.holePosY, positionZL + bohr.holePosZ, referencePosX1 + bohr.holePosX - bohr.holeDirection.x * bohrGehrung, positionY + bohr.holePosY, positionZL + bohr.holePosZ, bohr.holeDiameter, bohrGehrung, createHinge.clothRailName & "_" & cellCons, bohrAdd))
+                    changeVarsUI.cabParameterList_cabPartList_partDrillings_Add(cabParameterActive, idRight, New Drilling(referencePosX1 + bohr.holePosX, positionY + bohr.holePosY, positionZL + bohr.holePosZ, referencePosX1 + bohr.holePosX + bohr.holeDirection.x * bohrGehrung, positionY + bohr.holePosY, positionZL + bohr.holePosZ, bohr.holeDiameter, bohrGehrung, createHinge.clothRailName & "_" & cellCons, bohrAdd))
 
                 ElseIf bohr.holeDirection.x = -1.0 Then
                     bohrAdd = 1001
