@@ -184,7 +184,10 @@ Partial Module cabDrawingMiddle
                         ' is stretched to fill the shelf box. For example, a model 100 wide on a
                         ' 500 wide shelf scales by 5 in X.
                         TelteDex2017.Model1.Entities(id).Translate(New Vector3D(PosX - nBoxMinX, PosY - nBoxMinY, PosZ - nBoxMinZ))
-                        TelteDex2017.Model1.Entities(id).Scale(New Point3D(PosX, PosY, PosZ), objectWidth / modelSizeX, objectDepth / modelSizeY, objectHeight / modelSizeZ)
+                        Dim scaleX As Double = If(modelSizeX > 0, objectWidth / modelSizeX, 1.0)
+                        Dim scaleY As Double = If(modelSizeY > 0, objectDepth / modelSizeY, 1.0)
+                        Dim scaleZ As Double = If(modelSizeZ > 0, objectHeight / modelSizeZ, 1.0)
+                        TelteDex2017.Model1.Entities(id).Scale(New Point3D(PosX, PosY, PosZ), scaleX, scaleY, scaleZ)
                     Next
 
                     ' The shelf body is hidden so only the model shows. Its part-list entry is
