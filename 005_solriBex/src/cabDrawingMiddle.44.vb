@@ -215,7 +215,7 @@ Partial Module cabDrawingMiddle
             If holeC.holeReferenceID = 13 Then
                 partminY = cabareaIN.posYprop + cabareaIN.depthprop
             ElseIf holeC.holeReferenceID = 23 Then
-                partminY = cabareaIN.posYprop + cabareaIN.depthprop
+                partminY = cabareaIN.posYprop + globalVars.cabDepth
             ElseIf holeC.holeReferenceID = 33 Then
                 partminY = cabareaIN.posYprop + cabareaIN.depthprop + globalVars.cabParameterList(globalVars.cabParameterActive).partType(9).partTypeThickness
             End If
@@ -227,7 +227,7 @@ Partial Module cabDrawingMiddle
             If holeC.holeReferenceID = 14 Then
                 partminY = cabareaIN.posYprop + cabareaIN.depthprop
             ElseIf holeC.holeReferenceID = 24 Then
-                partminY = cabareaIN.posYprop + cabareaIN.depthprop
+                partminY = cabareaIN.posYprop + globalVars.cabDepth
             ElseIf holeC.holeReferenceID = 34 Then
                 partminY = cabareaIN.posYprop + cabareaIN.depthprop + globalVars.cabParameterList(globalVars.cabParameterActive).partType(9).partTypeThickness
             End If
