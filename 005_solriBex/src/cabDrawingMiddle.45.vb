@@ -188,7 +188,7 @@ Partial Module cabDrawingMiddle
             ' Front pitch is the width between the outer faces, less all gaps, divided by the
             ' shares, with a double counted twice. Example: 762 inner + 19 + 19 = 800, gaps 2 + 3
             ' + 3 + 2 = 10, three singles give (800 - 10) / 3 = 263.33.
-            breiteARR = (globalVars.cabParameterList(globalVars.cabParameterActive).cabAreaList(0).widthprop + globalVars.cabParameterList(globalVars.cabParameterActive).partType(29).partTypeThickness + globalVars.cabParameterList(globalVars.cabParameterActive).partType(30).partTypeThickness - oZ) / (anzAreasES + areasR * 2)
+            breiteARR = (globalVars.cabParameterList(globalVars.cabParameterActive).cabAreaList(0).widthprop + globalVars.cabParameterList(globalVars.cabParameterActive).partType(5).partTypeThickness + globalVars.cabParameterList(globalVars.cabParameterActive).partType(6).partTypeThickness - oZ) / (anzAreasES + areasR * 2)
             ' zrl and zrr are how far each outer side reaches past its gap, less half a middle
             ' side's reach. Both stay 0 unless this block runs, and that is what turns off the
             ' front-based widths further down.
@@ -269,6 +269,7 @@ Partial Module cabDrawingMiddle
                     posYpropH = ymo
                 End If
             Else
+                lAm = 0
                 posYpropH = ymo
             End If
 
