@@ -425,7 +425,7 @@ Partial Module cabDrawingMiddle
                         End If
                     End If
                     cabDrawing.drawPart(trimBottomBackX, globalVars.cabParameterList(globalVars.cabParameterActive).cabPosYprop - globalVars.cabParameterList(globalVars.cabParameterActive).cabParaDepthprop - (globalVars.cabParameterList(globalVars.cabParameterActive).partType(47).partTypeThickness), globalVars.cabParameterList(globalVars.cabParameterActive).cabPosZprop,
-                            trimBottomWidth, globalVars.cabParameterList(globalVars.cabParameterActive).partType(10).partTypeThickness, trimBottomHeight, 0, nameBlendeUnten, "XZ", cabArea.idCAprop, "f0", 0, 0, 0, 0, 0, 0)
+                            trimBottomWidth, globalVars.cabParameterList(globalVars.cabParameterActive).partType(47).partTypeThickness, trimBottomHeight, 0, nameBlendeUnten, "XZ", cabArea.idCAprop, "f0", 0, 0, 0, 0, 0, 0)
 
                 ElseIf globalVars.cabParameterList(globalVars.cabParameterActive).cabEndLeftprop <> 6 Then
                     Dim tmbHasPolygons As Boolean = False
