@@ -706,6 +706,7 @@ Partial Module cabDrawingMiddle
                 End If
 
                 Dim partVerticalCorrected As Boolean = False
+                Dim partCountBefore As Integer = cabParameterList(cabParameterActive).cabPartList.Count
 
                 'V3.8.5.12 20.09.2016
                 If cabParameterList(cabParameterActive).cabAreaList.Count > 1 And leftDickeAdd > 1 And lj = leftDickeAdd Then
@@ -1041,11 +1042,13 @@ Partial Module cabDrawingMiddle
 
                 'draw MS-TC Insert
                 If lj = 1 And partVerticalCorrected = False Then
-                    ' The newest part becomes this area's right part. It is registered even when
-                    ' no panel was drawn in this pass. The area also inherits the parent's first
+                    ' The newest part becomes this area's right part. It is registered only when
+                    ' a panel was drawn in this pass. The area also inherits the parent's first
                     ' bottom part and, when first in its row, the parent's first left part.
-                    cabParameterList_cabAreaList_idRightprop_Add(cabParameterActive, cabArea.idCAprop,
-                    cabParameterList(cabParameterActive).cabPartList.Count - 1)
+                    If cabParameterList(cabParameterActive).cabPartList.Count > partCountBefore Then
+                        cabParameterList_cabAreaList_idRightprop_Add(cabParameterActive, cabArea.idCAprop,
+                        cabParameterList(cabParameterActive).cabPartList.Count - 1)
+                    End If
 
                     'V3.8.10.10 21.08.2016
                     If cabParameterList(cabParameterActive).cabAreaList(cabArea.idParentCAprop).idBottomprop.Count > 0 Then
@@ -1128,6 +1131,7 @@ Partial Module cabDrawingMiddle
                 'ENDE DRAW CUBE FURNITURE
 
                 rightDickeAdd = rightDickeAdd + leftDicke
+                Dim drawnDicke As Double = leftDicke
 
                 ' Restores the partType 7 thickness after the middle of three panels.
                 If leftDickeAdd = 3 And lj = 2 Then
@@ -1135,7 +1139,7 @@ Partial Module cabDrawingMiddle
                 End If
 
                 'V4.0.17 16.12.2019 - OK
-                If cabParameterList(cabParameterActive).cabPartList.Count > 0 Then
+                If cabParameterList(cabParameterActive).cabPartList.Count > partCountBefore Then
                     'orginale V3.7.9 07.08.2015
                     cabParameterList(cabParameterActive).cabPartList(
                         cabParameterList(cabParameterActive).cabPartList.Count - 1).partCutouts.RemoveAll(
@@ -1155,7 +1159,7 @@ Partial Module cabDrawingMiddle
                     ' thickness. For example, gap 60 gives a width of 50.
                     Dim correctWidth As Double = 5
                     Dim cabBottomDickeGes As Double = cabParameterList(cabParameterActive).partType(44).partTypeThicknessGes
-                    drawPart(cabArea.posXprop + cabArea.widthprop + rightDickeAdd - leftDicke / 2 - cabParameterList(cabParameterActive).cabGapInsideprop / 2 + correctWidth, cabArea.posYprop + rightDickeStiff + diffPartSizeFrontIN - cabBottomDickeGes, cabArea.posZprop - botDickeStiff,
+                    drawPart(cabArea.posXprop + cabArea.widthprop + rightDickeAdd - drawnDicke / 2 - cabParameterList(cabParameterActive).cabGapInsideprop / 2 + correctWidth, cabArea.posYprop + rightDickeStiff + diffPartSizeFrontIN - cabBottomDickeGes, cabArea.posZprop - botDickeStiff,
                 cabParameterList(cabParameterActive).cabGapInsideprop - correctWidth * 2, cabBottomDickeGes, cabArea.heightprop + topDickeStiff + botDickeStiff, cabArea.idCAprop, cabConstants.nameFrontBlende, "XZ", cabAreaID, 0, addRight, 0, 0, 0, 0, 0)
                 End If
 
