@@ -95,10 +95,10 @@ Partial Module cabDrawingRight
                     Else 'handle drawn at middle of door
                         If Not (Dir(filename, FileAttribute.Normal) <> "" And Not filename = "") Then
 
-                            ' This reduces to hposHandleZMax + hsizeHandleLength > frontBordery. A
+                            ' This checks hposHandleZMax + hsizeHandleLength / 2 > frontBordery. A
                             ' handle centred on hposHandleZMax would reach past the border, so it
                             ' is pinned below the border instead.
-                            If hposHandleZMax + ((hsizeHandleLength / 2)) + (hsizeHandleLength / 2) > frontBordery Then
+                            If hposHandleZMax + ((hsizeHandleLength / 2)) > frontBordery Then
                                 cabDrawing.drawPart(hfrontYPos - hsizeHandleDepth, hposXSFront, frontBordery - hdistHandleVertical - hsizeHandleLength _
                                                 , hsizeHandleDepth, hsizeHandleThickness, hsizeHandleLength, hcabAreaInidCAprop, hName, "XZ", hcabAreaInidCAprop, CInt(0), rotAngle, rotAxisX, rotAxisY, rotAxisZ, 0, 0)
 
@@ -240,8 +240,8 @@ Partial Module cabDrawingRight
         End If
         ' The middle cube is always drawn, 50 above mid height.
         My.Forms.TelteDex2017.drawCubeTCFront(posXSFront - cabParameterList(cabParameterActive).partType(12).partTypeThickness - 10 - cubeSize, posYSFront + posWidthFront / 2 + cubeSize, ukFront + heightFront / 2 + 50, cubeSize, 0, 0, -0.7853981633974483, "cubeFront_" & CStr(cabAreaidCAprop) & "_" & CStr(frontC) & "_m", cabAreaidCAprop, 0, 1)
-        ' Names starting with "blind" add cubes at both side edges. Each is placed 100 in from its
-        ' edge before the cubeSize shift.
+        ' Names starting with "blind" add cubes at both side edges, each passed as its edge - 100
+        ' + cubeSize; the opposite Y rotations in drawCubeTCFront make the pair symmetric.
         If Mid(namefront, 1, 5) = "blind" Then
             My.Forms.TelteDex2017.drawCubeTCFront(posXSFront - cabParameterList(cabParameterActive).partType(12).partTypeThickness - 10 - cubeSize, posYSFront - 100 + cubeSize, ukFront + heightFront / 2 + 50, cubeSize, 0, 0, -2.356194490192345, "cubeFront_" & CStr(cabAreaidCAprop) & "_" & CStr(frontC) & "_l", cabAreaidCAprop, 0, 1)
             My.Forms.TelteDex2017.drawCubeTCFront(posXSFront - cabParameterList(cabParameterActive).partType(12).partTypeThickness - 10 - cubeSize, posYSFront + posWidthFront - 100 + cubeSize, ukFront + heightFront / 2 + 50, cubeSize, 0, 0, 0.7853981633974483, "cubeFront_" & CStr(cabAreaidCAprop) & "_" & CStr(frontC) & "_r", cabAreaidCAprop, 0, 1)
