@@ -279,8 +279,8 @@ Partial Module cabDrawingRight
                     If cabParameterList(cabParameterActive).cabAreaList(.idCAprop + 1).idSubAreaprop >= 10 Then
                         If cabParameterList(cabParameterActive).cabAreaList(.idCAprop + 2).lastInRowprop Then
                             cabParameterList_cabAreaList_idBackprop_Add(cabParameterActive, .idCAprop + 2, cabParameterList(cabParameterActive).cabAreaList(.idParentCAprop).idBackprop(0))
-                            cabParameterList_cabAreaList_idTopprop_Add(cabParameterActive, .idCAprop + 2, cabParameterList(cabParameterActive).cabAreaList(.idParentCAprop).idTopprop(0))
-                            cabParameterList_cabAreaList_idBottomprop_Add(cabParameterActive, .idCAprop + 2, cabParameterList(cabParameterActive).cabAreaList(.idParentCAprop).idBottomprop(0))
+                            If cabParameterList(cabParameterActive).cabAreaList(.idParentCAprop).idTopprop.Count > 0 Then cabParameterList_cabAreaList_idTopprop_Add(cabParameterActive, .idCAprop + 2, cabParameterList(cabParameterActive).cabAreaList(.idParentCAprop).idTopprop(0))
+                            If cabParameterList(cabParameterActive).cabAreaList(.idParentCAprop).idBottomprop.Count > 0 Then cabParameterList_cabAreaList_idBottomprop_Add(cabParameterActive, .idCAprop + 2, cabParameterList(cabParameterActive).cabAreaList(.idParentCAprop).idBottomprop(0))
                         End If
                     ElseIf cabParameterList(cabParameterActive).cabAreaList(.idCAprop + 1).lastInRowprop And .idLevelprop = 1 Then
                         cabParameterList_cabAreaList_idFrontprop_Add(cabParameterActive, 0, cabParameterList(cabParameterActive).cabPartList.Count - 1)
