@@ -73,9 +73,9 @@ Partial Module cabDrawingRight
                 zdiff1 = cabParameterList(cabParameterActive).cabAreaList(cabAreax).cabAreaParameters.zDiffTop
                 ydifftopFront = cabParameterList(cabParameterActive).cabAreaList(cabAreax).cabAreaParameters.yDiffFront
                 ydifftopBack = cabParameterList(cabParameterActive).cabAreaList(cabAreax).cabAreaParameters.yDiffBack
-                ydifftopFront1 = cabParameterList(cabParameterActive).cabAreaList(cabAreax).cabAreaParameters.yDiffTopFront
-                If ydifftopFront1 > 0 Then
-                    ydifftopFront1 = 0
+                ydifftopFrontLeft = cabParameterList(cabParameterActive).cabAreaList(cabAreax).cabAreaParameters.yDiffTopFront
+                If ydifftopFrontLeft > 0 Then
+                    ydifftopFrontLeft = 0
                 End If
                 ' Moving the start and cutting the length by the same yDiffBack keeps the far edge
                 ' where it was.
@@ -96,6 +96,7 @@ Partial Module cabDrawingRight
                     ydiffMSBack = cabParameterList(cabParameterActive).cabAreaList(cabAreax + 1).cabAreaParameters.yDiffBack
                     ydifftopFront1 = cabParameterList(cabParameterActive).cabAreaList(cabAreax + 1).cabAreaParameters.yDiffTopFront
                 End If
+                If ydifftopFront1 > 0 Then ydifftopFront1 = 0
                 If topMS Then
                     drawTopPart = True
                 Else
@@ -242,8 +243,7 @@ Partial Module cabDrawingRight
             ' In this branch only sub area 2 draws, and only when it is not the last in the row.
             ' Every other area draws no top here.
             If cabAreaIn.lastInRowprop = False And cabAreaIn.idSubAreaprop = 2 Then
-                ' This is the only place ydifftopFrontLeft gets a value. It is taken from the
-                ' row's first left area.
+                ' Here ydifftopFrontLeft is taken from the row's first left area.
                 ydifftopFrontLeft =
             cabParameterList(cabParameterActive).cabAreaList(cabParameterList(cabParameterActive).firstAreaIDLeft).cabAreaParameters.yDiffTopFront
                 xstop = cabAreaIn.posXprop
@@ -350,7 +350,7 @@ Partial Module cabDrawingRight
             'cabinet1
             yltop = cabParameterList(cabParameterActive).partType(PartTyp.rails).partTypeThickness
             If yltop > 0 Then
-                drawPart(xstop, ystop - yltop + yltopBack + modifyYMin, cabAreaIn.posZprop + cabAreaIn.heightprop - topRailBackWidth + cabParameterList(cabParameterActive).partType(PartTyp.rails).partTypeThickness, xltop, yltop, topRailBackWidth, cabAreaIn.idCAprop, cabConstants.nameRail, "XY", areaID, "f0", 0, 0, 0, 0, 0, 0)
+                drawPart(xstop, ystop - yltop + yltopBack + modifyYMin + ydifftopFront1, cabAreaIn.posZprop + cabAreaIn.heightprop - topRailBackWidth + cabParameterList(cabParameterActive).partType(PartTyp.rails).partTypeThickness, xltop, yltop, topRailBackWidth, cabAreaIn.idCAprop, cabConstants.nameRail, "XY", areaID, "f0", 0, 0, 0, 0, 0, 0)
             End If
 
         End If
