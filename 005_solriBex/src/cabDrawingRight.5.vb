@@ -239,9 +239,11 @@ FolgeWegenEnde:
 
             InteriorIDString = cabArea.cabAreaParameters.areaIDString + "_i" + CStr(i + 1)
 
-            drawcabInteriorLeft(cabArea, cabArea.cabAreaParameters.interiors(i), heightBottomDivisoin, cabArea.cabAreaParameters.interiors(i).heightRatio * widthPerHeightGes, cabArea.depthprop - depthOffset, InteriorIDString)
+            Dim heightInterior As Double = cabArea.cabAreaParameters.interiors(i).heightRatio * widthPerHeightGes
+            If cabArea.cabAreaParameters.interiors(i).heightFix <> 0 Then heightInterior = cabArea.cabAreaParameters.interiors(i).heightFix
+            drawcabInteriorLeft(cabArea, cabArea.cabAreaParameters.interiors(i), heightBottomDivisoin, heightInterior, cabArea.depthprop - depthOffset, InteriorIDString)
 
-            heightBottomDivisoin += cabArea.cabAreaParameters.interiors(i).heightRatio * widthPerHeightGes + cabArea.cabAreaParameters.gapInside
+            heightBottomDivisoin += heightInterior + cabArea.cabAreaParameters.gapInterior
 
         Next
 
