@@ -163,7 +163,7 @@ Partial Module cabDrawingMiddle
                             posYPanel = cabParameterList(cabParameterActive).cabPartList(idPanelBack).posYprop
                             Dim yPosMin = cabParameterList(cabParameterActive).cabPartList(idPanelBack).posYprop + cabParameterList(cabParameterActive).cabPartList(idPanelBack).lengthYprop
                             changeVarsUI.cabParameterList_cabPartList_partGrooves_Add(cabParameterActive, countParts, New cabParts.Groove(posXTrim, posYPanel - grooveExtendLength / 2, posZPanel, posXTrim, posYPanel + grooveDepth + grooveExtendLength / 2, lengthPanel, grooveLength, grooveDepth + grooveExtendLength, lengthPanel - posZPanel, "groove", New vec3DTC(0, -1, 0)))
-                            changeVarsUI.cabParameterList_cabPartList_partGrooves_Add(cabParameterActive, idTrimFront, New cabParts.Groove(posXTrim, posYPanel, posZPanel, posXTrim, posYPanel + grooveDepth, lengthPanel, yPosMin - posYPanel - grooveDepth, rebaustepThickness, lengthPanel - posZPanel, "rebate", New vec3DTC(0, 0, 1)))
+                            changeVarsUI.cabParameterList_cabPartList_partGrooves_Add(cabParameterActive, idTrimFront, New cabParts.Groove(posXTrim, posYPanel + grooveDepth, posZPanel, posXTrim, yPosMin, lengthPanel, yPosMin - posYPanel - grooveDepth, rebaustepThickness, lengthPanel - posZPanel, "rebate", New vec3DTC(0, 0, 1)))
                         Else
                             ' The groove is grooveDepth + 0.2 wide and overhangs 0.1 on each side
                             ' of the panel face, from posXPanel - 6.1 to posXPanel + 0.1. The
@@ -268,8 +268,8 @@ Partial Module cabDrawingMiddle
                     posXTrim = -1 * (cabParameterList(cabParameterActive).cabPartList(idTrimFront).posYprop + cabParameterList(cabParameterActive).cabPartList(idTrimFront).lengthYprop)
                     posXPanel = -cabParameterList(cabParameterActive).cabPartList(idTrimFront).posYprop
                 End If
-                changeVarsUI.cabParameterList_cabConnectionAreas_Add(cabParameterActive, New connectionAreas(posXTrim, posYPanel, posZPanel, posXPanel, posYPanel, lengthPanel, idTrimFront, cabParameterList(cabParameterActive).partType(cabParameterList(cabParameterActive).cabPartList(idPanelBack).partType).partTypeThickness, _
-                                                                    cabParameterList(cabParameterActive).cabPartList(idPanelBack).rotateYprop, idPanelBack, cabParameterList(cabParameterActive).partType(cabParameterList(cabParameterActive).cabPartList(idTrimFront).partType).partTypeThickness, cabParameterList(cabParameterActive).cabPartList(idTrimFront).rotateYprop, angleArea, 0, isAngle90, "XZ", lengthPanel - posZPanel, posXPanel - posXTrim, 0, angleVertical))
+                changeVarsUI.cabParameterList_cabConnectionAreas_Add(cabParameterActive, New connectionAreas(posXTrim, posYPanel, posZPanel, posXPanel, posYPanel, lengthPanel, idTrimFront, cabParameterList(cabParameterActive).partType(cabParameterList(cabParameterActive).cabPartList(idTrimFront).partType).partTypeThickness, _
+                                                                    cabParameterList(cabParameterActive).cabPartList(idTrimFront).rotateYprop, idPanelBack, cabParameterList(cabParameterActive).partType(cabParameterList(cabParameterActive).cabPartList(idPanelBack).partType).partTypeThickness, cabParameterList(cabParameterActive).cabPartList(idPanelBack).rotateYprop, angleArea, 0, isAngle90, "XZ", lengthPanel - posZPanel, posXPanel - posXTrim, 0, angleVertical))
                 cabDrawing.rotateConnectionAreaToWall(cabParameterList(cabParameterActive).cabConnectionAreas.Count - 1)
             End If
         End If
