@@ -511,17 +511,17 @@ Partial Module cabDrawingMiddle
             If toolDiameter = 0 Or iniCornerContourBack <> "True" Then
                 toolDiameter = 0
             Else
-                ' The chord of a circle with radius r = toolDiameter that cuts depth d into the
-                ' edge is sqrt(r² − (r − d)²). For example, r = 100 and d = 10 give sqrt(10000 −
-                ' 8100) ≈ 43.59. Math.Abs keeps the root real when d > 2r. corner_back_x_TopLeft
+                ' The chord of a circle with radius r = toolDiameter / 2 that cuts depth d into the
+                ' edge is sqrt(r² − (r − d)²). For example, r = 50 and d = 10 give sqrt(2500 −
+                ' 1600) = 30. Math.Abs keeps the root real when d > 2r. corner_back_x_TopLeft
                 ' comes from deltaRightGes, corner_back_x_BottomRight from deltaLeftGes,
                 ' corner_back_x_TopRight from deltaTopGes and corner_back_x_BottomLeft from
                 ' deltaBottomGes. The strings below use these variables by these derivations, not
                 ' by their names.
-                corner_back_x_TopLeft = Math.Sqrt(Math.Abs(toolDiameter * toolDiameter - (toolDiameter - deltaRightGes) * (toolDiameter - deltaRightGes)))
-                corner_back_x_BottomRight = Math.Sqrt(Math.Abs(toolDiameter * toolDiameter - (toolDiameter - deltaLeftGes) * (toolDiameter - deltaLeftGes)))
-                corner_back_x_TopRight = Math.Sqrt(Math.Abs(toolDiameter * toolDiameter - (toolDiameter - deltaTopGes) * (toolDiameter - deltaTopGes)))
-                corner_back_x_BottomLeft = Math.Sqrt(Math.Abs(toolDiameter * toolDiameter - (toolDiameter - deltaBottomGes) * (toolDiameter - deltaBottomGes)))
+                corner_back_x_TopLeft = Math.Sqrt(Math.Abs((toolDiameter / 2) * (toolDiameter / 2) - (toolDiameter / 2 - deltaRightGes) * (toolDiameter / 2 - deltaRightGes)))
+                corner_back_x_BottomRight = Math.Sqrt(Math.Abs((toolDiameter / 2) * (toolDiameter / 2) - (toolDiameter / 2 - deltaLeftGes) * (toolDiameter / 2 - deltaLeftGes)))
+                corner_back_x_TopRight = Math.Sqrt(Math.Abs((toolDiameter / 2) * (toolDiameter / 2) - (toolDiameter / 2 - deltaTopGes) * (toolDiameter / 2 - deltaTopGes)))
+                corner_back_x_BottomLeft = Math.Sqrt(Math.Abs((toolDiameter / 2) * (toolDiameter / 2) - (toolDiameter / 2 - deltaBottomGes) * (toolDiameter / 2 - deltaBottomGes)))
                 ' A negative side delta gives sqrt(r² − r²) = 0. A back that stops short of a side
                 ' therefore gets no chord length on that side.
                 If deltaRightGes < 0 Then corner_back_x_TopLeft = Math.Sqrt(Math.Abs(toolDiameter * toolDiameter - (toolDiameter * toolDiameter)))
