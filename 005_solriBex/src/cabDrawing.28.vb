@@ -90,7 +90,7 @@ Partial Module cabDrawing
 
         ' A set whose panel name is the dummy never replaces panel, veneer or surface. Its edges
         ' still follow the flags above.
-        If ms.materialPanel.panelName.ToUpper = m3DummyStr Then         '18.03.2020 - vorher nur idPartStr = "Datengruppe modell a" ... oder m3DummyStr
+        If Not ms Is Nothing AndAlso ms.materialPanel.panelName.ToUpper = m3DummyStr Then         '18.03.2020 - vorher nur idPartStr = "Datengruppe modell a" ... oder m3DummyStr
             setPanel = False
         End If
 
