@@ -44,7 +44,7 @@ Partial Public Class TelteDex2017
         ' timerstart0 is the reference point for every later time-log stamp in this method and for
         ' the final lines of the timing file.
         timerstart0 = Date.Now
-        timeStr = DateDiff("S", Now(), timerstart0).ToString
+        timeStr = DateDiff("S", timerstart0, Now()).ToString
 
         ' An empty cabinet list draws nothing and leaves the model untouched; the whole body,
         ' including undo, backup and the timing file, is skipped.
@@ -110,7 +110,7 @@ Partial Public Class TelteDex2017
                 If cabDimensions.srA < -1 Then
                     cabDimensions.srA = 0
                 End If
-                changeVarsUI.addToTimeStr(DateDiff("S", Now(), timerstart0).ToString)
+                changeVarsUI.addToTimeStr(DateDiff("S", timerstart0, Now()).ToString)
 
                 ' When redrawActiveOnly is 22 and checkVersionOK passes, only the active cabinet
                 ' is redrawn through drawCabinetActiveOnly, the active index is put back and the
@@ -151,7 +151,7 @@ Partial Public Class TelteDex2017
 
                 comboChangeUI = 0
 
-                changeVarsUI.addToTimeStr(DateDiff("S", Now(), timerstart0).ToString)
+                changeVarsUI.addToTimeStr(DateDiff("S", timerstart0, Now()).ToString)
 
                 ' With noRecalcPartlist True the grid keeps its rows from the previous draw.
                 If noRecalcPartlist = False Then
@@ -196,7 +196,7 @@ Partial Public Class TelteDex2017
                 ' drawn cabinet.
                 drawCabParameterActive = c
 
-                changeVarsUI.addToTimeStr(DateDiff("S", Now(), timerstart0).ToString)
+                changeVarsUI.addToTimeStr(DateDiff("S", timerstart0, Now()).ToString)
 
                 ' cabDistanceBack is derived for the active cabinet only, from its back-panel
                 ' detail mode: 1 uses the groove distance, or iniWMMD when a wall mount is set and
@@ -304,7 +304,7 @@ Partial Public Class TelteDex2017
                         lastDrawerVector = New Vector3D(0, 0, 0)
                         lastDoorAngle = 0
                         ' Marks the start of each cabinet in the time log with its index.
-                        changeVarsUI.addToTimeStr(DateDiff("S", Now(), timerstart0).ToString & " >>>>>>>>>>>>>>>>>>>>>>>>>>>>>>>>> New Cabinet : " & i)
+                        changeVarsUI.addToTimeStr(DateDiff("S", timerstart0, Now()).ToString & " >>>>>>>>>>>>>>>>>>>>>>>>>>>>>>>>> New Cabinet : " & i)
 
                         Dim needsToRecalculate As Boolean
                         If checkVersionOK(202952) And needsToRecalculate = True Then
@@ -464,7 +464,7 @@ Partial Public Class TelteDex2017
                     drawRoom()
                 End If
 
-                changeVarsUI.addToTimeStr(DateDiff("S", Now(), timerstart0).ToString)
+                changeVarsUI.addToTimeStr(DateDiff("S", timerstart0, Now()).ToString)
 
                 ' With drawLast set, parts collected in cabPartList during the loop are meshed
                 ' now, after all cabinets; cabParameterActive is set to each part's own cabinet
@@ -788,7 +788,7 @@ Partial Public Class TelteDex2017
                 Dim startZ19 As DateTime
                 startZ19 = Date.Now
 
-                changeVarsUI.addToTimeStr(DateDiff("S", Now(), timerstart0).ToString)
+                changeVarsUI.addToTimeStr(DateDiff("S", timerstart0, Now()).ToString)
 
                 ' The part list is filled only when the panel is wider than 100 pixels, the text
                 ' box, label and ListView2 are hidden, and the combo does not name one of the two
@@ -810,7 +810,7 @@ Partial Public Class TelteDex2017
 
                 Model1.Entities.Regen()
                 Model1.Invalidate()
-                changeVarsUI.addToTimeStr(DateDiff("S", Now(), timerstart0).ToString)
+                changeVarsUI.addToTimeStr(DateDiff("S", timerstart0, Now()).ToString)
 
 
                 ' Whole seconds since the last backup and the last undo snapshot; they are
@@ -948,7 +948,7 @@ Partial Public Class TelteDex2017
 
                     session.Data = s
                     session.PreserveDataState()
-                    changeVarsUI.addToTimeStr(DateDiff("S", Now(), timerstart0).ToString & " Undo")
+                    changeVarsUI.addToTimeStr(DateDiff("S", timerstart0, Now()).ToString & " Undo")
 
                     ' A backup is written only with writeBackupLast set and the backup interval
                     ' passed: once to a rotating numbered file and once to backupLast.tc3d, which
@@ -964,7 +964,7 @@ Partial Public Class TelteDex2017
                         Else
                             SwitchButtonItem1.OffText = "Off"
                         End If
-                        changeVarsUI.addToTimeStr(DateDiff("S", Now(), timerstart0).ToString & " Backup")
+                        changeVarsUI.addToTimeStr(DateDiff("S", timerstart0, Now()).ToString & " Backup")
                     Else
                         Dim secondsFromLastBackupWritten0 As Integer
                         secondsFromLastBackupWritten0 = DateDiff("n", lastBackupWritten, Now())
@@ -983,7 +983,7 @@ Partial Public Class TelteDex2017
                     lastUndoWritten = Date.Now
                 End If
 
-                changeVarsUI.addToTimeStr(DateDiff("S", Now(), timerstart0).ToString)
+                changeVarsUI.addToTimeStr(DateDiff("S", timerstart0, Now()).ToString)
                 ' updateUIActive stays 1 only for the duration of UpdateUI, so redraw requests
                 ' raised inside it come back early and set UIChanged instead.
                 updateUIActive = 1
@@ -1002,7 +1002,7 @@ Partial Public Class TelteDex2017
                     End If
                     drawCabinetLocal(1)
                 End If
-                changeVarsUI.addToTimeStr(DateDiff("S", Now(), timerstart0).ToString & " Ende")
+                changeVarsUI.addToTimeStr(DateDiff("S", timerstart0, Now()).ToString & " Ende")
 
                 ' The timing file is recreated on every draw, so after a repeated draw the outer
                 ' call's write, which comes last, is what remains; it holds timeStr followed by a
@@ -1011,7 +1011,7 @@ Partial Public Class TelteDex2017
                 Dim writer1 As StreamWriter = New StreamWriter(fs1, System.Text.Encoding.Default)
 
                 writer1.WriteLine(timeStr)
-                timeStr = DateDiff("S", Now(), timerstart0).ToString & " Final"
+                timeStr = DateDiff("S", timerstart0, Now()).ToString & " Final"
                 writer1.WriteLine(timeStr)
                 writer1.Close()
                 fs1.Close()
