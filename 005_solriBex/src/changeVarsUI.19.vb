@@ -445,7 +445,7 @@ Partial Public Module changeVarsUI
 
     Public Sub Console_WriteLine(ByVal msgStr As String)
         ' The prefix is DateDiff in whole seconds between now and timerstart0.
-        addToTimeStr((DateDiff("S", Now, timerstart0)).ToString & "(" & msgStr & ")")
+        addToTimeStr((DateDiff("S", timerstart0, Now)).ToString & "(" & msgStr & ")")
         System.Console.WriteLine(msgStr)
     End Sub
 
