@@ -16,7 +16,7 @@ Partial Module tcCNC
             useINIFormatDoorFirst = "True"
         End If
 
-        changeVarsUI.addToTimeStr(DateDiff("S", Now, timerstart0).ToString + "CNC Start :" & partCNCUse.partName & " / " & bottomCNC)
+        changeVarsUI.addToTimeStr(DateDiff("S", timerstart0, Now).ToString + "CNC Start :" & partCNCUse.partName & " / " & bottomCNC)
 
         ' A non-numeric ININextNumber gives Val 0, so the counter starts at -1.
         cncNextNumber = Val(ININextNumber) - 1
@@ -273,7 +273,7 @@ Partial Module tcCNC
             panelOffsetEdgeFront = 0
         End If
 
-        changeVarsUI.addToTimeStr(DateDiff("S", Now, timerstart0).ToString + "CNC Start")
+        changeVarsUI.addToTimeStr(DateDiff("S", timerstart0, Now).ToString + "CNC Start")
 
         Dim INICNC2NoEdgesSave As String
         INICNC2NoEdgesSave = INICNC2NoEdges
@@ -378,7 +378,7 @@ Partial Module tcCNC
             Exit Sub
         End If
 
-        changeVarsUI.addToTimeStr(DateDiff("S", Now, timerstart0).ToString + "Header Start")
+        changeVarsUI.addToTimeStr(DateDiff("S", timerstart0, Now).ToString + "Header Start")
 
         calcXandYTopBottom(bottomCNC)
 
@@ -387,7 +387,7 @@ Partial Module tcCNC
 
         writeHeader(w, bottomCNC)
 
-        changeVarsUI.addToTimeStr(DateDiff("S", Now, timerstart0).ToString + "Header 2 Start")
+        changeVarsUI.addToTimeStr(DateDiff("S", timerstart0, Now).ToString + "Header 2 Start")
 
         'writeHeader2 corrects the orientation to allow mirroring, so the contour has to be written before it
         If header2 = 1 Then
@@ -411,12 +411,12 @@ Partial Module tcCNC
 
         Else
             zeilenSchreiben("<startCNC>")
-            changeVarsUI.addToTimeStr(DateDiff("S", Now, timerstart0).ToString + "startCNC Ende")
+            changeVarsUI.addToTimeStr(DateDiff("S", timerstart0, Now).ToString + "startCNC Ende")
 
             zeilenSchreiben("<startPart>")
-            changeVarsUI.addToTimeStr(DateDiff("S", Now, timerstart0).ToString + "startPart Ende")
+            changeVarsUI.addToTimeStr(DateDiff("S", timerstart0, Now).ToString + "startPart Ende")
 
-            changeVarsUI.addToTimeStr(DateDiff("S", Now, timerstart0).ToString + "Mitre First Start")
+            changeVarsUI.addToTimeStr(DateDiff("S", timerstart0, Now).ToString + "Mitre First Start")
 
             ' mitreFirst 3 writes only the tags and does not touch workCTop or workCBottom.
             If mitreFirst = 3 And formatAlone = False Then
@@ -532,7 +532,7 @@ Partial Module tcCNC
             Next
         End If
 
-        changeVarsUI.addToTimeStr(DateDiff("S", Now, timerstart0).ToString + "Mitre First Start")
+        changeVarsUI.addToTimeStr(DateDiff("S", timerstart0, Now).ToString + "Mitre First Start")
 
         ' The first mitre is cut here only when there is no own angular-saw file, or when this
         ' call is that angular-saw file.
@@ -727,7 +727,7 @@ Partial Module tcCNC
             zeilenSchreiben("<RWKontur>")
         End If
 
-        changeVarsUI.addToTimeStr(DateDiff("S", Now, timerstart0).ToString + "Cutouts Start")
+        changeVarsUI.addToTimeStr(DateDiff("S", timerstart0, Now).ToString + "Cutouts Start")
 
         If formatAlone = False Then
 
@@ -866,7 +866,7 @@ Partial Module tcCNC
                 If partCNCUse.partGrooves.Count > 0 Then zeilenSchreiben("<EndGrooves>")
             End If
 
-            changeVarsUI.addToTimeStr(DateDiff("S", Now, timerstart0).ToString + "Drilling Start")
+            changeVarsUI.addToTimeStr(DateDiff("S", timerstart0, Now).ToString + "Drilling Start")
 
             'Drillings sorted by face
             Dim sortedOnDrillFace = partCNCUse.partDrillings.OrderByDescending(Function(x) x.drillFace).ToList
@@ -1183,7 +1183,7 @@ Partial Module tcCNC
                 zeilenSchreiben("<EndDrillings>")
             End If
 
-            changeVarsUI.addToTimeStr(DateDiff("S", Now, timerstart0).ToString + "Groove Start")
+            changeVarsUI.addToTimeStr(DateDiff("S", timerstart0, Now).ToString + "Groove Start")
 
             If partCNCUse.partGrooves.Count > 0 Then zeilenSchreiben("<StartGrooves>")
 
@@ -1254,7 +1254,7 @@ Partial Module tcCNC
                 If partCNCUse.partGrooves.Count > 0 Then zeilenSchreiben("<EndGrooves>")
             End If
 
-            changeVarsUI.addToTimeStr(DateDiff("S", Now, timerstart0).ToString + "Mitre Last Start")
+            changeVarsUI.addToTimeStr(DateDiff("S", timerstart0, Now).ToString + "Mitre Last Start")
 
             ' The angular saw cuts front and back first. In the bottom file partLengthY1 is
             ' the right cut and partLengthY the left; in the other files it is the reverse.
@@ -1611,7 +1611,7 @@ Partial Module tcCNC
             partCNCUse.angleBackprop = -1 * partCNCUse.angleBackprop
         End If
 
-        changeVarsUI.addToTimeStr(DateDiff("S", Now, timerstart0).ToString + "Batch Start")
+        changeVarsUI.addToTimeStr(DateDiff("S", timerstart0, Now).ToString + "Batch Start")
 
         'batch file line for each file
         If batLine(0) <> "" Then
@@ -1715,7 +1715,7 @@ Partial Module tcCNC
             End If
         End If
 
-        changeVarsUI.addToTimeStr(DateDiff("S", Now, timerstart0).ToString + "writeCNC Ende")
+        changeVarsUI.addToTimeStr(DateDiff("S", timerstart0, Now).ToString + "writeCNC Ende")
 
         ' The four angles are written back from the copies taken before any swap or negation.
         ' Whatever the branches above did to them, the next call starts from the same values.
