@@ -82,7 +82,7 @@ Partial Module cabDrawingMiddle
                 ' on the right half. The blind is x/2 − gap/2 wide, e.g. 300 − 1.5 =
                 ' 298.5.
                 drawFrontPartMiddle(posX1, posY, ukFront, x / 2 - cab.cabGapInsideprop / 2, cab.partType(jhFrontTechnical).partTypeThickness, heightFront, cabAreaIn.idCAprop, "blind\" & areaIDStr, "XZ", frontC, 10)
-                drawFrontPartMiddle(posX1 + x / 2 + cab.cabGapInsideprop / 2, posY, ukFront, x / 2 + cab.cabGapInsideprop / 2, cab.partType(jhFrontTechnical).partTypeThickness, heightFront, cabAreaIn.idCAprop, "frontDOL\" & areaIDStr, "XZ", frontC, 12)
+                drawFrontPartMiddle(posX1 + x / 2 + cab.cabGapInsideprop / 2, posY, ukFront, x / 2 - cab.cabGapInsideprop / 2, cab.partType(jhFrontTechnical).partTypeThickness, heightFront, cabAreaIn.idCAprop, "frontDOL\" & areaIDStr, "XZ", frontC, 12)
 
                 drawDoorMiddle(cabAreaIn, heightFront, ukFront, posY + cab.partType(jhFrontTechnical).partTypeThickness, posX1 + x / 2, posX1 + x, 1, frontIn, 0)
                 drawHandle(posX1 + x - handleDistHandleHorizontal, x, handleDistHandleHorizontal, posY, handleWidth, handleDistHandleVertical, handleThickness, handleDistHoles, cabAreaIn.idCAprop, "handleDO\" & areaIDStr, 0, 0, ukFront, heightFront, handlePosHandleZMax, 0, 0, 0, 0, True)
@@ -98,7 +98,7 @@ Partial Module cabDrawingMiddle
                 ' Type 82 mirrors 51: a door with its handle on the left half and a blind
                 ' panel on the right half.
                 drawFrontPartMiddle(posX1, posY, ukFront, x / 2 - cab.cabGapInsideprop / 2, cab.partType(jhFrontTechnical).partTypeThickness, heightFront, cabAreaIn.idCAprop, "frontDOL\" & areaIDStr, "XZ", frontC, 12)
-                drawDoorMiddle(cabAreaIn, heightFront, ukFront, posY + cab.partType(jhFrontTechnical).partTypeThickness, posX1, posX1 + x, 2, frontIn, 0)
+                drawDoorMiddle(cabAreaIn, heightFront, ukFront, posY + cab.partType(jhFrontTechnical).partTypeThickness, posX1, posX1 + x / 2, 2, frontIn, 0)
                 drawHandle(posX1 + handleDistHandleHorizontal, x, handleDistHandleHorizontal, posY, handleWidth, handleDistHandleVertical, handleThickness, handleDistHoles, cabAreaIn.idCAprop, "handleDO\" & areaIDStr, 0, 0, ukFront, heightFront, handlePosHandleZMax, 0, 0, 0, 0, False)
                 drawFrontPartMiddle(posX1 + x / 2 + cab.cabGapInsideprop / 2, posY, ukFront, x / 2 - cab.cabGapInsideprop / 2, cab.partType(jhFrontTechnical).partTypeThickness, heightFront, cabAreaIn.idCAprop, "blind\" & areaIDStr, "XZ", frontC, 10)
             Else
@@ -117,8 +117,8 @@ Partial Module cabDrawingMiddle
                 drawDoorMiddle(cabAreaIn, heightFront, ukFront, posY + cab.partType(jhFrontTechnical).partTypeThickness, posX1 + x / 2, posX1 + x, 1, frontIn, 0)
                 drawHandle(posX1 + (x / 2) + (cab.cabGapInsideprop / 2) + (x / 4) - handleDistHandleHorizontal, x, handleDistHandleHorizontal, posY, handleWidth, handleDistHandleVertical, handleThickness, handleDistHoles, cabAreaIn.idCAprop, "handleDO\" & areaIDStr, 0, 0, ukFront, heightFront, handlePosHandleZMax, 0, 0, 0, 0, True)
 
-                drawFrontPartMiddle(posX1 + (3 * x / 4) - (cab.cabGapInsideprop / 2), posY, ukFront, x / 4 - (cab.cabGapInsideprop / 2), cab.partType(jhFrontTechnical).partTypeThickness, heightFront, cabAreaIn.idCAprop, "frontDOR\" & areaIDStr, "XZ", frontC, 13)
-                drawDoorMiddle(cabAreaIn, heightFront, ukFront, posY + cab.partType(jhFrontTechnical).partTypeThickness, posX1, posX1 + x, 2, frontIn, 0)
+                drawFrontPartMiddle(posX1 + (3 * x / 4) + (cab.cabGapInsideprop / 2), posY, ukFront, x / 4 - (cab.cabGapInsideprop / 2), cab.partType(jhFrontTechnical).partTypeThickness, heightFront, cabAreaIn.idCAprop, "frontDOR\" & areaIDStr, "XZ", frontC, 13)
+                drawDoorMiddle(cabAreaIn, heightFront, ukFront, posY + cab.partType(jhFrontTechnical).partTypeThickness, posX1 + (3 * x / 4), posX1 + x, 2, frontIn, 0)
 
                 drawHandle(posX1 + (3 * x / 4) + handleDistHandleHorizontal, x, handleDistHandleHorizontal, posY, handleWidth, handleDistHandleVertical, handleThickness, handleDistHoles, cabAreaIn.idCAprop, "handleDO\" & areaIDStr, 0, 0, ukFront, heightFront, handlePosHandleZMax, 0, 0, 0, 0, False)
 
@@ -126,14 +126,14 @@ Partial Module cabDrawingMiddle
                 ' Type 83 has two quarter-width doors on the left and a blind panel over
                 ' the right half.
                 drawFrontPartMiddle(posX1, posY, ukFront, x / 4 - cab.cabGapInsideprop / 2, cab.partType(jhFrontTechnical).partTypeThickness, heightFront, cabAreaIn.idCAprop, "frontDOL\" & areaIDStr, "XZ", frontC, 12)
-                drawDoorMiddle(cabAreaIn, heightFront, ukFront, posY + cab.partType(jhFrontTechnical).partTypeThickness, posX1 + x / 2, posX1 + x, 1, frontIn, 0)
+                drawDoorMiddle(cabAreaIn, heightFront, ukFront, posY + cab.partType(jhFrontTechnical).partTypeThickness, posX1, posX1 + x / 4, 1, frontIn, 0)
                 drawHandle(posX1 + (x / 4) - handleDistHandleHorizontal, x, handleDistHandleHorizontal, posY, handleWidth, handleDistHandleVertical, handleThickness, handleDistHoles, cabAreaIn.idCAprop, "handleDO\" & areaIDStr, 0, 0, ukFront, heightFront, handlePosHandleZMax, 0, 0, 0, 0, True)
 
                 'Front mitte
-                drawFrontPartMiddle(posX1 + (x / 4) + (cab.cabGapInsideprop / 2), posY, ukFront, x / 4 - (cab.cabGapInsideprop / 2), cab.partType(jhFrontTechnical).partTypeThickness, heightFront, cabAreaIn.idCAprop, "frontDOR\" & areaIDStr, "XZ", frontC, 13)
-                drawDoorMiddle(cabAreaIn, heightFront, ukFront, posY + cab.partType(jhFrontTechnical).partTypeThickness, posX1 + (x / 2), posX1 + x, 2, frontIn, 0)
+                drawFrontPartMiddle(posX1 + (x / 4) + (cab.cabGapInsideprop / 2), posY, ukFront, x / 4 - (cab.cabGapInsideprop), cab.partType(jhFrontTechnical).partTypeThickness, heightFront, cabAreaIn.idCAprop, "frontDOR\" & areaIDStr, "XZ", frontC, 13)
+                drawDoorMiddle(cabAreaIn, heightFront, ukFront, posY + cab.partType(jhFrontTechnical).partTypeThickness, posX1 + (x / 4), posX1 + (x / 2), 2, frontIn, 0)
                 drawHandle(posX1 + (x / 4) + handleDistHandleHorizontal, x, handleDistHandleHorizontal, posY, handleWidth, handleDistHandleVertical, handleThickness, handleDistHoles, cabAreaIn.idCAprop, "handleDO\" & areaIDStr, 0, 0, ukFront, heightFront, handlePosHandleZMax, 0, 0, 0, 0, False)
-                drawFrontPartMiddle(posX1 + (x / 2) + (cab.cabGapInsideprop / 2), posY, ukFront, x / 2 - (cab.cabGapInsideprop), cab.partType(jhFrontTechnical).partTypeThickness, heightFront, cabAreaIn.idCAprop, "blind\" & areaIDStr, "XZ", frontC, 10)
+                drawFrontPartMiddle(posX1 + (x / 2) + (cab.cabGapInsideprop / 2), posY, ukFront, x / 2 - (cab.cabGapInsideprop / 2), cab.partType(jhFrontTechnical).partTypeThickness, heightFront, cabAreaIn.idCAprop, "blind\" & areaIDStr, "XZ", frontC, 10)
             Else
                 ' This is a pair of doors split by one inside gap. Each is x/2 − gap/2
                 ' wide, e.g. x = 600 and gap 3 give 0–298.5 and 301.5–600.
