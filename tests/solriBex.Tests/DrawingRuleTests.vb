@@ -4,7 +4,7 @@ Imports Xunit
 Imports solriBex
 
 ''' <summary>
-''' Issues 13, 22, 28 and 33, behind the licence check: the drawing rules of the middle section checked on the part
+''' Issues 13, 22, 28, 33 and 52, behind the licence check: the drawing rules of the middle section checked on the part
 ''' list drawCabinetLocal builds (sizes and positions in mm; carcass and fronts 19 thick, the
 ''' carcass from z 100 to 720 over a 100 high plinth, its front face at y -560).
 ''' </summary>
@@ -266,6 +266,56 @@ Public Class DrawingRuleTests
         Dim hole As cabParts.Drilling = Assert.Single(front.partDrillings, Function(d) d.drillPatternName = "Lift 1_0")
         ' The lift lid (front 108 to 714) drills it 10.5 above its top, not "=1" & half its height.
         Assert.Equal({714.0, 724.5}, {front.posZprop + front.lengthZprop, hole.drillPosZ})
+    End Sub
+
+    <Fact>
+    Public Sub TheBottomRailOfAFramedDoorIsNamedLikeTheOtherRails()
+        If TestRun.RunInOwnProcess(Me) Then Return
+        TestRun.StartBehindLicenceCheck()
+        ' A left-hinged door in a type-1 frame: stiles over the full height, rails between them.
+        Dim cab As cabParameter = Draw("600", "0", "0", False)
+        cab.cabFrontFrame = True
+        cab.cabFrontFrameType = 1
+        AddFront(cab, "1", New cabAreaParameter.front(1))
+        Dim frame As List(Of cabParts) = globalVars.cabParameterList(0).cabPartList.Where(Function(p) p.partName.StartsWith(cabConstants.nameFrame)).ToList()
+        ' The bottom rail is "U", not the "5U" of a type-5 panel; it is the last, on the door's bottom edge.
+        Assert.Equal({"L", "R", "O", "U"}.Select(Function(side) cabConstants.nameFrame & side & "DOL\1_f1"), frame.Select(Function(p) p.partName))
+        Assert.Equal({108.0, 50.0, 494.0}, {frame(3).posZprop, frame(3).lengthZprop, frame(3).lengthXprop})
+    End Sub
+
+    <Fact>
+    Public Sub ThreeInteriorsOfRatio1EachTakeAThirdOfTheArea()
+        If TestRun.RunInOwnProcess(Me) Then Return
+        TestRun.StartBehindLicenceCheck()
+        ' 838 high, so the area is 700 high (from z 119); three clothes-rail frames of ratio 1 in it.
+        Dim cab As cabParameter = Draw("600", "0", "0", False)
+        cab.cabParaHeightprop = 838
+        Dim area As cabArea = cab.cabAreaList.First(Function(a) a.cabAreaParameters.areaIDString = "1")
+        For i = 1 To 3
+            changeVarsUI.cabParameterList_cabAreaList_cabAreaParameters_interiors(area.idCAprop, 4, area.idCAprop, area.idCAprop)
+        Next
+        MainForm.drawCabinetLocal(0)
+        ' Each frame is 233.333 high, one above the other from the area's bottom; its posts end 50
+        ' below its top. Not 233.333, 466.667 and 700 high, the last from z 819 over the area.
+        Dim frames As List(Of List(Of cabParts)) = {1, 2, 3}.Select(Function(n) Parts(globalVars.cabParameterList(0), "interiorCL\1_i" & n)).ToList()
+        Assert.Equal({119.0, 352.333, 585.667}, frames.Select(Function(f) Math.Round(f(0).posZprop, 3)))
+        Assert.Equal({183.333, 183.333, 183.333}, frames.Select(Function(f) Math.Round(f.Max(Function(p) p.lengthZprop), 3)))
+    End Sub
+
+    <Fact>
+    Public Sub TheDoorBesideABlindPanelEndsAtTheFrontsEdge()
+        If TestRun.RunInOwnProcess(Me) Then Return
+        TestRun.StartBehindLicenceCheck()
+        ' Type 51 over the front (2 to 596, inside gap 10): a blind on the left half, a door on the
+        ' right; each x/2 - gap/2 = 292 long, so the door ends at 596, not 10 past it.
+        AddFront(Draw("600", "0", "0", False), "1", New cabAreaParameter.front(51))
+        Dim pieces As IEnumerable(Of cabParts) = {"blind", "frontDOL"}.Select(Function(n) globalVars.cabParameterList(0).cabPartList.Single(Function(p) p.partName = n & "\1_f1"))
+        Assert.Equal({2.0, 292.0, 304.0, 292.0}, pieces.SelectMany(Function(p) {p.posXprop, p.lengthXprop}))
+
+        ' Type 83: two quarter doors and the blind, one gap between each, the blind ending at 596.
+        AddFront(Draw("600", "0", "0", False), "1", New cabAreaParameter.front(83))
+        pieces = {"frontDOL", "frontDOR", "blind"}.Select(Function(n) globalVars.cabParameterList(0).cabPartList.Single(Function(p) p.partName = n & "\1_f1"))
+        Assert.Equal({2.0, 143.5, 155.5, 138.5, 304.0, 292.0}, pieces.SelectMany(Function(p) {p.posXprop, p.lengthXprop}))
     End Sub
 
 End Class

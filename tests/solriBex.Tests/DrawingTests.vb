@@ -84,4 +84,58 @@ Public Class DrawingTests
         Assert.Equal({250.0, 1048.0}, pieces.Select(Function(p) Math.Round(p.lengthYprop, 3)))
         Assert.Equal(-1300.0 + 252.0, pieces(1).posYprop, 3)
     End Sub
+
+    <Fact>
+    Public Sub RightLFormCornerAreaReachesAsFarForwardAsTheLeftOne()
+        If TestRun.RunInOwnProcess(Me) Then Return
+        TestRun.StartBehindLicenceCheck()
+        globalVars.cabParameterList.Clear()
+        globalVars.cabParameterActive = 0
+        cabDrawing.addCabinetParameters("1200", "2000", "560", "1", "2", False, 0)
+        Dim cab As cabParameter = globalVars.cabParameterList(0)
+        ' L-form at both ends, one divider each side, corner cabinets 900 long.
+        cab.cabEndLeftprop = 5
+        cab.cabEndRightprop = 5
+        cab.cabEndLeftNoVerticalsprop = 1
+        cab.cabEndRightNoVerticalsprop = 1
+        cab.cabEndLeftLengthCornerCabinet = 900
+        cab.cabEndRightLengthCornerCabinet = 900
+        MainForm.Model1.Entities.Clear()
+        MainForm.drawCabinetLocal(0)
+        ' The corner areas run forward (negative depth) to -900 + divider 19 on both sides, not
+        ' to the cabinet depth -560.
+        Dim corners As List(Of cabArea) = cab.cabAreaList.Where(Function(a) a.idLevelprop = 0 And a.depthprop < 0).ToList()
+        Dim left As cabArea = corners.First(Function(a) a.posXprop < 600)
+        Dim right As cabArea = corners.First(Function(a) a.posXprop > 600)
+        Assert.Equal(-881.0, left.posYprop + left.depthprop, 3)
+        Assert.Equal(-881.0, right.posYprop + right.depthprop, 3)
+    End Sub
+
+    <Fact>
+    Public Sub OneTopSpansTwoAreasSetBackAlike()
+        If TestRun.RunInOwnProcess(Me) Then Return
+        TestRun.StartBehindLicenceCheck()
+        globalVars.cabParameterList.Clear()
+        globalVars.cabParameterActive = 0
+        cabDrawing.addCabinetParameters("1200", "720", "560", "1", "0", False, 0)
+        MainForm.drawCabinetLocal(0)
+        Dim cab As cabParameter = globalVars.cabParameterList(0)
+        ' One divider, undivided top, both areas with their top set back 20 from the front.
+        cab.cabAreaList(1).cabAreaParameters.yDiffTopFront = 20
+        cab.cabAreaList(2).cabAreaParameters.yDiffTopFront = 20
+        cab.cabPartList.Clear()
+        MainForm.Model1.Entities.Clear()
+        cabDrawingMiddle.drawcabToppanelMiddle(cab.cabAreaList(0))
+        Dim tops As List(Of cabParts) = cab.cabPartList.Where(Function(p) p.partName = cabConstants.nameBodenOben).ToList()
+        Assert.Single(tops)
+        Assert.Equal(1162.0, tops(0).lengthXprop, 3)
+        Assert.Equal(-560.0 + 20.0, tops(0).posYprop, 3)
+        ' With rails instead of a top the front rail is set back by the same 20, once.
+        cab.cabAreaList(0).cabAreaParameters.typeOfTop = 2
+        cab.cabPartList.Clear()
+        MainForm.Model1.Entities.Clear()
+        cabDrawingMiddle.drawcabToppanelMiddle(cab.cabAreaList(0))
+        Dim rail As cabParts = cab.cabPartList.First(Function(p) p.partName = cabConstants.nameRail)
+        Assert.Equal(-560.0 + 20.0, rail.posYprop, 3)
+    End Sub
 End Class
