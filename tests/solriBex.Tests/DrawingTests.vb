@@ -115,10 +115,7 @@ Public Class DrawingTests
     Public Sub OneTopSpansTwoAreasSetBackAlike()
         If TestRun.RunInOwnProcess(Me) Then Return
         TestRun.StartBehindLicenceCheck()
-        globalVars.cabParameterList.Clear()
-        globalVars.cabParameterActive = 0
-        cabDrawing.addCabinetParameters("1200", "720", "560", "1", "0", False, 0)
-        MainForm.drawCabinetLocal(0)
+        Draw("1200", "720", "560", "1", "0", 0, 0)
         Dim cab As cabParameter = globalVars.cabParameterList(0)
         ' One divider, undivided top, both areas with their top set back 20 from the front.
         cab.cabAreaList(1).cabAreaParameters.yDiffTopFront = 20
