@@ -168,7 +168,7 @@ Partial Module cabDrawingRight
                             cabOverlapFront = globalVars.cabParameterList(cabParameterActive).cabOverlapBottomFront
                             cabOverlapBack = globalVars.cabParameterList(cabParameterActive).cabOverlapBottomBack
 
-                            xpos = xpos + cabOverlapBack
+                            xpos = xpos + cabOverlapFront
                             dist = dist - cabOverlapFront - cabOverlapBack
 
                             ' Z is the area's floor minus the bottom thickness, so the panel lies
@@ -188,7 +188,7 @@ Partial Module cabDrawingRight
                             ' depth, the area's X position and dist3.
                             dist = dist - globalVars.cabParameterList(globalVars.cabParameterActive).cabAreaList(index).cabAreaParameters.offsetBack
                             If globalVars.cabParameterList(globalVars.cabParameterActive).cabAreaList(index).cabAreaParameters.offsetBack > 0 Then
-                                dist = globalVars.cabParameterList(globalVars.cabParameterActive).cabEndLeftDepthprop - (globalVars.cabParameterList(globalVars.cabParameterActive).cabEndLeftDepthprop + globalVars.cabParameterList(globalVars.cabParameterActive).cabAreaList(index).posXprop) - dist3
+                                dist = globalVars.cabParameterList(globalVars.cabParameterActive).cabEndLeftDepthprop - globalVars.cabParameterList(globalVars.cabParameterActive).cabAreaList(index).posXprop - dist3
                             End If
 
                             drawPart(xpos, ypos,
@@ -273,7 +273,7 @@ Partial Module cabDrawingRight
                     End If
                     ' The loop does not run in this branch, so the overlaps are still the global
                     ' values read at the top.
-                    drawPart(xpos, ypos + cabOverlapFront,
+                    drawPart(xpos + cabOverlapFront, ypos,
                              cabAreaIn.posZprop - globalVars.cabParameterList(globalVars.cabParameterActive).partType(2).partTypeThickness,
                              dist + dist3 - cabOverlapFront + cabOverlapBack,
                              height,
