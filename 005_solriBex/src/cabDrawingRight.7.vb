@@ -56,10 +56,10 @@ Partial Module cabDrawingRight
             ' Reset for each hole so a panel chosen for the previous hole is not reused.
             idPartConnection = -1
 
-            ' This branch sets no refPosZ1, so Z keeps referencePosZ1 or whatever an earlier hole
-            ' in this loop left there. It also sets no panel, so the fallbacks below choose the
-            ' panel.
+            ' This branch takes Z from referencePosZ1. It sets no panel, so the fallbacks below
+            ' choose the panel.
             If createHoleDrawer.holeReferenceID = 0 Or createHoleDrawer.holeReferenceID = 20 Then
+                refPosZ1 = referencePosZ1
                 referencePosX1L = cabAreaIn.posYprop
                 referencePosX1R = cabAreaIn.posYprop + cabAreaIn.depthprop
                 refPosY1 = cabAreaIn.posXprop
@@ -135,7 +135,7 @@ Partial Module cabDrawingRight
                         drillingAngle = 1000
                         ' idPartConnection may already hold the front fallback from row 1. The
                         ' mirrored X hole goes to the back instead.
-                        If idPartConnection = -1 Or idPartConnection = idPart2practical Then
+                        If idPartConnection = -1 Or (idPartConnection = idPart2practical And (createHoleDrawer.holeReferenceID < 21 Or createHoleDrawer.holeReferenceID > 25)) Then
                             idPartConnection = idPart
                         End If
                         cabParameterList(cabParameterActive).cabPartList(idPartConnection).partDrillings.Add(New cabParts.Drilling(refPosY1 + createHoleDrawer.holePosY, referencePosX1R - createHoleDrawer.holePosX, refPosZ1 + createHoleDrawer.holePosZ, refPosY1 + createHoleDrawer.holePosY, referencePosX1R - createHoleDrawer.holePosX - createHoleDrawer.holeDirection.x * createHoleDrawer.holeDepth, refPosZ1 + createHoleDrawer.holePosZ, createHoleDrawer.holeDiameter, createHoleDrawer.holeDepth, createDrawer.drawerName & "_" & idDrilling, drillingAngle))
