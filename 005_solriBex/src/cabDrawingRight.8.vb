@@ -598,7 +598,7 @@ Partial Module cabDrawingRight
 
                                 Dim Diff_M3 As Double = (firstHolePosZ - (cabParameterList(cabParameterActive).cabRowOfHolesDist / 2) - zModHinges) Mod 32
 
-                                If countLoop = noOfCNCHinges + 1 And Math.Abs(Diff_M3) > 1 Then
+                                If countLoop = noOfCNCHinges + 1 And firstHolePosZ <> -1 And Math.Abs(Diff_M3) > 1 Then
                                     zModHinges = zModHinges + Diff_M3 + 32
                                 ElseIf firstHolePosZ <> -1 And countLoop > 0 Then
                                     zModHinges = zModHinges + Diff_M3
