@@ -28,10 +28,10 @@ Partial Module cabDrawingRight
 		Dim hStatic As Double = 0
 
 		For idColumnc = 0 To msC
-			' At level 1 the stored sizes are looked up under the ID string of the first
-			' right-hand area, not the parent's.
+			' At level 1 the stored sizes are looked up under the parent's ID string, the same
+			' key the areas are created with below.
 			If idLevelc = 1 Then
-				st = cabParameterList(cabParameterActive).cabAreaList(cabParameterList(cabParameterActive).firstAreaIDRight).cabAreaParameters.areaIDString & "_" & CStr(idColumnc + 1)
+				st = cabParameterList(cabParameterActive).cabAreaList(idCAParentc).cabAreaParameters.areaIDString & "_" & CStr(idColumnc + 1)
 			Else
 				st = cabParameterList(cabParameterActive).cabAreaList(idCAParentc).cabAreaParameters.areaIDString & "_" & CStr(idColumnc + 1)
 			End If
