@@ -548,6 +548,7 @@ Partial Module cabMath
             placedVerticesBottom(3) = New vec3DTC(0, valFromString(partOri.partListArray(3)), 0)
             placedVerticesTop(3) = New vec3DTC(0, valFromString(partOri.partListArray(3)), valFromString(partOri.partListArray(4)))
             placedVerticesBottom(4) = New vec3DTC(0, 0, 0)
+            placedVerticesTop(4) = New vec3DTC(0, 0, valFromString(partOri.partListArray(4)))
         ElseIf partOri.partName = cabConstants.nameCoverUp And partOri.partOrientation = "YZ-" And placedVerticesBottom.Count = 5 Then
             'bei aktueller Matrix 18.02.2020
             placedVerticesBottom(0) = New vec3DTC(0, 0, 0)
@@ -625,17 +626,17 @@ Partial Module cabMath
                 placedVerticesDrillings.Last.Z = Math.Round(placedVerticesDrillings.Last.Z, 1)
                 placedVerticesDrillingsPos1.Last.Z = Math.Round(placedVerticesDrillingsPos1.Last.Z, 1)
             ElseIf Vert.drillFace < 1000 Then
-                If Abs(placedVerticesDrillings.Last.X - cornerXMin) < 0.01 And Not cabParameterList.Item(partOri.partCabinetActive).cabAngleZprop = 0 Then
+                If Abs(placedVerticesDrillings.Last.X) < 0.01 And Not cabParameterList.Item(partOri.partCabinetActive).cabAngleZprop = 0 Then
                     drillFace = 0
-                ElseIf Abs(placedVerticesDrillings.Last.X - cornerXMax) < 0.01 And Not cabParameterList.Item(partOri.partCabinetActive).cabAngleZprop = 0 Then
+                ElseIf Abs(placedVerticesDrillings.Last.X - (cornerXMax - cornerXMin)) < 0.01 And Not cabParameterList.Item(partOri.partCabinetActive).cabAngleZprop = 0 Then
                     drillFace = 180
-                ElseIf Abs(placedVerticesDrillings.Last.X - (cornerXMin - (cabDimensions.roomWidth - (cabParameterList.Item(partOri.partCabinetActive).cabParaDepthprop - cabParameterList.Item(partOri.partCabinetActive).cabPosYprop)))) < 0.01 And cabParameterList.Item(partOri.partCabinetActive).cabAngleZprop = 90 Then
+                ElseIf Abs(placedVerticesDrillings.Last.X - (0 - (cabDimensions.roomWidth - (cabParameterList.Item(partOri.partCabinetActive).cabParaDepthprop - cabParameterList.Item(partOri.partCabinetActive).cabPosYprop)))) < 0.01 And cabParameterList.Item(partOri.partCabinetActive).cabAngleZprop = 90 Then
                     drillFace = 0
-                ElseIf Abs(placedVerticesDrillings.Last.X - (cornerXMax - (cabDimensions.roomWidth - (cabParameterList.Item(partOri.partCabinetActive).cabParaDepthprop - cabParameterList.Item(partOri.partCabinetActive).cabPosYprop)))) < 0.01 And cabParameterList.Item(partOri.partCabinetActive).cabAngleZprop = 90 Then
+                ElseIf Abs(placedVerticesDrillings.Last.X - (cornerXMax - cornerXMin - (cabDimensions.roomWidth - (cabParameterList.Item(partOri.partCabinetActive).cabParaDepthprop - cabParameterList.Item(partOri.partCabinetActive).cabPosYprop)))) < 0.01 And cabParameterList.Item(partOri.partCabinetActive).cabAngleZprop = 90 Then
                     drillFace = 180
-                ElseIf Abs(placedVerticesDrillings.Last.Y - cornerYMin) < 0.01 And Not cabParameterList.Item(partOri.partCabinetActive).cabAngleZprop = 0 Then
+                ElseIf Abs(placedVerticesDrillings.Last.Y) < 0.01 And Not cabParameterList.Item(partOri.partCabinetActive).cabAngleZprop = 0 Then
                     drillFace = 90
-                ElseIf Abs(placedVerticesDrillings.Last.Y - cornerYMax) < 0.01 And Not cabParameterList.Item(partOri.partCabinetActive).cabAngleZprop = 0 Then
+                ElseIf Abs(placedVerticesDrillings.Last.Y - (cornerYMax - cornerYMin)) < 0.01 And Not cabParameterList.Item(partOri.partCabinetActive).cabAngleZprop = 0 Then
                     drillFace = 270
                 ElseIf partOri.partName = nameRail And partOri.partOrientation = "XY" And partOri.lengthYprop > partOri.lengthXprop Then
                     ' Rails lying in XY that are longer in Y than in X use face minus cabinet
@@ -1005,7 +1006,7 @@ Partial Module cabMath
                         placedVerticesGroovesPos0.Last.X = Vert.groovePosX - partOri.posXprop - 20
                     End If
                     placedVerticesGroovesPos1(placedVerticesGroovesPos0.Count - 1).X = placedVerticesGroovesPos0(placedVerticesGroovesPos0.Count - 1).X + Vert.groovePosX1 - Vert.groovePosX
-                    placedVerticesGroovesPos1(placedVerticesGroovesPos0.Count - 1).X = Vert.groovePosX + Vert.grooveLength
+                    placedVerticesGroovesPos1(placedVerticesGroovesPos0.Count - 1).X = Vert.groovePosX - partOri.posXprop + Vert.grooveLength
                     If Abs(partOri.partLength - placedVerticesGroovesPos1(placedVerticesGroovesPos0.Count - 1).X) < 100 Or partOri.partLength < placedVerticesGroovesPos1(placedVerticesGroovesPos0.Count - 1).X Then
                         placedVerticesGroovesPos1(placedVerticesGroovesPos0.Count - 1).X = partOri.partLength
                     Else
@@ -1331,8 +1332,8 @@ Partial Module cabMath
                         End If
                     End If
                 ElseIf doorBeginning Then
-                    ' doorBeginning mirrors only X and keeps Y. This branch reads field 4 and
-                    ' vertex 3 unconditionally, so it needs five string fields and four vertices.
+                    ' doorBeginning mirrors only X and keeps Y. This branch reads vertex 3
+                    ' unconditionally, so it needs four vertices; a fifth string field is kept.
                     Dim strCutOriginal() As String = Split(Vert.cutoutString, "- ")
 
                     Dim strCutDimension() As String = Split(strCutOriginal.Last, "/")
@@ -1350,7 +1351,10 @@ Partial Module cabMath
                         newCutouts.Last.cutoutDepth = -1 * Vert.cutoutDepth
                         newCutouts.Last.cutoutVertices(0).Z = 1
                     End If
-                    Dim newCutoutString As String = strCutOriginal(0) + "- " & dblCutOutX & " / " & dblCutOutY & " / " & strCutDimension(2) & " / " & strCutDimension(3) & " / " & strCutDimension(4)
+                    Dim newCutoutString As String = strCutOriginal(0) + "- " & dblCutOutX & " / " & dblCutOutY & " / " & strCutDimension(2) & " / " & strCutDimension(3)
+                    If strCutDimension.Length > 4 Then
+                        newCutoutString = newCutoutString + " / " + strCutDimension(4)
+                    End If
 
                     If Vert.cutoutType = 1 Or Vert.cutoutType = 101 Then 'neu: Fehlerbehebung bei NUT-Kanvasbild in der Vorschau
                         newCutouts.Last.cutoutVertices(0).X = (cornerXMax - cornerXMin) - newCutouts.Last.cutoutVertices(0).X
@@ -1391,7 +1395,10 @@ Partial Module cabMath
                     If newY > 0 And newY <= 1 Then
                         newY = (cornerYMax - cornerYMin) * newY - valFromString(strCutDimension(2)) * newY
                     End If
-                    Dim newCutoutString As String = strCutOriginal(0) + "- " & newX & " / " & newY & " / " & strCutDimension(2) & " / " & strCutDimension(3) & " / " & strCutDimension(4)
+                    Dim newCutoutString As String = strCutOriginal(0) + "- " & newX & " / " & newY & " / " & strCutDimension(2) & " / " & strCutDimension(3)
+                    If strCutDimension.Length > 4 Then
+                        newCutoutString = newCutoutString + " / " + strCutDimension(4)
+                    End If
 
                     If Vert.cutoutType = 1 Or Vert.cutoutType = 101 Then
                         newCutouts.Last.cutoutVertices(0).X = newX
@@ -1427,8 +1434,8 @@ Partial Module cabMath
                     placedVerticesCutouts.Last.Z = Math.Round(placedVerticesCutouts.Last.Z - cornerZMin, CornerDigits)
                     newCutouts.Last.cutoutVertices.Add(placedVerticesCutouts.Last)
                     If INIRotate180 = "1" Then
-                        newCutouts.Last.cutoutVertices(0).X = (cornerXMax - cornerXMin) - newCutouts.Last.cutoutVertices(0).X
-                        newCutouts.Last.cutoutVertices(0).Y = (cornerYMax - cornerYMin) - newCutouts.Last.cutoutVertices(0).Y
+                        newCutouts.Last.cutoutVertices.Last.X = (cornerXMax - cornerXMin) - newCutouts.Last.cutoutVertices.Last.X
+                        newCutouts.Last.cutoutVertices.Last.Y = (cornerYMax - cornerYMin) - newCutouts.Last.cutoutVertices.Last.Y
 
                     End If
                 Next
@@ -1438,7 +1445,7 @@ Partial Module cabMath
                 newCutouts.Last.cutoutCornerRadius = Vert.cutoutCornerRadius
             End If
             Dim doorOutside As Boolean = False
-            If partOri.idPartStr.Contains("frontDR\") Then doorOutside = True
+            If partOri.idPartStr IsNot Nothing AndAlso partOri.idPartStr.Contains("frontDR\") Then doorOutside = True
 
             'Tuershenkel unten - eventuell um '85' machmal um '85' und machmal um -5-9- erweitern
             If INIRotate90 = "1" Or doorOutside Then
@@ -1468,7 +1475,7 @@ Partial Module cabMath
                     ' Outside door fronts rebuild the rectangle again with the unswapped position
                     ' and extents. For them, the final cutout matches the string's own values even
                     ' when INIRotate90 is also "1".
-                    If partOri.idPartStr.Contains("frontDR\") And doorOutside Then
+                    If doorOutside AndAlso partOri.idPartStr.Contains("frontDR\") Then
                         newCutoutString = strCutOriginal(0) + "- " & newY & " / " & newX & " / " & strCutDimension(2) & " / " & strCutDimension(3)
                         newCutouts.Last.cutoutVertices(0).X = newY
                         newCutouts.Last.cutoutVertices(0).Y = newX
