@@ -549,6 +549,7 @@ Partial Module cabMath
 
 
         If x1In < xIn Then
+            arctanPunkt1 = Math.Atan((y1In - yIn) / (x1In - xIn))
             arctanPunkt1 = arctanPunkt1 + 180 / 180 * Math.PI
         ElseIf Math.Abs(x1In - xIn) < 0.01 And y1In > yIn Then
             arctanPunkt1 = 90 / 180 * Math.PI
