@@ -41,12 +41,13 @@ Partial Module cabMath
     Public Function readRegistryCurrentUser(keyName As String, expectedString As String) As String
         Try
             Using regKey As Microsoft.Win32.RegistryKey = Microsoft.Win32.Registry.CurrentUser.OpenSubKey("SOFTWARE\TelteDex20XX", True)
-                ' "Nixi" marks a missing value. On that first read the marker itself is returned,
-                ' and expectedString is only stored for later reads.
+                ' "Nixi" marks a missing value. On that first read expectedString is stored and
+                ' returned.
                 Dim objectString As String = regKey.GetValue(keyName, "Nixi")
                 If objectString = "Nixi" Then
                     regKey.CreateSubKey(keyName)
                     regKey.SetValue(keyName, expectedString)
+                    objectString = expectedString
                 End If
                 Return objectString
             End Using
@@ -78,6 +79,7 @@ Partial Module cabMath
                 If objectString = "Nixi" Then
                     regKey.CreateSubKey(keyName)
                     regKey.SetValue(keyName, expectedString)
+                    objectString = expectedString
                 End If
                 Return objectString
             End Using
@@ -239,7 +241,9 @@ Partial Module cabMath
         Catch ex As Exception
             ' A new TopMost form as owner keeps the message in front of other windows. Any failure
             ' ends here, including a missing or locked file.
-            MessageBox.Show(New Form With {.TopMost = True}, fileToAdd & " :Kann nicht komprimiert werden!", "")
+            Using ownerForm As New Form With {.TopMost = True}
+                MessageBox.Show(ownerForm, fileToAdd & " :Kann nicht komprimiert werden!", "")
+            End Using
         End Try
     End Sub
 
