@@ -144,7 +144,7 @@ Partial Module cabMath
                                             ' Sub-columns reverse the same way as the main
                                             ' columns. With newV 2, "1_2_1_1" becomes "1_2_1$2"
                                             ' and "1_2_1_2" becomes "1_2_1$1".
-                                            cAP1.areaIDString = cAP.areaIDString & "$" & vDmri1(j - 1) & Mid(cAP1.areaIDString, Len(cAP1.areaIDString) + 1)
+                                            cAP1.areaIDString = cAP.areaIDString & "$" & vDmri1(j - 1) & Mid(cAP1.areaIDString, Len(cAP.areaIDString & "_" & vDprop1(j)) + 1)
                                             'find the cab area associated to this, and pass the WIDTH and ID
                                             For Each catmp In cabParameterList(cabParameterActive).cabAreaList
                                                 If catmp.cabAreaParameters.areaIDString = cAP1.areaIDString Then
@@ -329,10 +329,6 @@ Partial Module cabMath
         cabParameterList(cabParameterActive).cabEndLeftAngleDistWidthBackprop = cabParameterList(cabParameterActive).cabEndRightAngleDistWidthBackprop
         cabParameterList(cabParameterActive).cabEndRightAngleDistWidthBackprop = pp
 
-        pp = cabParameterList(cabParameterActive).cabEndLeftAngleDistWidthBackprop
-        cabParameterList(cabParameterActive).cabEndLeftAngleDistWidthBackprop = cabParameterList(cabParameterActive).cabEndRightAngleDistWidthBackprop
-        cabParameterList(cabParameterActive).cabEndRightAngleDistWidthBackprop = pp
-
         pp = cabParameterList(cabParameterActive).cabEndLeftAngleDistWidthLeftBackprop
         cabParameterList(cabParameterActive).cabEndLeftAngleDistWidthLeftBackprop = cabParameterList(cabParameterActive).cabEndRightAngleDistWidthRightBackprop
         cabParameterList(cabParameterActive).cabEndRightAngleDistWidthRightBackprop = pp
@@ -426,7 +422,7 @@ Partial Module cabMath
                     For Each cut1 In cut.partCutouts
                         ' The text before the first "-" is the cutout name, and the text after it
                         ' holds "/"-separated numbers.
-                        Dim split0() As String = Split(cut1.cutoutString, "-")
+                        Dim split0() As String = Split(cut1.cutoutString, "-", 2)
                         If split0.Count > 1 Then
                             Dim split1() As String = Split(split0(1), "/")
                             If split1.Length > 2 Then
@@ -449,7 +445,7 @@ Partial Module cabMath
             ElseIf cut.partOrientation = "XZ" Then
                 If cut.partCutouts.Count > 0 Then
                     For Each cut1 In cut.partCutouts
-                        Dim split0() As String = Split(cut1.cutoutString, "-")
+                        Dim split0() As String = Split(cut1.cutoutString, "-", 2)
                         Dim split1() As String = Split(split0(1), "/")
                         If split1.Length > 2 Then
                             ' On XZ parts the second number is negated instead, and it is written
