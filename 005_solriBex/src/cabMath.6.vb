@@ -73,7 +73,8 @@ Partial Module cabMath
 
         Next
 
-        jsonStr = Mid(jsonStr, 1, Len(jsonStr) - 1) & "]" & "}" 'removes last komma from string and adds close ]
+        If jsonStr.EndsWith(",") Then jsonStr = Mid(jsonStr, 1, Len(jsonStr) - 1)
+        jsonStr = jsonStr & "]" & "}" 'removes last komma from string and adds close ]
 
 
         Dim requestJ As New RestSharp.RestRequest("/api/cabinets/fixed-size", RestSharp.DataFormat.Json)
@@ -172,7 +173,7 @@ Partial Module cabMath
                 returnValue = obj.Count
 
 
-                Exit For
+                If i = chooseCab Then Exit For
 
             Next
 
@@ -219,7 +220,8 @@ Partial Module cabMath
 
         Next
 
-        jsonStr = Mid(jsonStr, 1, Len(jsonStr) - 1) & "]" & "}" 'removes last komma from string and adds close ]
+        If jsonStr.EndsWith(",") Then jsonStr = Mid(jsonStr, 1, Len(jsonStr) - 1)
+        jsonStr = jsonStr & "]" & "}" 'removes last komma from string and adds close ]
 
 
         Dim requestJ As New RestSharp.RestRequest("/api/cabinets/dynamic-size", RestSharp.DataFormat.Json)
@@ -292,7 +294,7 @@ Partial Module cabMath
 
                 End If
                 returnValue = obj.Count
-                Exit For
+                If i = chooseCab Then Exit For
             Next
 
             If cabAreaActive = 0 And obj.Count > 0 And listOfSections.Count > 0 Then
@@ -590,6 +592,7 @@ Partial Module cabMath
             If startPelraToCustomer = False Then
                 MessageBox.Show(New Form With {.TopMost = True}, exp.Message)
             End If
+            aStream.Close()
             Exit Sub
         End Try
 
@@ -644,7 +647,7 @@ Partial Module cabMath
         End If
 
         If partIN.idPartStr.Contains("_front") Then
-            checkPartIsFront = False
+            checkPartIsFront = True
         Else
             checkPartIsFront = False
         End If
@@ -677,6 +680,7 @@ Partial Module cabMath
 
         'Take the screenshot from the upper left corner to the right bottom corner
         GFX.CopyFromScreen(Form.ActiveForm.Bounds.Location, New Point(0, 0), Form.ActiveForm.Bounds.Size)
+        GFX.Dispose()
 
         'Save the screenshot to the program folder
         screenShot.Save(Application.StartupPath & "\screenshot.bmp")
