@@ -175,13 +175,6 @@ Partial Module cabMath
                                                 partID2IN, cabParameterList(cabParameterActive).partType(cabParameterList(cabParameterActive).cabPartList(partID2IN).partType).partTypeThickness, cabParameterList(cabParameterActive).cabPartList(partID2IN).rotateYprop,
                                                 0, 0, rot1, "XY", cabP1.lengthYprop, cabP1.lengthXprop, 0, 0))
                                     End If
-
-                                    cabParameterList_cabConnectionAreas_Add(cabParameterActive,
-                                        New connectionAreas(cabP1.posXprop, cabP1.posYprop, cabP1.posZprop,
-                                            cabP1.posXprop + cabP1.lengthXprop, cabP1.posYprop + cabP1.lengthYprop, cabP1.posZprop,
-                                            partID1IN, cabParameterList(cabParameterActive).partType(cabParameterList(cabParameterActive).cabPartList(partID1IN).partType).partTypeThickness, cabParameterList(cabParameterActive).cabPartList(partID1IN).rotateYprop,
-                                            partID2IN, cabParameterList(cabParameterActive).partType(cabParameterList(cabParameterActive).cabPartList(partID2IN).partType).partTypeThickness, cabParameterList(cabParameterActive).cabPartList(partID2IN).rotateYprop,
-                                            0, 0, rot1, "XY", cabP1.lengthYprop, cabP1.lengthXprop, 0, 0))
                                 End If
                             End If
                         ElseIf cabPC.partOrientation = "XZ" Or cabPC.partOrientation = "XZ-" Then
@@ -656,7 +649,7 @@ Partial Module cabMath
                                                 180, 0, rot1, "YZ", cabP1.lengthZprop, cabP1.lengthYprop, 0, 0))
                                     ElseIf Math.Abs(cabP1.posXprop - (cabPC.posXprop + cabPC.lengthXprop)) < 0.1 Then
                                         cabParameterList_cabConnectionAreas_Add(cabParameterActive,
-                                            New connectionAreas(cabP1.posXprop, cabP1.posYprop, cabP1.posZprop + cabP1.lengthZprop,
+                                            New connectionAreas(cabP1.posXprop, cabP1.posYprop, cabP1.posZprop,
                                                 cabP1.posXprop, cabP1.posYprop + cabP1.lengthYprop, cabP1.posZprop + cabP1.lengthZprop,
                                                 partID1IN, cabParameterList(cabParameterActive).partType(cabParameterList(cabParameterActive).cabPartList(partID1IN).partType).partTypeThickness, cabParameterList(cabParameterActive).cabPartList(partID1IN).rotateYprop,
                                                 partID2INx, cabParameterList(cabParameterActive).partType(cabParameterList(cabParameterActive).cabPartList(partID2INx).partType).partTypeThickness, cabParameterList(cabParameterActive).cabPartList(partID2INx).rotateYprop,
