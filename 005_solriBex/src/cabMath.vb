@@ -24,7 +24,7 @@ Partial Module cabMath
         ' branches, so its value after the first stage still steers how the part is laid flat.
         Dim changeAngle As Boolean = False 'Drehen um den Anvle bei Türen, falls gedreht, also das die Tür nicht an der Wand steht
 
-        ' Only this check and the front/blind blocks further down guard idPartStr against Nothing.
+        ' This check and the later tests on idPartStr guard it against Nothing.
         If Not partOri.idPartStr Is Nothing Then
             ' A door counts as slanted when the absolute value of rotateZprop is not 0, 90 or 270;
             ' e.g. 45 or 180 sets the flag, while -90 gives Abs 90 and leaves it False. Any
@@ -100,7 +100,7 @@ Partial Module cabMath
             If partOri.partOrientation = "XYZ" And partOri.partName = cabConstants.nameBlendeUnten And Math.Abs(partOri.lengthXprop - partOri.partThickness) < 0.1 Then '20220529
                 vertexBack = rotateVertexY(vertOri, partOri.rotateYprop, (New vec3DTC(partOri.posXprop, partOri.posYprop, partOri.posZprop)))
 
-            ElseIf partOri.idPartStr.Contains("COUNTER_") Then
+            ElseIf partOri.idPartStr IsNot Nothing AndAlso partOri.idPartStr.Contains("COUNTER_") Then
                 'blatt -> Konterlattung für Böden und Anschlüsse 20210203
                 vertexBack = rotateVertexZ(vertOri, partOri.rotateZprop, (New vec3DTC(partOri.posXprop, partOri.posYprop, partOri.posZprop)))
 
@@ -245,7 +245,7 @@ Partial Module cabMath
         If Not angleArc = 0 Then
             vertexBack = rotateVertexZ(vertexBack, angleArc / Math.PI * 180, New vec3DTC(partOri.posXprop, partOri.posYprop, partOri.posZprop))
 
-            If partOri.idPartStr.Contains("front") Or partOri.idPartStr.Contains("blind") Then '20231128 Drehpunkt stimmt, bei grober DXF aber default Attribute nicht, grober DXF dreht immer um den Z-Punkt auch wenn unerwünscht.
+            If partOri.idPartStr IsNot Nothing AndAlso (partOri.idPartStr.Contains("front") Or partOri.idPartStr.Contains("blind")) Then '20231128 Drehpunkt stimmt, bei grober DXF aber default Attribute nicht, grober DXF dreht immer um den Z-Punkt auch wenn unerwünscht.
                 ' Fronts and blinds on a positive arc get a further -90 Z turn; a negative arc
                 ' leaves them as turned above.
                 If angleArc > 0 Then
@@ -342,7 +342,7 @@ Partial Module cabMath
 
         ' YZ- cover-up parts get three successive 90 turns about X, Y and Z about the part
         ' position.
-        If partOri.idPartStr.Contains(cabConstants.nameCoverUp) And partOri.partOrientation = "YZ-" Then '20240424
+        If partOri.idPartStr IsNot Nothing AndAlso (partOri.idPartStr.Contains(cabConstants.nameCoverUp) And partOri.partOrientation = "YZ-") Then '20240424
             vertexBack = rotateVertexX(vertexBack, 90, (New vec3DTC(partOri.posXprop, partOri.posYprop, partOri.posZprop)))
             vertexBack = rotateVertexY(vertexBack, 90, (New vec3DTC(partOri.posXprop, partOri.posYprop, partOri.posZprop)))
             vertexBack = rotateVertexZ(vertexBack, 90, (New vec3DTC(partOri.posXprop, partOri.posYprop, partOri.posZprop)))
