@@ -899,8 +899,8 @@ Public Class cabParts
         partListArray(94) = "0"
         ' Column 95 takes the project name as it stands now. If it is empty and the last opened
         ' file exists, nameProjectStr is derived from the file name without the .tc3d extension
-        ' (not under startPelraTo). Because column 95 was already read, that name appears only in
-        ' later rows; an empty column gets a fixed default.
+        ' (not under startPelraTo). Column 95 is then set again from the derived name; an empty
+        ' column gets a fixed default.
         partListArray(95) = nameProjectStr
         If nameProjectStr = "" And lastOpenedFile <> "" Then
             If File.Exists(lastOpenedFile) Then
@@ -911,6 +911,7 @@ Public Class cabParts
                 End If
             End If
         End If
+        partListArray(95) = nameProjectStr
         If partListArray(95) = "" Then partListArray(95) = "TelteDex"
         partListArray(97) = nameProjectCustomerStr
         partListArray(98) = nameProjectInfoStr
