@@ -34,7 +34,7 @@ Partial Public Module changeVarsUI
             ' equal; 100.04 and 99.96 both become 100.0. The later depth test reads only Item(0),
             ' so the first match in list order decides.
             Dim cabConnectionAreaSearchIN = (From cabConnectionAreas In globalVars.cabParameterList(cabParameterActiveIN).cabConnectionAreas
-            Where (Math.Round(valVar.connectionAreaPSX, 1) >= Math.Round(cabConnectionAreas.connectionAreaPSX, 1) _
+            Where (Math.Round(valVar.connectionAreaPSX, 1) <= Math.Round(cabConnectionAreas.connectionAreaPSX, 1) _
                     AndAlso Math.Round(cabConnectionAreas.connectionAreaPSX, 1) <= Math.Round(valVar.connectionAreaPSX + cabMath.calcWidthTolerance() + 0.5, 1) _
                    )).ToList()
 
@@ -229,8 +229,8 @@ Partial Public Module changeVarsUI
 
                             If cabConnectionAreaSearchINM3.Count > 0 And valVar.connectionAreaPEY - valVar.connectionAreaPSY > 15 Then
                                 If checkVersionOK(202619) Then
-                                    valVar.connectionAreaPSZ += offsetAtVertical
-                                    valVar.connectionAreaPEZ += offsetAtVertical
+                                    valVar.connectionAreaPSY += offsetAtVertical
+                                    valVar.connectionAreaPEY += offsetAtVertical
                                     If globalVars.startPelraTo Then
                                         cabConnectionAreaSearchINM3(0).connectionAreaPSY -= offsetAtVertical
                                         cabConnectionAreaSearchINM3(0).connectionAreaPEY -= offsetAtVertical
@@ -504,7 +504,6 @@ Partial Public Module changeVarsUI
                 Math.Abs(globalVars.cabParameterList(cabParameterActive).cabPartList(valVar.connectionAreaPartID2).angleFrontprop) = 45 And
                 Not globalVars.cabParameterList(cabParameterActive).cabPartList(valVar.connectionAreaPartID1).partName = nameRW Then
                 globalVars.cabParameterList(cabParameterActiveIN).cabConnectionAreas(globalVars.cabParameterList(cabParameterActiveIN).cabConnectionAreas.Count - 1).connectionAreaPSY += globalVars.cabParameterList(cabParameterActive).cabPartList(valVar.connectionAreaPartID2).partThickness
-                globalVars.cabParameterList(cabParameterActiveIN).cabConnectionAreas(globalVars.cabParameterList(cabParameterActiveIN).cabConnectionAreas.Count - 1).connectionAreaPSY = -globalVars.cabDepth
             End If
 
             ' The visible front edge test applies only to an XY part meeting a YZ part, in either
