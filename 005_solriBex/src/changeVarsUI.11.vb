@@ -37,7 +37,7 @@ Partial Public Module changeVarsUI
                 cabAreaLast.connectionAreaLengthDirection = "X"
                 ' When cabEndLeftprop is 5 and part 2's parent area has idSubAreaprop 1, the X
                 ' length is recorded as reversed.
-                If cabParameterList(cabParameterActiveIN).cabEndLeftprop = 5 And cabParameterList(cabParameterActiveIN).cabAreaList(cabParameterList(cabParameterActiveIN).cabPartList(cabAreaLast.connectionAreaPartID2).idParentAreaprop).idSubAreaprop = 1 Then
+                If cabParameterList(cabParameterActiveIN).cabEndLeftprop = 5 And cabParameterList(cab2ID).cabAreaList(cabParameterList(cab2ID).cabPartList(cabAreaLast.connectionAreaPartID2).idParentAreaprop).idSubAreaprop = 1 Then
                     cabAreaLast.connectionAreaLengthDirection = "X-"
                 End If
             Else
