@@ -48,9 +48,9 @@ Partial Public Module changeVarsUI
                 globalVars.cabParameterList(globalVars.cabParameterActive).cabPartList(idPartIN).posZprop, 2) And
             valVar.drillPosZ1 > valVar.drillPosZ)) Then
         Else
-            ' Any exception while adding or tagging ends the Sub silently. If it is thrown after
-            ' Add, for example by a Nothing caID or a Nothing direction string, the drilling stays
-            ' in the list with no clash check and no edge handling.
+            ' Any exception while adding or tagging is passed on to the caller. If it is thrown after
+            ' Add, for example by a Nothing caID or a Nothing direction string, the drilling is
+            ' taken out of the list again.
             Try
                 globalVars.cabParameterList(globalVars.cabParameterActive).cabPartList(idPartIN).partDrillings.Add(
                     valVar)
@@ -97,7 +97,8 @@ Partial Public Module changeVarsUI
                         .Last.drillFaceAngle = 90
                 End If
             Catch ex As Exception
-                Exit Sub
+                globalVars.cabParameterList(globalVars.cabParameterActive).cabPartList(idPartIN).partDrillings.Remove(valVar)
+                Throw
             End Try
 
             ' Edge values are stored as text that may use a decimal comma. Val reads only a dot
