@@ -31,7 +31,8 @@ Partial Public Module changeVarsUI
             AndAlso (Math.Round(valVar.drillPosZ, 2) > Math.Round(cabParameterList(cabParameterActiveIN).cabPartList(idPartIN).posZprop + cabParameterList(cabParameterActiveIN).cabPartList(idPartIN).lengthZprop, 2) _
             OrElse Math.Round(valVar.drillPosZ1, 2) < Math.Round(cabParameterList(cabParameterActiveIN).cabPartList(idPartIN).posZprop, 2)) Then Exit Sub
 
-        ' If adding or tagging throws, the sub ends here and no edge entry is changed.
+        ' If adding or tagging throws, the drilling is taken out again, no edge entry is changed
+        ' and the error is passed on to the caller.
         Try
             cabParameterList(cabParameterActiveIN).cabPartList(idPartIN).partDrillings.Add(valVar)
             ' Last is the entry just appended, so the tags below go to the stored drilling.
@@ -56,7 +57,8 @@ Partial Public Module changeVarsUI
                 Last.drillFaceAngle = 90
             End If
         Catch ex As Exception
-            Exit Sub
+            cabParameterList(cabParameterActiveIN).cabPartList(idPartIN).partDrillings.Remove(valVar)
+            Throw
         End Try
 
         ' Val reads only a dot as the decimal separator, so the comma is swapped first: "0,8"
