@@ -252,12 +252,12 @@ Partial Public Module changeVarsUI
 
             ' SaveCabsJPG "1" saves screenshots; "2" adds one CSV per cabinet. "$$$" becomes the
             ' 1-based cabinet number, e.g. "Plan_K_3.csv" for index 2.
-            If INI.Lesen("Display", "SaveCabsJPG", globalVars.iniTelteDex) = "1" Then
+            If Not SaveStr = "" And INI.Lesen("Display", "SaveCabsJPG", globalVars.iniTelteDex) = "1" Then
                 Dim fname As String = Replace(SaveStr, ".tc3d", "_K_$$$.jpg")
                 TelteDex2017.saveScreenshots(fname, True)
             End If
 
-            If INI.Lesen("Display", "SaveCabsJPG", globalVars.iniTelteDex) = "2" Then
+            If Not SaveStr = "" And INI.Lesen("Display", "SaveCabsJPG", globalVars.iniTelteDex) = "2" Then
                 Dim fname As String = Replace(SaveStr, ".tc3d", "_K_$$$.jpg")
                 TelteDex2017.saveScreenshots(fname, True)
                 Dim fname2 As String = Replace(SaveStr, ".tc3d", "_K_$$$.csv")
@@ -416,8 +416,9 @@ Partial Public Module changeVarsUI
                     ' The render is four times the viewport size, e.g. 800x600 becomes 3200x2400.
                     ' The PNG path is upper-cased here. A failed render is reported, and the
                     ' viewport is restored in either case.
-                    Dim imgPNG As Bitmap = TelteDex2017.Model1.RenderToBitmap(New Size(TelteDex2017.Model1.Width * 4, TelteDex2017.Model1.Height * 4))
-                    imgPNG.Save(Replace(SaveStr.ToUpper, ".TC3D", ".PNG"), Imaging.ImageFormat.Png)
+                    Using imgPNG As Bitmap = TelteDex2017.Model1.RenderToBitmap(New Size(TelteDex2017.Model1.Width * 4, TelteDex2017.Model1.Height * 4))
+                        imgPNG.Save(Replace(SaveStr.ToUpper, ".TC3D", ".PNG"), Imaging.ImageFormat.Png)
+                    End Using
                 Catch ex As Exception
                     MsgBox("Auflösung zu hoch!")
                 End Try
@@ -437,7 +438,7 @@ Partial Public Module changeVarsUI
                 Dim bmp As Bitmap = Nothing
                 Try
                     bmp = TelteDex2017.Model1.RenderToBitmap(New Size(TelteDex2017.Model1.Width * 4, TelteDex2017.Model1.Height * 4))
-                    bmp.Save(Replace(SaveStr, ".tc3d", ".png"), Imaging.ImageFormat.Png)
+                    bmp.Save(Replace(SaveStr, ".tc3d", ".png", Compare:=CompareMethod.Text), Imaging.ImageFormat.Png)
                     pngBild = True
                 Catch ex As Exception
 
@@ -451,6 +452,7 @@ Partial Public Module changeVarsUI
                     SHOPData.PictureBox1.Image = newBild
 
                 End If
+                If Not IsNothing(bmp) Then bmp.Dispose()
                 SHOPData.LabelX1.Text = globalVars.useLanguage.msgWettbewerb
                 SHOPData.ShowDialog()
 
@@ -464,11 +466,11 @@ Partial Public Module changeVarsUI
 
                     Dim veinname() As String = Split(SaveStr, "\")
                     Dim uploadName As String = reduzName & "_" & veinname.Last
-                    Dim uploadName2 As String = reduzName & "_" & Replace(veinname.Last, ".tc3d", ".png")
+                    Dim uploadName2 As String = reduzName & "_" & Replace(veinname.Last, ".tc3d", ".png", Compare:=CompareMethod.Text)
                     protectAPP.UploadFile(SaveStr, "ftp://upload.example/archive/uploads/" & uploadName, "<FTP_USER>", "<FTP_PASSWORD>")
 
                     If pngBild = True Then
-                        protectAPP.UploadFile(Replace(SaveStr, ".tc3d", ".png"), "ftp://upload.example/archive/uploads/" & uploadName2, "<FTP_USER>", "<FTP_PASSWORD>")
+                        protectAPP.UploadFile(Replace(SaveStr, ".tc3d", ".png", Compare:=CompareMethod.Text), "ftp://upload.example/archive/uploads/" & uploadName2, "<FTP_USER>", "<FTP_PASSWORD>")
                     End If
 
 
@@ -483,15 +485,16 @@ Partial Public Module changeVarsUI
                     TelteDex2017.writeCorpora(False)
                 End If
 
-                If System.IO.File.Exists(Replace(autoSaveStr, ".tc3d", ".txt")) Then
-                    Kill(Replace(autoSaveStr, ".tc3d", ".txt"))
+                If System.IO.File.Exists(Replace(autoSaveStr, ".tc3d", ".txt", Compare:=CompareMethod.Text)) Then
+                    Kill(Replace(autoSaveStr, ".tc3d", ".txt", Compare:=CompareMethod.Text))
                 End If
                 If System.IO.File.Exists(Application.StartupPath & "\corpora.txt") Then
-                    System.IO.File.Copy(Application.StartupPath & "\corpora.txt", Replace(autoSaveStr, ".tc3d", ".txt"))
+                    System.IO.File.Copy(Application.StartupPath & "\corpora.txt", Replace(autoSaveStr, ".tc3d", ".txt", Compare:=CompareMethod.Text))
                     Kill(Application.StartupPath & "\corpora.txt")
                 End If
-                Dim imgJPG As Bitmap = TelteDex2017.Model1.RenderToBitmap(New Size(TelteDex2017.Model1.Width * 4, TelteDex2017.Model1.Height * 4))
-                imgJPG.Save(Replace(autoSaveStr, ".tc3d", ".jpg"), Imaging.ImageFormat.Jpeg)
+                Using imgJPG As Bitmap = TelteDex2017.Model1.RenderToBitmap(New Size(TelteDex2017.Model1.Width * 4, TelteDex2017.Model1.Height * 4))
+                    imgJPG.Save(Replace(autoSaveStr, ".tc3d", ".jpg", Compare:=CompareMethod.Text), Imaging.ImageFormat.Jpeg)
+                End Using
             End If
             'Startfile setzen
             If saveStandard = 1 And System.IO.File.Exists(globalVars.startFileNameNet & "\tcStart.tc3d") Then
