@@ -450,6 +450,7 @@ Partial Public Module changeVarsUI
                   tempListPart(0).partListArray(2) = tempListPart(0).lengthXprop
                 End If
                 ' The neighbour takes over this part's length. Example: 600 + 400 = 1000.
+                Dim oldLengthX As Double = tempListPart(0).lengthXprop
                 tempListPart(0).lengthXprop = tempListPart(0).lengthXprop + valVar.lengthXprop
 
                 ' Each Scale call divides the new length by the length still stored in the list
@@ -457,7 +458,7 @@ Partial Public Module changeVarsUI
                 ' a factor of about 1.667.
                 If valVar.partName.StartsWith(profileStr) Then
                   TelteDex2017.Model1.Entities(tempListPart(0).idPartCAD).Scale(New Point3D(tempListPart(0).posXprop, tempListPart(0).posYprop, tempListPart(0).posZprop), tempListPart(0).lengthXprop / tempListPart(0).partListArray(3), 1, 1)
-                  Dim tempProfileListFront As List(Of cabParts) = cabParameterList(tempLastId).cabPartList.Where(Function(a) a.partName = nameProfile + "_" + tempListPart(0).lengthXprop.ToString And a.partCabinetActive = cabParameterActive - 1).ToList
+                  Dim tempProfileListFront As List(Of cabParts) = cabParameterList(tempLastId).cabPartList.Where(Function(a) a.partName = nameProfile + "_" + oldLengthX.ToString And a.partCabinetActive = cabParameterActive - 1).ToList
                   If tempProfileListFront.Count > 0 Then
                     tempProfileListFront(0).partName = nameProfile + "_" + tempListPart(0).lengthXprop.ToString
                     ' Column 22 of the matching profile entry is scaled by the same ratio.
@@ -662,14 +663,15 @@ Partial Public Module changeVarsUI
                 End If
 
                 ' The ratio is taken from column 2 at first. Profiles, and parts whose column 3 is
-                ' larger and equals the new Y length, use column 3 instead.
+                ' larger and equals the old Y length, use column 3 instead.
+                Dim oldLengthY As Double = tempListPart(0).lengthYprop
                 tempListPart(0).lengthYprop = tempListPart(0).lengthYprop + valVar.lengthYprop
                 Dim sclY As Double = tempListPart(0).lengthYprop / Val(tempListPart(0).partListArray(2))
 
                 If valVar.partName.StartsWith(profileStr) Then
                   sclY = tempListPart(0).lengthYprop / Val(tempListPart(0).partListArray(3))
                   tempListPart(0).partListArray(3) = tempListPart(0).lengthYprop
-                ElseIf Val(tempListPart(0).partListArray(3)) > Val(tempListPart(0).partListArray(2)) And Val(tempListPart(0).partListArray(3)) = tempListPart(0).lengthYprop Then
+                ElseIf Val(tempListPart(0).partListArray(3)) > Val(tempListPart(0).partListArray(2)) And Val(tempListPart(0).partListArray(3)) = oldLengthY Then
                   sclY = tempListPart(0).lengthYprop / Val(tempListPart(0).partListArray(3))
                   tempListPart(0).partListArray(3) = tempListPart(0).lengthYprop
                 Else
@@ -706,11 +708,11 @@ Partial Public Module changeVarsUI
                 If partDetailsLastKantNr07.partTextureName = "__EDGE__" Then TelteDex2017.Model1.Entities(TelteDex2017.Model1.Entities.Count - 4).Visible = False
                 If partDetailsLastKantNr08.partTextureName = "__EDGE__" Then TelteDex2017.Model1.Entities(TelteDex2017.Model1.Entities.Count - 5).Visible = False
 
-                tempListPart(0).partListArray(28) = tempListPart(0).lengthXprop
+                tempListPart(0).partListArray(28) = tempListPart(0).lengthYprop
                 If valVar.partName = nameSichtRückwand Then
-                  tempListPart(0).partListArray(47) = tempListPart(0).lengthXprop
+                  tempListPart(0).partListArray(47) = tempListPart(0).lengthYprop
                 Else
-                  tempListPart(0).partListArray(46) = tempListPart(0).lengthXprop
+                  tempListPart(0).partListArray(46) = tempListPart(0).lengthYprop
                 End If
 
                 tempListPart(0).partListArray(44) = Math.Round(valFromString(tempListPart(0).partListArray(2)) * valFromString(tempListPart(0).partListArray(3)) / 1000000, 2)
@@ -848,11 +850,11 @@ Partial Public Module changeVarsUI
                 If partDetailsLastKantNr07.partTextureName = "__EDGE__" Then TelteDex2017.Model1.Entities(TelteDex2017.Model1.Entities.Count - 4).Visible = False
                 If partDetailsLastKantNr08.partTextureName = "__EDGE__" Then TelteDex2017.Model1.Entities(TelteDex2017.Model1.Entities.Count - 5).Visible = False
 
-                tempListPart(0).partListArray(28) = tempListPart(0).lengthXprop
+                tempListPart(0).partListArray(28) = tempListPart(0).lengthYprop
                 If valVar.partName = nameSichtRückwand Then
-                  tempListPart(0).partListArray(47) = tempListPart(0).lengthXprop
+                  tempListPart(0).partListArray(47) = tempListPart(0).lengthYprop
                 Else
-                  tempListPart(0).partListArray(46) = tempListPart(0).lengthXprop
+                  tempListPart(0).partListArray(46) = tempListPart(0).lengthYprop
                 End If
 
                 tempListPart(0).partListArray(44) = Math.Round(valFromString(tempListPart(0).partListArray(2)) * valFromString(tempListPart(0).partListArray(3)) / 1000000, 2)
@@ -1049,13 +1051,14 @@ Partial Public Module changeVarsUI
               End If
             End If
             If testLength = True Then
+              Dim oldProfileLengthX As Double = tempListPart(0).lengthXprop
               tempListPart(0).lengthXprop = tempListPart(0).lengthXprop + valVar.lengthXprop
 
               ' The scale ratio uses the old column 3. Columns 2 and 3 are both set to the new
               ' length only after the profile entry has been updated.
               TelteDex2017.Model1.Entities(tempListPart(0).idPartCAD).Scale(New Point3D(tempListPart(0).posXprop, tempListPart(0).posYprop, tempListPart(0).posZprop), tempListPart(0).lengthXprop / tempListPart(0).partListArray(3), 1, 1)
 
-              Dim tempProfileListSide As List(Of cabParts) = cabParameterList(cabParameterActive).cabPartList.Where(Function(a) a.partName = nameProfile + "_" + tempListPart(0).lengthXprop.ToString And a.partCabinetActive = cabParameterActive - 1).ToList
+              Dim tempProfileListSide As List(Of cabParts) = cabParameterList(cabParameterActive).cabPartList.Where(Function(a) a.partName = nameProfile + "_" + oldProfileLengthX.ToString And a.partCabinetActive = cabParameterActive - 1).ToList
               If tempProfileListSide.Count > 0 Then
                 tempProfileListSide(0).partName = nameProfile + "_" + tempListPart(0).lengthXprop.ToString
                 ' Column 22 is scaled by new length / old column 3. Example: 8 × 900 / 600 = 12.
@@ -1103,7 +1106,7 @@ Partial Public Module changeVarsUI
               ' fixed. Its position is moved back afterwards.
               TelteDex2017.Model1.Entities(tempListPart(0).idPartCAD).Scale(New Point3D(tempListPart(0).posXprop, tempListPart(0).posYprop + yPosStart, tempListPart(0).posZprop), 1, 1 * tempListPart(0).lengthYprop / tempListPart(0).partListArray(3), 1)
 
-              Dim tempProfileListSide As List(Of cabParts) = cabParameterList(cabParameterActive).cabPartList.Where(Function(a) a.partName = nameProfile + "_" + tempListPart(0).lengthYprop.ToString And a.partCabinetActive = cabParameterActive - 1).ToList
+              Dim tempProfileListSide As List(Of cabParts) = cabParameterList(cabParameterActive).cabPartList.Where(Function(a) a.partName = nameProfile + "_" + yPosStart.ToString And a.partCabinetActive = cabParameterActive - 1).ToList
               If tempProfileListSide.Count > 0 Then
                 tempProfileListSide(0).partName = nameProfile + "_" + tempListPart(0).lengthYprop.ToString
                 tempProfileListSide(0).partListArray(22) = valFromString(tempProfileListSide(0).partListArray(22)) * (valFromString(tempListPart(0).lengthYprop.ToString) / valFromString(tempListPart(0).partListArray(3)))
@@ -1146,10 +1149,11 @@ Partial Public Module changeVarsUI
             If testLength = True Then
               ' At 270° the pivot is the neighbour's position, so it grows toward +Y and its
               ' position is not changed.
+              Dim oldProfileLengthY As Double = tempListPart(0).lengthYprop
               tempListPart(0).lengthYprop = tempListPart(0).lengthYprop + valVar.lengthYprop
               TelteDex2017.Model1.Entities(tempListPart(0).idPartCAD).Scale(New Point3D(tempListPart(0).posXprop, tempListPart(0).posYprop, tempListPart(0).posZprop), 1, tempListPart(0).lengthYprop / tempListPart(0).partListArray(3), 1)
 
-              Dim tempProfileListSide As List(Of cabParts) = cabParameterList(cabParameterActive).cabPartList.Where(Function(a) a.partName = nameProfile + "_" + tempListPart(0).lengthYprop.ToString And a.partCabinetActive = cabParameterActive - 1).ToList
+              Dim tempProfileListSide As List(Of cabParts) = cabParameterList(cabParameterActive).cabPartList.Where(Function(a) a.partName = nameProfile + "_" + oldProfileLengthY.ToString And a.partCabinetActive = cabParameterActive - 1).ToList
 
               If tempProfileListSide.Count > 0 Then
                 tempProfileListSide(0).partName = nameProfile + "_" + tempListPart(0).lengthYprop.ToString
