@@ -33,15 +33,17 @@ Partial Public Module changeVarsUI
             ' Wall origin is copied only when a wall polygon with at least two points exists.
             If valVar2 >= 0 And valVar3 >= 0 And globalVars.cabWallPolygon.Count >= 2 Then
                 ' The target origin is created before its fields are written. x, y and
-                ' edgePosition are copied, but z is not.
+                ' edgePosition are copied when the neighbour has an origin, but z is not.
                 If globalVars.cabParameterList.Item(valVar1).cabWallOrigin Is Nothing Then globalVars.cabParameterList.Item(valVar1).cabWallOrigin = New vec3DTC(0, 0, 0, "")
 
                 globalVars.cabParameterList.Item(valVar1).cabPosAngle = globalVars.cabParameterList.Item(valVar2).cabPosAngle
                 globalVars.cabParameterList.Item(valVar1).cabWall = globalVars.cabParameterList.Item(valVar2).cabWall
                 globalVars.cabParameterList.Item(valVar1).cabAngleZprop = globalVars.cabParameterList.Item(valVar2).cabAngleZprop
-                globalVars.cabParameterList.Item(valVar1).cabWallOrigin.x = globalVars.cabParameterList.Item(valVar2).cabWallOrigin.x
-                globalVars.cabParameterList.Item(valVar1).cabWallOrigin.y = globalVars.cabParameterList.Item(valVar2).cabWallOrigin.y
-                globalVars.cabParameterList.Item(valVar1).cabWallOrigin.edgePosition = globalVars.cabParameterList.Item(valVar2).cabWallOrigin.edgePosition
+                If globalVars.cabParameterList.Item(valVar2).cabWallOrigin IsNot Nothing Then
+                    globalVars.cabParameterList.Item(valVar1).cabWallOrigin.x = globalVars.cabParameterList.Item(valVar2).cabWallOrigin.x
+                    globalVars.cabParameterList.Item(valVar1).cabWallOrigin.y = globalVars.cabParameterList.Item(valVar2).cabWallOrigin.y
+                    globalVars.cabParameterList.Item(valVar1).cabWallOrigin.edgePosition = globalVars.cabParameterList.Item(valVar2).cabWallOrigin.edgePosition
+                End If
 
             ElseIf valVar2 >= 0 And valVar3 >= 0 Then
 
