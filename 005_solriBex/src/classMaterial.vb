@@ -183,11 +183,14 @@ Public Class PartTypes 'class for part types in the part type db
             ' entry. Its ID is 0, its colour is White, and prices and other fields are not carried
             ' over.
             partTypePanel = New Panels(cabPanelList.Item(0).panelName, cabPanelList.Item(0).panelThickness, cabPanelList.Item(0).panelTexture, 0)
-            ' Veneers and surfaces share one Try. If the veneer lookup throws, for example on an
-            ' empty list, both surfaces are also left as Nothing and count as 0 thickness.
+            ' Veneers and surfaces each have their own Try. If a lookup throws, for example on an
+            ' empty list, only those layers are left as Nothing and count as 0 thickness.
             Try
                 partTypeVeneerInside = New Veneers(cabVeneerList.Item(0).veneerName, cabVeneerList.Item(0).veneerThickness, cabVeneerList.Item(0).veneerTexture, 0)
                 partTypeVeneerOutside = New Veneers(cabVeneerList.Item(0).veneerName, cabVeneerList.Item(0).veneerThickness, cabVeneerList.Item(0).veneerTexture, 0)
+            Catch ex As Exception
+            End Try
+            Try
                 partTypeSurfaceInside = New Surfaces(cabSurfaceList.Item(0).surfaceName, cabSurfaceList.Item(0).surfaceThickness, cabSurfaceList.Item(0).surfaceTexture, 0)
                 partTypeSurfaceOutside = New Surfaces(cabSurfaceList.Item(0).surfaceName, cabSurfaceList.Item(0).surfaceThickness, cabSurfaceList.Item(0).surfaceTexture, 0)
             Catch ex As Exception
@@ -200,27 +203,27 @@ Public Class PartTypes 'class for part types in the part type db
                 partTypeEdgeLeft = New Edges(cabEdgeList.Item(1).edgeName, cabEdgeList.Item(1).edgeThickness, cabEdgeList.Item(1).edgeTexture, 0)
                 partTypeEdgeRight = New Edges(cabEdgeList.Item(1).edgeName, cabEdgeList.Item(1).edgeThickness, cabEdgeList.Item(1).edgeTexture, 0)
             Catch ex As Exception
-                partTypeEdgeFront = New Edges(cabEdgeList.Item(2).edgeName, cabEdgeList.Item(2).edgeThickness, cabEdgeList.Item(2).edgeTexture, 0)
+                If cabEdgeList.Count > 2 Then
+                    partTypeEdgeFront = New Edges(cabEdgeList.Item(2).edgeName, cabEdgeList.Item(2).edgeThickness, cabEdgeList.Item(2).edgeTexture, 0)
+                End If
             End Try
-            ' These are Integers, so CInt rounds each veneer and surface thickness with banker's
-            ' rounding, while the panel thickness stays a Double. Example: panel 19 with 0.6
-            ' veneer on both sides gives 19 + 1 + 1 = 21, not 20.2. A thickness of 0.5 rounds to
-            ' 0.
-            Dim outsideVeneerThickness As Integer = 0
-            Dim insideVeneerThickness As Integer = 0
-            Dim outsideSurfaceThickness As Integer = 0
-            Dim insideSurfaceThickness As Integer = 0
+            ' These are Doubles, so each veneer and surface thickness keeps its fraction, like the
+            ' panel thickness. Example: panel 19 with 0.6 veneer on both sides gives 20.2.
+            Dim outsideVeneerThickness As Double = 0
+            Dim insideVeneerThickness As Double = 0
+            Dim outsideSurfaceThickness As Double = 0
+            Dim insideSurfaceThickness As Double = 0
             If Not IsNothing(partTypeVeneerOutside) Then
-                outsideVeneerThickness = CInt(partTypeVeneerOutside.veneerThickness)
+                outsideVeneerThickness = partTypeVeneerOutside.veneerThickness
             End If
             If Not IsNothing(partTypeVeneerInside) Then
-                insideVeneerThickness = CInt(partTypeVeneerInside.veneerThickness)
+                insideVeneerThickness = partTypeVeneerInside.veneerThickness
             End If
             If Not IsNothing(partTypeSurfaceInside) Then
-                insideSurfaceThickness = CInt(partTypeSurfaceInside.surfaceThickness)
+                insideSurfaceThickness = partTypeSurfaceInside.surfaceThickness
             End If
             If Not IsNothing(partTypeSurfaceOutside) Then
-                outsideSurfaceThickness = CInt(partTypeSurfaceOutside.surfaceThickness)
+                outsideSurfaceThickness = partTypeSurfaceOutside.surfaceThickness
             End If
             partTypeThickness = partTypePanel.panelThickness + insideVeneerThickness + outsideVeneerThickness + insideSurfaceThickness + outsideSurfaceThickness
         End If
