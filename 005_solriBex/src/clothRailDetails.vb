@@ -857,9 +857,11 @@ Public Class ClothRailDetails
 
                 ' The confirmation is owned by a new TopMost form so it appears above the
                 ' viewport. Answering No leaves the list untouched.
-                If MessageBox.Show(New Form() With {.TopMost = True}, ComboBoxEx3.Text & msgLoeschenJN, "", MessageBoxButtons.YesNo) = DialogResult.No Then
-                    Exit Sub
-                End If
+                Using ownerForm As New Form() With {.TopMost = True}
+                    If MessageBox.Show(ownerForm, ComboBoxEx3.Text & msgLoeschenJN, "", MessageBoxButtons.YesNo) = DialogResult.No Then
+                        Exit Sub
+                    End If
+                End Using
                 ' After removal the list is saved and reloaded. The name combo is then emptied and
                 ' rebuilt by fillClothRail, which also redraws the scene.
                 cabCNCClothRailList.RemoveAt(indexDoor)
