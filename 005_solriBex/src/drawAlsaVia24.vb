@@ -9,6 +9,7 @@ Module drawAlsaVia24
 
         ' addNewArea also forms part of the stored-height key and of the front ID strings.
         Dim addNewArea As Integer = 0
+        Dim backDrawnInLoopTS24 As Boolean = False
 
         ' Start value only; it is replaced after the loop by the measured Y span.
         globalVars.cabDepth = 500
@@ -565,7 +566,7 @@ Module drawAlsaVia24
                         globalVars.cabParameterList(globalVars.cabParameterActive).cabAreaList(cabShelfBoardAreaIDnoTS24prop).cabAreaParameters.fronts.Add(newCabFrontitem)
                         Dim areaIDString As String = globalVars.cabParameterList(globalVars.cabParameterActive).cabAreaList(cabShelfBoardAreaIDnoTS24prop).cabAreaParameters.areaIDString & "_f" & 1
                         areaIDString = (globalVars.cabParameterActive + 1).ToString & "_" & (addNewArea + 1).ToString & "_f" & 1
-                        cabDrawingMiddle.drawcabFrontPartsMiddle(globalVars.cabParameterList(globalVars.cabParameterActive).cabAreaList(cabShelfBoardAreaIDnoTS24prop), globalVars.cabParameterList(globalVars.cabParameterActive).cabAreaList(cabShelfBoardAreaIDnoTS24prop).cabAreaParameters.fronts(0), cabPosZTS24prop, cabHeightTS24prop, (globalVars.cabParameterActive + 1).ToString & "_" & (addNewArea + 1).ToString, 0, cabHeightTS24prop)
+                        cabDrawingMiddle.drawcabFrontPartsMiddle(globalVars.cabParameterList(globalVars.cabParameterActive).cabAreaList(cabShelfBoardAreaIDnoTS24prop), newCabFrontitem, cabPosZTS24prop, cabHeightTS24prop, (globalVars.cabParameterActive + 1).ToString & "_" & (addNewArea + 1).ToString, 0, cabHeightTS24prop)
 
                     ElseIf Mid(partNameArray(cabBoardTypeTS24), 11) = "CabinetDoubleDoorLeftOT" Then
 
@@ -581,7 +582,7 @@ Module drawAlsaVia24
                         globalVars.cabParameterList(globalVars.cabParameterActive).cabAreaList(cabShelfBoardAreaIDnoTS24prop).cabAreaParameters.fronts.Add(newCabFrontitem)
                         Dim areaIDString As String = globalVars.cabParameterList(globalVars.cabParameterActive).cabAreaList(cabShelfBoardAreaIDnoTS24prop).cabAreaParameters.areaIDString & "_f" & 1
                         areaIDString = (globalVars.cabParameterActive + 1).ToString & "_" & (addNewArea + 1).ToString & "_f" & 1
-                        cabDrawingMiddle.drawcabFrontPartsMiddle(globalVars.cabParameterList(globalVars.cabParameterActive).cabAreaList(cabShelfBoardAreaIDnoTS24prop), globalVars.cabParameterList(globalVars.cabParameterActive).cabAreaList(cabShelfBoardAreaIDnoTS24prop).cabAreaParameters.fronts(0), cabPosZTS24prop, cabHeightTS24prop, (globalVars.cabParameterActive + 1).ToString & "_" & (addNewArea + 1).ToString, 0, cabHeightTS24prop)
+                        cabDrawingMiddle.drawcabFrontPartsMiddle(globalVars.cabParameterList(globalVars.cabParameterActive).cabAreaList(cabShelfBoardAreaIDnoTS24prop), newCabFrontitem, cabPosZTS24prop, cabHeightTS24prop, (globalVars.cabParameterActive + 1).ToString & "_" & (addNewArea + 1).ToString, 0, cabHeightTS24prop)
 
                     ElseIf cabBoardTypeTS24String = cabConstants.nameDoorRight Then
                         ' Single doors get front type 2 (right) or 1 (left) and the ID string
@@ -591,7 +592,7 @@ Module drawAlsaVia24
                         globalVars.cabParameterList(globalVars.cabParameterActive).cabAreaList(cabShelfBoardAreaIDnoTS24prop).cabAreaParameters.fronts.Add(newCabFrontitem)
                         Dim areaIDString As String = globalVars.cabParameterList(globalVars.cabParameterActive).cabAreaList(cabShelfBoardAreaIDnoTS24prop).cabAreaParameters.areaIDString & "_f" & 1
                         areaIDString = (globalVars.cabParameterActive + 1).ToString & "_" & (addNewArea + 1).ToString & "_f" & 1
-                        cabDrawingMiddle.drawcabFrontPartsMiddle(globalVars.cabParameterList(globalVars.cabParameterActive).cabAreaList(cabShelfBoardAreaIDnoTS24prop), globalVars.cabParameterList(globalVars.cabParameterActive).cabAreaList(cabShelfBoardAreaIDnoTS24prop).cabAreaParameters.fronts(0), cabPosZTS24prop, cabHeightTS24prop, areaIDString, 0, cabHeightTS24prop)
+                        cabDrawingMiddle.drawcabFrontPartsMiddle(globalVars.cabParameterList(globalVars.cabParameterActive).cabAreaList(cabShelfBoardAreaIDnoTS24prop), newCabFrontitem, cabPosZTS24prop, cabHeightTS24prop, areaIDString, 0, cabHeightTS24prop)
 
                     ElseIf cabBoardTypeTS24String = cabConstants.nameDoorLeft Then
                         Dim newCabFrontitem = New cabAreaParameter.front(1)
@@ -600,14 +601,17 @@ Module drawAlsaVia24
                         Dim areaIDString As String = globalVars.cabParameterList(globalVars.cabParameterActive).cabAreaList(cabShelfBoardAreaIDnoTS24prop).cabAreaParameters.areaIDString & "_f" & 1
                         areaIDString = (globalVars.cabParameterActive + 1).ToString & "_" & (addNewArea + 1).ToString & "_f" & 1
 
-                        cabDrawingMiddle.drawcabFrontPartsMiddle(globalVars.cabParameterList(globalVars.cabParameterActive).cabAreaList(cabShelfBoardAreaIDnoTS24prop), globalVars.cabParameterList(globalVars.cabParameterActive).cabAreaList(cabShelfBoardAreaIDnoTS24prop).cabAreaParameters.fronts(0), cabPosZTS24prop, cabHeightTS24prop, areaIDString, 0, cabHeightTS24prop)
+                        cabDrawingMiddle.drawcabFrontPartsMiddle(globalVars.cabParameterList(globalVars.cabParameterActive).cabAreaList(cabShelfBoardAreaIDnoTS24prop), newCabFrontitem, cabPosZTS24prop, cabHeightTS24prop, areaIDString, 0, cabHeightTS24prop)
 
                     ElseIf cabBoardTypeTS24String = "CabinetBoardBackOT" And globalVars.cabParameterList(globalVars.cabParameterActive).cabDivideBackLevel = 0 And globalVars.cabParameterList(globalVars.cabParameterActive).cabDetailBack = 3 Then
 
                         ' A back record draws one back over the outer area only when the back is
                         ' undivided (cabDivideBackLevel 0) and cabDetailBack is 3. Other back
                         ' records draw nothing in this loop.
-                        cabDrawingMiddle.drawcabBackMiddle(globalVars.cabParameterList(globalVars.cabParameterActive).cabAreaList(0))
+                        If Not backDrawnInLoopTS24 Then
+                            cabDrawingMiddle.drawcabBackMiddle(globalVars.cabParameterList(globalVars.cabParameterActive).cabAreaList(0))
+                            backDrawnInLoopTS24 = True
+                        End If
                     ElseIf cabBoardTypeTS24String <> "CabinetBoardBackOT" Then
                         ' Every other board type, including unrecognised ones, becomes a panel.
                         cabDrawing.drawPart(cabPosXTS24prop, cabPosYTS24prop, cabPosZTS24prop, cabWidthTS24prop, cabDepthTS24prop, cabHeightTS24prop, 0, cabBoardTypeTS24String, partTypeOrientation, 0, 0, 0, 0, 0, 0, 0, 0)
@@ -715,7 +719,9 @@ Module drawAlsaVia24
             Dim mySearchCabAreaParam = SearchCabAreaParam.ToList
 
             If (globalVars.cabParameterList(globalVars.cabParameterActive).cabDivideBackLevel = 0) And globalVars.cabParameterList(globalVars.cabParameterActive).cabDetailBack > 0 And cabAreaTS24.idCAprop = 0 Then
-                cabDrawingMiddle.drawcabBackMiddle(globalVars.cabParameterList(globalVars.cabParameterActive).cabAreaList(0))
+                If Not backDrawnInLoopTS24 Then
+                    cabDrawingMiddle.drawcabBackMiddle(globalVars.cabParameterList(globalVars.cabParameterActive).cabAreaList(0))
+                End If
 
             ElseIf globalVars.cabParameterList(globalVars.cabParameterActive).cabDivideBackLevel = cabAreaTS24.idLevelprop And globalVars.cabParameterList(globalVars.cabParameterActive).cabDetailBack > 0 And addBackDrawnTS24 = False Then
                 cabDrawingMiddle.drawcabBackMiddle(cabAreaTS24)
