@@ -93,7 +93,7 @@ Partial Public Class DrawerDetails
             b.EntityData = New partDetails(0, 0, "drawerbox", 0, 0, 0, 0, 0, 0, 0, 0)
             ViewportLayout1.Entities.Add(b, 0, Color)
             ViewportLayout1.Entities(ViewportLayout1.Entities.Count - 1).Selectable = False
-        Else
+        ElseIf detailIDrawerB = 1 Or detailIDrawerB = 2 Or detailIDrawerB >= 4 Then
 
             ' The left side is 16 thick at x=29. Type 1 makes it gapRight long. Types 2 and 4 and
             ' up make it gapRight+32 long, so a gapRight of 20 gives 52.
