@@ -128,13 +128,13 @@ Module exportARDIS
 
     Public Sub exportAllDataGrid(ByVal saveFileName As String)
 
-        openARDISFile(saveFileName)
+        exportValmetra.openValmetraFile(saveFileName)
 
         For i As Integer = 0 To TelteDex2017.DataGridView1.Rows.Count - 1
             Call exportValmetra.writeTeilDataGrid(i)
         Next
 
-        closeARDISFile()
+        exportValmetra.closeValmetraFile()
 
     End Sub
 
