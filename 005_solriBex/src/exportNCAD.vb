@@ -17,6 +17,7 @@ Module exportNCAD
       Dim doku As Obdatix.NCAD.Automation.Document = ncadRemote1.OpenDocument2(inDAT)
       doku.Save()
     Catch ex As Exception
+      Throw
 
     End Try
   End Sub
