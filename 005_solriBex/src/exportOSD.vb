@@ -148,6 +148,8 @@ Module exportOSD
 
     Public Sub exportAllCabParts(saveFileName As String)
         openOSDFile(saveFileName)
+        partC = 0
+        Try
         INIAddLength = INI.Lesen("CNC", "AddLength", iniTelteDex)
         INIAddWidth = INI.Lesen("CNC", "AddWidth", iniTelteDex)
 
@@ -171,15 +173,20 @@ Module exportOSD
             Next
 
         Next
-        closeOSDFile()
+        Finally
+            closeOSDFile()
+        End Try
     End Sub
 
     Public Sub exportAllDataGrid(saveFileName As String)
-        openOSDFile(saveFileName)
+        exportValmetra.openValmetraFile(saveFileName)
+        Try
         For i As Integer = 0 To TelteDex2017.DataGridView1.Rows.Count - 1 Step 1
             exportValmetra.writeTeilDataGrid(i)
         Next
-        closeOSDFile()
+        Finally
+            exportValmetra.closeValmetraFile()
+        End Try
     End Sub
 
 End Module
