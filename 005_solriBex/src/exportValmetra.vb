@@ -38,8 +38,8 @@ Module exportValmetra
     End Sub
 
     Public Sub writePosition(ByVal cabID As Integer)
-        ' Out-of-range indices are skipped without output. This also covers the -1 that
-        ' writeTeilDataGrid passes when the following row's name has no leading number.
+        ' Out-of-range indices are skipped without output. writeTeilDataGrid passes the
+        ' cabinet row's own index, which is never below 0.
         If cabID > cabParameterList.Count - 1 Or cabID < 0 Then Exit Sub
         'Nach Valmetra muss als erstes eine Zeile mit "P" für den Kopfdatensatz stehen
 
@@ -191,10 +191,10 @@ Module exportValmetra
         Dim cabPartIndex As Integer = Val(tText.Last) - 1
         If cabIndex < 0 Or cabPartIndex < 0 Then Exit Sub
         ' A name without underscore, e.g. "3", marks a cabinet row, and First and Last are then
-        ' the same token. The header number is read from the next row's column 0, where Val stops
-        ' at the first non-digit, so "3_1" gives writePosition(2).
+        ' the same token. The header number is taken from this row's own name, so "3" gives
+        ' writePosition(2).
         If tText.Length = 1 Then 'notwendig um immer alle Korpusse exportieren zu können
-            writePosition(Val(TelteDex2017.DataGridView1.Item(0, rowC + 1).Value) - 1)
+            writePosition(cabIndex)
             Exit Sub
         End If
 
@@ -441,57 +441,57 @@ Module exportValmetra
         jsonExport = jsonExport & """order"": {"
         ' balance and price are sent as JSON strings, not numbers.
         jsonExport = jsonExport & """balance"": ""1000"","
-        jsonExport = jsonExport & """externalId"": " & """" & heyKitchenVals("externalId") & """" & ","
+        jsonExport = jsonExport & """externalId"": " & """" & jsonEscape(heyKitchenVals("externalId")) & """" & ","
         'Kunden-Bereich///////////////////////////////////////////////////////////
         jsonExport = jsonExport & """customer"": {"
-        jsonExport = jsonExport & """salutation"": " & """" & heyKitchenVals("customer_salutation") & """" & ","
-        jsonExport = jsonExport & """firstName"": " & """" & heyKitchenVals("customer_firstName") & """" & ","
-        jsonExport = jsonExport & """lastName"": " & """" & heyKitchenVals("customer_lastName") & """" & ","
-        jsonExport = jsonExport & """mail"": " & """" & heyKitchenVals("customer_mail") & """" & ","
-        jsonExport = jsonExport & """zip"": " & """" & heyKitchenVals("customer_zip") & """" & ","
-        jsonExport = jsonExport & """city"": " & """" & heyKitchenVals("customer_city") & """" & ","
-        jsonExport = jsonExport & """street"": " & """" & heyKitchenVals("customer_street") & """" & ","
-        jsonExport = jsonExport & """streetNo"": " & """" & heyKitchenVals("customer_streetNo") & """" & ","
+        jsonExport = jsonExport & """salutation"": " & """" & jsonEscape(heyKitchenVals("customer_salutation")) & """" & ","
+        jsonExport = jsonExport & """firstName"": " & """" & jsonEscape(heyKitchenVals("customer_firstName")) & """" & ","
+        jsonExport = jsonExport & """lastName"": " & """" & jsonEscape(heyKitchenVals("customer_lastName")) & """" & ","
+        jsonExport = jsonExport & """mail"": " & """" & jsonEscape(heyKitchenVals("customer_mail")) & """" & ","
+        jsonExport = jsonExport & """zip"": " & """" & jsonEscape(heyKitchenVals("customer_zip")) & """" & ","
+        jsonExport = jsonExport & """city"": " & """" & jsonEscape(heyKitchenVals("customer_city")) & """" & ","
+        jsonExport = jsonExport & """street"": " & """" & jsonEscape(heyKitchenVals("customer_street")) & """" & ","
+        jsonExport = jsonExport & """streetNo"": " & """" & jsonEscape(heyKitchenVals("customer_streetNo")) & """" & ","
         ' Val makes the floor a JSON number; empty or non-numeric text becomes 0.
         jsonExport = jsonExport & """floor"": " & Val(heyKitchenVals("customer_floor")) & ","
         'HARDCODED
         jsonExport = jsonExport & """hasElevator"": true,"
-        jsonExport = jsonExport & """phone"": " & """" & heyKitchenVals("customer_phone") & """" & ","
-        jsonExport = jsonExport & """mobile"": " & """" & heyKitchenVals("customer_mobile") & """" & ","
+        jsonExport = jsonExport & """phone"": " & """" & jsonEscape(heyKitchenVals("customer_phone")) & """" & ","
+        jsonExport = jsonExport & """mobile"": " & """" & jsonEscape(heyKitchenVals("customer_mobile")) & """" & ","
         'HARDCODED, auf 0
         jsonExport = jsonExport & """parking"": 0,"
-        jsonExport = jsonExport & """comment"": " & """" & heyKitchenVals("customer_comment") & """"
+        jsonExport = jsonExport & """comment"": " & """" & jsonEscape(heyKitchenVals("customer_comment")) & """"
         jsonExport = jsonExport & "},"
         'InvoiceAddress-Bereich//////////////////////////////////////////////////
         jsonExport = jsonExport & """invoiceAddress"": {"
-        jsonExport = jsonExport & """firstName"": " & """" & heyKitchenVals("invoiceAddress_firstName") & """" & ","
-        jsonExport = jsonExport & """lastName"": " & """" & heyKitchenVals("invoiceAddress_lastName") & """" & ","
-        jsonExport = jsonExport & """zip"": " & """" & heyKitchenVals("invoiceAddress_zip") & """" & ","
-        jsonExport = jsonExport & """city"": " & """" & heyKitchenVals("invoiceAddress_city") & """" & ","
-        jsonExport = jsonExport & """street"": " & """" & heyKitchenVals("invoiceAddress_street") & """" & ","
-        jsonExport = jsonExport & """streetNo"": " & """" & heyKitchenVals("invoiceAddress_streetNo") & """"
+        jsonExport = jsonExport & """firstName"": " & """" & jsonEscape(heyKitchenVals("invoiceAddress_firstName")) & """" & ","
+        jsonExport = jsonExport & """lastName"": " & """" & jsonEscape(heyKitchenVals("invoiceAddress_lastName")) & """" & ","
+        jsonExport = jsonExport & """zip"": " & """" & jsonEscape(heyKitchenVals("invoiceAddress_zip")) & """" & ","
+        jsonExport = jsonExport & """city"": " & """" & jsonEscape(heyKitchenVals("invoiceAddress_city")) & """" & ","
+        jsonExport = jsonExport & """street"": " & """" & jsonEscape(heyKitchenVals("invoiceAddress_street")) & """" & ","
+        jsonExport = jsonExport & """streetNo"": " & """" & jsonEscape(heyKitchenVals("invoiceAddress_streetNo")) & """"
         jsonExport = jsonExport & "},"
         'loadingAddress-Bereich////////////////////////////////////////////////////
         jsonExport = jsonExport & """loadingAddress"": {"
-        jsonExport = jsonExport & """name"": " & """" & heyKitchenVals("loadingAddress_name") & """" & ","
-        jsonExport = jsonExport & """contactName"": " & """" & heyKitchenVals("loadingAddress_contactName") & """" & ","
-        jsonExport = jsonExport & """contactPhone"": " & """" & heyKitchenVals("loadingAddress_contactPhone") & """" & ","
-        jsonExport = jsonExport & """comment"": " & """" & heyKitchenVals("loadingAddress_comment") & """" & ","
-        jsonExport = jsonExport & """zip"": " & """" & heyKitchenVals("loadingAddress_zip") & """" & ","
-        jsonExport = jsonExport & """city"": " & """" & heyKitchenVals("loadingAddress_city") & """" & ","
-        jsonExport = jsonExport & """street"": " & """" & heyKitchenVals("loadingAddress_street") & """" & ","
-        jsonExport = jsonExport & """streetNo"": " & """" & heyKitchenVals("loadingAddress_streetNo") & """"
+        jsonExport = jsonExport & """name"": " & """" & jsonEscape(heyKitchenVals("loadingAddress_name")) & """" & ","
+        jsonExport = jsonExport & """contactName"": " & """" & jsonEscape(heyKitchenVals("loadingAddress_contactName")) & """" & ","
+        jsonExport = jsonExport & """contactPhone"": " & """" & jsonEscape(heyKitchenVals("loadingAddress_contactPhone")) & """" & ","
+        jsonExport = jsonExport & """comment"": " & """" & jsonEscape(heyKitchenVals("loadingAddress_comment")) & """" & ","
+        jsonExport = jsonExport & """zip"": " & """" & jsonEscape(heyKitchenVals("loadingAddress_zip")) & """" & ","
+        jsonExport = jsonExport & """city"": " & """" & jsonEscape(heyKitchenVals("loadingAddress_city")) & """" & ","
+        jsonExport = jsonExport & """street"": " & """" & jsonEscape(heyKitchenVals("loadingAddress_street")) & """" & ","
+        jsonExport = jsonExport & """streetNo"": " & """" & jsonEscape(heyKitchenVals("loadingAddress_streetNo")) & """"
         jsonExport = jsonExport & "},"
         'services-Bereich///////////////////////////////////////////////////////
         jsonExport = jsonExport & """services"": ["
         jsonExport = jsonExport & "{"
-        jsonExport = jsonExport & """type"": " & """" & heyKitchenVals("services_type") & """" & ","
-        jsonExport = jsonExport & """externalId"": " & """" & heyKitchenVals("services_externalId") & """" & ","
-        jsonExport = jsonExport & """comment"": " & """" & heyKitchenVals("services_comment") & """" & ","
-        jsonExport = jsonExport & """desiredWeek"": " & """" & heyKitchenVals("services_desiredWeek") & """" & ","
-        jsonExport = jsonExport & """desiredDate"": " & """" & heyKitchenVals("services_desiredDate") & """" & ","
-        jsonExport = jsonExport & """desiredExecutionTime"": " & """" & heyKitchenVals("services_desiredExecutionTime") & """" & ","
-        jsonExport = jsonExport & """desiredAssemblyTime"": " & """" & heyKitchenVals("services_desiredAssemblyTime") & """" & ","
+        jsonExport = jsonExport & """type"": " & """" & jsonEscape(heyKitchenVals("services_type")) & """" & ","
+        jsonExport = jsonExport & """externalId"": " & """" & jsonEscape(heyKitchenVals("services_externalId")) & """" & ","
+        jsonExport = jsonExport & """comment"": " & """" & jsonEscape(heyKitchenVals("services_comment")) & """" & ","
+        jsonExport = jsonExport & """desiredWeek"": " & """" & jsonEscape(heyKitchenVals("services_desiredWeek")) & """" & ","
+        jsonExport = jsonExport & """desiredDate"": " & """" & jsonEscape(heyKitchenVals("services_desiredDate")) & """" & ","
+        jsonExport = jsonExport & """desiredExecutionTime"": " & """" & jsonEscape(heyKitchenVals("services_desiredExecutionTime")) & """" & ","
+        jsonExport = jsonExport & """desiredAssemblyTime"": " & """" & jsonEscape(heyKitchenVals("services_desiredAssemblyTime")) & """" & ","
 
         'options-Bereich////////////////////////////////////////////////////////
         jsonExport = jsonExport & """options"": {"
@@ -523,12 +523,12 @@ Module exportValmetra
                 ' part of the room become positions.
                 If cabParameterList(cab).cabPartList(part).partType < 990 And cabParameterList(cab).cabPartList(part).partOfRoom = False Then
                     jsonExport = jsonExport & "{"
-                    jsonExport = jsonExport & """externalId"": """ & cabParameterList(cab).cabPartList(part).partListArray(36) & ""","
+                    jsonExport = jsonExport & """externalId"": """ & jsonEscape(cabParameterList(cab).cabPartList(part).partListArray(36)) & ""","
                     'HARDCODED
                     jsonExport = jsonExport & """amount"": 1,"
                     jsonExport = jsonExport & """assemblyTime"": 20,"
-                    jsonExport = jsonExport & """caption"": """ & cabParameterList(cab).cabPartList(part).partListArray(1) & ""","
-                    jsonExport = jsonExport & """description"": """ & cabParameterList(cab).cabPartList(part).partListArray(5) & ""","
+                    jsonExport = jsonExport & """caption"": """ & jsonEscape(cabParameterList(cab).cabPartList(part).partListArray(1)) & ""","
+                    jsonExport = jsonExport & """description"": """ & jsonEscape(cabParameterList(cab).cabPartList(part).partListArray(5)) & ""","
                     'HARDCODED
                     jsonExport = jsonExport & """needWater"": false,"
                     jsonExport = jsonExport & """needElectric"": false,"
@@ -563,5 +563,22 @@ Module exportValmetra
         Call protectAPP.createOrderHeyKitchen(jsonExport)
 
     End Sub
+
+    Private Function jsonEscape(ByVal s As String) As String
+        If s Is Nothing Then Return ""
+        Dim sb As New System.Text.StringBuilder
+        For Each c As Char In s
+            If c = """"c Then
+                sb.Append("\""")
+            ElseIf c = "\"c Then
+                sb.Append("\\")
+            ElseIf AscW(c) < 32 Then
+                sb.Append("\u" & AscW(c).ToString("x4"))
+            Else
+                sb.Append(c)
+            End If
+        Next
+        Return sb.ToString
+    End Function
 
     End Module
