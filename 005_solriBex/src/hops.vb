@@ -99,7 +99,7 @@ Module hops
         ' Only half the entered allowance is written. An entry of 20 gives 10, the same value as
         ' _ZugabeL below.
         w.WriteLine(";DX=" & Replace((podL / 2).ToString, ",", "."))               'A2 3870
-        w.WriteLine(";DY=0" & Replace((podB / 2).ToString, ",", "."))                         'B2 2680
+        w.WriteLine(";DY=" & Replace((podB / 2).ToString, ",", "."))                         'B2 2680
         w.WriteLine(";DZ=0")
         w.WriteLine(";DIALOGDLL=Dialoge.DLL")
         w.WriteLine(";DIALOGPROC=StandardFormAnzeigen")
