@@ -322,7 +322,7 @@ Partial Public Class ImportHardware
                     globalVars.cabCNCDrawersList.Last.drawerHoles.Last.holeDirection = New vec3DTC(0, -1, 0)
                     globalVars.cabCNCDrawersList.Last.drawerHoles.Last.holeType = 2
 
-                    globalVars.cabCNCDrawersList.Last.drawerHoles.Last.holePosX = Val(DataGridView1.Item(31, dataC).Value)
+                    globalVars.cabCNCDrawersList.Last.drawerHoles.Last.holePosX = Val(DataGridView1.Item(28, dataC).Value)
                     globalVars.cabCNCDrawersList.Last.drawerHoles.Last.holePosY = 0
                     ' Only the segment after the first slash counts. With "a/b/c",
                     ' splitResult(1) is "b" and the rest is dropped.
@@ -338,11 +338,10 @@ Partial Public Class ImportHardware
             ' Reached only when a match exists, or when column 1 is empty and no drawer
             ' matched. This test lets the second case pass through without any change.
             If myDrawerIsFound <> -1 Then
-                globalVars.cabCNCDrawersList.Add(New cncDrawers(DataGridView1.Item(2, dataC).Value))
                 ' The found drawer is rewritten in place through its index. Its family becomes
-                ' column 1 plus "_Import", without the "_Innen" suffix used for matching, so
+                ' column 1 plus the suffix and "_Import", as in the create branch, so
                 ' the same row no longer matches it on a second import.
-                globalVars.cabCNCDrawersList(myDrawerIsFound).drawerFamilyName = DataGridView1.Item(1, dataC).Value & "_Import"
+                globalVars.cabCNCDrawersList(myDrawerIsFound).drawerFamilyName = DataGridView1.Item(1, dataC).Value & drawerSuffix & "_Import"
                 globalVars.cabCNCDrawersList(myDrawerIsFound).drawerType = drawerType
                 ' All the listed fields are overwritten from the row. Only fields not set here
                 ' keep their earlier catalogue values.
@@ -520,52 +519,52 @@ Partial Public Class ImportHardware
 
 
                 ' Runs only when column 40 was "1". In this branch the system holes take X
-                ' from column 31, Z from column 32, depth from column 35 and diameter from
-                ' column 36.
+                ' from column 28, Z from column 29, depth from column 32 and diameter from
+                ' column 33.
                 If globalVars.cabCNCDrawersList(myDrawerIsFound).drawerMake = 2 Then
                     globalVars.cabCNCDrawersList(myDrawerIsFound).drawerHoles.Add(New cncHoles)
                     globalVars.cabCNCDrawersList(myDrawerIsFound).drawerHoles.Last.holePartDrilled = 1
                     globalVars.cabCNCDrawersList(myDrawerIsFound).drawerHoles.Last.holeReferenceID = 20
                     globalVars.cabCNCDrawersList(myDrawerIsFound).drawerHoles.Last.holeDirection = New vec3DTC(0, -1, 0)
                     globalVars.cabCNCDrawersList(myDrawerIsFound).drawerHoles.Last.holeType = 2
-                    globalVars.cabCNCDrawersList(myDrawerIsFound).drawerHoles.Last.holePosX = Val(DataGridView1.Item(31, dataC).Value)
+                    globalVars.cabCNCDrawersList(myDrawerIsFound).drawerHoles.Last.holePosX = Val(DataGridView1.Item(28, dataC).Value)
                     globalVars.cabCNCDrawersList(myDrawerIsFound).drawerHoles.Last.holePosY = 0
-                    globalVars.cabCNCDrawersList(myDrawerIsFound).drawerHoles.Last.holePosZ = Val(DataGridView1.Item(32, dataC).Value)
-                    globalVars.cabCNCDrawersList(myDrawerIsFound).drawerHoles.Last.holeDepth = Val(DataGridView1.Item(35, dataC).Value)
-                    globalVars.cabCNCDrawersList(myDrawerIsFound).drawerHoles.Last.holeDiameter = Val(DataGridView1.Item(36, dataC).Value)
+                    globalVars.cabCNCDrawersList(myDrawerIsFound).drawerHoles.Last.holePosZ = Val(DataGridView1.Item(29, dataC).Value)
+                    globalVars.cabCNCDrawersList(myDrawerIsFound).drawerHoles.Last.holeDepth = Val(DataGridView1.Item(32, dataC).Value)
+                    globalVars.cabCNCDrawersList(myDrawerIsFound).drawerHoles.Last.holeDiameter = Val(DataGridView1.Item(33, dataC).Value)
 
-                    ' Z values build on each other: column 32, then plus 33, then plus 34. For
+                    ' Z values build on each other: column 29, then plus 30, then plus 31. For
                     ' example, 20, 32 and 16 give Z = 20, 52 and 68.
-                    If Val(DataGridView1.Item(33, dataC).Value) > 0 Then
+                    If Val(DataGridView1.Item(30, dataC).Value) > 0 Then
                         globalVars.cabCNCDrawersList(myDrawerIsFound).drawerHoles.Add(New cncHoles)
                         globalVars.cabCNCDrawersList(myDrawerIsFound).drawerHoles.Last.holePartDrilled = 1
                         globalVars.cabCNCDrawersList(myDrawerIsFound).drawerHoles.Last.holeReferenceID = 20
                         globalVars.cabCNCDrawersList(myDrawerIsFound).drawerHoles.Last.holeDirection = New vec3DTC(0, -1, 0)
                         globalVars.cabCNCDrawersList(myDrawerIsFound).drawerHoles.Last.holeType = 2
-                        globalVars.cabCNCDrawersList(myDrawerIsFound).drawerHoles.Last.holePosX = Val(DataGridView1.Item(31, dataC).Value)
+                        globalVars.cabCNCDrawersList(myDrawerIsFound).drawerHoles.Last.holePosX = Val(DataGridView1.Item(28, dataC).Value)
                         globalVars.cabCNCDrawersList(myDrawerIsFound).drawerHoles.Last.holePosY = 0
-                        globalVars.cabCNCDrawersList(myDrawerIsFound).drawerHoles.Last.holePosZ = Val(DataGridView1.Item(32, dataC).Value) + Val(DataGridView1.Item(33, dataC).Value)
-                        globalVars.cabCNCDrawersList(myDrawerIsFound).drawerHoles.Last.holeDepth = Val(DataGridView1.Item(35, dataC).Value)
-                        globalVars.cabCNCDrawersList(myDrawerIsFound).drawerHoles.Last.holeDiameter = Val(DataGridView1.Item(36, dataC).Value)
+                        globalVars.cabCNCDrawersList(myDrawerIsFound).drawerHoles.Last.holePosZ = Val(DataGridView1.Item(29, dataC).Value) + Val(DataGridView1.Item(30, dataC).Value)
+                        globalVars.cabCNCDrawersList(myDrawerIsFound).drawerHoles.Last.holeDepth = Val(DataGridView1.Item(32, dataC).Value)
+                        globalVars.cabCNCDrawersList(myDrawerIsFound).drawerHoles.Last.holeDiameter = Val(DataGridView1.Item(33, dataC).Value)
                     End If
 
-                    ' Val reads only the number before any slash, so a column 34 value of
-                    ' "16/8" counts as 16 here.
-                    If Val(DataGridView1.Item(34, dataC).Value) > 0 Then
+                    ' The third hole depends only on column 31 being positive, not on
+                    ' column 30.
+                    If Val(DataGridView1.Item(31, dataC).Value) > 0 Then
                         globalVars.cabCNCDrawersList(myDrawerIsFound).drawerHoles.Add(New cncHoles)
                         globalVars.cabCNCDrawersList(myDrawerIsFound).drawerHoles.Last.holePartDrilled = 1
                         globalVars.cabCNCDrawersList(myDrawerIsFound).drawerHoles.Last.holeReferenceID = 20
                         globalVars.cabCNCDrawersList(myDrawerIsFound).drawerHoles.Last.holeDirection = New vec3DTC(0, -1, 0)
                         globalVars.cabCNCDrawersList(myDrawerIsFound).drawerHoles.Last.holeType = 2
-                        globalVars.cabCNCDrawersList(myDrawerIsFound).drawerHoles.Last.holePosX = Val(DataGridView1.Item(31, dataC).Value)
+                        globalVars.cabCNCDrawersList(myDrawerIsFound).drawerHoles.Last.holePosX = Val(DataGridView1.Item(28, dataC).Value)
                         globalVars.cabCNCDrawersList(myDrawerIsFound).drawerHoles.Last.holePosY = 0
-                        globalVars.cabCNCDrawersList(myDrawerIsFound).drawerHoles.Last.holePosZ = Val(DataGridView1.Item(32, dataC).Value) + Val(DataGridView1.Item(33, dataC).Value) + Val(DataGridView1.Item(34, dataC).Value)
-                        globalVars.cabCNCDrawersList(myDrawerIsFound).drawerHoles.Last.holeDepth = Val(DataGridView1.Item(35, dataC).Value)
-                        globalVars.cabCNCDrawersList(myDrawerIsFound).drawerHoles.Last.holeDiameter = Val(DataGridView1.Item(36, dataC).Value)
+                        globalVars.cabCNCDrawersList(myDrawerIsFound).drawerHoles.Last.holePosZ = Val(DataGridView1.Item(29, dataC).Value) + Val(DataGridView1.Item(30, dataC).Value) + Val(DataGridView1.Item(31, dataC).Value)
+                        globalVars.cabCNCDrawersList(myDrawerIsFound).drawerHoles.Last.holeDepth = Val(DataGridView1.Item(32, dataC).Value)
+                        globalVars.cabCNCDrawersList(myDrawerIsFound).drawerHoles.Last.holeDiameter = Val(DataGridView1.Item(33, dataC).Value)
                     End If
 
-                    ' Column 34 is split as well, so "16/8" adds a fourth hole at 68 + 8 = 76
-                    ' in the example above, after the third hole has used the 16.
+                    ' A slash in column 34 adds a fourth hole, so "0/8" gives 68 + 8 = 76
+                    ' in the example above.
                     splitResult = Split(DataGridView1.Item(34, dataC).Value, "/")
                     If splitResult.Length > 1 Then
                         globalVars.cabCNCDrawersList(myDrawerIsFound).drawerHoles.Add(New cncHoles)
@@ -574,15 +573,15 @@ Partial Public Class ImportHardware
                         globalVars.cabCNCDrawersList(myDrawerIsFound).drawerHoles.Last.holeDirection = New vec3DTC(0, -1, 0)
                         globalVars.cabCNCDrawersList(myDrawerIsFound).drawerHoles.Last.holeType = 2
 
-                        ' X is the same column 31 value used by the other holes in this block.
+                        ' X is the same column 28 value used by the other holes in this block.
                         ' Only Z moves between them.
-                        globalVars.cabCNCDrawersList(myDrawerIsFound).drawerHoles.Last.holePosX = Val(DataGridView1.Item(31, dataC).Value)
+                        globalVars.cabCNCDrawersList(myDrawerIsFound).drawerHoles.Last.holePosX = Val(DataGridView1.Item(28, dataC).Value)
                         globalVars.cabCNCDrawersList(myDrawerIsFound).drawerHoles.Last.holePosY = 0
-                        globalVars.cabCNCDrawersList(myDrawerIsFound).drawerHoles.Last.holePosZ = Val(DataGridView1.Item(32, dataC).Value) + Val(DataGridView1.Item(33, dataC).Value) +
-                                    Val(DataGridView1.Item(34, dataC).Value) + Val(splitResult(1))
+                        globalVars.cabCNCDrawersList(myDrawerIsFound).drawerHoles.Last.holePosZ = Val(DataGridView1.Item(29, dataC).Value) + Val(DataGridView1.Item(30, dataC).Value) +
+                                    Val(DataGridView1.Item(31, dataC).Value) + Val(splitResult(1))
 
-                        globalVars.cabCNCDrawersList(myDrawerIsFound).drawerHoles.Last.holeDepth = Val(DataGridView1.Item(35, dataC).Value)
-                        globalVars.cabCNCDrawersList(myDrawerIsFound).drawerHoles.Last.holeDiameter = Val(DataGridView1.Item(36, dataC).Value)
+                        globalVars.cabCNCDrawersList(myDrawerIsFound).drawerHoles.Last.holeDepth = Val(DataGridView1.Item(32, dataC).Value)
+                        globalVars.cabCNCDrawersList(myDrawerIsFound).drawerHoles.Last.holeDiameter = Val(DataGridView1.Item(33, dataC).Value)
                     End If
 
                 End If
