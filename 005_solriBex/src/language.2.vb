@@ -493,8 +493,8 @@ Partial Public Class language
     Public labelCabLeftAngleDistWidthLeftLanguage As String = "Breite linker Schenkel"
     Public labelCabEndLeftLengthLanguage As String = "Länge linker Schenkel"
     Public labelCabEndLeftAngleLanguage As String = "Winkel linker Schenkel"
-    Public labelCabrightAngleDistDepthrightLanguage As String = "Tiefe Schräge rechts"
-    Public labelCabrightAngleDistWidthrightLanguage As String = "Breite Schräge rechts"
+    Public labelCabrightAngleDistDepthrightLanguage As String = "Tiefe rechter Schenkel"
+    Public labelCabrightAngleDistWidthrightLanguage As String = "Breite rechter Schenkel"
     Public labelCabEndrightLengthLanguage As String = "Länge rechter Schenkel"
     Public labelCabEndrightAngleLanguage As String = "Winkel rechter Schenkel"
 
@@ -740,7 +740,7 @@ Partial Public Class language
     ''' The back rail list has the same three codes and the same suffix layout as the front rail
     ''' list.
     ''' </summary>
-    Public SettingsAreaText_TraverseHintenHilfe0 As String = "Ausrichtung der Traverse vorn"
+    Public SettingsAreaText_TraverseHintenHilfe0 As String = "Ausrichtung der Traverse hinten"
     Public SettingsAreaText_TraverseHintenHilfe2 As String = "0 - keine Traverse"
     Public SettingsAreaText_TraverseHintenHilfe3 As String = "1 - liegend"
     Public SettingsAreaText_TraverseHintenHilfe4 As String = "2 - stehend"
@@ -804,7 +804,7 @@ Partial Public Class language
     Public SettingsVerticalText_KonstruktionUntenhilfe0 As String = "Detail zwischen Mittelseite und Boden unten"
     Public SettingsVerticalText_KonstruktionUntenhilfe2 As String = "1 - Mittelseite durchgehend"
     Public SettingsVerticalText_KonstruktionUntenhilfe3 As String = "2 - Boden unten durchgehend"
-    Public SettingsVerticalText_KonstruktionUntenhilfe4 As String = "3 - Mittelseite durch Boden oben und Sockel"
+    Public SettingsVerticalText_KonstruktionUntenhilfe4 As String = "3 - Mittelseite durch Boden unten und Sockel"
 
     ''' <summary>
     ''' These are more part names: the inner sides, profile, handle, drawer box and interior drawer
@@ -985,7 +985,7 @@ Partial Public Class language
     ''' These are the overlap labels for a single part, one for each of six sides.
     ''' </summary>
     Public labelOverlapPartFrontLanguage As String = "Überstand vor Korpus"
-    Public labelOverlapPartBackLanguage As String = "Überstand vor Korpus"
+    Public labelOverlapPartBackLanguage As String = "Überstand hinten"
     Public labelOverlapPartLeftLanguage As String = "Überstand links"
     Public labelOverlapPartRightLanguage As String = "Überstand rechts"
     Public labelOverlapPartTopLanguage As String = "Überstand oben"
