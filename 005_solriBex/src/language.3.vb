@@ -607,8 +607,8 @@ Partial Public Class language
         ' Shape buttons; ButtonItem62 and ButtonItem82 share the straight text.
         TelteDex2017.ButtonItem62.Text = newLanguage.ButtonItem62_Gerade
         TelteDex2017.ButtonItem82.Text = newLanguage.ButtonItem62_Gerade
-        TelteDex2017.ButtonItem68.Text = newLanguage.ButtonItem88_ZVersatzLinks
-        TelteDex2017.ButtonItem88.Text = newLanguage.ButtonItem68_Ausschnitt
+        TelteDex2017.ButtonItem68.Text = newLanguage.ButtonItem68_Ausschnitt
+        TelteDex2017.ButtonItem88.Text = newLanguage.ButtonItem88_ZVersatzLinks
         TelteDex2017.ButtonItem87.Text = newLanguage.ButtonItem87_Bogen
         TelteDex2017.ButtonItem94.Text = newLanguage.ButtonItem102_Hilfe
 
@@ -1999,9 +1999,9 @@ Partial Public Class language
         TelteDex2017.RadialMenuRemoveVertical.Tooltip = newLanguage.nameMittelSeiteLanguage & " -1"
         TelteDex2017.RadialMenuRemoveV.Tooltip = newLanguage.nameMittelSeiteLanguage & " -1"
 
-        ' RadialMenuRemoveHorizontal also ends with the middle-side "-1" text, replacing its
+        ' RadialMenuRemoveHorizontal is written again with the same remove-shelf text as its
         ' earlier tooltip.
-        TelteDex2017.RadialMenuRemoveHorizontal.Tooltip = newLanguage.nameMittelSeiteLanguage & " -1"
+        TelteDex2017.RadialMenuRemoveHorizontal.Tooltip = newLanguage.messageBodenWeg
 
         TelteDex2017.RadialMenuPartsOffset.Tooltip = newLanguage.labelAreaOffsetPartsLanguage
         TelteDex2017.RadialMenuInteriorOffset.Tooltip = newLanguage.labelAreaOffsetInteriorLanguage
