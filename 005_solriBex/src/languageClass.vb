@@ -26,7 +26,7 @@ Partial Public Class language
             If TelteDex2017.saveLlanguageUsed Then
                 Dim nj As String = JsonConvert.SerializeObject(deserialized_conf, Formatting.Indented)
                 If nj IsNot Nothing Then
-                    System.IO.File.WriteAllText(path + "1", newJson)
+                    System.IO.File.WriteAllText(path + "1", nj)
                 End If
             End If
         End If
