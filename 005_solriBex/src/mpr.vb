@@ -13,6 +13,7 @@ Module mpr
         ' FileMode.Create overwrites any existing file at this path.
         Dim fstr As New FileStream(outDato, FileMode.Create, FileAccess.Write)
         Dim s As New StreamWriter(fstr, System.Text.Encoding.Default)
+        Try
 
         writeHeader(s)
 
@@ -60,16 +61,19 @@ Module mpr
 
         'Close the file and the stream
         s.WriteLine("!")
+        Finally
         ' Closing the writer flushes buffered text. If anything throws before this point, the file
-        ' is left open and incomplete.
+        ' is still closed but left incomplete.
         s.Close()
         fstr.Close()
+        End Try
 
     End Sub
 
     Public Sub writeBottom(outDatu As String)
         Dim fstr As New FileStream(outDatu, FileMode.Create, FileAccess.Write)
         Dim s As New StreamWriter(fstr, System.Text.Encoding.Default)
+        Try
 
         writeHeader(s)
 
@@ -107,8 +111,10 @@ Module mpr
 
         'Close the file and the stream
         s.WriteLine("!")
+        Finally
         s.Close()
         fstr.Close()
+        End Try
     End Sub
 
     Public Sub writeHeader(w As StreamWriter)
@@ -144,6 +150,7 @@ Module mpr
 
         'WRITE THE CONTOUR LINES
         Dim xheight As Double
+        Dim lastE As Integer
 
         w.WriteLine("]1")
         'write it all but the last segment
@@ -152,6 +159,7 @@ Module mpr
 
             w.WriteLine("")
             w.WriteLine("$E" + CStr(i))
+            lastE = i
             xheight = partDisplay.partCNC.partPolygonBottom(i).x
             If fromBelow = 1 Then
                 xheight = partDisplay.partCNC.lengthXprop - xheight
@@ -195,7 +203,7 @@ Module mpr
                 ' Mirroring X reverses the arc's sense of rotation, so the bottom side writes a
                 ' different DS value.
                 If fromBelow = 1 Then
-                    w.WriteLine("DS=" + Replace(partDisplay.partCNC.partPolygonBottom(i - 1).arctype - 1.ToString, ",", "."))
+                    w.WriteLine("DS=" + Replace((1 - partDisplay.partCNC.partPolygonBottom(i - 1).arctype).ToString, ",", "."))
                 Else
                     w.WriteLine("DS=" + Replace(partDisplay.partCNC.partPolygonBottom(i - 1).arctype.ToString, ",", "."))
                 End If
@@ -241,7 +249,7 @@ Module mpr
         If partDisplay.partCNC.partPolygonBottom(1).type = 0 Then
             w.WriteLine("EE=""1:" + CStr(partDisplay.partCNC.partPolygonBottom.Count) + """")
         Else
-            w.WriteLine("EE=""1:" + CStr(partDisplay.partCNC.partPolygonBottom.Count) + """")
+            w.WriteLine("EE=""1:" + CStr(lastE) + """")
         End If
 
         w.WriteLine("MDA=""SEI""")
