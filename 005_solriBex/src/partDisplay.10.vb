@@ -103,7 +103,7 @@ Partial Public Class partDisplay
         'Ändern des CAD Export Programmes
         '######################################################################################################
         Dim ofd As New OpenFileDialog
-        ofd.InitialDirectory = tc2DCAD_EXE
+        ofd.InitialDirectory = If(tc2DCAD_EXE <> "", Path.GetDirectoryName(tc2DCAD_EXE), tc2DCAD_EXE)
         ofd.Filter = "EXE (*.EXE)|*.EXE"
         If (ofd.ShowDialog = DialogResult.OK) Then
             TextBoxX22.Text = ofd.FileName
@@ -192,11 +192,12 @@ Partial Public Class partDisplay
             cncWriteTopBottom(cabParameterList(CABcurrent - 1).cabPartList(PartCurill), Application.StartupPath, True, True, True)
 
 
-            ' If the export folder cannot be created, the export ends without a message.
+            ' If the export folder cannot be created, the export ends with a message.
             If Not System.IO.Directory.Exists(tccncExportPath) Then
                 Try
                     MkDir(tccncExportPath)
                 Catch ex As Exception
+                    MsgBox(ex.Message)
                     Exit Sub
                 End Try
             End If
@@ -318,11 +319,11 @@ Partial Public Class partDisplay
                 System.IO.File.Delete(filename)
             End If
 
-            ' The extension test is case-sensitive; only names ending in lower-case ".hop" or
+            ' The extension test ignores case; only names ending in ".hop" or
             ' ".mpr" reach a writer.
-            If filename.EndsWith(".hop") Then
+            If filename.EndsWith(".hop", StringComparison.OrdinalIgnoreCase) Then
                 hops.writeTop(filename)
-            ElseIf filename.EndsWith(".mpr") Then
+            ElseIf filename.EndsWith(".mpr", StringComparison.OrdinalIgnoreCase) Then
                 mpr.writeTop(filename)
             End If
 
@@ -438,6 +439,7 @@ Partial Public Class partDisplay
                 Try
                     MkDir(tccncExportPath)
                 Catch ex As Exception
+                    MsgBox(ex.Message)
                     Exit Sub
                 End Try
             End If
@@ -543,9 +545,9 @@ Partial Public Class partDisplay
                 System.IO.File.Delete(filenameBottomF)
             End If
 
-            If filenameBottomF.EndsWith(".hop") Then
+            If filenameBottomF.EndsWith(".hop", StringComparison.OrdinalIgnoreCase) Then
                 hops.writeBottom(filenameBottomF)
-            ElseIf filenameBottomF.EndsWith(".mpr") Then
+            ElseIf filenameBottomF.EndsWith(".mpr", StringComparison.OrdinalIgnoreCase) Then
                 mpr.writeBottom(filenameBottomF)
             End If
 
