@@ -134,7 +134,7 @@ Partial Public Class partDisplay
             End If
 
             ' The item 2 selection is never mirrored.
-            If ComboBoxEx1.Text <> ComboBoxEx1.Items(2).ToString Then
+            If ComboBoxEx1.Items.Count < 3 OrElse ComboBoxEx1.Text <> ComboBoxEx1.Items(2).ToString Then
                 If INIRotate180 = "1" Or partGN Then
                     xx1 = psPartTop.BoxSize.X - xx1
                     yy1 = psPartTop.BoxSize.Y - yy1
@@ -175,7 +175,7 @@ Partial Public Class partDisplay
                 feature_curves.Add(New Entities.Circle(xx1, yy1, 0, Val(TextBoxX11.Text)))
             ElseIf ComboBoxEx1.Items.Count >= 3 Then
                 If ComboBoxEx1.Text = ComboBoxEx1.Items(2).ToString Then
-                    feature_curves.Add(New Entities.Circle(xx1, yy1, 0, Val(TextBoxX11.Text)))
+                    feature_curves.Add(New Entities.Circle(xx1, yy1, 0, Val(TextBoxX11.Text) / 2))
                 ElseIf ComboBoxEx1.Text = ComboBoxEx1.Items(3).ToString Then
                     feature_curves.Add(New Entities.Line(xx1, yy1, 0, addX123, yy1, 0))
                     feature_curves.Add(New Entities.Line(addX123, yy1, 0, addX123, addY124, 0))
@@ -218,7 +218,7 @@ Partial Public Class partDisplay
             End If
 
             ' The bottom outline mirrors X against the bottom model's width and offsets Y by its
-            ' BoxMin.Y. The circle here takes half the size field as radius.
+            ' BoxMin.Y. As on the top, the circle takes the size field as radius, the drilling half of it.
             feature_curves.Clear()
             If ComboBoxEx1.Text = ComboBoxEx1.Items(1).ToString Then
                 feature_curves.Add(New Entities.Line(psPartBottom.BoxSize.X - xx1, psPartBottom.BoxMin.Y + yy1, 0, psPartBottom.BoxSize.X - addX123, psPartBottom.BoxMin.Y + yy1, 0))
@@ -226,7 +226,7 @@ Partial Public Class partDisplay
                 feature_curves.Add(New Entities.Line(psPartBottom.BoxSize.X - addX123, psPartBottom.BoxMin.Y + addY124, 0, psPartBottom.BoxSize.X - xx1, psPartBottom.BoxMin.Y + addY124, 0))
                 feature_curves.Add(New Entities.Line(psPartBottom.BoxSize.X - xx1, psPartBottom.BoxMin.Y + addY124, 0, psPartBottom.BoxSize.X - xx1, psPartBottom.BoxMin.Y + yy1, 0))
             ElseIf ComboBoxEx1.Text = ComboBoxEx1.Items(0).ToString Then
-                feature_curves.Add(New Entities.Circle(psPartBottom.BoxSize.X - xx1, psPartBottom.BoxMin.Y + yy1, 0, Val(TextBoxX11.Text) / 2))
+                feature_curves.Add(New Entities.Circle(psPartBottom.BoxSize.X - xx1, psPartBottom.BoxMin.Y + yy1, 0, Val(TextBoxX11.Text)))
             ElseIf ComboBoxEx1.Items.Count >= 3 Then
                 If ComboBoxEx1.Text = ComboBoxEx1.Items(2).ToString Then
                     feature_curves.Add(New Entities.Circle(psPartBottom.BoxSize.X - xx1, psPartBottom.BoxMin.Y + yy1, 0, Val(TextBoxX11.Text) / 2))
