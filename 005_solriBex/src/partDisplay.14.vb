@@ -59,9 +59,9 @@ Partial Public Class partDisplay
                 changeVarsUI.cabParameterList_cabOverlapBottomBack(valChange)
             ElseIf partCNC.partName = cabConstants.nameBodenUnten Then
                 changeVarsUI.cabParameterList_cabAreaList_cabAreaParameters_offsetBottomBack(partCNC.idParentAreaprop, valChange, partCNC.idPartprop, partCNC.idParentAreaprop)
-            ElseIf partCNC.partName = cabConstants.nameZwischenBoden Or partCNC.partName = cabConstants.nameFachBoden And globalVars.cabParameterList.Item(globalVars.cabParameterActive).cabAreaList.Item(partCNC.idParentAreaprop).idSubAreaprop = 0 Then
+            ElseIf (partCNC.partName = cabConstants.nameZwischenBoden Or partCNC.partName = cabConstants.nameFachBoden) And globalVars.cabParameterList.Item(globalVars.cabParameterActive).cabAreaList.Item(partCNC.idParentAreaprop).idSubAreaprop = 0 Then
                 changeVarsUI.cabParameterList_cabAreaList_cabAreaParameters_overlapHorizontalBack(partCNC.idParentAreaprop, valChange, partCNC.idParentAreaprop, partCNC.idParentAreaprop)
-            ElseIf partCNC.partName = cabConstants.nameZwischenBoden Or partCNC.partName = cabConstants.nameFachBoden And globalVars.cabParameterList.Item(globalVars.cabParameterActive).cabAreaList.Item(partCNC.idParentAreaprop).idSubAreaprop >= 10 Then
+            ElseIf (partCNC.partName = cabConstants.nameZwischenBoden Or partCNC.partName = cabConstants.nameFachBoden) And globalVars.cabParameterList.Item(globalVars.cabParameterActive).cabAreaList.Item(partCNC.idParentAreaprop).idSubAreaprop >= 10 Then
                 changeVarsUI.cabParameterList_cabAreaList_cabAreaParameters_overlapHorizontalFront(partCNC.idParentAreaprop, valChange, partCNC.idParentAreaprop, partCNC.idParentAreaprop)
             ElseIf partCNC.partName = cabConstants.nameMittelSeite Then
                 changeVarsUI.cabParameterList_cabAreaList_cabAreaParameters_overlapVerticalBack(partCNC.idParentAreaprop, valChange, partCNC.idParentAreaprop, partCNC.idParentAreaprop)
@@ -129,7 +129,7 @@ Partial Public Class partDisplay
                 changeSize("ArrowPartYmin", valIN)
             ElseIf partCNC.partOrientation = "XZ" Or partCNC.partOrientation = "ZX" Then
                 changeSize("ArrowPartXmin", valIN)
-            ElseIf partCNC.partOrientation = "YZ" Or partCNC.partOrientation = "YZ" Then
+            ElseIf partCNC.partOrientation = "YZ" Or partCNC.partOrientation = "ZY" Then
                 changeSize("ArrowPartYmin", valIN)
             End If
         ElseIf ComboBoxEx1.Items.Count >= 4 Then
@@ -138,7 +138,7 @@ Partial Public Class partDisplay
                     changeSize("ArrowPartYmax", valIN)
                 ElseIf partCNC.partOrientation = "XZ" Or partCNC.partOrientation = "ZX" Then
                     changeSize("ArrowPartXmax", valIN)
-                ElseIf partCNC.partOrientation = "YZ" Or partCNC.partOrientation = "YZ" Then
+                ElseIf partCNC.partOrientation = "YZ" Or partCNC.partOrientation = "ZY" Then
                     changeSize("ArrowPartYmax", valIN)
                 End If
             ElseIf listStrIN.StartsWith(ComboBoxEx1.Items(4 + addID).ToString) Then
@@ -146,7 +146,7 @@ Partial Public Class partDisplay
                     changeSize("ArrowPartXmax", valIN)
                 ElseIf partCNC.partOrientation = "XZ" Or partCNC.partOrientation = "ZX" Then
                     changeSize("ArrowPartZmax", valIN)
-                ElseIf partCNC.partOrientation = "YZ" Or partCNC.partOrientation = "YZ" Then
+                ElseIf partCNC.partOrientation = "YZ" Or partCNC.partOrientation = "ZY" Then
                     changeSize("ArrowPartZmax", valIN)
                 End If
             ElseIf listStrIN.StartsWith(ComboBoxEx1.Items(5 + addID).ToString) Then
@@ -154,7 +154,7 @@ Partial Public Class partDisplay
                     changeSize("ArrowPartXmin", valIN)
                 ElseIf partCNC.partOrientation = "XZ" Or partCNC.partOrientation = "ZX" Then
                     changeSize("ArrowPartZmin", valIN)
-                ElseIf partCNC.partOrientation = "YZ" Or partCNC.partOrientation = "YZ" Then
+                ElseIf partCNC.partOrientation = "YZ" Or partCNC.partOrientation = "ZY" Then
                     changeSize("ArrowPartZmin", valIN)
                 End If
             End If
