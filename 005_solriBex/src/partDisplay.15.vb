@@ -28,10 +28,10 @@ Partial Public Class partDisplay
                         If globalVars.cabParameterList(globalVars.cabParameterActive).cabTrimPanelTopOverlapBack <> 0 Then
                             ListViewEx1.Items.Add(ComboBoxEx1.Items(3 + addID).ToString & trennerDescription & globalVars.cabParameterList(globalVars.cabParameterActive).cabTrimPanelTopOverlapBack & " / " & " / " & " / " & " / ")
                         End If
-                        If globalVars.cabParameterList(globalVars.cabParameterActive).cabTrimPanelTopOverlapRight <> 0 Then
+                        If globalVars.cabParameterList(globalVars.cabParameterActive).cabTrimPanelTopOverlapRight <> 0 And ComboBoxEx1.Items.Count > 4 Then
                             ListViewEx1.Items.Add(ComboBoxEx1.Items(4 + addID).ToString & trennerDescription & globalVars.cabParameterList(globalVars.cabParameterActive).cabTrimPanelTopOverlapRight & " / " & " / " & " / " & " / ")
                         End If
-                        If globalVars.cabParameterList(globalVars.cabParameterActive).cabTrimPanelTopOverlapLeft <> 0 Then
+                        If globalVars.cabParameterList(globalVars.cabParameterActive).cabTrimPanelTopOverlapLeft <> 0 And ComboBoxEx1.Items.Count > 5 Then
                             ListViewEx1.Items.Add(ComboBoxEx1.Items(5 + addID).ToString & trennerDescription & globalVars.cabParameterList(globalVars.cabParameterActive).cabTrimPanelTopOverlapLeft & " / " & " / " & " / " & " / ")
                         End If
                     ElseIf (partCNC.partName = cabConstants.nameBodenOben) And (globalVars.cabParameterList(globalVars.cabParameterActive).cabAreaList.Item(partCNC.idParentAreaprop).idLevelprop = 0) Then
@@ -45,10 +45,10 @@ Partial Public Class partDisplay
                         ' the corner detail is 2. The side panels list the same overlaps only when
                         ' the detail is 1. So each corner overlap shows on just one of the two
                         ' panels that meet there.
-                        If (globalVars.cabParameterList(globalVars.cabParameterActive).cabOverlapTopRight <> 0) And (globalVars.cabParameterList(globalVars.cabParameterActive).cabDetailTopRightprop = 2) Then
+                        If (globalVars.cabParameterList(globalVars.cabParameterActive).cabOverlapTopRight <> 0) And (globalVars.cabParameterList(globalVars.cabParameterActive).cabDetailTopRightprop = 2) And (ComboBoxEx1.Items.Count > 4) Then
                             ListViewEx1.Items.Add(ComboBoxEx1.Items(4 + addID).ToString & trennerDescription & globalVars.cabParameterList(globalVars.cabParameterActive).cabOverlapTopRight & " / " & " / " & " / " & " / ")
                         End If
-                        If (globalVars.cabParameterList(globalVars.cabParameterActive).cabOverlapTopLeft <> 0) And (globalVars.cabParameterList(globalVars.cabParameterActive).cabDetailTopLeftprop = 2) Then
+                        If (globalVars.cabParameterList(globalVars.cabParameterActive).cabOverlapTopLeft <> 0) And (globalVars.cabParameterList(globalVars.cabParameterActive).cabDetailTopLeftprop = 2) And (ComboBoxEx1.Items.Count > 5) Then
                             ListViewEx1.Items.Add(ComboBoxEx1.Items(5 + addID).ToString & trennerDescription & globalVars.cabParameterList(globalVars.cabParameterActive).cabOverlapTopLeft & " / " & " / " & " / " & " / ")
                         End If
                     End If
@@ -63,10 +63,10 @@ Partial Public Class partDisplay
                         If globalVars.cabParameterList(globalVars.cabParameterActive).cabOverlapBottomBack <> 0 Then
                             ListViewEx1.Items.Add(ComboBoxEx1.Items(3 + addID).ToString & trennerDescription & globalVars.cabParameterList(globalVars.cabParameterActive).cabOverlapBottomBack & " / " & " / " & " / " & " / ")
                         End If
-                        If (globalVars.cabParameterList(globalVars.cabParameterActive).cabOverlapBottomRight <> 0) And (globalVars.cabParameterList(globalVars.cabParameterActive).cabDetailBottomRightprop = 2) Then
+                        If (globalVars.cabParameterList(globalVars.cabParameterActive).cabOverlapBottomRight <> 0) And (globalVars.cabParameterList(globalVars.cabParameterActive).cabDetailBottomRightprop = 2) And (ComboBoxEx1.Items.Count > 4) Then
                             ListViewEx1.Items.Add(ComboBoxEx1.Items(4 + addID).ToString & trennerDescription & globalVars.cabParameterList(globalVars.cabParameterActive).cabOverlapBottomRight & " / " & " / " & " / " & " / ")
                         End If
-                        If (globalVars.cabParameterList(globalVars.cabParameterActive).cabOverlapBottomLeft <> 0) And (globalVars.cabParameterList(globalVars.cabParameterActive).cabDetailBottomLeftprop = 2) Then
+                        If (globalVars.cabParameterList(globalVars.cabParameterActive).cabOverlapBottomLeft <> 0) And (globalVars.cabParameterList(globalVars.cabParameterActive).cabDetailBottomLeftprop = 2) And (ComboBoxEx1.Items.Count > 5) Then
                             ListViewEx1.Items.Add(ComboBoxEx1.Items(5 + addID).ToString & trennerDescription & globalVars.cabParameterList(globalVars.cabParameterActive).cabOverlapBottomLeft & " / " & " / " & " / " & " / ")
                         End If
                     End If
@@ -82,10 +82,10 @@ Partial Public Class partDisplay
                         If globalVars.cabParameterList(globalVars.cabParameterActive).cabAreaList(partCNC.idParentAreaprop).cabAreaParameters.overlapHorizontalBack <> 0 Then
                             ListViewEx1.Items.Add(ComboBoxEx1.Items(3 + addID).ToString & trennerDescription & globalVars.cabParameterList(globalVars.cabParameterActive).cabAreaList(partCNC.idParentAreaprop).cabAreaParameters.overlapHorizontalBack & " / " & " / " & " / " & " / ")
                         End If
-                        If globalVars.cabParameterList(globalVars.cabParameterActive).cabAreaList(partCNC.idParentAreaprop).cabAreaParameters.overlapHorizontalRight <> 0 Then
+                        If globalVars.cabParameterList(globalVars.cabParameterActive).cabAreaList(partCNC.idParentAreaprop).cabAreaParameters.overlapHorizontalRight <> 0 And ComboBoxEx1.Items.Count > 4 Then
                             ListViewEx1.Items.Add(ComboBoxEx1.Items(4 + addID).ToString & trennerDescription & globalVars.cabParameterList(globalVars.cabParameterActive).cabAreaList(partCNC.idParentAreaprop).cabAreaParameters.overlapHorizontalRight & " / " & " / " & " / " & " / ")
                         End If
-                        If globalVars.cabParameterList(globalVars.cabParameterActive).cabAreaList(partCNC.idParentAreaprop).cabAreaParameters.overlapHorizontalLeft <> 0 Then
+                        If globalVars.cabParameterList(globalVars.cabParameterActive).cabAreaList(partCNC.idParentAreaprop).cabAreaParameters.overlapHorizontalLeft <> 0 And ComboBoxEx1.Items.Count > 5 Then
                             ListViewEx1.Items.Add(ComboBoxEx1.Items(5 + addID).ToString & trennerDescription & globalVars.cabParameterList(globalVars.cabParameterActive).cabAreaList(partCNC.idParentAreaprop).cabAreaParameters.overlapHorizontalLeft & " / " & " / " & " / " & " / ")
                         End If
                     End If
@@ -102,10 +102,10 @@ Partial Public Class partDisplay
                         If globalVars.cabParameterList(globalVars.cabParameterActive).cabAreaList(partCNC.idParentAreaprop).cabAreaParameters.offsetBackRight <> 0 Then
                             ListViewEx1.Items.Add(ComboBoxEx1.Items(3 + addID).ToString & trennerDescription & globalVars.cabParameterList(globalVars.cabParameterActive).cabAreaList(partCNC.idParentAreaprop).cabAreaParameters.offsetBackRight & " / " & " / " & " / " & " / ")
                         End If
-                        If globalVars.cabParameterList(globalVars.cabParameterActive).cabAreaList(partCNC.idParentAreaprop).cabAreaParameters.offsetBackTop <> 0 Then
+                        If globalVars.cabParameterList(globalVars.cabParameterActive).cabAreaList(partCNC.idParentAreaprop).cabAreaParameters.offsetBackTop <> 0 And ComboBoxEx1.Items.Count > 4 Then
                             ListViewEx1.Items.Add(ComboBoxEx1.Items(4 + addID).ToString & trennerDescription & globalVars.cabParameterList(globalVars.cabParameterActive).cabAreaList(partCNC.idParentAreaprop).cabAreaParameters.offsetBackTop & " / " & " / " & " / " & " / ")
                         End If
-                        If globalVars.cabParameterList(globalVars.cabParameterActive).cabAreaList(partCNC.idParentAreaprop).cabAreaParameters.offsetBackBottom <> 0 Then
+                        If globalVars.cabParameterList(globalVars.cabParameterActive).cabAreaList(partCNC.idParentAreaprop).cabAreaParameters.offsetBackBottom <> 0 And ComboBoxEx1.Items.Count > 5 Then
                             ListViewEx1.Items.Add(ComboBoxEx1.Items(5 + addID).ToString & trennerDescription & globalVars.cabParameterList(globalVars.cabParameterActive).cabAreaList(partCNC.idParentAreaprop).cabAreaParameters.offsetBackBottom & " / " & " / " & " / " & " / ")
                         End If
                     ElseIf partCNC.partName.Contains(cabConstants.nameDoorLeft) Or partCNC.partName.Contains(cabConstants.nameDoorRight) Then
@@ -117,10 +117,10 @@ Partial Public Class partDisplay
                         If globalVars.cabParameterList(globalVars.cabParameterActive).cabAreaList(partCNC.idParentAreaprop).cabAreaParameters.overlapFrontRight <> 0 Then
                             ListViewEx1.Items.Add(ComboBoxEx1.Items(3 + addID).ToString & trennerDescription & globalVars.cabParameterList(globalVars.cabParameterActive).cabAreaList(partCNC.idParentAreaprop).cabAreaParameters.overlapFrontRight & " / " & " / " & " / " & " / ")
                         End If
-                        If globalVars.cabParameterList(globalVars.cabParameterActive).cabAreaList(partCNC.idParentAreaprop).cabAreaParameters.overlapFrontTop <> 0 Then
+                        If globalVars.cabParameterList(globalVars.cabParameterActive).cabAreaList(partCNC.idParentAreaprop).cabAreaParameters.overlapFrontTop <> 0 And ComboBoxEx1.Items.Count > 4 Then
                             ListViewEx1.Items.Add(ComboBoxEx1.Items(4 + addID).ToString & trennerDescription & globalVars.cabParameterList(globalVars.cabParameterActive).cabAreaList(partCNC.idParentAreaprop).cabAreaParameters.overlapFrontTop & " / " & " / " & " / " & " / ")
                         End If
-                        If globalVars.cabParameterList(globalVars.cabParameterActive).cabAreaList(partCNC.idParentAreaprop).cabAreaParameters.overlapFrontBottom <> 0 Then
+                        If globalVars.cabParameterList(globalVars.cabParameterActive).cabAreaList(partCNC.idParentAreaprop).cabAreaParameters.overlapFrontBottom <> 0 And ComboBoxEx1.Items.Count > 5 Then
                             ListViewEx1.Items.Add(ComboBoxEx1.Items(5 + addID).ToString & trennerDescription & globalVars.cabParameterList(globalVars.cabParameterActive).cabAreaList(partCNC.idParentAreaprop).cabAreaParameters.overlapFrontBottom & " / " & " / " & " / " & " / ")
                         End If
                     End If
@@ -136,10 +136,10 @@ Partial Public Class partDisplay
                         End If
                         ' Detail 1 assigns this corner overlap to the side panel. Detail 2 assigns
                         ' it to the top or bottom panel instead.
-                        If (globalVars.cabParameterList(globalVars.cabParameterActive).cabOverlapTopLeft <> 0) And (globalVars.cabParameterList(globalVars.cabParameterActive).cabDetailTopLeftprop = 1) Then
+                        If (globalVars.cabParameterList(globalVars.cabParameterActive).cabOverlapTopLeft <> 0) And (globalVars.cabParameterList(globalVars.cabParameterActive).cabDetailTopLeftprop = 1) And (ComboBoxEx1.Items.Count > 4) Then
                             ListViewEx1.Items.Add(ComboBoxEx1.Items(4 + addID).ToString & trennerDescription & globalVars.cabParameterList(globalVars.cabParameterActive).cabOverlapTopLeft & " / " & " / " & " / " & " / ")
                         End If
-                        If (globalVars.cabParameterList(globalVars.cabParameterActive).cabOverlapBottomLeft <> 0) And (globalVars.cabParameterList(globalVars.cabParameterActive).cabDetailBottomLeftprop = 1) Then
+                        If (globalVars.cabParameterList(globalVars.cabParameterActive).cabOverlapBottomLeft <> 0) And (globalVars.cabParameterList(globalVars.cabParameterActive).cabDetailBottomLeftprop = 1) And (ComboBoxEx1.Items.Count > 5) Then
                             ListViewEx1.Items.Add(ComboBoxEx1.Items(5 + addID).ToString & trennerDescription & globalVars.cabParameterList(globalVars.cabParameterActive).cabOverlapBottomLeft & " / " & " / " & " / " & " / ")
                         End If
                     ElseIf (partCNC.partName = cabConstants.nameSeiteRechts) And (globalVars.cabParameterList(globalVars.cabParameterActive).cabAreaList.Item(partCNC.idParentAreaprop).idLevelprop = 0) Then
@@ -149,10 +149,10 @@ Partial Public Class partDisplay
                         If globalVars.cabParameterList(globalVars.cabParameterActive).cabOverlapRightSideBack <> 0 Then
                             ListViewEx1.Items.Add(ComboBoxEx1.Items(3 + addID).ToString & trennerDescription & globalVars.cabParameterList(globalVars.cabParameterActive).cabOverlapRightSideBack & " / " & " / " & " / " & " / ")
                         End If
-                        If (globalVars.cabParameterList(globalVars.cabParameterActive).cabOverlapTopRight <> 0) And (globalVars.cabParameterList(globalVars.cabParameterActive).cabDetailTopRightprop = 1) Then
+                        If (globalVars.cabParameterList(globalVars.cabParameterActive).cabOverlapTopRight <> 0) And (globalVars.cabParameterList(globalVars.cabParameterActive).cabDetailTopRightprop = 1) And (ComboBoxEx1.Items.Count > 4) Then
                             ListViewEx1.Items.Add(ComboBoxEx1.Items(4 + addID).ToString & trennerDescription & globalVars.cabParameterList(globalVars.cabParameterActive).cabOverlapTopRight & " / " & " / " & " / " & " / ")
                         End If
-                        If (globalVars.cabParameterList(globalVars.cabParameterActive).cabOverlapBottomRight <> 0) And (globalVars.cabParameterList(globalVars.cabParameterActive).cabDetailBottomRightprop = 1) Then
+                        If (globalVars.cabParameterList(globalVars.cabParameterActive).cabOverlapBottomRight <> 0) And (globalVars.cabParameterList(globalVars.cabParameterActive).cabDetailBottomRightprop = 1) And (ComboBoxEx1.Items.Count > 5) Then
                             ListViewEx1.Items.Add(ComboBoxEx1.Items(5 + addID).ToString & trennerDescription & globalVars.cabParameterList(globalVars.cabParameterActive).cabOverlapBottomRight & " / " & " / " & " / " & " / ")
                         End If
                     End If
@@ -166,10 +166,10 @@ Partial Public Class partDisplay
                     If globalVars.cabParameterList(globalVars.cabParameterActive).cabAreaList(partCNC.idParentAreaprop).cabAreaParameters.overlapVerticalBack <> 0 Then
                         ListViewEx1.Items.Add(ComboBoxEx1.Items(3 + addID).ToString & trennerDescription & globalVars.cabParameterList(globalVars.cabParameterActive).cabAreaList(partCNC.idParentAreaprop).cabAreaParameters.overlapVerticalBack & " / " & " / " & " / " & " / ")
                     End If
-                    If globalVars.cabParameterList(globalVars.cabParameterActive).cabAreaList(partCNC.idParentAreaprop).cabAreaParameters.overlapVerticalTop <> 0 Then
+                    If globalVars.cabParameterList(globalVars.cabParameterActive).cabAreaList(partCNC.idParentAreaprop).cabAreaParameters.overlapVerticalTop <> 0 And ComboBoxEx1.Items.Count > 4 Then
                         ListViewEx1.Items.Add(ComboBoxEx1.Items(4 + addID).ToString & trennerDescription & globalVars.cabParameterList(globalVars.cabParameterActive).cabAreaList(partCNC.idParentAreaprop).cabAreaParameters.overlapVerticalTop & " / " & " / " & " / " & " / ")
                     End If
-                    If globalVars.cabParameterList(globalVars.cabParameterActive).cabAreaList(partCNC.idParentAreaprop).cabAreaParameters.overlapVerticalBottom <> 0 Then
+                    If globalVars.cabParameterList(globalVars.cabParameterActive).cabAreaList(partCNC.idParentAreaprop).cabAreaParameters.overlapVerticalBottom <> 0 And ComboBoxEx1.Items.Count > 5 Then
                         ListViewEx1.Items.Add(ComboBoxEx1.Items(5 + addID).ToString & trennerDescription & globalVars.cabParameterList(globalVars.cabParameterActive).cabAreaList(partCNC.idParentAreaprop).cabAreaParameters.overlapVerticalBottom & " / " & " / " & " / " & " / ")
                     End If
                 End If
@@ -201,18 +201,18 @@ Partial Public Class partDisplay
             ' stay at their reset value of 0.
             If ComboBoxEx1.Items.Count > 5 Then
                 If mys.StartsWith(ComboBoxEx1.Items(2 + addID).ToString & trennerDescription) Then
-                    ' Val reads the leading number and stops at the first "/". So " 2.5 /  /  /  /
+                    ' valFromString reads a comma as the decimal point and stops at the first "/". So " 2,5 /  /  /  /
                     ' " gives 2.5, and text with no leading number gives 0.
-                    changeSizeFront = Val(Replace(ListViewEx1.Items(i).Text, ComboBoxEx1.Items(2 + addID).ToString & trennerDescription, ""))
+                    changeSizeFront = valFromString(Replace(ListViewEx1.Items(i).Text, ComboBoxEx1.Items(2 + addID).ToString & trennerDescription, ""))
                 End If
                 If mys.StartsWith(ComboBoxEx1.Items(3 + addID).ToString & trennerDescription) Then
-                    changeSizeBack = Val(Replace(ListViewEx1.Items(i).Text, ComboBoxEx1.Items(3 + addID).ToString & trennerDescription, ""))
+                    changeSizeBack = valFromString(Replace(ListViewEx1.Items(i).Text, ComboBoxEx1.Items(3 + addID).ToString & trennerDescription, ""))
                 End If
                 If mys.StartsWith(ComboBoxEx1.Items(4 + addID).ToString & trennerDescription) Then
-                    changeSizeRight = Val(Replace(ListViewEx1.Items(i).Text, ComboBoxEx1.Items(4 + addID).ToString & trennerDescription, ""))
+                    changeSizeRight = valFromString(Replace(ListViewEx1.Items(i).Text, ComboBoxEx1.Items(4 + addID).ToString & trennerDescription, ""))
                 End If
                 If mys.StartsWith(ComboBoxEx1.Items(5 + addID).ToString & trennerDescription) Then
-                    changeSizeLeft = Val(Replace(ListViewEx1.Items(i).Text, ComboBoxEx1.Items(5 + addID).ToString & trennerDescription, ""))
+                    changeSizeLeft = valFromString(Replace(ListViewEx1.Items(i).Text, ComboBoxEx1.Items(5 + addID).ToString & trennerDescription, ""))
                 End If
             End If
         Next
