@@ -67,7 +67,7 @@ Partial Public Class partDisplay
             Dim addedItem As Integer = ViewportLayout1Detail.Entities.Count - count
             ' With several entities, each one is classified by layer and colour. A single entity
             ' is classified only for a wall, where it is the room outline.
-            If addedItem > 1 Or
+            If addedItem > 1 OrElse
             (partCNC.partName = cabConstants.nameWall And addedItem = 1) Then
 
                 Dim dxfRoom As New CompositeCurve()
@@ -682,7 +682,7 @@ Partial Public Class partDisplay
                     End If
                 End If
 
-            ElseIf ViewportLayout1Detail.Entities.Count > 0 Then
+            ElseIf ViewportLayout1Detail.Entities.Count > count Then
 
                 Dim dxfEntity = ViewportLayout1Detail.Entities.Last
                 Dim dxfPoly As New CompositeCurve()
@@ -771,7 +771,7 @@ Partial Public Class partDisplay
             ' Alignment and scaling apply only when no side profile was read and a new entity is
             ' left in the viewport.
             If globalVars.cabParameterList(globalVars.cabParameterActive).cabSideLeftPolygon.Count = 0 Then
-                If ViewportLayout1Detail.Entities.Count > count Then
+                If ViewportLayout1Detail.Entities.Count > count And partCNC IsNot Nothing Then
                     If partCNC.partName = cabConstants.nameWall Then
 
                         ' Wall outlines are stored as drawn, without moving or scaling.
@@ -785,7 +785,11 @@ Partial Public Class partDisplay
 
                             ' A new TopMost form as owner keeps the fit-to-part question above
                             ' other windows.
-                            If MessageBox.Show(New Form() With {.TopMost = True}, cabConstants.msgFormAnpassen, "", MessageBoxButtons.YesNo) = DialogResult.Yes And
+                            Dim fitAnswer As DialogResult
+                            Using ownerForm As New Form() With {.TopMost = True}
+                                fitAnswer = MessageBox.Show(ownerForm, cabConstants.msgFormAnpassen, "", MessageBoxButtons.YesNo)
+                            End Using
+                            If fitAnswer = DialogResult.Yes And
                                      partCNC.partName <> cabConstants.nameWall Then
                                 ' Moves the box's minimum corner to the origin and lifts the shape
                                 ' above the part.
@@ -871,7 +875,7 @@ Partial Public Class partDisplay
                 ' Every entity was just dropped to Z = 0, so this line sets the final height of
                 ' the imported outline: one unit above partCNC.partThickness. The earlier lift by
                 ' partFinishedThickness + 1 does not survive the loop above.
-                ViewportLayout1Detail.Entities.Last.Translate(0, 0, partCNC.partThickness + 1)
+                If partCNC IsNot Nothing Then ViewportLayout1Detail.Entities.Last.Translate(0, 0, partCNC.partThickness + 1)
 
                 ' Regen rebuilds the graphics after the transforms, and Invalidate repaints the
                 ' view.
