@@ -73,6 +73,9 @@ Partial Public Class partDisplay
 
                 cabParameterList(cabParameterActive).cabAreaList(idArea).cabAreaParameters.shapeHolesFront.Clear()
             End If
+            cabParameterBackup(idArea, cabParameterList(cabParameterActive).cabAreaList(idArea).idColumnprop, cabParameterList(cabParameterActive).cabAreaList(idArea).idRowprop,
+                0, cabParameterList(cabParameterActive).cabAreaList(idArea).idSubAreaprop, cabParameterList(cabParameterActive).cabAreaList(idArea).idLevelprop,
+                cabParameterList(cabParameterActive).cabAreaList(idArea).cabAreaParameters.areaIDString)
         Else
             ' Only a CompositeCurve is expected here. LinearPath and Text are turned away with a
             ' message before the cast below.
@@ -289,8 +292,8 @@ Partial Public Class partDisplay
             Next
             If roomCorrect = False Then cabWallPolygon.Clear()
 
-            ' Saves the changed area with its column, row, sub-area and level ids. Both the clear
-            ' and the import paths reach this call, except where the front reset returns early.
+            ' Saves the changed area with its column, row, sub-area and level ids. The clear path
+            ' saves the same way above, except where the front reset returns early.
             cabParameterBackup(idArea, cabParameterList(cabParameterActive).cabAreaList(idArea).idColumnprop, cabParameterList(cabParameterActive).cabAreaList(idArea).idRowprop,
                 0, cabParameterList(cabParameterActive).cabAreaList(idArea).idSubAreaprop, cabParameterList(cabParameterActive).cabAreaList(idArea).idLevelprop,
                 cabParameterList(cabParameterActive).cabAreaList(idArea).cabAreaParameters.areaIDString)
