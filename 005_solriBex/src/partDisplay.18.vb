@@ -93,14 +93,14 @@ Partial Public Class partDisplay
 
                 ' The .stl name is derived from the chosen path, e.g. "side.dxf" becomes
                 ' "side.stl".
-                Call New WriteSTL(ViewportLayout1Detail, Replace(FileName, ".dxf", ".stl"), False, False).DoWork()
+                Call New WriteSTL(ViewportLayout1Detail, Path.ChangeExtension(FileName, ".stl"), False, False).DoWork()
                 Exit Sub
             End If
 
             'STEP ?
             If INI.Lesen("Export", "DXF_CNC", iniTelteDex) = "STEP" Then
                 ' export solid geometry in the default STEP format (AP214)
-                Call New WriteSTEP(ViewportLayout1Detail, Replace(FileName, ".dxf", ".stp"), False).DoWork()
+                Call New WriteSTEP(ViewportLayout1Detail, Path.ChangeExtension(FileName, ".stp"), False).DoWork()
                 Exit Sub
             End If
 
@@ -219,7 +219,7 @@ Partial Public Class partDisplay
             Dim DlgSave As New OpenFileDialog()
 
 
-            DlgSave.InitialDirectory = tc2DCAD_EXE
+            DlgSave.InitialDirectory = If(tc2DCAD_EXE <> "", Path.GetDirectoryName(tc2DCAD_EXE), tc2DCAD_EXE)
             DlgSave.Filter = "EXE (*.EXE)|*.EXE"
 
             If DlgSave.ShowDialog() = DialogResult.OK Then
@@ -274,11 +274,6 @@ Partial Public Class partDisplay
         w.WriteLine("SECTION")
         w.WriteLine("2")
         w.WriteLine("ENTITIES")
-        w.WriteLine("0")
-        w.WriteLine("SECTION")
-        w.WriteLine("SECTION")
-        w.WriteLine("SECTION")
-        w.WriteLine("SECTION")
     End Sub
 
     ''' <summary>
@@ -409,6 +404,11 @@ Partial Public Class partDisplay
     ''' </summary>
     Private Sub drawTexture()
         Dim selection As New ik
+        If PictureBox1.Image IsNot Nothing Then PictureBox1.Image.Dispose()
+        If PictureBox2.Image IsNot Nothing Then PictureBox2.Image.Dispose()
+        If PictureBox3.Image IsNot Nothing Then PictureBox3.Image.Dispose()
+        If PictureBox4.Image IsNot Nothing Then PictureBox4.Image.Dispose()
+        If PictureBox5.Image IsNot Nothing Then PictureBox5.Image.Dispose()
         PictureBox1.Image = Nothing
         PictureBox2.Image = Nothing
         PictureBox3.Image = Nothing
@@ -473,7 +473,7 @@ Partial Public Class partDisplay
 
         If isSurface Then
             'Oberflaeche
-            If SurfacesInsideSelect.Item(0).surfaceTexture <> "" Then
+            If SurfacesInsideSelect.Item(0).surfaceTexture <> "" And File.Exists(TelteDex2017.texturPath + "\" + SurfacesInsideSelect.Item(0).surfaceTexture) Then
                 PictureBox1.Image = System.Drawing.Image.FromFile((TelteDex2017.texturPath + "\" + SurfacesInsideSelect.Item(0).surfaceTexture).Replace("\"c, IO.Path.DirectorySeparatorChar))
             Else
                 PictureBox1.BackColor = SurfacesInsideSelect.Item(0).surfaceRGB
@@ -482,7 +482,7 @@ Partial Public Class partDisplay
         Else
             If isVeneer Then
                 'Fournier
-                If VeneersInsideSelect.Item(0).veneerTexture <> "" Then
+                If VeneersInsideSelect.Item(0).veneerTexture <> "" And File.Exists(TelteDex2017.texturPath + "\" + VeneersInsideSelect.Item(0).veneerTexture) Then
                     PictureBox1.Image = System.Drawing.Image.FromFile((TelteDex2017.texturPath + "\" + VeneersInsideSelect.Item(0).veneerTexture).Replace("\"c, IO.Path.DirectorySeparatorChar))
                 Else
                     PictureBox1.BackColor = VeneersInsideSelect.Item(0).veneerRGB
