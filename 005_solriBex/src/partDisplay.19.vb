@@ -72,7 +72,7 @@ Partial Public Class partDisplay
                 tS = partEntityStart(t)
                 tE = partEntityEnd(t)
                 For m = tS To tE
-                    If m < ViewportLayout1Detail.Entities.Count - 1 Then
+                    If m < ViewportLayout1Detail.Entities.Count Then
                         ViewportLayout1Detail.Entities(m).Visible = True
                     End If
                 Next
@@ -145,6 +145,7 @@ Partial Public Class partDisplay
             .Document = PrintDocument1
             .WindowState = FormWindowState.Maximized
             .ShowDialog(Me)
+            .Dispose()
         End With
 
         ' Perspective comes back only after the modal preview closes. Everything from the top
@@ -199,6 +200,7 @@ Partial Public Class partDisplay
                 e.HasMorePages = True
                 partCurrent = partCurrent + 1
             End If
+            emf.Dispose()
         End If
 
     End Sub
@@ -234,6 +236,8 @@ Partial Public Class partDisplay
 
         If opf.ShowDialog = DialogResult.OK Then
             myname = opf.FileName
+        Else
+            Exit Sub
         End If
 
         '*****perspektivische anschicht aus, /dis
@@ -290,6 +294,8 @@ Partial Public Class partDisplay
 
         If opf.ShowDialog = DialogResult.OK Then
             myname = opf.FileName
+        Else
+            Exit Sub
         End If
 
         ' The 3D export writes the viewport's entities and layers as they stand, without
