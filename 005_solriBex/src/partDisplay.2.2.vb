@@ -112,12 +112,12 @@ Partial Public Class partDisplay
                                 If Y1 < Y2 And Math.Abs(cutoutMinX - cutoutMaxX) < 0.01 And Math.Abs(X1 - X2) < 0.01 And Math.Abs(cutoutMinX - X2) < 0.01 _
                                 And cabMath.maxWert(cutoutMinY, cutoutMaxY) > cabMath.minWert(Y1, Y2) _
                                 And cabMath.minWert(cutoutMinY, cutoutMaxY) < cabMath.maxWert(Y1, Y2) Then
-                                    ' This vertical-edge case inserts from index i, ahead of the
-                                    ' segment's start point; the horizontal cases insert after it.
-                                    vertexCurveList.Insert(i + 0, New vec3DTC(X1, cabMath.maxWert(Y1, cutoutMinY), Z0))
-                                    vertexCurveList.Insert(i + 1, New vec3DTC(cutout.cutoutVertices(1).x, cabMath.maxWert(X1, cutoutMinX), Z0))
-                                    vertexCurveList.Insert(i + 2, New vec3DTC(cutout.cutoutVertices(1).x, cabMath.maxWert(X1, cutoutMinX), Z0))
-                                    vertexCurveList.Insert(i + 3, New vec3DTC(cutout.cutoutVertices(1).x, cabMath.maxWert(X1, cutoutMinX), Z0))
+                                    ' This vertical-edge case inserts after the segment's start
+                                    ' point, as the horizontal cases do.
+                                    vertexCurveList.Insert(i + 1, New vec3DTC(X1, cabMath.maxWert(Y1, cutoutMinY), Z0))
+                                    vertexCurveList.Insert(i + 2, New vec3DTC(cutout.cutoutVertices(1).x, cabMath.maxWert(Y1, cutoutMinY), Z0))
+                                    vertexCurveList.Insert(i + 3, New vec3DTC(cutout.cutoutVertices(1).x, cabMath.minWert(Y2, cutoutMaxY), Z0))
+                                    vertexCurveList.Insert(i + 4, New vec3DTC(X1, cabMath.minWert(Y2, cutoutMaxY), Z0))
 
                                     'und X1<>X2
                                 ElseIf X2 < X1 And Math.Abs(cutoutMinY - cutoutMaxY) < 0.01 And Math.Abs(Y1 - Y2) < 0.01 And Math.Abs(cutoutMinY - Y2) < 0.01 _
@@ -132,12 +132,11 @@ Partial Public Class partDisplay
                                         vertexCurveList.Insert(i + 2, New vec3DTC(cabMath.maxWert(X2, cutoutMinX), cutout.cutoutVertices(1).y, Z0))
                                     Else
                                         ' Four-point notch: for cutout X 300 to 320 the points are
-                                        ' (300, edge Y), (300, v1.y), (320, v2.y), (320, v3.y).
-                                        ' The cutout needs at least four vertices.
-                                        vertexCurveList.Insert(i + 1, New vec3DTC(cabMath.maxWert(X2, cutoutMinX), Y1, Z0))
-                                        vertexCurveList.Insert(i + 2, New vec3DTC(cabMath.maxWert(X2, cutoutMinX), cutout.cutoutVertices(1).y, Z0))
-                                        vertexCurveList.Insert(i + 3, New vec3DTC(cabMath.minWert(X1, cutoutMaxX), cutout.cutoutVertices(2).y, Z0))
-                                        vertexCurveList.Insert(i + 4, New vec3DTC(cabMath.minWert(X1, cutoutMaxX), cutout.cutoutVertices(3).y, Z0))
+                                        ' (320, v3.y), (320, v2.y), (300, v1.y), (300, edge Y).
+                                        vertexCurveList.Insert(i + 1, New vec3DTC(cabMath.minWert(X1, cutoutMaxX), cutout.cutoutVertices(Math.Min(3, cutout.cutoutVertices.Count - 1)).y, Z0))
+                                        vertexCurveList.Insert(i + 2, New vec3DTC(cabMath.minWert(X1, cutoutMaxX), cutout.cutoutVertices(Math.Min(2, cutout.cutoutVertices.Count - 1)).y, Z0))
+                                        vertexCurveList.Insert(i + 3, New vec3DTC(cabMath.maxWert(X2, cutoutMinX), cutout.cutoutVertices(1).y, Z0))
+                                        vertexCurveList.Insert(i + 4, New vec3DTC(cabMath.maxWert(X2, cutoutMinX), Y1, Z0))
                                     End If
 
 
@@ -157,8 +156,8 @@ Partial Public Class partDisplay
                                         ' (300,Y1), (300,v1.y), (320,v2.y), (320,v3.y).
                                         vertexCurveList.Insert(i + 1, New vec3DTC(cabMath.maxWert(X1, cutoutMinX), Y1, Z0))
                                         vertexCurveList.Insert(i + 2, New vec3DTC(cabMath.maxWert(X1, cutoutMinX), cutout.cutoutVertices(1).y, Z0))
-                                        vertexCurveList.Insert(i + 3, New vec3DTC(cabMath.minWert(X2, cutoutMaxX), cutout.cutoutVertices(2).y, Z0))
-                                        vertexCurveList.Insert(i + 4, New vec3DTC(cabMath.minWert(X2, cutoutMaxX), cutout.cutoutVertices(3).y, Z0))
+                                        vertexCurveList.Insert(i + 3, New vec3DTC(cabMath.minWert(X2, cutoutMaxX), cutout.cutoutVertices(Math.Min(2, cutout.cutoutVertices.Count - 1)).y, Z0))
+                                        vertexCurveList.Insert(i + 4, New vec3DTC(cabMath.minWert(X2, cutoutMaxX), cutout.cutoutVertices(Math.Min(3, cutout.cutoutVertices.Count - 1)).y, Z0))
                                     End If
 
                                 End If
