@@ -246,6 +246,17 @@ Partial Public Class partDisplay
 
         Try
 
+            ' Number of parts this loop will write, so lastPart is set on the last of them.
+            Dim partExportMax As Integer = 0
+            For Each partIN As cabParts In partsDef
+                If partIN.partType > 0 And partIN.partType < 998 And partIN.partName <> "CA" And partIN.partName <> "CI" And
+                    InStr(partIN.partName, nameWall) = 0 And InStr(partIN.partName, nameCeiling) = 0 And partIN.partPolygonBottom IsNot Nothing Then
+                    If Not (partsDef.Count = cabParameterList(cabID).cabPartList.Count AndAlso Not cabParameterList(cabID).partType(partIN.partType).partTypeExportCNC) Then
+                        partExportMax = partExportMax + 1
+                    End If
+                End If
+            Next
+
             For Each partIN As cabParts In partsDef
 
                 '0/998: Für Einstellungen, muessen hier aber noch los gefiltert werden.
@@ -301,7 +312,7 @@ Partial Public Class partDisplay
                         If partsDef.Count > 1 And ButtonX6.Text <> "" Then
 
                             ' Once set, lastPart stays True for every remaining part of this call.
-                            If partCount = partsDef.Count Then
+                            If partCount - 1 = partExportMax Then
                                 lastPart = True
                             End If
                             tcCNC.partCNCUse = partCNC 'Hier muss die Zuweisung sein, weil dass TAB CNC umgeschaltet wurde und die ID dann falsch ist
@@ -450,7 +461,7 @@ Partial Public Class partDisplay
                 End If
 
                 ' Creates the subfolder if it is missing and points cncOutPath at it; if MkDir
-                ' throws, the exception is swallowed and cncOutPath keeps its previous value.
+                ' throws, the error is shown and cncOutPath still points at the new subfolder.
                 Try
                     If Not System.IO.Directory.Exists(tccncExportPath & "\" & cncOutSubPath) Then
                         MkDir(tccncExportPath & "\" & cncOutSubPath)
@@ -459,7 +470,8 @@ Partial Public Class partDisplay
                     cncOutPath = tccncExportPath & "\" & cncOutSubPath
                     cncOutSubPath = cncOutSubPath
                 Catch ex As Exception
-
+                    cncOutPath = tccncExportPath & "\" & cncOutSubPath
+                    System.Windows.Forms.MessageBox.Show(ex.Message)
                 Finally
 
                 End Try
