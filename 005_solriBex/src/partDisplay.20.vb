@@ -244,6 +244,7 @@ Partial Public Class partDisplay
                     ComboBox2.Items.Add(myLine)
                 End If
             End While
+            myStreamReader.Close()
             myStreamReader = Nothing
             ListBox1.Items.Clear()
             ' The second pass runs only when the section gave ComboBox2 nothing. Here any line
@@ -262,6 +263,7 @@ Partial Public Class partDisplay
 
                     End If
                 End While
+                myStreamReader.Close()
                 myStreamReader = Nothing
             End If
             ' The result is the number of lines listed across both controls. It is 0 when the
@@ -301,6 +303,7 @@ Partial Public Class partDisplay
 
                 End If
             End While
+            myStreamReader.Close()
             myStreamReader = Nothing
         End If
 
