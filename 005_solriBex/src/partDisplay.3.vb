@@ -6,7 +6,7 @@ Imports System.Drawing
 Partial Public Class partDisplay
     Inherits System.Windows.Forms.Form
 
-    Private Sub Brep_Difference(ByVal pb As Brep, ByVal pbc As Brep)
+    Private Sub Brep_Difference(ByRef pb As Brep, ByVal pbc As Brep)
         Try
             ' The cutter is added before subtracting, so it stays visible even if the subtraction
             ' fails.
