@@ -54,12 +54,12 @@ Partial Public Class partDisplay
         Dim polygon As List(Of vec3DTC)
         Dim polygonBis As List(Of vec3DTC)
         ' For YZ and ZY parts the top outline becomes the base and the Z values of the two
-        ' outlines are exchanged. This loop runs before the count check below, so polygonBis must
-        ' have at least as many points as polygon.
+        ' outlines are exchanged. This loop runs before the count check below, so it stops at the
+        ' end of the shorter outline.
         If partDefIN.partOrientation = "YZ" Or partDefIN.partOrientation = "ZY" Then
             polygon = partToCenter.partPolygonTop
             polygonBis = partToCenter.partPolygonBottom
-            For i = 0 To polygon.Count - 1
+            For i = 0 To System.Math.Min(polygon.Count, polygonBis.Count) - 1
                 polygon(i).z = positionZBottom
                 polygonBis(i).z = positionZ
             Next
@@ -258,11 +258,17 @@ Partial Public Class partDisplay
             Else
                 If grooveCreated = False Then
                     Dim mesh1 As Mesh
-                    ' If the base region cannot be meshed the method ends here: the outline
-                    ' already added stays untranslated and movePartX does not advance.
+                    ' If the base region cannot be meshed the method ends here, after shifting
+                    ' the entities already added and advancing movePartX.
                     Try
                         mesh1 = reg.ConvertToMesh(0.25, CType(nature, Mesh.natureType))
                     Catch ex As Exception
+                        For y = countExist To ViewportLayout1Detail.Entities.Count - 1
+                            ViewportLayout1Detail.Entities(y).Translate(movePartX, 0, 0)
+                        Next
+                        movePartX = movePartX + partFinishedLength + 500
+                        ViewportLayout1Detail.Entities.Regen()
+                        ViewportLayout1Detail.Invalidate()
                         Exit Sub
                     End Try
                     thePoints.Clear()
@@ -336,14 +342,13 @@ Partial Public Class partDisplay
                         ListViewEx1.Items.Add(cc.cutoutString)
                     End If
 
-                ElseIf (cc.cutoutType = 2 Or cc.cutoutType = 102) And extractinfo.Length > 1 Then ' rectangular  cutout
+                ElseIf (cc.cutoutType = 2 Or cc.cutoutType = 102) And extractinfo.Length > 3 Then ' rectangular  cutout
                     Dim cen1, cen2, posZInCutout, lengthCutout, widthCutout As Double
                     cen1 = solveEquation(replaceVarInString(CStr(cc.cutoutVertices(0).x), partCNC.idParentAreaprop, cabParameterActive, partCNC.idPartprop))
                     cen2 = solveEquation(replaceVarInString(CStr(cc.cutoutVertices(0).y), partCNC.idParentAreaprop, cabParameterActive, partCNC.idPartprop))
                     posZInCutout = cc.cutoutVertices(0).z
                     ' Length and width are the third and fourth fields, so rectangular cutout
-                    ' strings need at least four fields, while the guard above only checks for
-                    ' two.
+                    ' strings need at least four fields, which the guard above checks for.
                     lengthCutout = solveEquation(replaceVarInString(extractinfo(2), partCNC.idParentAreaprop, cabParameterActive, partCNC.idPartprop))
                     widthCutout = solveEquation(replaceVarInString(extractinfo(3), partCNC.idParentAreaprop, cabParameterActive, partCNC.idPartprop))
 
@@ -378,7 +383,7 @@ Partial Public Class partDisplay
                         If tempPosX < 0 Then
                             pos3b = partCNC.partLength + pos3b - lengthCutout
                         Else
-                            If tempPosX <= 1 And cen1 > 0 Then
+                            If tempPosX <= 1 And tempPosX > 0 Then
                                 pos3b = partCNC.partLength * pos3b - (lengthCutout / 2)
                             End If
                         End If
@@ -400,7 +405,7 @@ Partial Public Class partDisplay
                     If tempPosX < 0 Then
                         pos3b = partCNC.partLength + pos3b - lengthCutout
                     Else
-                        If tempPosX <= 1 And cen1 > 0 Then
+                        If tempPosX <= 1 And tempPosX > 0 Then
                             pos3b = partCNC.partLength * pos3b - (lengthCutout / 2)
                         End If
                     End If
@@ -497,14 +502,18 @@ Partial Public Class partDisplay
                     If tempList.Contains(cd.drillDiameter & "/" & cd.drilldepth) = False Then
                         tempList.Add(cd.drillDiameter & "/" & cd.drilldepth)
                     End If
-                    ' With no rows drawn above, rows repeat only along X and drillRepeatX 0 draws
-                    ' nothing. When rows were drawn above, each RowOfHole drilling falls through
-                    ' and also gets a single circle at its start.
+                    ' With no rows drawn above, rows repeat along X and Y with the same count
+                    ' rules as above. When rows were drawn above, each RowOfHole drilling falls
+                    ' through and also gets a single circle at its start.
                     If cd.drillPatternName = "RowOfHole" And grooveCreated = False Then
-                        For x = 0 To CInt(cd.drillRepeatX - 1)
+                        Dim repeatRow As Integer = CInt(cd.drillRepeatX)
+                        If cd.drillRepeatDistX = 0 And cd.drillRepeatY <> 0 Then
+                            repeatRow = CInt(cd.drillRepeatY)
+                        End If
+                        For x = 0 To repeatRow - 1
 
                             ViewportLayout1Detail.Entities.Add(New Circle((x * cd.drillRepeatDistX) + cd.drillPosX,
-                                                                          cd.drillPosY, cd.drillPosZ, cd.drillDiameter / 2))
+                                                                          (x * cd.drillRepeatDistY) + cd.drillPosY, cd.drillPosZ, cd.drillDiameter / 2))
 
                         Next
                     Else
