@@ -461,7 +461,7 @@ Partial Public Class partDisplay
                         myMeshTemp.Dispose()
                         myMeshTemp = customRegion.ExtrudeAsMesh(-1 * Math.Abs(polygonBody1(0).z - polygonBody(0).z), 1, CType(clrType, Mesh.natureType))
                         resultBody.Dispose()
-                        resultBody = customRegion.ExtrudeAsBrep(Math.Abs(polygonBody1(0).z - polygonBody(0).z), 0, 0.001)
+                        resultBody = customRegion.ExtrudeAsBrep(-1 * Math.Abs(polygonBody1(0).z - polygonBody(0).z), 0, 0.001)
                     End If
                     ' Without a mesh the method ends before adding anything.
                     If myMeshTemp Is Nothing Then
@@ -597,7 +597,7 @@ Partial Public Class partDisplay
                         If cutout.cutoutType = 1 Then
                             ListViewEx1.Items.Add(cutout.cutoutString)
                         End If
-                    ElseIf (cutout.cutoutType = 2 Or cutout.cutoutType = 102) And cutoutValues.Length > 1 Then
+                    ElseIf (cutout.cutoutType = 2 Or cutout.cutoutType = 102) And cutoutValues.Length > 3 Then
                         ' The origin comes from vertex 0, and the size comes from the third and
                         ' fourth values. This branch needs at least four values in the cutout
                         ' string.
@@ -631,7 +631,7 @@ Partial Public Class partDisplay
                                 rectX = partCNC.partLength * rectX - rectWidth / 2
                             End If
                             If rectYOriginal < 0 Then
-                                rectX = partCNC.partWidth + rectYOriginal - rectHeight
+                                rectY = partCNC.partWidth + rectY - rectHeight
                             ElseIf rectYOriginal <= 1 And rectYOriginal > 0 Then
                                 rectY = partCNC.partWidth * rectY - rectHeight / 2
                             End If
@@ -669,11 +669,11 @@ Partial Public Class partDisplay
                                 nextY = cutout.cutoutVertices(iVertex).x
                                 If rectXOriginal < 0 Then
                                     nextX = partCNC.partLength + nextX - rectWidth
-                                ElseIf rectXOriginal <= 1 And rectX > 0 Then
+                                ElseIf rectXOriginal <= 1 And rectXOriginal > 0 Then
                                     nextX = partCNC.partLength * nextX - rectWidth / 2
                                 End If
                                 If rectYOriginal < 0 Then
-                                    nextX = partCNC.partWidth + nextX - rectHeight
+                                    nextY = partCNC.partWidth + nextY - rectHeight
                                 ElseIf rectYOriginal <= 1 And rectYOriginal > 0 Then
                                     nextY = partCNC.partWidth * rectYOriginal - rectHeight / 2 + (nextY - rectYOriginal)
                                 End If
@@ -689,7 +689,7 @@ Partial Public Class partDisplay
                         Dim closingZ As Double = cutout.cutoutVertices(0).z
                         If rectXOriginal < 0 Then
                             nextX = partCNC.partLength + nextX - rectWidth
-                        ElseIf rectXOriginal <= 1 And rectX > 0 Then
+                        ElseIf rectXOriginal <= 1 And rectXOriginal > 0 Then
                             nextX = partCNC.partLength * nextX - rectWidth / 2
                         End If
                         If rectYOriginal < 0 Then
@@ -702,11 +702,11 @@ Partial Public Class partDisplay
                             nextY = cutout.cutoutVertices(0).x
                             If rectXOriginal < 0 Then
                                 nextX = partCNC.partLength + nextX - rectWidth
-                            ElseIf rectXOriginal <= 1 And rectX > 0 Then
+                            ElseIf rectXOriginal <= 1 And rectXOriginal > 0 Then
                                 nextX = partCNC.partLength * nextX - rectWidth / 2
                             End If
                             If rectYOriginal < 0 Then
-                                nextX = partCNC.partWidth + nextX - rectHeight
+                                nextY = partCNC.partWidth + nextY - rectHeight
                             ElseIf rectYOriginal <= 1 And rectYOriginal > 0 Then
                                 nextY = partCNC.partWidth * rectYOriginal - rectHeight / 2 + (nextY - rectYOriginal)
                             End If
@@ -868,8 +868,8 @@ Partial Public Class partDisplay
                         If globalVars.cabParameterList(activePart.partCabinetActive).cabAngleZprop = 270 Then
                             curveList1.Add(New Line(groove.groovePosX, groove.groovePosY, groove.groovePosZ, groove.groovePosX1, groove.groovePosY, groove.groovePosZ))
                             curveList1.Add(New Line(groove.groovePosX1, groove.groovePosY, groove.groovePosZ, groove.groovePosX1, groove.groovePosY, groove.groovePosZ1))
-                            curveList1.Add(New Line(groove.groovePosX1, groove.groovePosY1, groove.groovePosZ, groove.groovePosX, groove.groovePosY1, groove.groovePosZ))
-                            curveList1.Add(New Line(groove.groovePosX, groove.groovePosY1, groove.groovePosZ, groove.groovePosX, groove.groovePosY, groove.groovePosZ))
+                            curveList1.Add(New Line(groove.groovePosX1, groove.groovePosY, groove.groovePosZ1, groove.groovePosX, groove.groovePosY1, groove.groovePosZ1))
+                            curveList1.Add(New Line(groove.groovePosX, groove.groovePosY1, groove.groovePosZ1, groove.groovePosX, groove.groovePosY, groove.groovePosZ))
                         Else
                             curveList1.Add(New Line(groove.groovePosX, groove.groovePosY, groove.groovePosZ, groove.groovePosX1, groove.groovePosY, groove.groovePosZ))
                             curveList1.Add(New Line(groove.groovePosX1, groove.groovePosY, groove.groovePosZ, groove.groovePosX1, groove.groovePosY, groove.groovePosZ1))
@@ -1144,7 +1144,7 @@ Partial Public Class partDisplay
                                         If drill.drillFace = 180 And drill.drillFaceAngle = 0 And Not (partCNC.angleRightprop = 0) And partCNC.partName = cabConstants.nameBodenOben And Math.Abs(drill.drillPosX - partCNC.lengthXprop) < Math.Abs(drill.drillPosX) Then
                                             regionDrillPart.Rotate(cabMath.calcDegToRad(-partCNC.angleRightprop), New Vector3D(0, 1, 0), New Point3D(drill.drillPosX, 0, drill.drillPosZ))
                                         ElseIf drill.drillFace = 0 And drill.drillFaceAngle = 0 And Not (partCNC.angleLeftprop = 0) And partCNC.partName = cabConstants.nameBodenOben And Math.Abs(drill.drillPosX - partCNC.lengthXprop) > Math.Abs(drill.drillPosX) Then
-                                            regionDrillPart.Rotate(cabMath.calcDegToRad(-partCNC.angleRightprop), New Vector3D(0, 1, 0), New Point3D(drill.drillPosX, 0, drill.drillPosZ))
+                                            regionDrillPart.Rotate(cabMath.calcDegToRad(-partCNC.angleLeftprop), New Vector3D(0, 1, 0), New Point3D(drill.drillPosX, 0, drill.drillPosZ))
                                         ElseIf drill.drillFace = 180 And drill.drillFaceAngle < 0 And Not (partCNC.angleRightprop = 0) And partCNC.partName = cabConstants.nameBodenOben And Math.Abs(drill.drillPosX - partCNC.lengthXprop) < Math.Abs(drill.drillPosX) Then
                                             regionDrillPart.Rotate(cabMath.calcDegToRad(-(drill.drillFaceAngle - drill.drillClamexAngle)), New Vector3D(0, 1, 0), New Point3D(drill.drillPosX, 0, drill.drillPosZ))
                                         ElseIf drill.drillFace = 180 And drill.drillFaceAngle < 0 And Not (partCNC.angleLeftprop = 0) And partCNC.partName = cabConstants.nameBodenOben And Math.Abs(drill.drillPosX - partCNC.lengthXprop) > Math.Abs(drill.drillPosX) Then
@@ -1172,10 +1172,10 @@ Partial Public Class partDisplay
                                     Dim drillFaceBody As Brep = regionDrillPart.ExtrudeAsBrep(6, 0, 0.001)
                                     Brep_Difference(resultBody, drillFaceBody)
                                 End If
-                            ElseIf Not (drill.drillDiameter <= partThicknessAddLSAG And drill.drillDiameter < diameterBohrerAddLSAG And (UCase(drill.drillPatternName).Contains("CLAMEX") Or drill.drillType = 1 Or drill.drillType = 2)) AndAlso Math.Abs(drill.drillPosX1 - drill.drillPosX + (drill.drillPosY1 - drill.drillPosY) + (drill.drillPosZ1 - drill.drillPosZ)) > 0 Then
+                            ElseIf Not (drill.drillDiameter <= partThicknessAddLSAG And drill.drillDiameter < diameterBohrerAddLSAG And (UCase(drill.drillPatternName).Contains("CLAMEX") Or drill.drillType = 1 Or drill.drillType = 2)) AndAlso Math.Abs(drill.drillPosX1 - drill.drillPosX) + Math.Abs(drill.drillPosY1 - drill.drillPosY) + Math.Abs(drill.drillPosZ1 - drill.drillPosZ) > 0 Then
                                 Dim drillBody As Brep
                                 If activePart.partName = cabConstants.nameFachBoden Then
-                                    drillBody = regionDrillPart.ExtrudeAsBrep(New Vector3D(drill.drillPosX1 - drill.drillPosX, drill.drillPosY1 - drill.drillPosY1, drill.drillPosZ1 - drill.drillPosZ), 0, 0.001)
+                                    drillBody = regionDrillPart.ExtrudeAsBrep(New Vector3D(drill.drillPosX1 - drill.drillPosX, drill.drillPosY1 - drill.drillPosY, drill.drillPosZ1 - drill.drillPosZ), 0, 0.001)
                                     Brep_Difference(resultBody, drillBody)
                                 Else
                                     ' A failed Boolean leaves this drilling uncut and continues
