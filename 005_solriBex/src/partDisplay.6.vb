@@ -535,7 +535,7 @@ Partial Public Class partDisplay
                         If itemCutouts.cutoutType = 1 Then
                             ListViewEx1.Items.Add(itemCutouts.cutoutString)
                         End If
-                    ElseIf (itemCutouts.cutoutType = 2 Or itemCutouts.cutoutType = 102) And lineCut.Length > 1 Then  '*** Cutout polygone
+                    ElseIf (itemCutouts.cutoutType = 2 Or itemCutouts.cutoutType = 102) And lineCut.Length > 3 Then  '*** Cutout polygone
                         Dim posCutHorizontal As Double = cabMath.solveEquation(cabMath.replaceVarInString(itemCutouts.cutoutVertices(0).x, partCNC.idParentAreaprop, globalVars.cabParameterActive, partCNC.idPartprop))
                         Dim posCutVertical As Double = cabMath.solveEquation(cabMath.replaceVarInString(itemCutouts.cutoutVertices(0).y, partCNC.idParentAreaprop, globalVars.cabParameterActive, partCNC.idPartprop))
                         Dim posCutHorizontalOri As Double = posCutHorizontal
@@ -569,7 +569,7 @@ Partial Public Class partDisplay
                                 posCutHorizontal = (partCNC.partLength * posCutHorizontal) - (CutLength / 2)
                             End If
                             If posCutVerticalOri < 0 Then
-                                posCutHorizontal = partCNC.partWidth + posCutVerticalOri - cutWidth
+                                posCutVertical = partCNC.partWidth + posCutVertical - cutWidth
                             ElseIf posCutVerticalOri <= 1 And posCutVerticalOri > 0 Then
                                 posCutVertical = (partCNC.partWidth * posCutVertical) - (cutWidth / 2)
                             End If
@@ -610,12 +610,12 @@ Partial Public Class partDisplay
                                 diameterCutoutVer = itemCutouts.cutoutVertices(i2).x
                                 If posCutHorizontalOri < 0 Then
                                     diameterCutoutHor = partCNC.partLength + diameterCutoutHor - CutLength
-                                ElseIf posCutHorizontalOri <= 1 And posCutHorizontal > 0 Then
+                                ElseIf posCutHorizontalOri <= 1 And posCutHorizontalOri > 0 Then
                                     diameterCutoutHor = (partCNC.partLength * diameterCutoutHor) - (CutLength / 2)
                                 End If
 
                                 If posCutVerticalOri < 0 Then
-                                    diameterCutoutHor = partCNC.partWidth + diameterCutoutHor - cutWidth
+                                    diameterCutoutVer = partCNC.partWidth + diameterCutoutVer - cutWidth
                                 ElseIf posCutVerticalOri <= 1 And posCutVerticalOri > 0 Then
                                     diameterCutoutVer = (partCNC.partWidth * posCutVerticalOri) - (cutWidth / 2) + (diameterCutoutVer - posCutVerticalOri)
                                 End If
@@ -633,7 +633,7 @@ Partial Public Class partDisplay
                         posCutDepth = itemCutouts.cutoutVertices(0).z
                         If posCutHorizontalOri < 0 Then
                             diameterCutoutHor = partCNC.partLength + diameterCutoutHor - CutLength
-                        ElseIf posCutHorizontalOri <= 1 And posCutHorizontal > 0 Then
+                        ElseIf posCutHorizontalOri <= 1 And posCutHorizontalOri > 0 Then
                             diameterCutoutHor = (partCNC.partLength * diameterCutoutHor) - (CutLength / 2)
                         End If
                         If posCutVerticalOri < 0 Then
@@ -646,11 +646,11 @@ Partial Public Class partDisplay
                             diameterCutoutVer = itemCutouts.cutoutVertices(0).x
                             If posCutHorizontalOri < 0 Then
                                 diameterCutoutHor = partCNC.partLength + diameterCutoutHor - CutLength
-                            ElseIf posCutHorizontalOri <= 1 And posCutHorizontal > 0 Then
+                            ElseIf posCutHorizontalOri <= 1 And posCutHorizontalOri > 0 Then
                                 diameterCutoutHor = (partCNC.partLength * diameterCutoutHor) - (CutLength / 2)
                             End If
                             If posCutVerticalOri < 0 Then
-                                diameterCutoutHor = partCNC.partWidth + diameterCutoutHor - cutWidth
+                                diameterCutoutVer = partCNC.partWidth + diameterCutoutVer - cutWidth
                             ElseIf posCutVerticalOri <= 1 And posCutVerticalOri > 0 Then
                                 diameterCutoutVer = (partCNC.partWidth * posCutVerticalOri) - (cutWidth / 2) + (diameterCutoutVer - posCutVerticalOri)
                             End If
@@ -811,8 +811,8 @@ Partial Public Class partDisplay
                         If globalVars.cabParameterList(partCNCNew.partCabinetActive).cabAngleZprop = 270 Then
                             cutoutCurve.Add(New Line(itemGroove.groovePosX, itemGroove.groovePosY, itemGroove.groovePosZ, itemGroove.groovePosX1, itemGroove.groovePosY, itemGroove.groovePosZ))
                             cutoutCurve.Add(New Line(itemGroove.groovePosX1, itemGroove.groovePosY, itemGroove.groovePosZ, itemGroove.groovePosX1, itemGroove.groovePosY, itemGroove.groovePosZ1))
-                            cutoutCurve.Add(New Line(itemGroove.groovePosX1, itemGroove.groovePosY1, itemGroove.groovePosZ, itemGroove.groovePosX, itemGroove.groovePosY1, itemGroove.groovePosZ))
-                            cutoutCurve.Add(New Line(itemGroove.groovePosX, itemGroove.groovePosY1, itemGroove.groovePosZ, itemGroove.groovePosX, itemGroove.groovePosY, itemGroove.groovePosZ))
+                            cutoutCurve.Add(New Line(itemGroove.groovePosX1, itemGroove.groovePosY, itemGroove.groovePosZ1, itemGroove.groovePosX, itemGroove.groovePosY1, itemGroove.groovePosZ1))
+                            cutoutCurve.Add(New Line(itemGroove.groovePosX, itemGroove.groovePosY1, itemGroove.groovePosZ1, itemGroove.groovePosX, itemGroove.groovePosY, itemGroove.groovePosZ))
                         Else
                             cutoutCurve.Add(New Line(itemGroove.groovePosX, itemGroove.groovePosY, itemGroove.groovePosZ, itemGroove.groovePosX1, itemGroove.groovePosY, itemGroove.groovePosZ))
                             cutoutCurve.Add(New Line(itemGroove.groovePosX1, itemGroove.groovePosY, itemGroove.groovePosZ, itemGroove.groovePosX1, itemGroove.groovePosY, itemGroove.groovePosZ1))
@@ -1080,7 +1080,7 @@ Partial Public Class partDisplay
                                         reg.Rotate(cabMath.calcDegToRad(-partCNC.angleRightprop), New devDept.Geometry.Vector3D(0, 1, 0), New Point3D(itemDrill.drillPosX, 0, itemDrill.drillPosZ))
 
                                     ElseIf itemDrill.drillFace = 0 And itemDrill.drillFaceAngle = 0 And partCNC.angleLeftprop <> 0 And partCNC.partName = cabConstants.nameBodenOben And Math.Abs(itemDrill.drillPosX - partCNC.lengthXprop) > Math.Abs(itemDrill.drillPosX) Then
-                                        reg.Rotate(cabMath.calcDegToRad(-partCNC.angleRightprop), New devDept.Geometry.Vector3D(0, 1, 0), New Point3D(itemDrill.drillPosX, 0, itemDrill.drillPosZ))
+                                        reg.Rotate(cabMath.calcDegToRad(-partCNC.angleLeftprop), New devDept.Geometry.Vector3D(0, 1, 0), New Point3D(itemDrill.drillPosX, 0, itemDrill.drillPosZ))
                                         '                  At Right Angle 180, 180 -20
                                     ElseIf itemDrill.drillFace = 180 And itemDrill.drillFaceAngle < 0 And partCNC.angleRightprop <> 0 And partCNC.partName = cabConstants.nameBodenOben And Math.Abs(itemDrill.drillPosX - partCNC.lengthXprop) < Math.Abs(itemDrill.drillPosX) Then
                                         reg.Rotate(cabMath.calcDegToRad(-(itemDrill.drillFaceAngle - itemDrill.drillClamexAngle)), New devDept.Geometry.Vector3D(0, 1, 0), New Point3D(itemDrill.drillPosX, 0, itemDrill.drillPosZ))
@@ -1111,11 +1111,10 @@ Partial Public Class partDisplay
                             ElseIf itemDrill.drillDiameter <= BDdiam And itemDrill.drillDiameter < BDdepth And (UCase(itemDrill.drillPatternName).Contains("CLAMEX") Or itemDrill.drillType = 1 Or itemDrill.drillType = 2) Then
                                 '*** NIX
                             Else
-                                ' The test sums the signed differences, so a zero-length drilling
-                                ' and one like (5, -5, 0) both skip the cut.
-                                If Math.Abs(itemDrill.drillPosX1 - itemDrill.drillPosX + (itemDrill.drillPosY1 - itemDrill.drillPosY) + (itemDrill.drillPosZ1 - itemDrill.drillPosZ)) > 0 Then
+                                ' Only a zero-length drilling skips the cut.
+                                If Math.Abs(itemDrill.drillPosX1 - itemDrill.drillPosX) + Math.Abs(itemDrill.drillPosY1 - itemDrill.drillPosY) + Math.Abs(itemDrill.drillPosZ1 - itemDrill.drillPosZ) > 0 Then
                                     If partCNCNew.partName = cabConstants.nameFachBoden Then
-                                        solidModel.ExtrudeRemove(reg, New Vector3D(itemDrill.drillPosX1 - itemDrill.drillPosX, itemDrill.drillPosY1 - itemDrill.drillPosY1, itemDrill.drillPosZ1 - itemDrill.drillPosZ), 0.1)
+                                        solidModel.ExtrudeRemove(reg, New Vector3D(itemDrill.drillPosX1 - itemDrill.drillPosX, itemDrill.drillPosY1 - itemDrill.drillPosY, itemDrill.drillPosZ1 - itemDrill.drillPosZ), 0.1)
                                     Else
                                         Try
                                             solidModel.ExtrudeRemove(reg, New Vector3D(itemDrill.drillPosX1 - itemDrill.drillPosX, itemDrill.drillPosY1 - itemDrill.drillPosY, itemDrill.drillPosZ1 - itemDrill.drillPosZ), 0.1)
