@@ -86,8 +86,8 @@ Partial Public Class partDisplay
                         ' The first corner is kept so the last offset line can close back to it.
                         crvInterPoint3D0 = crvInterPointPrevious3D.Clone
                     Else
-                        crvOffset = crvList(j).Offset(polyTCBottomLocal(j).edgeThickness, New Vector3D(0, 0, -1), 1, True)
-                        crvOffsetPrevious = crvList(j - 1).Offset(polyTCBottomLocal(j - 1).edgeThickness, New Vector3D(0, 0, -1), 1, True)
+                        crvOffset = crvList.Last.Offset(polyTCBottomLocal(j).edgeThickness, New Vector3D(0, 0, -1), 1, True)
+                        crvOffsetPrevious = crvList(crvList.Count - 2).Offset(polyTCBottomLocal(j - 1).edgeThickness, New Vector3D(0, 0, -1), 1, True)
                         crvOffset.StartPoint.X -= 2 * sizeThickness * Math.Cos(crvOffset.StartTangent.AngleInXY)
                         crvOffset.StartPoint.Y -= 2 * sizeThickness * Math.Sin(crvOffset.StartTangent.AngleInXY)
                         crvOffset.EndPoint.X += 2 * sizeThickness * Math.Cos(crvOffset.EndTangent.AngleInXY)
@@ -262,6 +262,8 @@ Partial Public Class partDisplay
                         mesh1.Dispose()
                         mesh1 = region1.ExtrudeAsMesh(-1 * Math.Abs(polyTCTopLocal(0).z - polyTCBottomLocal(0).z), 1, meshQuality)
                     End If
+                Else
+                    mesh1 = region1.ExtrudeAsMesh(New Vector3D(0, 0, polyTCTopLocal(0).z - polyTCBottomLocal(0).z), 1, meshQuality)
                 End If
                 partPrel = mesh1.ConvertToSolid
             ElseIf drill0qty > 0 Or drill1qty > 0 Then
