@@ -21,11 +21,11 @@ Partial Public Class partDisplay
                 CheckBoxX17.Checked = False
             End If
             If formLoading = False Then
-                ' All four keys come from this box's new state alone, because the nested handlers
-                ' wrote nothing.
+                ' All four keys come from the states the boxes hold after the changes above, because
+                ' the nested handlers wrote nothing.
                 INI_Schreiben("CNC", "Nesting", CheckBoxX17.Checked, iniTelteDex, True)
-                INI_Schreiben("CNC", "HDrillInOwnFile", CheckBoxX8.Checked = False, iniTelteDex, True)
-                INI_Schreiben("CNC", "HDrillInTop", CheckBoxX8.Checked = False, iniTelteDex, True)
+                INI_Schreiben("CNC", "HDrillInOwnFile", CheckBoxX9.Checked, iniTelteDex, True)
+                INI_Schreiben("CNC", "HDrillInTop", CheckBoxX4.Checked, iniTelteDex, True)
                 INI_Schreiben("CNC", "HDrillInBottom", CheckBoxX8.Checked, iniTelteDex, True)
             End If
             ' The flag must be reset on every path, or every handler that shares it stays silent.
@@ -49,7 +49,7 @@ Partial Public Class partDisplay
                 INI_Schreiben("CNC", "Nesting", CheckBoxX17.Checked, iniTelteDex, True)
                 INI_Schreiben("CNC", "HDrillInOwnFile", CheckBoxX4.Checked = False, iniTelteDex, True)
                 INI_Schreiben("CNC", "HDrillInTop", CheckBoxX4.Checked, iniTelteDex, True)
-                INI_Schreiben("CNC", "HDrillInBottom", CheckBoxX4.Checked = False, iniTelteDex, True)
+                INI_Schreiben("CNC", "HDrillInBottom", CheckBoxX8.Checked, iniTelteDex, True)
             End If
             checkedNoChange = False
         End If
@@ -70,8 +70,8 @@ Partial Public Class partDisplay
             If formLoading = False Then
                 INI_Schreiben("CNC", "Nesting", CheckBoxX17.Checked, iniTelteDex, True)
                 INI_Schreiben("CNC", "HDrillInOwnFile", CheckBoxX9.Checked, iniTelteDex, True)
-                INI_Schreiben("CNC", "HDrillInTop", CheckBoxX9.Checked = False, iniTelteDex, True)
-                INI_Schreiben("CNC", "HDrillInBottom", CheckBoxX9.Checked = False, iniTelteDex, True)
+                INI_Schreiben("CNC", "HDrillInTop", CheckBoxX4.Checked, iniTelteDex, True)
+                INI_Schreiben("CNC", "HDrillInBottom", CheckBoxX8.Checked, iniTelteDex, True)
             End If
             checkedNoChange = False
         End If
@@ -121,9 +121,9 @@ Partial Public Class partDisplay
             End If
             If formLoading = False Then
                 INI_Schreiben("CNC", "Nesting", CheckBoxX17.Checked, iniTelteDex, True)
-                INI_Schreiben("CNC", "HDrillInOwnFile", CheckBoxX17.Checked = False, iniTelteDex, True)
-                INI_Schreiben("CNC", "HDrillInTop", CheckBoxX17.Checked = False, iniTelteDex, True)
-                INI_Schreiben("CNC", "HDrillInBottom", CheckBoxX17.Checked, iniTelteDex, True)
+                INI_Schreiben("CNC", "HDrillInOwnFile", CheckBoxX9.Checked, iniTelteDex, True)
+                INI_Schreiben("CNC", "HDrillInTop", CheckBoxX4.Checked, iniTelteDex, True)
+                INI_Schreiben("CNC", "HDrillInBottom", CheckBoxX8.Checked Or CheckBoxX17.Checked, iniTelteDex, True)
             End If
             checkedNoChange = False
         End If
