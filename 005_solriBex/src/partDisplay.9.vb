@@ -66,6 +66,8 @@ Partial Public Class partDisplay
                     mesh1.Dispose()
                     mesh1 = myRegion.ExtrudeAsMesh(-1 * Abs(vertexCurveListTop(0).z - vertexCurveListBottom(0).z), 1, CType(meshNatureType, Mesh.natureType))
                 End If
+            Else
+                mesh1 = myRegion.ExtrudeAsMesh(New Vector3D(vertexCurveListTop(0).x - vertexCurveListBottom(0).x, vertexCurveListTop(0).y - vertexCurveListBottom(0).y, vertexCurveListTop(0).z - vertexCurveListBottom(0).z), 1, CType(meshNatureType, Mesh.natureType))
             End If
 
         Else
