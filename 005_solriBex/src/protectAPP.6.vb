@@ -23,6 +23,7 @@ Partial Friend Module protectAPP
 
         If globalVars.BearerTokenZoho Is Nothing Then
             getTokenBearerZoho()
+            authToken = globalVars.BearerTokenZoho
 
         End If
 
@@ -33,9 +34,6 @@ Partial Friend Module protectAPP
             client.BaseAddress = New Uri(BaseAddress)
             client.DefaultRequestHeaders.Add("orgId", orgId)
             client.DefaultRequestHeaders.Add("Authorization", "Zoho-oauthtoken " & authToken)
-
-            departmentId = "YOUR_DEPARTMENT_ID"
-            contactId = "YOUR_CONTACT_ID"
 
             Dim ticketPayload As New JObject(New JProperty("departmentId", departmentId), New JProperty("contactId", contactId), New JProperty("subject", subject), New JProperty("description", description), New JProperty("channel", "Web"), New JProperty("status", "Open"))
 
