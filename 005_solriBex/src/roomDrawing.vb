@@ -64,6 +64,7 @@ Module roomDrawing
 
             If TelteDex2017.CheckBoxItem44.Checked Then
                 '---Boden:
+                roomPoint.Clear()
                 roomPoint.Add(New vec3DTC(-20.0, 0.0, 0.0)) : roomPoint.Add(New vec3DTC(0.0, 0.0, 0.0))
                 roomPoint.Add(New vec3DTC(0.0, 0.0, 1.0)) : roomPoint.Add(New vec3DTC(-20.0, 0.0, 1.0))
                 If isPolygon = 100 Then
@@ -88,16 +89,16 @@ Module roomDrawing
                     Call drawPanelRegion(Chimney.chimneyPosX, (Chimney.chimneyPosY - Chimney.chimneyLY), Chimney.chimneyPosZ, Chimney.chimneyLX, Chimney.chimneyLY, 1.0, 0, cabConstants.nameWall, "XY", -1, 1000 + i, 0, 0.0, 0.0, 0.0, 0.0)
                 ElseIf Chimney.chimneyWallID >= 100 And globalVars.cabWallPolygon.Count > 2 Then
                     Dim eckPunktNR As Integer = Val(Chimney.chimneyWallID) - 100 - 1
-                    If globalVars.cabWallPolygon.Count > eckPunktNR Then
+                    If eckPunktNR >= 0 And globalVars.cabWallPolygon.Count > eckPunktNR + 1 Then
                         Call drawPanelRegion(0.0, 0.0, Chimney.chimneyPosZ, Chimney.chimneyLX, Chimney.chimneyLY, 1.0, 0, cabConstants.nameWall, "XY", -1, 1000 + i, 0, 0.0, 0.0, 0.0, 0.0)
                         ' Wall ID 101 selects polygon segment 0, running from point 0 to point 1.
                         ' Atan only returns angles between -PI/2 and PI/2, so the direction of the
                         ' segment is lost here.
                         Dim alpha2 As Double = Math.Atan((globalVars.cabWallPolygon(eckPunktNR + 1).y - globalVars.cabWallPolygon(eckPunktNR).y) / (globalVars.cabWallPolygon(eckPunktNR + 1).x - globalVars.cabWallPolygon(eckPunktNR).x))
-                        ' When both dx and dy are negative, PI is added to reach the third
+                        ' When dx is negative, PI is added to reach the second or third
                         ' quadrant. For a segment from (0,0) to (-100,-100), Atan(1) = PI/4
                         ' becomes 5PI/4.
-                        If globalVars.cabWallPolygon(eckPunktNR + 1).y - globalVars.cabWallPolygon(eckPunktNR).y < 0 And globalVars.cabWallPolygon(eckPunktNR + 1).x - globalVars.cabWallPolygon(eckPunktNR).x < 0 Then
+                        If globalVars.cabWallPolygon(eckPunktNR + 1).x - globalVars.cabWallPolygon(eckPunktNR).x < 0 Then
                             alpha2 = Math.PI + alpha2
                         End If
                         ' The panel is drawn at the origin in wall-local coordinates. It is
@@ -131,8 +132,11 @@ nextChimney:
                 ElseIf Window.windowWallID >= 100 And globalVars.cabWallPolygon.Count > 2 Then
                     Call drawPanelRegion(0.0, 0.0, Window.windowPosZ, Window.windowLX, Window.windowLY, 1.0, 0, cabConstants.nameWall, "XY", -1, 2000 + i, 0, 0.0, 0.0, 0.0, 0.0)
                     Dim eckPunktNR As Integer = Val(Window.windowWallID) - 100 - 1
+                    If eckPunktNR < 0 Or globalVars.cabWallPolygon.Count <= eckPunktNR + 1 Then
+                        eckPunktNR = 0
+                    End If
                     Dim alpha2 As Double = Math.Atan((globalVars.cabWallPolygon(eckPunktNR + 1).y - globalVars.cabWallPolygon(eckPunktNR).y) / (globalVars.cabWallPolygon(eckPunktNR + 1).x - globalVars.cabWallPolygon(eckPunktNR).x))
-                    If globalVars.cabWallPolygon(eckPunktNR + 1).y - globalVars.cabWallPolygon(eckPunktNR).y < 0 And globalVars.cabWallPolygon(eckPunktNR + 1).x - globalVars.cabWallPolygon(eckPunktNR).x < 0 Then
+                    If globalVars.cabWallPolygon(eckPunktNR + 1).x - globalVars.cabWallPolygon(eckPunktNR).x < 0 Then
                         alpha2 = Math.PI + alpha2
                     End If
 
@@ -165,8 +169,11 @@ nextWindow:
                 ElseIf Poster.posterWallID >= 100 And globalVars.cabWallPolygon.Count > 2 Then
                     Call drawPanelRegion(0.0, 0.0, Poster.posterPosZ, Poster.posterLX, Poster.posterLY, 1.0, 0, cabConstants.nameWall, "XY", -1, 4000 + i, 0, 0.0, 0.0, 0.0, 0.0)
                     Dim eckPunktNR As Integer = Val(Poster.posterWallID) - 100 - 1
+                    If eckPunktNR < 0 Or globalVars.cabWallPolygon.Count <= eckPunktNR + 1 Then
+                        eckPunktNR = 0
+                    End If
                     Dim alpha2 As Double = Math.Atan((globalVars.cabWallPolygon(eckPunktNR + 1).y - globalVars.cabWallPolygon(eckPunktNR).y) / (globalVars.cabWallPolygon(eckPunktNR + 1).x - globalVars.cabWallPolygon(eckPunktNR).x))
-                    If globalVars.cabWallPolygon(eckPunktNR + 1).y - globalVars.cabWallPolygon(eckPunktNR).y < 0 And globalVars.cabWallPolygon(eckPunktNR + 1).x - globalVars.cabWallPolygon(eckPunktNR).x < 0 Then
+                    If globalVars.cabWallPolygon(eckPunktNR + 1).x - globalVars.cabWallPolygon(eckPunktNR).x < 0 Then
                         alpha2 = Math.PI + alpha2
                     End If
                     ' The poster is placed at a fixed -20 across the wall line; posterPosY is not
@@ -195,16 +202,16 @@ nextWindow:
                     ' If the wall ID points past the last segment, the door falls back to segment
                     ' 0. With a 4-point polygon, wall ID 104 gives index 3, which has no point 4,
                     ' so segment 0 is used.
-                    If globalVars.cabWallPolygon.Count <= eckPunktNR + 1 Then
+                    If eckPunktNR < 0 Or globalVars.cabWallPolygon.Count <= eckPunktNR + 1 Then
                         eckPunktNR = 0
                     End If
                     alpha2 = Math.Atan((globalVars.cabWallPolygon(eckPunktNR + 1).y - globalVars.cabWallPolygon(eckPunktNR).y) / (globalVars.cabWallPolygon(eckPunktNR + 1).x - globalVars.cabWallPolygon(eckPunktNR).x))
 
-                    ' Doors also get a half turn when the segment runs straight toward -x with dy
-                    ' = 0. There Atan gives 0 and alpha2 becomes PI.
+                    ' Doors also get a half turn when the segment runs toward -x with dy of 0 or more.
+                    ' For dy = 0 Atan gives 0 and alpha2 becomes PI.
                     If globalVars.cabWallPolygon(eckPunktNR + 1).y - globalVars.cabWallPolygon(eckPunktNR).y < 0 And globalVars.cabWallPolygon(eckPunktNR + 1).x - globalVars.cabWallPolygon(eckPunktNR).x < 0 Then
                         alpha2 = Math.PI + alpha2
-                    ElseIf globalVars.cabWallPolygon(eckPunktNR + 1).x - globalVars.cabWallPolygon(eckPunktNR).x < 0 And globalVars.cabWallPolygon(eckPunktNR + 1).y - globalVars.cabWallPolygon(eckPunktNR).y = 0.0 Then
+                    ElseIf globalVars.cabWallPolygon(eckPunktNR + 1).x - globalVars.cabWallPolygon(eckPunktNR).x < 0 And globalVars.cabWallPolygon(eckPunktNR + 1).y - globalVars.cabWallPolygon(eckPunktNR).y >= 0.0 Then
                         alpha2 = Math.PI + alpha2
                     End If
                     TelteDex2017.Model1.Entities.Last.Rotate(alpha2, New Geometry.Point3D(0.0, 0.0, 0.0), New Geometry.Point3D(0.0, 0.0, 1.0))
@@ -339,12 +346,15 @@ nextWindow:
                         Call drawPanelRegion(Chimney.chimneyPosX, Chimney.chimneyPosY, Chimney.chimneyPosZ, Chimney.chimneyDrawingDepth, Chimney.chimneyLY, Chimney.chimneyLZ, 0, cabConstants.nameWall, "XY", -1, 1000 + i, 0, 0.0, 0.0, 0.0, 0.0)
                     ElseIf Chimney.chimneyWallID > 100 And globalVars.cabWallPolygon.Count > 2 Then
                         Dim eckPunktNR As Integer = Val(Chimney.chimneyWallID) - 100 - 1
+                        If globalVars.cabWallPolygon.Count <= eckPunktNR + 1 Then
+                            eckPunktNR = 0
+                        End If
                         ' The chimney is drawn at the origin in wall-local coordinates, then
                         ' shifted, rotated about Z, and moved to the segment corner. Only
                         ' Entities.Last is moved.
                         Call drawPanelRegion(0.0, 0.0, Chimney.chimneyPosZ, Chimney.chimneyLX, Chimney.chimneyLY, Chimney.chimneyLZ, 0, cabConstants.nameWall, "XZ", -1, 1000 + i, 0, 0.0, 0.0, 0.0, 0.0)
                         Dim alpha2 As Double = Math.Atan((globalVars.cabWallPolygon(eckPunktNR + 1).y - globalVars.cabWallPolygon(eckPunktNR).y) / (globalVars.cabWallPolygon(eckPunktNR + 1).x - globalVars.cabWallPolygon(eckPunktNR).x))
-                        If globalVars.cabWallPolygon(eckPunktNR + 1).y - globalVars.cabWallPolygon(eckPunktNR).y < 0 And globalVars.cabWallPolygon(eckPunktNR + 1).x - globalVars.cabWallPolygon(eckPunktNR).x < 0 Then
+                        If globalVars.cabWallPolygon(eckPunktNR + 1).x - globalVars.cabWallPolygon(eckPunktNR).x < 0 Then
                             alpha2 = Math.PI + alpha2
                         End If
                         TelteDex2017.Model1.Entities.Last.Translate(Chimney.chimneyPosX, Chimney.chimneyPosY, 0.0)
@@ -362,9 +372,12 @@ nextWindow:
                         Call drawPanelRegion(Chimney.chimneyPosX, Chimney.chimneyPosY, Chimney.chimneyPosZ, Chimney.chimneyLX, Chimney.chimneyLY, Chimney.chimneyLZ, 0, cabConstants.nameWall, "XZ", -1, 1000 + i, 0, 0.0, 0.0, 0.0, 0.0)
                     ElseIf Chimney.chimneyWallID > 100 And globalVars.cabWallPolygon.Count > 2 Then
                         Dim eckPunktNR As Integer = Val(Chimney.chimneyWallID) - 100 - 1
+                        If globalVars.cabWallPolygon.Count <= eckPunktNR + 1 Then
+                            eckPunktNR = 0
+                        End If
                         Call drawPanelRegion(0.0, 0.0, Chimney.chimneyPosZ, Chimney.chimneyLX, Chimney.chimneyLY, Chimney.chimneyLZ, 0, cabConstants.nameWall, "XZ", -1, 1000 + i, 0, 0.0, 0.0, 0.0, 0.0)
                         Dim alpha2 As Double = Math.Atan((globalVars.cabWallPolygon(eckPunktNR + 1).y - globalVars.cabWallPolygon(eckPunktNR).y) / (globalVars.cabWallPolygon(eckPunktNR + 1).x - globalVars.cabWallPolygon(eckPunktNR).x))
-                        If globalVars.cabWallPolygon(eckPunktNR + 1).y - globalVars.cabWallPolygon(eckPunktNR).y < 0 And globalVars.cabWallPolygon(eckPunktNR + 1).x - globalVars.cabWallPolygon(eckPunktNR).x < 0 Then
+                        If globalVars.cabWallPolygon(eckPunktNR + 1).x - globalVars.cabWallPolygon(eckPunktNR).x < 0 Then
                             alpha2 = Math.PI + alpha2
                         End If
                         TelteDex2017.Model1.Entities.Last.Translate(Chimney.chimneyPosX, Chimney.chimneyPosY, 0.0)
@@ -425,8 +438,11 @@ nextWindow:
                     End If
                 ElseIf Window.windowWallID > 100 And globalVars.cabWallPolygon.Count > 2 Then
                     Dim eckPunktNR As Integer = Val(Window.windowWallID) - 100 - 1
+                    If globalVars.cabWallPolygon.Count <= eckPunktNR + 1 Then
+                        eckPunktNR = 0
+                    End If
                     Dim alpha2 As Double = Math.Atan((globalVars.cabWallPolygon(eckPunktNR + 1).y - globalVars.cabWallPolygon(eckPunktNR).y) / (globalVars.cabWallPolygon(eckPunktNR + 1).x - globalVars.cabWallPolygon(eckPunktNR).x))
-                    If globalVars.cabWallPolygon(eckPunktNR + 1).y - globalVars.cabWallPolygon(eckPunktNR).y < 0 And globalVars.cabWallPolygon(eckPunktNR + 1).x - globalVars.cabWallPolygon(eckPunktNR).x < 0 Then
+                    If globalVars.cabWallPolygon(eckPunktNR + 1).x - globalVars.cabWallPolygon(eckPunktNR).x < 0 Then
                         alpha2 = Math.PI + alpha2
                     End If
                     ' Polygon windows are laid out from local x = 0 toward +x, so the offset along
@@ -475,8 +491,11 @@ nextWindow:
                 ElseIf Poster.posterWallID >= 100 And globalVars.cabWallPolygon.Count > 2 Then
                     Call drawPanelRegion(0.0, 0.0, Poster.posterPosZ, Poster.posterLX, Poster.posterLY, Poster.posterLZ, 0, cabConstants.nameWall, "XZ", -1, 4000 + i, 0, 0.0, 0.0, 0.0, 0.0)
                     Dim eckPunktNR As Integer = Val(Poster.posterWallID) - 100 - 1
+                    If eckPunktNR < 0 Or globalVars.cabWallPolygon.Count <= eckPunktNR + 1 Then
+                        eckPunktNR = 0
+                    End If
                     Dim alpha2 As Double = Math.Atan((globalVars.cabWallPolygon(eckPunktNR + 1).y - globalVars.cabWallPolygon(eckPunktNR).y) / (globalVars.cabWallPolygon(eckPunktNR + 1).x - globalVars.cabWallPolygon(eckPunktNR).x))
-                    If globalVars.cabWallPolygon(eckPunktNR + 1).y - globalVars.cabWallPolygon(eckPunktNR).y < 0 And globalVars.cabWallPolygon(eckPunktNR + 1).x - globalVars.cabWallPolygon(eckPunktNR).x < 0 Then
+                    If globalVars.cabWallPolygon(eckPunktNR + 1).x - globalVars.cabWallPolygon(eckPunktNR).x < 0 Then
                         alpha2 = Math.PI + alpha2
                     End If
                     ' The poster is placed at a fixed -20 across the wall line; posterPosY is not
@@ -541,13 +560,13 @@ nextPoster:
                     Dim alpha2 As Double = 0.0
                     ' If the wall ID points past the last segment, the door falls back to segment
                     ' 0 rather than reading beyond the polygon.
-                    If globalVars.cabWallPolygon.Count <= eckPunktNR + 1 Then
+                    If eckPunktNR < 0 Or globalVars.cabWallPolygon.Count <= eckPunktNR + 1 Then
                         eckPunktNR = 0
                     End If
                     alpha2 = Math.Atan((globalVars.cabWallPolygon(eckPunktNR + 1).y - globalVars.cabWallPolygon(eckPunktNR).y) / (globalVars.cabWallPolygon(eckPunktNR + 1).x - globalVars.cabWallPolygon(eckPunktNR).x))
                     If globalVars.cabWallPolygon(eckPunktNR + 1).y - globalVars.cabWallPolygon(eckPunktNR).y < 0 And globalVars.cabWallPolygon(eckPunktNR + 1).x - globalVars.cabWallPolygon(eckPunktNR).x < 0 Then
                         alpha2 = Math.PI + alpha2
-                    ElseIf globalVars.cabWallPolygon(eckPunktNR + 1).x - globalVars.cabWallPolygon(eckPunktNR).x < 0 And globalVars.cabWallPolygon(eckPunktNR + 1).y - globalVars.cabWallPolygon(eckPunktNR).y = 0.0 Then
+                    ElseIf globalVars.cabWallPolygon(eckPunktNR + 1).x - globalVars.cabWallPolygon(eckPunktNR).x < 0 And globalVars.cabWallPolygon(eckPunktNR + 1).y - globalVars.cabWallPolygon(eckPunktNR).y >= 0.0 Then
                         alpha2 = Math.PI + alpha2
                     End If
                     ' The door is shifted back by its own doorLY before rotation, so it sits
