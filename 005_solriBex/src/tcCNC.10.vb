@@ -282,9 +282,9 @@ Partial Module tcCNC
                 ' depth is 30.
                 If ph.drillPatternName.Contains("WinkelMinifix") Then
                     If fromBelow = 1 Then
-                        tDr = Abs(bDr1 - (xPartLength + panelOffsetLength)) '1 ok am 20130116
+                        tDr = Abs(bDr1 - xPartLength) '1 ok am 20130116
                     Else
-                        tDr = Abs(bDr1 - (xPartLength + panelOffsetLength))
+                        tDr = Abs(bDr1 - xPartLength)
                     End If
                     bDr = xPartLength
                     If Abs(ph.drillPosZ1 - ph.drillPosZ) < 0.01 And Abs(ph.drillPosY1 - ph.drillPosY) < 0.01 And ph.drillPosX < partCNCUse.lengthXprop Then
