@@ -61,8 +61,8 @@ Partial Module tcCNC
                         ' Both ends move inwards by the difference between the premill amount and
                         ' part-list entry 10.
                         If valFromString(partCNCUse.partListArray(10)) > 0 Then
-                            x1 = x1 + (premillEdgeMM - partCNCUse.partListArray(10))
-                            x2 = x2 - (premillEdgeMM - partCNCUse.partListArray(10))
+                            x1 = x1 + (premillEdgeMM - valFromString(partCNCUse.partListArray(10)))
+                            x2 = x2 - (premillEdgeMM - valFromString(partCNCUse.partListArray(10)))
                         End If
                         If valFromString(partCNCUse.partListArray(7)) > 0 And Not isFormatted Then
                             y1 = y1 - (premillEdgeMM - valFromString(partCNCUse.partListArray(7)))
@@ -183,7 +183,7 @@ Partial Module tcCNC
                         x2 = partCNCUse.lengthXprop
                     End If
                     If y1 = panelOffsetLength Then
-                        eVar.y1 = Replace((y2 + panelOffsetWidth).ToString, ",", ".")
+                        eVar.y1 = Replace(y2.ToString, ",", ".")
                         ' yAxis is always 0, so this test is against the panel edge itself. A
                         ' rebate that starts at the edge is lengthened by sideOffset so the tool
                         ' enters outside the panel.
@@ -274,10 +274,10 @@ Partial Module tcCNC
                         ' 1940 to the original x2.
                         maxLength = maxLength - 30.0
                         While endX - startX >= maxLength
-                            eVar.x0 = startX
-                            eVar.x1 = startX
-                            eVar.x2 = startX + maxLength + 30
-                            eVar.x3 = startX + maxLength + 30
+                            eVar.x0 = Replace(startX.ToString, ",", ".")
+                            eVar.x1 = Replace(startX.ToString, ",", ".")
+                            eVar.x2 = Replace((startX + maxLength + 30).ToString, ",", ".")
+                            eVar.x3 = Replace((startX + maxLength + 30).ToString, ",", ".")
                             ' Pieces with y1 below 20 swap their start and end X, so they run from
                             ' right to left.
                             If eVar.y1 < 20 Then
@@ -294,10 +294,10 @@ Partial Module tcCNC
                             contourC += 1
                             eVar.kid = contourC
                         End While
-                        eVar.x0 = startX
-                        eVar.x1 = startX
-                        eVar.x2 = endx2
-                        eVar.x3 = endx2
+                        eVar.x0 = Replace(startX.ToString, ",", ".")
+                        eVar.x1 = Replace(startX.ToString, ",", ".")
+                        eVar.x2 = Replace(endx2.ToString, ",", ".")
+                        eVar.x3 = Replace(endx2.ToString, ",", ".")
                         If eVar.y1 < 20 Then
                             Dim ts As String = eVar.x0
                             eVar.x0 = eVar.x3
@@ -409,7 +409,7 @@ Partial Module tcCNC
                             t = eVar.y1
                             eVar.y1 = eVar.y2
                             eVar.y2 = t
-                        ElseIf valFromString(eVar.x1) > valFromString(eVar.pl / 2) And valFromString(eVar.y0) > valFromString(eVar.y3) And valFromString(eVar.y3) > 0 Then
+                        ElseIf valFromString(eVar.x1) > valFromString(eVar.pl) / 2 And valFromString(eVar.y0) > valFromString(eVar.y3) And valFromString(eVar.y3) > 0 Then
                             eVar.x2 = eVar.x1
                             Dim t As String = eVar.y1
                             eVar.y1 = eVar.y2
@@ -432,7 +432,7 @@ Partial Module tcCNC
                                 eVar.x2 = x1
                                 eVar.x3 = x1
                             End If
-                            If valFromString(eVar.x1) > valFromString(eVar.pl / 2) And valFromString(eVar.y3) = valFromString(eVar.y2) And valFromString(eVar.y0) = valFromString(eVar.y1) Then
+                            If valFromString(eVar.x1) > valFromString(eVar.pl) / 2 And valFromString(eVar.y3) = valFromString(eVar.y2) And valFromString(eVar.y0) = valFromString(eVar.y1) Then
                                 t = eVar.y1
                                 eVar.y1 = eVar.y2
                                 eVar.y2 = t
@@ -457,8 +457,8 @@ Partial Module tcCNC
                     ' With offset "10" and no premilled edge, point 1 takes the offset-included
                     ' x1/y1 that were read back above.
                     If panelOffset = "10" And Not premillEdge Then
-                        eVar.x1 = x1
-                        eVar.y1 = y1
+                        eVar.x1 = Replace(x1.ToString, ",", ".")
+                        eVar.y1 = Replace(y1.ToString, ",", ".")
                     End If
                     ' In the left half of pl the path runs with Y increasing; in the right half it
                     ' runs with Y decreasing.
