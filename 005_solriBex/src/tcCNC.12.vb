@@ -70,6 +70,7 @@ Partial Module tcCNC
         ' was already configured still does.
         If (pg.groovePatternName = "rebate" And (INIGrooveType <> "3" Or INIGrooveTypeAlt = "3") And (Breite <= 2 Or (yA = 0 And Math.Abs(xE - xA) > Math.Abs(yE - yA) Or PartName = nameRW Or PartName = nameSystemDrawerboxBottom))) Then
             writeRebate(w, pg, fromBelow)
+            INIGrooveType = INIGrooveTypeAlt
             Exit Sub
         ElseIf (pg.groovePatternName = "grooveSLD" Or pg.groovePatternName = "grooveLED") Then
             nt = 0
@@ -98,8 +99,8 @@ Partial Module tcCNC
                     xE = valFromString(eVar.pl) - xE
 
                     If (valFromString(partCNCUse.partListArray(10)) > 0) Then
-                        xA = xA + premillEdgeMM - partCNCUse.partListArray(10)
-                        xE = xE - premillEdgeMM + partCNCUse.partListArray(10)
+                        xA = xA + premillEdgeMM - valFromString(partCNCUse.partListArray(10))
+                        xE = xE - premillEdgeMM + valFromString(partCNCUse.partListArray(10))
                     End If
 
                     If (valFromString(partCNCUse.partListArray(7)) > 0 And isFormatted = False) Then
@@ -308,7 +309,6 @@ Partial Module tcCNC
                     eVar.y2 = Replace(eVar.y2, ",", ".")
                     eVar.nl = Replace(Math.Round(pg.grooveLength, 2).ToString, ",", ".")
                     eVar.nl = Replace(Math.Round(Math.Abs(xA - xE), 2).ToString, ",", ".")
-                    eVar.nl = Replace((valFromString(eVar.nl) + offSetGroove).ToString, ",", ".")
 
                     ' Types 0 and 1 keep the saw tool and type 2 uses the mill. Type 3 uses the
                     ' pocket tool, or the mill when no pocket tool is set.
@@ -332,18 +332,18 @@ Partial Module tcCNC
                     ' In the left half of the panel, passes step from xE towards smaller X.
                     ' Otherwise they step from xA towards larger X. The last pass therefore lands
                     ' at xE − diameter + tool or at xA + diameter − tool.
-                    If (CDbl(eVar.x1) < CDbl(eVar.pl) / 2) Then
+                    If (valFromString(eVar.x1) < valFromString(eVar.pl) / 2) Then
                         eVar.x1 = valFromString(eVar.x2) - (k * Val(breitezeile))
                         eVar.x2 = valFromString(eVar.x2) - (k * Val(breitezeile))
                     Else
+                        eVar.x2 = valFromString(eVar.x1) + (k * Val(breitezeile))
                         eVar.x1 = valFromString(eVar.x1) + (k * Val(breitezeile))
-                        eVar.x2 = valFromString(eVar.x2) + (k * Val(breitezeile))
                     End If
 
                     eVar.y2 = Replace((yE + panelOffsetWidth).ToString, ",", ".")
 
                     If (k = rest) Then
-                        If (CDbl(eVar.x1) < CDbl(eVar.pl) / 2) Then
+                        If (valFromString(eVar.x1) < valFromString(eVar.pl) / 2) Then
                             eVar.x1 = xE + panelOffsetLength - diameter + Val(breitezeile)
                             eVar.x2 = xE + panelOffsetLength - diameter + Val(breitezeile)
                         Else
@@ -421,11 +421,11 @@ Partial Module tcCNC
                 ' Under rotation the allowance widens towards smaller Y; otherwise it widens
                 ' towards larger Y.
                 If (YMirror = "1" And INIRotate180 = "1") Then
-                    eVar.y1 = valFromString(eVar.y1) - nb
+                    eVar.y1 = Replace((valFromString(eVar.y1) - nb).ToString, ",", ".")
                 ElseIf (INIRotate180 = "1") Then
-                    eVar.y1 = valFromString(eVar.y1) - nb
+                    eVar.y1 = Replace((valFromString(eVar.y1) - nb).ToString, ",", ".")
                 Else
-                    eVar.y2 = valFromString(eVar.y2) + nb
+                    eVar.y2 = Replace((valFromString(eVar.y2) + nb).ToString, ",", ".")
                 End If
 
                 If (Val(INIGrooveType) = 0) Then
@@ -460,7 +460,7 @@ Partial Module tcCNC
                         eVar.x1 = Replace((xA + panelOffsetLength - nb).ToString, ",", ".")
                     End If
                 Else
-                    eVar.x2 = valFromString(Replace(eVar.x2, ",", ".")) + nb
+                    eVar.x2 = Replace((valFromString(Replace(eVar.x2, ",", ".")) + nb).ToString, ",", ".")
                 End If
 
                 eVar.nl = Replace(Math.Round(pg.grooveLength, 2).ToString, ",", ".")
