@@ -111,6 +111,7 @@ Partial Module tcCNC
             If Not startPelraToCustomer Then MessageBox.Show(New Form With {.TopMost = True}, ex.Message)
             Exit Sub
         End Try
+        Try
         If isFormatted And Not isFormattedBottom And workSide = 1 And INICNC2NoEdges = "True" And Not CNC2NoEdgesWithPremillEdgeMM Then
             If Not suchStr.StartsWith("<StartDrill") Then
                 If partCNCUse.rotateOnCNC = 1 Then
@@ -139,7 +140,7 @@ Partial Module tcCNC
                     If eVar.y IsNot Nothing And cabMath.valFromString(eVar.y) <> Nothing Then
                         eVar.y = Replace((cabMath.valFromString(eVar.y) - cabMath.valFromString(partCNCUse.partListArray(7))).ToString, ",", ".")
                         If INIRotate180 = "1" And YMirror = "1" Then
-                            eVar.y = CDbl(eVar.y) + cabMath.valFromString(partCNCUse.partListArray(7)) + cabMath.valFromString(partCNCUse.partListArray(13))
+                            eVar.y = Replace((cabMath.valFromString(eVar.y) + cabMath.valFromString(partCNCUse.partListArray(7)) + cabMath.valFromString(partCNCUse.partListArray(13))).ToString, ",", ".")
                         End If
                     End If
                     If eVar.x1 IsNot Nothing And Not BereichAktuell.StartsWith("<PocketRect") Then
@@ -148,7 +149,7 @@ Partial Module tcCNC
                     If eVar.y1 IsNot Nothing And Not BereichAktuell.StartsWith("<PocketRect") Then
                         eVar.y1 = Replace((cabMath.valFromString(eVar.y1) - cabMath.valFromString(partCNCUse.partListArray(7))).ToString, ",", ".")
                         If INIRotate180 = "1" And YMirror = "1" Then
-                            eVar.y1 = CDbl(eVar.y1) + cabMath.valFromString(partCNCUse.partListArray(7)) + cabMath.valFromString(partCNCUse.partListArray(13))
+                            eVar.y1 = Replace((cabMath.valFromString(eVar.y1) + cabMath.valFromString(partCNCUse.partListArray(7)) + cabMath.valFromString(partCNCUse.partListArray(13))).ToString, ",", ".")
                         End If
                     End If
                     If eVar.x2 IsNot Nothing Then
@@ -157,7 +158,7 @@ Partial Module tcCNC
                     If eVar.y2 IsNot Nothing Then
                         eVar.y2 = Replace((cabMath.valFromString(eVar.y2) - cabMath.valFromString(partCNCUse.partListArray(7))).ToString, ",", ".")
                         If INIRotate180 = "1" And YMirror = "1" Then
-                            eVar.y2 = CDbl(eVar.y2) + cabMath.valFromString(partCNCUse.partListArray(7)) + cabMath.valFromString(partCNCUse.partListArray(13))
+                            eVar.y2 = Replace((cabMath.valFromString(eVar.y2) + cabMath.valFromString(partCNCUse.partListArray(7)) + cabMath.valFromString(partCNCUse.partListArray(13))).ToString, ",", ".")
                         End If
                     End If
                 End If
@@ -208,7 +209,7 @@ Partial Module tcCNC
                             wennZeile2(1) = "1=2"
                         End If
                         If (bedingungPruefen(wennZeile, 0) = 1 Or bedingungPruefen(wennZeile2, 1) = 1) Then
-                            Do Until Left(UCase(Line), 4) = "ELSE" Or UCase(Line) = "ELSEIF"
+                            Do Until Left(UCase(Line), 4) = "ELSE" Or UCase(Line) = "ELSEIF" Or inDatStream.EndOfStream
                                 Line = Trim(inDatStream.ReadLine)
                                 Line1 = Line
 
@@ -219,7 +220,7 @@ Partial Module tcCNC
                                 writeOneLine = 1
                             Loop
                         Else
-                            Do Until Left(UCase(Line), 4) = "ELSE" Or UCase(Line) = "ELSEIF"
+                            Do Until Left(UCase(Line), 4) = "ELSE" Or UCase(Line) = "ELSEIF" Or inDatStream.EndOfStream
                                 Line = Trim(inDatStream.ReadLine)
                                 Line1 = Line
                                 Line = replaceVar(Line)
@@ -256,7 +257,7 @@ Partial Module tcCNC
                                 If Left(UCase(Line), 4) <> "ELSE" Then zeileSchreiben(Line)
                                 writeOneLine = 1
 
-                            Loop Until Left(UCase(Line), 4) = "ELSE"
+                            Loop Until Left(UCase(Line), 4) = "ELSE" Or inDatStream.EndOfStream
                         Else
                             Do
                                 If Left(UCase(Line), 6) = "ELSEIF" And writeOneLine = 0 Then
@@ -282,17 +283,17 @@ Partial Module tcCNC
                                             Line = replaceVar(Line)
                                             If Left(UCase(Line), 4) <> "ELSE" Then zeileSchreiben(Line)
                                             writeOneLine = 1
-                                        Loop Until Left(UCase(Line), 4) = "ELSE"
+                                        Loop Until Left(UCase(Line), 4) = "ELSE" Or inDatStream.EndOfStream
                                     Else
                                         Do
                                             'Do nothing
                                             Line = Trim(inDatStream.ReadLine)
                                             Line1 = Line
                                             Line = replaceVar(Line)
-                                        Loop Until Left(UCase(Line), 4) = "ELSE"
+                                        Loop Until Left(UCase(Line), 4) = "ELSE" Or inDatStream.EndOfStream
                                     End If
                                 End If
-                            Loop Until Left(UCase(Line), 4) = "ELSE" And Left(UCase(Line), 6) <> "ELSEIF" Or writeOneLine = 1
+                            Loop Until Left(UCase(Line), 4) = "ELSE" And Left(UCase(Line), 6) <> "ELSEIF" Or writeOneLine = 1 Or inDatStream.EndOfStream
                         End If
                     End If
 
@@ -325,8 +326,10 @@ Partial Module tcCNC
                 End While
             End If
         End While
+        Finally
         inDatStream.Dispose()
         inDatStream = Nothing
+        End Try
     End Sub
     'Zeile nach Daten überprüfen und schreiben
     Public Sub zeileSchreiben(ByVal zeileStr As String)
