@@ -66,7 +66,7 @@ Partial Module tcCNC
             Else
                 ' Replaces the lengths with the list values only when width and thickness already
                 ' match but the length differs.
-                If partCNCUse.partListArray(3).ToString = eVar.pb And partCNCUse.partListArray(4).ToString = eVar.pd And Replace(partCNCUse.partListArray(2).ToString, ",", ".") <> Replace(eVar.pl, ",", ".") Then
+                If Replace(partCNCUse.partListArray(3).ToString, ",", ".") = eVar.pb And Replace(partCNCUse.partListArray(4).ToString, ",", ".") = eVar.pd And Replace(partCNCUse.partListArray(2).ToString, ",", ".") <> Replace(eVar.pl, ",", ".") Then
                     eVar.pl = Replace(partCNCUse.partListArray(2).ToString, ",", ".")
                     eVar.pb = Replace(partCNCUse.partListArray(3).ToString, ",", ".")
                     eVar.pd = Replace(partCNCUse.partListArray(4).ToString, ",", ".")
