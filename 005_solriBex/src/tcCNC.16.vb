@@ -335,10 +335,9 @@ Partial Module tcCNC
         writeCNCFile(1)
         w.Close()
         fs.Close()
-        ' nestDir comes from the requested fileName, not from outFile. "D:\cnc\oak\part.ext" gives
-        ' "D:\cnc\oak\Nest". With an empty fileName, Split yields {""} and nestDir becomes
-        ' "\Nest".
-        pathParts = Split(fileName, "\")
+        ' nestDir comes from the requested fileName, or from outFile when the name was picked in
+        ' the dialog. "D:\cnc\oak\part.ext" gives "D:\cnc\oak\Nest".
+        pathParts = Split(If(fileName <> "", fileName, outFile), "\")
         nestDir = pathParts(0)
         nestFile = ""
         For s As Integer = 1 To pathParts.Length - 2
@@ -514,7 +513,7 @@ Partial Module tcCNC
                 Exit Sub
             End Try
         End If
-        If Not Directory.Exists(targetDir) Then
+        If fileName <> "" AndAlso Not Directory.Exists(targetDir) Then
             Try
                 MkDir(targetDir)
             Catch ex As Exception
@@ -556,7 +555,7 @@ Partial Module tcCNC
                     My.Forms.partDisplay.outPathHDrill = ""
                     writeCNCFILE2("", "3", workCHDrill)
                 Else
-                    writeCNCFILE2(outFile, "3", workCHDrill)
+                    writeCNCFILE2(partFile, "3", workCHDrill)
                 End If
             Next
             Exit Sub
