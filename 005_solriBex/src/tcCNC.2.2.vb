@@ -218,6 +218,7 @@ Partial Module tcCNC
                     formTop1.TopMost = True
                     MessageBox.Show(formTop1, ex.Message)
                 End If
+                fsIn.Close()
                 Exit Sub
 
 
