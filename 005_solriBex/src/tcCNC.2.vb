@@ -646,7 +646,7 @@ Partial Module tcCNC
             eVar.pbRohteil = temp
             eVar.pl = eVar.plRohteil
             eVar.pb = eVar.pbRohteil
-            normalSet = True
+            normalSet = Not normalSet
         End If
 
         ' $PLRT$ and $PBRT$ receive the possibly swapped blank sizes.
@@ -663,16 +663,16 @@ Partial Module tcCNC
             eVar.drillMode = 100 + Val(hDrillEdgeID)
             If hDrillEdgeID = 1 Or hDrillEdgeID = 3 Then
                 tempPL = cabMath.valFromString(eVar.pl) - cabMath.valFromString(partCNCUse.partListArray(7)) - cabMath.valFromString(partCNCUse.partListArray(13))
-                inStr = Replace(inStr, "$PLNOEDGE$", cabMath.valFromString(eVar.pl) - cabMath.valFromString(partCNCUse.partListArray(7)) - cabMath.valFromString(partCNCUse.partListArray(13)))
+                inStr = Replace(inStr, "$PLNOEDGE$", Replace(cabMath.valFromString(eVar.pl) - cabMath.valFromString(partCNCUse.partListArray(7)) - cabMath.valFromString(partCNCUse.partListArray(13)), ",", "."))
                 If inStr.Contains("$PBNOEDGE$") Then
-                    inStr = Replace(inStr, "$PBNOEDGE$", cabMath.valFromString(eVar.pb) - cabMath.valFromString(partCNCUse.partListArray(7)) - cabMath.valFromString(partCNCUse.partListArray(13)))
+                    inStr = Replace(inStr, "$PBNOEDGE$", Replace(cabMath.valFromString(eVar.pb) - cabMath.valFromString(partCNCUse.partListArray(7)) - cabMath.valFromString(partCNCUse.partListArray(13)), ",", "."))
                 End If
 
             Else
                 tempPL = cabMath.valFromString(eVar.pl) - cabMath.valFromString(partCNCUse.partListArray(10)) - cabMath.valFromString(partCNCUse.partListArray(16))
-                inStr = Replace(inStr, "$PLNOEDGE$", cabMath.valFromString(eVar.pl) - cabMath.valFromString(partCNCUse.partListArray(10)) - cabMath.valFromString(partCNCUse.partListArray(16)))
+                inStr = Replace(inStr, "$PLNOEDGE$", Replace(cabMath.valFromString(eVar.pl) - cabMath.valFromString(partCNCUse.partListArray(10)) - cabMath.valFromString(partCNCUse.partListArray(16)), ",", "."))
                 If inStr.Contains("$PBNOEDGE$") Then
-                    inStr = Replace(inStr, "$PBNOEDGE$", cabMath.valFromString(eVar.pb) - cabMath.valFromString(partCNCUse.partListArray(10)) - cabMath.valFromString(partCNCUse.partListArray(16)))
+                    inStr = Replace(inStr, "$PBNOEDGE$", Replace(cabMath.valFromString(eVar.pb) - cabMath.valFromString(partCNCUse.partListArray(10)) - cabMath.valFromString(partCNCUse.partListArray(16)), ",", "."))
                 End If
             End If
         End If
@@ -953,7 +953,7 @@ Partial Module tcCNC
         If Strings.InStr(1, inStr, "$CRX$") > 0 Then
             inStr = Replace(inStr, "$CRX$", eVar.mpx)
         End If
-        If YMirror = "1" And eVar.mpy <> "" And Strings.InStr(1, inStr, "$Y$") > 0 Then
+        If YMirror = "1" And eVar.mpy <> "" And Strings.InStr(1, inStr, "$CRY$") > 0 Then
             eVar.y = eVar.mpy
             If usePBNoEdge > 0 Then
                 inStr = Replace(inStr, "$CRY$", Replace(usePBNoEdge + 2 * offSetY - Val(Replace(eVar.y, ",", ".")), ",", "."))
@@ -976,17 +976,17 @@ Partial Module tcCNC
             ' with Z angle 90, the cosine is made positive and the sine negated. For example, 60
             ' degrees gives 0.5 and -0.87.
             If globalVars.cabParameterList(partCNCUse.partCabinetActive).cabAngleZprop = 90 Then
-                inStr = Replace(inStr, "$COSCLAMEXWV$", Math.Abs(-1 * Math.Round(Math.Cos(calcDegToRad(Val(Replace(eVar.ClamexWinkelV.ToString, ",", ".")))), 2)))
+                inStr = Replace(inStr, "$COSCLAMEXWV$", Replace(Math.Abs(-1 * Math.Round(Math.Cos(calcDegToRad(Val(Replace(eVar.ClamexWinkelV.ToString, ",", ".")))), 2)), ",", "."))
             Else
-                inStr = Replace(inStr, "$COSCLAMEXWV$", Math.Round(Math.Cos(calcDegToRad(Val(Replace(eVar.ClamexWinkelV.ToString, ",", ".")))), 2))
+                inStr = Replace(inStr, "$COSCLAMEXWV$", Replace(Math.Round(Math.Cos(calcDegToRad(Val(Replace(eVar.ClamexWinkelV.ToString, ",", ".")))), 2), ",", "."))
             End If
 
         End If
         If Strings.InStr(1, inStr, "$SINCLAMEXWV$") > 0 Then
             If globalVars.cabParameterList(partCNCUse.partCabinetActive).cabAngleZprop = 90 Then
-                inStr = Replace(inStr, "$SINCLAMEXWV$", -1 * Math.Round(Math.Sin(calcDegToRad(Val(Replace(eVar.ClamexWinkelV.ToString, ",", ".")))), 2))
+                inStr = Replace(inStr, "$SINCLAMEXWV$", Replace(-1 * Math.Round(Math.Sin(calcDegToRad(Val(Replace(eVar.ClamexWinkelV.ToString, ",", ".")))), 2), ",", "."))
             Else
-                inStr = Replace(inStr, "$SINCLAMEXWV$", Math.Round(Math.Sin(calcDegToRad(Val(Replace(eVar.ClamexWinkelV.ToString, ",", ".")))), 2))
+                inStr = Replace(inStr, "$SINCLAMEXWV$", Replace(Math.Round(Math.Sin(calcDegToRad(Val(Replace(eVar.ClamexWinkelV.ToString, ",", ".")))), 2), ",", "."))
             End If
         End If
         inStr = Replace(inStr, "$CLAMEXDRILL$", eVar.nza)
@@ -1636,7 +1636,7 @@ Partial Module tcCNC
                 Bulge = Bulge
                 If cabMath.valFromString(eVar.DS) = 1 And tab2 < tab1 Then
                     eVar.WI = 2 * Math.PI + tab2
-                    eVar.WI = Replace(tab2, ",", ".")
+                    eVar.WI = Replace(eVar.WI, ",", ".")
                     tab2 = cabMath.valFromString(eVar.WI)
                     Bulge = Math.Abs(Math.Tan((tab2 - tab1) / 4)).ToString
                 Else
