@@ -51,9 +51,8 @@ Partial Module tcCNC
             End If
         End If
 
-        ' With startBox the part's cutout list is emptied here, before the filtered lists
-        ' below are built. cutouts, cutoutStart2 and cutoutsV are then always empty.
-        If startBox Then partCNCUse.partCutouts.Clear()
+        ' With startBox the part's cutout list is kept here, and the filtered lists
+        ' below are built from it.
 
         ' Face codes used throughout: below 1000 is an edge drilling, 1000 is drilled from the
         ' top face, 1001 from the opposite face. Depth at or above partThickness counts as
@@ -131,9 +130,9 @@ Partial Module tcCNC
         Dim partSizeXYWasSwitched As Boolean = False
 
         If partCNCUse.partGrainRotated Then
-            ' The comparison uses the values in columns 2 and 3 as stored. Columns 46 and 47
+            ' The comparison uses the numeric values in columns 2 and 3. Columns 46 and 47
             ' are swapped together with them.
-            If inikeepSizeGrain = "2" And partCNCUse.partListArray(2) < partCNCUse.partListArray(3) Then
+            If inikeepSizeGrain = "2" And valFromString(partCNCUse.partListArray(2)) < valFromString(partCNCUse.partListArray(3)) Then
                 Dim helpPartComplete As String
 
                 ' >>>>> ATTENTION: switching the part size also switches faces and edges
@@ -373,8 +372,25 @@ Partial Module tcCNC
         If sort3dc = 3 Then
             'write the normal contour in a TLF file
             writeCNCFileTLF(bottomCNC, w2, mitreTop, drillingCBottom, drillTopSub, drillBottomSub, grooveCBottom, drillingCHBottom, aSaw, drillBottomSide, grooveTopSub)
-            ' The TLF path returns here. The restore steps at the end of this method (angles,
-            ' swapped size columns, INICNC2NoEdges) are not reached on this path.
+            ' The TLF path returns here after putting back the angles, the swapped size
+            ' columns and INICNC2NoEdges.
+            If UCase(useINIFormatDoorFirst) = "TRUE" Then
+                INICNC2NoEdges = INICNC2NoEdgesSave
+            End If
+            If partSizeXYWasSwitched Then
+                Dim helpPartCompleteTLF As String
+                helpPartCompleteTLF = partCNCUse.partListArray(2)
+                partCNCUse.partListArray(2) = partCNCUse.partListArray(3)
+                partCNCUse.partListArray(3) = helpPartCompleteTLF
+
+                helpPartCompleteTLF = partCNCUse.partListArray(46)
+                partCNCUse.partListArray(46) = partCNCUse.partListArray(47)
+                partCNCUse.partListArray(47) = helpPartCompleteTLF
+            End If
+            partCNCUse.angleFrontprop = angleSaveFrontprop
+            partCNCUse.angleBackprop = angleSaveBackprop
+            partCNCUse.angleLeftprop = angleSaveLeftprop
+            partCNCUse.angleRightprop = angleSaveRightprop
             Exit Sub
         End If
 
