@@ -133,7 +133,7 @@ Partial Module tcCNC
             If Left(InZeile, 10) = "EndParaStr" Then EndOfParaStr = Mid(InZeile, InStr(1, InZeile, "=") + 1)
             If Left(InZeile, 14) = "EmptyStringOff" Then writeEmptyStringOff = Mid(InZeile, InStr(1, InZeile, "=") + 1)
             If Left(InZeile, 10) = "DeleteFile" Then delete3dc = Mid(InZeile, InStr(1, InZeile, "=") + 1)
-            If Left(InZeile, 4) = "Sort" Then sort3dc = Mid(InZeile, InStr(1, InZeile, "=") + 1)
+            If Left(InZeile, 4) = "Sort" And Left(InZeile, 12) <> "SortDiameter" Then sort3dc = Mid(InZeile, InStr(1, InZeile, "=") + 1)
             If Left(InZeile, 10) = "XDistLaser" Then xDistLaser = Mid(InZeile, InStr(1, InZeile, "=") + 1)
             If Left(InZeile, 2) = "LR" Then LR3dc = Mid(InZeile, InStr(1, InZeile, "=") + 1)
             If Left(InZeile, 8) = "WZGKORR0" Then wzgKorr(0) = Mid(InZeile, InStr(1, InZeile, "=") + 1)
