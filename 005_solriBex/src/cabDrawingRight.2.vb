@@ -278,7 +278,7 @@ Partial Module cabDrawingRight
                     ' front link is made.
                     If cabParameterList(cabParameterActive).cabAreaList(.idCAprop + 1).idSubAreaprop >= 10 Then
                         If cabParameterList(cabParameterActive).cabAreaList(.idCAprop + 2).lastInRowprop Then
-                            cabParameterList_cabAreaList_idBackprop_Add(cabParameterActive, .idCAprop + 2, cabParameterList(cabParameterActive).cabAreaList(.idParentCAprop).idBackprop(0))
+                            If cabParameterList(cabParameterActive).cabAreaList(.idParentCAprop).idBackprop.Count > 0 Then cabParameterList_cabAreaList_idBackprop_Add(cabParameterActive, .idCAprop + 2, cabParameterList(cabParameterActive).cabAreaList(.idParentCAprop).idBackprop(0))
                             If cabParameterList(cabParameterActive).cabAreaList(.idParentCAprop).idTopprop.Count > 0 Then cabParameterList_cabAreaList_idTopprop_Add(cabParameterActive, .idCAprop + 2, cabParameterList(cabParameterActive).cabAreaList(.idParentCAprop).idTopprop(0))
                             If cabParameterList(cabParameterActive).cabAreaList(.idParentCAprop).idBottomprop.Count > 0 Then cabParameterList_cabAreaList_idBottomprop_Add(cabParameterActive, .idCAprop + 2, cabParameterList(cabParameterActive).cabAreaList(.idParentCAprop).idBottomprop(0))
                         End If
