@@ -445,9 +445,9 @@ Partial Module cabDrawingLeft
 
                     If cabParameterList(cabParameterActive).cabAreaList(cabAreaIn.idCAprop + 2).lastInRowprop Then
                         'add back part to cabarea (left door part)
-                        cabParameterList_cabAreaList_idBackprop_Add(cabParameterActive, cabAreaIn.idCAprop + 2, cabParameterList(cabParameterActive).cabAreaList(cabAreaIn.idParentCAprop).idBackprop(0))
-                        ' The parent's first top and bottom parts are taken over when the parent
-                        ' has them.
+                        If cabParameterList(cabParameterActive).cabAreaList(cabAreaIn.idParentCAprop).idBackprop.Count > 0 Then cabParameterList_cabAreaList_idBackprop_Add(cabParameterActive, cabAreaIn.idCAprop + 2, cabParameterList(cabParameterActive).cabAreaList(cabAreaIn.idParentCAprop).idBackprop(0))
+                        ' The parent's first back, top and bottom parts are taken over when the
+                        ' parent has them.
                         If cabParameterList(cabParameterActive).cabAreaList(cabAreaIn.idParentCAprop).idTopprop.Count > 0 Then cabParameterList_cabAreaList_idTopprop_Add(cabParameterActive, cabAreaIn.idCAprop + 2, cabParameterList(cabParameterActive).cabAreaList(cabAreaIn.idParentCAprop).idTopprop(0))
                         If cabParameterList(cabParameterActive).cabAreaList(cabAreaIn.idParentCAprop).idBottomprop.Count > 0 Then cabParameterList_cabAreaList_idBottomprop_Add(cabParameterActive, cabAreaIn.idCAprop + 2, cabParameterList(cabParameterActive).cabAreaList(cabAreaIn.idParentCAprop).idBottomprop(0))
                     End If
