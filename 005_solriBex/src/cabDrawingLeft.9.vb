@@ -37,9 +37,9 @@ Partial Module cabDrawingLeft
             idPartReference = -1
             ' 0/20 use the cabinet area itself, 1/21 and 2/22 the front panel, 3/23 the back
             ' panel, 4/24 the drawer front and 5/25 the bottom. The width and thickness added
-            ' always come from the back panel. 0/20 leave referencePosZ unchanged, so it keeps the
-            ' value of the previous hole, or referencePosZ1 for the first hole.
+            ' always come from the back panel. 0/20 take referencePosZ1.
             If createHole.holeReferenceID = 0 Or createHole.holeReferenceID = 20 Then
+                referencePosZ = referencePosZ1
                 referencePosXL = cabAreaIn.posYprop
                 referencePosXR = cabAreaIn.posYprop + cabAreaIn.depthprop
                 referencePosY = cabAreaIn.posXprop + cabAreaIn.widthprop
