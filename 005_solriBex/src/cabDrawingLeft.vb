@@ -67,11 +67,10 @@ Partial Module cabDrawingLeft
             For idColumnc = 0 To msC
 
                 If idLevelc = 1 Then
-                    ' At level 1 the lookup key is built from the area at firstAreaIDLeft instead
-                    ' of the parent.
+                    ' At level 1 the lookup key is built from the parent, the same key the areas
+                    ' are created with below.
                     caIDString = cabParameterList(cabParameterActive).
-                        cabAreaList(cabParameterList(cabParameterActive).
-                        firstAreaIDLeft).cabAreaParameters.areaIDString & "_" & idColumnc + 1
+                        cabAreaList(idCAParentc).cabAreaParameters.areaIDString & "_" & idColumnc + 1
                 Else
                     caIDString = cabParameterList(cabParameterActive).
                         cabAreaList(idCAParentc).cabAreaParameters.areaIDString & "_" & idColumnc + 1
