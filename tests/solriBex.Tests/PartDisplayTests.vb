@@ -131,6 +131,25 @@ Public Class PartDisplayTests
         Assert.Equal("True", INI.Lesen("CNC", "Nesting", globalVars.iniTelteDex))
     End Sub
 
+    ''' <summary>Issue 54: the horizontal-drilling boxes of the part window's CNC tab are stored as they show.</summary>
+    <Fact>
+    Public Sub HorizontalDrillingChoiceIsStoredAsTheBoxesShowIt()
+        If TestRun.RunInOwnProcess(Me) Then Return
+        TestRun.StartBehindLicenceCheck()
+        AnswerDialogs()
+        DrawTwoCabinets()
+        DoubleClick(Board(0, cabConstants.nameSeiteLinks))
+        Dim keys As String() = {"Nesting", "HDrillInOwnFile", "HDrillInTop", "HDrillInBottom"}
+
+        ' Nesting is stored with the bottom key, as the window reads it back.
+        PartWindow.CheckBoxX17.Checked = True
+        Assert.Equal({"True", "False", "False", "True"}, keys.Select(Function(k) INI.Lesen("CNC", k, globalVars.iniTelteDex)).ToArray())
+        ' Nesting off: the bottom box takes over.
+        PartWindow.CheckBoxX17.Checked = False
+        Assert.True(PartWindow.CheckBoxX8.Checked)
+        Assert.Equal({"False", "False", "False", "True"}, keys.Select(Function(k) INI.Lesen("CNC", k, globalVars.iniTelteDex)).ToArray())
+    End Sub
+
     <Fact>
     Public Sub SinglePartTopProgramIsWrittenAsHopAndAsTccnc()
         If TestRun.RunInOwnProcess(Me) Then Return
