@@ -177,6 +177,28 @@ Public Class ExportJobTests
     End Sub
 
     <Fact>
+    Public Sub CncLayoutWithAnIfButNoElseEndsTheProgram()
+        If TestRun.RunInOwnProcess(Me) Then Return
+        TestRun.StartBehindLicenceCheck()
+        INI.Schreiben("CNC", "Format", "TRUE", globalVars.iniTelteDex)
+        StartWithDrawnCabinet()
+        Dim dir As String = EmptyFolder("cncif")
+        Dim template As String = Path.Combine(dir, "test.tccnc")
+        ' The IF of the last section has no ELSE before the end of the layout.
+        File.WriteAllLines(template, {"CNC test layout", "Ext=txt", "</Para>", "<Header>", "PART $NAME$ $PL$ $PB$ $PD$", "IF $PD$>100", "THICK", "</Header>"})
+        INI.Schreiben("CNC", "Export", template, globalVars.iniTelteDex)
+        INI.Schreiben("CNC", "Export_Layout", template, globalVars.iniTelteDex)
+        INI.Schreiben("CNC", "Export_Path", dir, globalVars.iniTelteDex)
+        AnswerDialogsWith("")
+
+        MainForm.writeCNC()
+
+        Dim side As String = Directory.GetFiles(dir, "*_SeiteLinks.txt", SearchOption.AllDirectories).Single()
+        Assert.Contains("PART " & cabConstants.nameSeiteLinks & " 620 560 19", File.ReadAllText(side))
+        Assert.DoesNotContain("THICK", File.ReadAllText(side))
+    End Sub
+
+    <Fact>
     Public Sub RenderWritesTheSceneAndStartsTheViewer()
         If TestRun.RunInOwnProcess(Me) Then Return
         TestRun.StartBehindLicenceCheck()
