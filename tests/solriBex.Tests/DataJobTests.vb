@@ -222,6 +222,22 @@ Public Class DataJobTests
     End Sub
 
     <Fact>
+    Public Sub ANewCabinetIsAsThickAsThePanelAndVeneersOfTheMaterialLibrary()
+        If TestRun.RunInOwnProcess(Me) Then Return
+        Start()
+        ' A library of a 19 panel and a 0.6 veneer, with no surface and no edge.
+        globalVars.cabPanelList.Add(New Panels("Oak 19", 19, "", 1))
+        globalVars.cabVeneerList.Add(New Veneers("Oak veneer", 0.6, "", 1))
+        globalVars.cabParameterList.Clear()
+        cabDrawing.addCabinetParameters("600", "720", "560", "0", "0", False, 0)
+        MainForm.drawCabinetLocal(0)
+
+        ' Veneered on both faces: 19 + 0.6 + 0.6.
+        Dim side As cabParts = globalVars.cabParameterList(0).cabPartList.First(Function(p) p.partName = cabConstants.nameSeiteLinks)
+        Assert.Equal(20.2, side.partThickness, 6)
+    End Sub
+
+    <Fact>
     Public Sub PricesEnteredInTheEstimatingFormAreKeptInTheMaterialLibrary()
         If TestRun.RunInOwnProcess(Me) Then Return
         Start()
