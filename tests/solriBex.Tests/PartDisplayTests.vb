@@ -191,6 +191,23 @@ Public Class PartDisplayTests
         Assert.Contains("PART " & cabConstants.nameSeiteLinks & " 620 560 19", File.ReadAllText(fileAnswer))
     End Sub
 
+    ''' <summary>Issue 54: a name typed with an upper-case extension is written like a lower-case one.</summary>
+    <Fact>
+    Public Sub SinglePartTopProgramTypedWithUpperCaseExtensionIsWritten()
+        If TestRun.RunInOwnProcess(Me) Then Return
+        TestRun.StartBehindLicenceCheck()
+        AnswerDialogs()
+        Dim dir As String = EmptyFolder("partcnc")
+        INI.Schreiben("CNC", "Export_Path", Path.Combine(dir, "export"), globalVars.iniTelteDex)
+        INI.Schreiben("CNC", "Export", "HOP", globalVars.iniTelteDex)
+        DrawTwoCabinets()
+        DoubleClick(Board(0, cabConstants.nameSeiteLinks))
+
+        fileAnswer = Path.Combine(dir, "SIDE.HOP")
+        Click(PartWindow, "ButtonItem1_Click_1")
+        Assert.Contains("DX := 620;", File.ReadAllText(fileAnswer))
+    End Sub
+
     ''' <summary>The folder cups-pdf writes the jobs of this user into (its Out setting).</summary>
     Private Shared Function PdfFolder() As String
         Dim out As String = "/var/spool/cups-pdf/${USER}"
