@@ -64,6 +64,23 @@ Public Class ExportRuleTests
     End Sub
 
     <Fact>
+    Public Sub OsdListNumbersItsPartsFromOneInEachExport()
+        If TestRun.RunInOwnProcess(Me) Then Return
+        TestRun.StartBehindLicenceCheck()
+        ExportJobTests.StartWithDrawnCabinet()
+        Dim dir As String = ExportJobTests.EmptyFolder("osdnumbers")
+
+        ' The second export of the session numbers its parts from 1 again.
+        For n As Integer = 1 To 2
+            ExportJobTests.AnswerDialogsWith(Path.Combine(dir, "osd.stkOSD"))
+            ExportJobTests.Click("Button3_Click")
+        Next
+
+        Dim osd As String = File.ReadAllText(Path.Combine(dir, "osd.stk")).Replace(vbCrLf, vbLf)
+        Assert.Contains("#lfdnr" & vbLf & "1" & vbLf, osd)
+    End Sub
+
+    <Fact>
     Public Sub ValmetraListStartsEachCabinetWithItsPositionRow()
         If TestRun.RunInOwnProcess(Me) Then Return
         TestRun.StartBehindLicenceCheck()
