@@ -19,10 +19,10 @@ Partial Public Module changeVarsUI
         Dim logFileName As String = Replace(save3DPath, ".tc3D", ".tcLOG")
         Dim matFileName As String = Replace(save3DPath, ".tc3D", ".tcMAT")
         Dim hardFileName As String = Replace(save3DPath, ".tc3D", ".tcHW")
-        ' Replace is case-sensitive by default, so the lowercase extension needs its own pass.
-        logFileName = Replace(logFileName, ".tc3d", ".tcLOG") 'Kleinschreibweise
-        matFileName = Replace(matFileName, ".tc3d", ".tcMAT") 'Kleinschreibweise
-        hardFileName = Replace(hardFileName, ".tc3d", ".tcHW") 'Kleinschreibweise
+        ' Replace is case-sensitive by default, so every other spelling needs its own pass.
+        logFileName = Replace(logFileName, ".tc3d", ".tcLOG", Compare:=CompareMethod.Text) 'Kleinschreibweise
+        matFileName = Replace(matFileName, ".tc3d", ".tcMAT", Compare:=CompareMethod.Text) 'Kleinschreibweise
+        hardFileName = Replace(hardFileName, ".tc3d", ".tcHW", Compare:=CompareMethod.Text) 'Kleinschreibweise
         ' An existing .tcLOG is the reference and is never overwritten here. A fresh run goes to
         ' .tcCheck instead, replacing any earlier one.
         If System.IO.File.Exists(logFileName) Then
