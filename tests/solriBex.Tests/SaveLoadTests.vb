@@ -56,4 +56,26 @@ Public Class SaveLoadTests
         Assert.Equal(file, globalVars.lastFileFileNametc3D)
     End Sub
 
+    <Fact>
+    Public Sub AutoSaveKeepsAProjectWhoseExtensionIsTypedInUpperCase()
+        If TestRun.RunInOwnProcess(Me) Then Return
+        TestRun.StartBehindLicenceCheck()
+
+        ' With AutoSave the part list (.txt) and a picture (.jpg) go beside the project, also when
+        ' its name was typed as PLAN.TC3D; the project file itself stays the project.
+        INI.Schreiben("Partlist", "AutoSave", "1", globalVars.iniTelteDex)
+        globalVars.cabParameterList.Clear()
+        cabDrawing.addCabinetParameters("800", "720", "560", "0", "0", False, 0)
+        globalVars.cabParameterList(0).cabName = "Test cabinet"
+        Dim file As String = Application.StartupPath & "\PLAN.TC3D"
+        If IO.File.Exists(file) Then IO.File.Delete(file)
+        globalVars.lastFileFileNametc3D = file
+
+        ' saveStandard 2 saves to the last file, no dialog.
+        changeVarsUI.saveTC3D(-1, 2)
+
+        Assert.True(IO.File.Exists(file), "saveTC3D left no " & file)
+        Assert.Contains("Test cabinet", IO.File.ReadAllText(file))
+    End Sub
+
 End Class
