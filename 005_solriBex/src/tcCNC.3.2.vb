@@ -372,26 +372,9 @@ Partial Module tcCNC
         If sort3dc = 3 Then
             'write the normal contour in a TLF file
             writeCNCFileTLF(bottomCNC, w2, mitreTop, drillingCBottom, drillTopSub, drillBottomSub, grooveCBottom, drillingCHBottom, aSaw, drillBottomSide, grooveTopSub)
-            ' The TLF path returns here after putting back the angles, the swapped size
-            ' columns and INICNC2NoEdges.
-            If UCase(useINIFormatDoorFirst) = "TRUE" Then
-                INICNC2NoEdges = INICNC2NoEdgesSave
-            End If
-            If partSizeXYWasSwitched Then
-                Dim helpPartCompleteTLF As String
-                helpPartCompleteTLF = partCNCUse.partListArray(2)
-                partCNCUse.partListArray(2) = partCNCUse.partListArray(3)
-                partCNCUse.partListArray(3) = helpPartCompleteTLF
-
-                helpPartCompleteTLF = partCNCUse.partListArray(46)
-                partCNCUse.partListArray(46) = partCNCUse.partListArray(47)
-                partCNCUse.partListArray(47) = helpPartCompleteTLF
-            End If
-            partCNCUse.angleFrontprop = angleSaveFrontprop
-            partCNCUse.angleBackprop = angleSaveBackprop
-            partCNCUse.angleLeftprop = angleSaveLeftprop
-            partCNCUse.angleRightprop = angleSaveRightprop
-            Exit Sub
+            ' The TLF path goes on at restoreState, which puts back INICNC2NoEdges, the swapped
+            ' size columns and the angles.
+            GoTo restoreState
         End If
 
         changeVarsUI.addToTimeStr(DateDiff("S", timerstart0, Now).ToString + "Header Start")
@@ -1710,6 +1693,9 @@ Partial Module tcCNC
 
         End If
 
+        changeVarsUI.addToTimeStr(DateDiff("S", timerstart0, Now).ToString + "writeCNC Ende")
+
+restoreState:
         If UCase(useINIFormatDoorFirst) = "TRUE" Then
             INICNC2NoEdges = INICNC2NoEdgesSave
         End If
@@ -1730,8 +1716,6 @@ Partial Module tcCNC
 
             End If
         End If
-
-        changeVarsUI.addToTimeStr(DateDiff("S", timerstart0, Now).ToString + "writeCNC Ende")
 
         ' The four angles are written back from the copies taken before any swap or negation.
         ' Whatever the branches above did to them, the next call starts from the same values.
