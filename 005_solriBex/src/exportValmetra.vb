@@ -565,20 +565,9 @@ Module exportValmetra
     End Sub
 
     Private Function jsonEscape(ByVal s As String) As String
-        If s Is Nothing Then Return ""
-        Dim sb As New System.Text.StringBuilder
-        For Each c As Char In s
-            If c = """"c Then
-                sb.Append("\""")
-            ElseIf c = "\"c Then
-                sb.Append("\\")
-            ElseIf AscW(c) < 32 Then
-                sb.Append("\u" & AscW(c).ToString("x4"))
-            Else
-                sb.Append(c)
-            End If
-        Next
-        Return sb.ToString
+        ' Newtonsoft writes the value as a quoted JSON string; the quotes are written by the caller.
+        Dim quoted As String = Newtonsoft.Json.JsonConvert.ToString(If(s, ""))
+        Return quoted.Substring(1, quoted.Length - 2)
     End Function
 
     End Module
