@@ -16,13 +16,10 @@ Partial Public Module changeVarsUI
     Public Sub writeCheckFile(ByVal save3DPath As String, copyMat As Integer)
         ' Sibling file names come from swapping the extension, e.g. "model.tc3D" gives
         ' "model.tcLOG", "model.tcMAT" and "model.tcHW".
-        Dim logFileName As String = Replace(save3DPath, ".tc3D", ".tcLOG")
-        Dim matFileName As String = Replace(save3DPath, ".tc3D", ".tcMAT")
-        Dim hardFileName As String = Replace(save3DPath, ".tc3D", ".tcHW")
-        ' Replace is case-sensitive by default, so every other spelling needs its own pass.
-        logFileName = Replace(logFileName, ".tc3d", ".tcLOG", Compare:=CompareMethod.Text) 'Kleinschreibweise
-        matFileName = Replace(matFileName, ".tc3d", ".tcMAT", Compare:=CompareMethod.Text) 'Kleinschreibweise
-        hardFileName = Replace(hardFileName, ".tc3d", ".tcHW", Compare:=CompareMethod.Text) 'Kleinschreibweise
+        ' The extension is matched in any spelling.
+        Dim logFileName As String = Replace(save3DPath, ".tc3D", ".tcLOG", Compare:=CompareMethod.Text)
+        Dim matFileName As String = Replace(save3DPath, ".tc3D", ".tcMAT", Compare:=CompareMethod.Text)
+        Dim hardFileName As String = Replace(save3DPath, ".tc3D", ".tcHW", Compare:=CompareMethod.Text)
         ' An existing .tcLOG is the reference and is never overwritten here. A fresh run goes to
         ' .tcCheck instead, replacing any earlier one.
         If System.IO.File.Exists(logFileName) Then
