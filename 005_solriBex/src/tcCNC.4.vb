@@ -152,31 +152,31 @@ Partial Module tcCNC
             ' zero or less add nothing.
             If cncPart.rotateOnCNC = 1 Then
                 If cabMath.valFromString(partCNCUse.partListArray(7)) > 0 Then
-                    eVar.plRohteil = cabMath.valFromString(eVar.plRohteil) + (premillEdgeMM - (cabMath.valFromString(partCNCUse.partListArray(7))))
+                    eVar.plRohteil = Replace((cabMath.valFromString(eVar.plRohteil) + (premillEdgeMM - (cabMath.valFromString(partCNCUse.partListArray(7))))).ToString, ",", ".")
                 End If
                 If cabMath.valFromString(partCNCUse.partListArray(13)) > 0 Then
-                    eVar.plRohteil = cabMath.valFromString(eVar.plRohteil) + (premillEdgeMM - (cabMath.valFromString(partCNCUse.partListArray(13))))
+                    eVar.plRohteil = Replace((cabMath.valFromString(eVar.plRohteil) + (premillEdgeMM - (cabMath.valFromString(partCNCUse.partListArray(13))))).ToString, ",", ".")
                 End If
 
                 If cabMath.valFromString(partCNCUse.partListArray(16)) > 0 Then
-                    eVar.pbRohteil = cabMath.valFromString(eVar.pbRohteil) + (premillEdgeMM - (cabMath.valFromString(partCNCUse.partListArray(16))))
+                    eVar.pbRohteil = Replace((cabMath.valFromString(eVar.pbRohteil) + (premillEdgeMM - (cabMath.valFromString(partCNCUse.partListArray(16))))).ToString, ",", ".")
                 End If
                 If cabMath.valFromString(partCNCUse.partListArray(10)) > 0 Then
-                    eVar.pbRohteil = cabMath.valFromString(eVar.pbRohteil) + (premillEdgeMM - (cabMath.valFromString(partCNCUse.partListArray(10))))
+                    eVar.pbRohteil = Replace((cabMath.valFromString(eVar.pbRohteil) + (premillEdgeMM - (cabMath.valFromString(partCNCUse.partListArray(10))))).ToString, ",", ".")
                 End If
             Else
                 If cabMath.valFromString(partCNCUse.partListArray(16)) > 0 Then
-                    eVar.plRohteil = cabMath.valFromString(eVar.plRohteil) + (premillEdgeMM - (partCNCUse.partListArray(16)))
+                    eVar.plRohteil = Replace((cabMath.valFromString(eVar.plRohteil) + (premillEdgeMM - (cabMath.valFromString(partCNCUse.partListArray(16))))).ToString, ",", ".")
                 End If
                 If cabMath.valFromString(partCNCUse.partListArray(10)) > 0 Then
-                    eVar.plRohteil = cabMath.valFromString(eVar.plRohteil) + (premillEdgeMM - (partCNCUse.partListArray(10)))
+                    eVar.plRohteil = Replace((cabMath.valFromString(eVar.plRohteil) + (premillEdgeMM - (cabMath.valFromString(partCNCUse.partListArray(10))))).ToString, ",", ".")
                 End If
 
                 If cabMath.valFromString(partCNCUse.partListArray(7)) > 0 Then
-                    eVar.pbRohteil = cabMath.valFromString(eVar.pbRohteil) + (premillEdgeMM - (partCNCUse.partListArray(7)))
+                    eVar.pbRohteil = Replace((cabMath.valFromString(eVar.pbRohteil) + (premillEdgeMM - (cabMath.valFromString(partCNCUse.partListArray(7))))).ToString, ",", ".")
                 End If
                 If cabMath.valFromString(partCNCUse.partListArray(13)) > 0 Then
-                    eVar.pbRohteil = cabMath.valFromString(eVar.pbRohteil) + (premillEdgeMM - (partCNCUse.partListArray(13)))
+                    eVar.pbRohteil = Replace((cabMath.valFromString(eVar.pbRohteil) + (premillEdgeMM - (cabMath.valFromString(partCNCUse.partListArray(13))))).ToString, ",", ".")
                 End If
             End If
         End If
