@@ -264,7 +264,7 @@ Partial Module tcCNC
             If premillEdge = True And premillEdgeMM > 0 Then
                 ' With a premilled edge the mirror length is the raw length from eVar.pl less the
                 ' INI add length.
-                lX1 = cabMath.valFromString(eVar.pl) - Val(INIAddLength)
+                lX1 = cabMath.valFromString(eVar.pl) - cabMath.valFromString(INIAddLength)
                 lY1 = cabMath.valFromString(eVar.pb) - Val(INIAddLength)
             Else
                 lX1 = partCNCUse.lengthXprop
