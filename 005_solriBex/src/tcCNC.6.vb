@@ -217,9 +217,9 @@ Partial Module tcCNC
                 Dim rpNe As Double
                 Dim rpNeH As Double
                 If premillEdge = True And premillEdgeMM > 0 Then
-                    ' Val reads only the leading number of INIAddLength, so a value such as "10/2"
+                    ' Only the leading number of INIAddLength counts, so a value such as "10/2"
                     ' subtracts 10.
-                    rp = valFromString(eVar.pl) - Val(INIAddLength)
+                    rp = valFromString(eVar.pl) - valFromString(INIAddLength)
                 Else
                     rp = maxXnull
                 End If
@@ -325,6 +325,7 @@ Partial Module tcCNC
             If plTr.First.type = 1 And plTr.Last.type = 1 Then
                 anzK = 0
                 plTr.RemoveAt(plTr.Count - 1)
+                plbo.RemoveAt(plbo.Count - 1)
                 Do Until (plTr.First.type <> 1) Or (anzK > plTr.Count)
                     rotateVerticesInPolylineCCW(plTr)
                     rotateVerticesInPolylineCCW(plbo)
@@ -553,9 +554,9 @@ Partial Module tcCNC
                 If fromBelow = 1 Then
                     If premillEdge = True And premillEdgeMM > 0 Then
                         If partCNCUse.partGrainRotated = True Then
-                            px = valFromString(eVar.pb) - Val(INIAddLength) - px
+                            px = valFromString(eVar.pb) - valFromString(INIAddLength) - px
                         Else
-                            px = valFromString(eVar.pl) - Val(INIAddLength) - px
+                            px = valFromString(eVar.pl) - valFromString(INIAddLength) - px
                         End If
                     Else
                         If partCNCUse.partGrainRotated = True And partCNCUse.rotateOnCNC = 0 And maxXnull = valFromString(eVar.pb) Then
@@ -587,12 +588,12 @@ Partial Module tcCNC
                 End If
                 If partCNCUse.angleFrontprop <> 0 And InStr(INIAddWidth, "/") <> 0 Then
                     If py >= Val(INIAddWidth) And py > 0 Then
-                        py = py + iniAddWidthAngle
+                        py = py + valFromString(iniAddWidthAngle)
                     End If
                 End If
                 If partCNCUse.angleBackprop <> 0 And InStr(INIAddWidth, "/") <> 0 Then
                     If py >= usePBNoEdge - Val(INIAddWidth) Then
-                        py = py + iniAddWidthAngle
+                        py = py + valFromString(iniAddWidthAngle)
                     End If
                 End If
                 px = Math.Round(px, 2)
@@ -635,9 +636,9 @@ Partial Module tcCNC
                     If fromBelow = 1 Then
                         If premillEdge = True And premillEdgeMM > 0 Then
                             If partCNCUse.partGrainRotated = True Then
-                                px = valFromString(eVar.pb) - Val(INIAddLength) - px
+                                px = valFromString(eVar.pb) - valFromString(INIAddLength) - px
                             Else
-                                px = valFromString(eVar.pl) - Val(INIAddLength) - px
+                                px = valFromString(eVar.pl) - valFromString(INIAddLength) - px
                             End If
                         Else
                             If partCNCUse.partGrainRotated = True And partCNCUse.rotateOnCNC = 0 And maxXnull = valFromString(eVar.pb) Then
@@ -709,11 +710,11 @@ Partial Module tcCNC
                     If fromBelow = 1 Then
                         If premillEdge = True And premillEdgeMM > 0 Then
                             If partCNCUse.partGrainRotated = True Then
-                                px = valFromString(eVar.pb) - Val(INIAddLength) - plTr(i).x
-                                lLe = valFromString(eVar.pb) - Val(INIAddLength)
+                                px = valFromString(eVar.pb) - valFromString(INIAddLength) - plTr(i).x
+                                lLe = valFromString(eVar.pb) - valFromString(INIAddLength)
                             Else
-                                px = valFromString(eVar.pl) - Val(INIAddLength) - plTr(i).x
-                                lLe = valFromString(eVar.pl) - Val(INIAddLength)
+                                px = valFromString(eVar.pl) - valFromString(INIAddLength) - plTr(i).x
+                                lLe = valFromString(eVar.pl) - valFromString(INIAddLength)
                             End If
                         Else
                             px = maxXnull - plTr(i).x
@@ -783,10 +784,10 @@ Partial Module tcCNC
                         eVar.mpx = Replace((CDbl(eVar.mpx) + panelOffsetLength).ToString, ",", ".")
                         eVar.mpy = Replace((CDbl(eVar.mpy) + panelOffsetWidth).ToString, ",", ".")
                         If partCNCUse.angleLeftprop <> 0 And InStr(INIAddLength, "/") <> 0 Then
-                            eVar.mpx = CDbl(eVar.mpx) + valFromString(iniAddLengthAngle)
+                            eVar.mpx = Replace((valFromString(eVar.mpx) + valFromString(iniAddLengthAngle)).ToString, ",", ".")
                         End If
                         If partCNCUse.angleFrontprop <> 0 And InStr(INIAddWidth, "/") <> 0 Then
-                            eVar.mpy = CDbl(eVar.mpy) + valFromString(iniAddWidthAngle)
+                            eVar.mpy = Replace((valFromString(eVar.mpy) + valFromString(iniAddWidthAngle)).ToString, ",", ".")
                         End If
 
 
@@ -859,10 +860,10 @@ Partial Module tcCNC
                         eVar.mpx = Replace((CDbl(eVar.mpx) + panelOffsetLength).ToString, ",", ".")
                         eVar.mpy = Replace((CDbl(eVar.mpy) + panelOffsetWidth).ToString, ",", ".")
                         If partCNCUse.angleLeftprop <> 0 And InStr(INIAddLength, "/") <> 0 Then
-                            eVar.mpx = CDbl(eVar.mpx) + valFromString(iniAddLengthAngle)
+                            eVar.mpx = Replace((valFromString(eVar.mpx) + valFromString(iniAddLengthAngle)).ToString, ",", ".")
                         End If
                         If partCNCUse.angleFrontprop <> 0 And InStr(INIAddWidth, "/") <> 0 Then
-                            eVar.mpy = CDbl(eVar.mpy) + valFromString(iniAddWidthAngle)
+                            eVar.mpy = Replace((valFromString(eVar.mpy) + valFromString(iniAddWidthAngle)).ToString, ",", ".")
                         End If
                         angleCenter = Math.Round(angleCenter, 1)
                         angleOn = Math.Round(angleOn, 1)
@@ -983,9 +984,9 @@ Partial Module tcCNC
                 If fromBelow = 1 Then
                     If premillEdge = True And premillEdgeMM > 0 Then
                         If partCNCUse.partGrainRotated = True Then
-                            px = valFromString(eVar.pb) - Val(INIAddLength) - px
+                            px = valFromString(eVar.pb) - valFromString(INIAddLength) - px
                         Else
-                            px = valFromString(eVar.pl) - Val(INIAddLength) - px
+                            px = valFromString(eVar.pl) - valFromString(INIAddLength) - px
                         End If
                     Else
                         If partCNCUse.partGrainRotated = True And partCNCUse.rotateOnCNC = 0 And maxXnull = valFromString(eVar.pb) Then
