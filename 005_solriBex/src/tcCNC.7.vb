@@ -197,7 +197,7 @@ Partial Module tcCNC
         If fromBelow = 1 Then
             Dim xLgt As Double
             If premillEdge = True And premillEdgeMM > 0 Then
-                xLgt = valFromString(eVar.pl) - Val(INIAddLength)
+                xLgt = valFromString(eVar.pl) - valFromString(INIAddLength)
             Else
                 xLgt = partCNCUse.lengthXprop
             End If
@@ -301,7 +301,7 @@ Partial Module tcCNC
             End If
             Dim checkFoXMDFirst As Boolean = False
             ' In XMDrei mode a start is blocked unless this and the next vertex lie more than 10
-            ' from the box edges. Even then a distance equal to a measure from field 66 blocks it
+            ' from the box edges. Even then a distance equal to a measure from fields 66 to 69 blocks it
             ' again.
             If startPelraTo = True And partCNCUse.partName = nameRW Then
                 'break for XMDrei
@@ -316,7 +316,7 @@ Partial Module tcCNC
                         Dim rMeasure As Double = 0
                         For di = 0 To 3
                             If partCNCUse.partListArray(66 + di) <> "" Then
-                                Dim strAX() = Split(partCNCUse.partListArray(66), "/")
+                                Dim strAX() = Split(partCNCUse.partListArray(66 + di), "/")
                                 If strAX.Length > 1 Then
                                     xMeasure = Val(strAX(0))
                                     rMeasure = Val(strAX(1))
@@ -465,8 +465,8 @@ Partial Module tcCNC
                         ' (180,0), line to (200,0).
                         If partPolygonBottom(contourC + 1).type = 1 Then
 
-                            eVar.x = Replace((usePosXminus - cutOffLength).ToString, ",", ".")
-                            eVar.y = Replace((usePosYminus).ToString, ",", ".")
+                            eVar.x = Replace((usePosXminus - cutOffLength + panelOffsetLength).ToString, ",", ".")
+                            eVar.y = Replace((usePosYminus + panelOffsetWidth).ToString, ",", ".")
 
                         End If
                         If pmp = True Then
@@ -481,8 +481,8 @@ Partial Module tcCNC
                         If partPolygonBottom(contourC + 1).type = 1 Then
                             Dim xcheck As String = eVar.x
                             Dim ycheck As String = eVar.y
-                            eVar.x = Replace((usePosXminus).ToString, ",", ".")
-                            eVar.y = Replace((usePosYminus).ToString, ",", ".")
+                            eVar.x = Replace((usePosXminus + panelOffsetLength).ToString, ",", ".")
+                            eVar.y = Replace((usePosYminus + panelOffsetWidth).ToString, ",", ".")
                             Dim xchecknpn As String = eVar.x
                             Dim ychecknpn As String = eVar.y
                             Dim writeLine As Boolean = True
@@ -649,7 +649,7 @@ whileNext:
                                 ElseIf eVar.y = "0" Then
                                     eVar.x = Replace((valFromString(eVar.x) + cutOffLength).ToString, ",", ".")
                                 Else
-                                    eVar.x = Replace((usePosXminus - cutOffLength).ToString, ",", ".")
+                                    eVar.x = Replace((usePosXminus - cutOffLength + panelOffsetLength).ToString, ",", ".")
                                 End If
 
                             End If
@@ -775,7 +775,7 @@ noPoint:
                     Dim pmpWidth As Double = valFromString(pmpList(pmpcnt).y) - pmpPosy
                     pmpcnt += 1
 
-                    While pmpList(pmpcnt).closeContour <> "True" And pmpcnt < pmpList.Count - 1
+                    While pmpcnt < pmpList.Count - 1 AndAlso pmpList(pmpcnt).closeContour <> "True"
 
                         'länge und breite erfassen
                         If Math.Abs(pmpLength) < Math.Abs(valFromString(pmpList(pmpcnt).x) - pmpPosx) Then
@@ -790,7 +790,7 @@ noPoint:
 
                     ' A pocket is written only when its group ends on a closing marker; otherwise
                     ' the group writes nothing.
-                    If pmpList(pmpcnt).closeContour = "True" Then
+                    If pmpcnt < pmpList.Count AndAlso pmpList(pmpcnt).closeContour = "True" Then
                         contourC += 1
 
                         ' A negative width moves y down so the pocket is given from its lower
@@ -808,7 +808,7 @@ noPoint:
                         eVar.y = Replace((pmpPosy).ToString, ",", ".")
                         eVar.x1 = Replace((Math.Abs(pmpLength)).ToString, ",", ".")
                         If pmpLength < 0 Then
-                            eVar.x = Replace((pmpPosx + pmpLength + panelOffsetLength).ToString, ",", ".")
+                            eVar.x = Replace((pmpPosx + pmpLength).ToString, ",", ".")
                         End If
                         eVar.y1 = Replace((pmpWidth).ToString, ",", ".")
                         eVar.nl = Replace((Math.Abs(pmpLength)).ToString, ",", ".")
