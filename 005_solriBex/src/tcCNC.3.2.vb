@@ -21,6 +21,8 @@ Partial Module tcCNC
         ' A non-numeric ININextNumber gives Val 0, so the counter starts at -1.
         cncNextNumber = Val(ININextNumber) - 1
         partWasRotated = False
+        ' noHoleTwice compares the holes of this one program only.
+        holeParaCheck = ""
 
         partIsFront = 0
         'automatically detected

@@ -48,7 +48,7 @@ Partial Module tcCNC
 
         If fromBelow = 1 Then
             If premillEdge And premillEdgeMM > 0 Then
-                z = cabMath.valFromString(eVar.pl) - Val(INIAddLength) - z
+                z = cabMath.valFromString(eVar.pl) - cabMath.valFromString(INIAddLength) - z
             Else
                 z = partCNCUse.lengthXprop - z
             End If
@@ -109,9 +109,9 @@ Partial Module tcCNC
             End If
             If fromBelow = 1 Then
                 If premillEdge And premillEdgeMM > 0 Then
-                    x = cabMath.valFromString(eVar.pl) - Val(INIAddLength) - x
+                    x = cabMath.valFromString(eVar.pl) - cabMath.valFromString(INIAddLength) - x
                     If CNC2NoEdgesWithPremillEdgeMM = True Then
-                        x = cabMath.valFromString(eVar.pl) - Val(INIAddLength) - x
+                        x = cabMath.valFromString(eVar.pl) - cabMath.valFromString(INIAddLength) - x
                         x = cabMath.valFromString(eVar.pl) - x
 
                         If cabMath.valFromString(partCNCUse.partListArray(10)) > 0 Then
@@ -140,7 +140,7 @@ Partial Module tcCNC
             End If
 
             rB = "<HoleV>"
-            If ph.drilldepth >= cabMath.valFromString(eVar.pd) Then rB = "<HoleVThrough>"
+            If t >= cabMath.valFromString(eVar.pd) Then rB = "<HoleVThrough>"
 
             If partCNCUse.angleLeftprop <> 0 And InStr(INIAddLength, "/") <> 0 Then
                 x = x + cabMath.valFromString(globalVars.iniAddLengthAngle)
@@ -275,20 +275,27 @@ Partial Module tcCNC
             If cabMath.valFromString(eVar.t) > partCNCUse.partThickness And INI.Lesen("cnc", "MaxDrillDepthIsThickness", iniTelteDex) = "1" Then eVar.t = CStr(partCNCUse.partThickness)
 
             Dim writeHole As Boolean = True
-            Dim checkString As String = eVar.x & eVar.y & eVar.diameter & eVar.t
+            ' A TLF program repeats every hole in its Works section, so that section is compared
+            ' on its own.
+            Dim checkString As String = TLFWorks & eVar.x & eVar.y & eVar.diameter & eVar.t
             If holeParaCheck.Contains(";" & checkString & ";") Then
                 writeHole = False
             End If
 
-            If INI.Lesen("CNC", "noHoleTwice", iniTelteDex) <> "1" Then
-                writeHole = True
+            If INI.Lesen("CNC", "noHoleTwice", iniTelteDex) <> "1" Then writeHole = True
+            If writeHole = True Then
                 If cabMath.valFromString(eVar.anzahlLR) > 1 Then
                     For i As Integer = 0 To eVar.anzahlLR - 1
                         Dim abst As Integer = cabMath.valFromString(eVar.abstandLR)
-                        If fromBelow = 1 Then abst = -1 * abst
-
-                        Dim yS As String = Replace((cabMath.valFromString(eVar.y) + (i * abst)).ToString, ",", ".")
-                        checkString = eVar.x & yS & eVar.diameter & eVar.t
+                        Dim xS As String = eVar.x
+                        Dim yS As String = eVar.y
+                        If ph.drillRepeatX > 0 Then
+                            If fromBelow = 1 Then abst = -1 * abst
+                            xS = Replace((cabMath.valFromString(eVar.x) + (i * abst)).ToString, ",", ".")
+                        Else
+                            yS = Replace((cabMath.valFromString(eVar.y) - (i * abst)).ToString, ",", ".")
+                        End If
+                        checkString = TLFWorks & xS & yS & eVar.diameter & eVar.t
                         holeParaCheck = holeParaCheck & ";" & checkString & ";"
                     Next
                 Else
@@ -328,9 +335,9 @@ Partial Module tcCNC
             '1 = from below
             If fromBelow = 1 Then
                 If premillEdge And premillEdgeMM > 0 Then
-                    x = cabMath.valFromString(eVar.pl) - Val(INIAddLength) - x
+                    x = cabMath.valFromString(eVar.pl) - cabMath.valFromString(INIAddLength) - x
                     If CNC2NoEdgesWithPremillEdgeMM = True Then
-                        x = cabMath.valFromString(eVar.pl) - Val(INIAddLength) - x
+                        x = cabMath.valFromString(eVar.pl) - cabMath.valFromString(INIAddLength) - x
                         x = cabMath.valFromString(eVar.pl) - x
                         If cabMath.valFromString(partCNCUse.partListArray(10)) > 0 Then
                             x = x + premillEdgeMM - cabMath.valFromString(partCNCUse.partListArray(10))
@@ -341,11 +348,11 @@ Partial Module tcCNC
                         End If
                     End If
                 Else
+                    x = partCNCUse.lengthXprop - x
                     If (panelOffset = "10" Or panelOffset = "2") And Not premillEdge Then
                         x = x - cabMath.valFromString(partCNCUse.partListArray(10))
                         y = y - cabMath.valFromString(partCNCUse.partListArray(7))
                     End If
-                    x = partCNCUse.lengthXprop - x
                 End If
             Else
                 If (panelOffset = "10" Or panelOffset = "2") And Not premillEdge Then
