@@ -74,6 +74,9 @@ Partial Module tcCNC
                     pCOR.cutoutVertices.Add(New vec3DTC(pCO.cutoutVertices.Item(2).y, partCNCUse.partLength - pCO.cutoutVertices.Item(2).x, pCO.cutoutVertices.Item(2).z))
                     If pCO.cutoutVertices.Count > 3 Then
                         pCOR.cutoutVertices.Add(New vec3DTC(pCO.cutoutVertices.Item(3).y, partCNCUse.partLength - pCO.cutoutVertices.Item(3).x, pCO.cutoutVertices.Item(3).z))
+                    Else
+                        ' With three vertices the fourth corner is completed from them.
+                        pCOR.cutoutVertices.Add(New vec3DTC(pCO.cutoutVertices.Item(0).y + pCO.cutoutVertices.Item(2).y - pCO.cutoutVertices.Item(1).y, partCNCUse.partLength - (pCO.cutoutVertices.Item(0).x + pCO.cutoutVertices.Item(2).x - pCO.cutoutVertices.Item(1).x), pCO.cutoutVertices.Item(2).z))
                     End If
 
                     pCOR.cutoutVertices.Add(New vec3DTC(pCO.cutoutVertices.Item(0).y, partCNCUse.partLength - pCO.cutoutVertices.Item(0).x, pCO.cutoutVertices.Item(0).z))
@@ -96,9 +99,13 @@ Partial Module tcCNC
                 End If
 
                 If XStart < 0 Then
-                    ' After rotation a negative start subtracts the width here, and fractions are
-                    ' not centred.
-                    XStart = partCNCUse.lengthXprop + XStart - pocketWidth
+                    ' After rotation a negative start subtracts the width here unless the later
+                    ' top-side step does, and fractions are not centred.
+                    If XStartOld < 0 And fromBelow = 0 Then
+                        XStart = partCNCUse.lengthXprop + XStart
+                    Else
+                        XStart = partCNCUse.lengthXprop + XStart - pocketWidth
+                    End If
                 ElseIf XStart > 0 And XStart <= 1 Then
                     XStart = partCNCUse.lengthXprop * XStart
                 End If
@@ -116,12 +123,12 @@ Partial Module tcCNC
             paraXstre = globalVars.startBox
             If fromBelow = 1 Then
                 If premillEdge = True And premillEdgeMM > 0 Then
-                    XStart = valFromString(eVar.pl) - Val(INIAddLength) - XStart - pocketWidth
+                    XStart = valFromString(eVar.pl) - valFromString(INIAddLength) - XStart - pocketWidth
                     If CNC2NoEdgesWithPremillEdgeMM Then
                         ' Together with the line before and the line after, this nets out to X =
                         ' pl - X - width, mirroring against the panel length without INIAddLength.
                         ' Example: pl 600, add 10, X 100, width 50 gives 440, then 150, then 450.
-                        XStart = valFromString(eVar.pl) - Val(INIAddLength) - XStart
+                        XStart = valFromString(eVar.pl) - valFromString(INIAddLength) - XStart
                         XStart = valFromString(eVar.pl) - XStart
                         If valFromString(partCNCUse.partListArray(10)) > 0 Then
                             XStart = XStart + (premillEdgeMM - valFromString(partCNCUse.partListArray(10)))
@@ -132,16 +139,16 @@ Partial Module tcCNC
                     End If
 
                 Else
-                    If (panelOffset = "10" Or panelOffset = "2") And premillEdge = False Then
-                        XStart = XStart - valFromString(partCNCUse.partListArray(10))
-                        YStart = YStart - valFromString(partCNCUse.partListArray(7))
-                    End If
                     ' An edge-relative start is mirrored without the width, because the later
                     ' width subtraction for negative starts applies to the top side only.
                     If XStartOld < 0 Then
                         XStart = partCNCUse.lengthXprop - XStart
                     Else
                         XStart = partCNCUse.lengthXprop - XStart - pocketWidth
+                    End If
+                    If (panelOffset = "10" Or panelOffset = "2") And premillEdge = False Then
+                        XStart = XStart - valFromString(partCNCUse.partListArray(10))
+                        YStart = YStart - valFromString(partCNCUse.partListArray(7))
                     End If
                 End If
 
