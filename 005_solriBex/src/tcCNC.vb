@@ -117,7 +117,7 @@ Partial Module tcCNC
                 Else
                     workCBottom = workCBottom + 1
                 End If
-            ElseIf x.cutoutDepth < 0 And bottomCNC = drillThroughBottom And x.cutoutDepth >= partCNCUse.partThickness Then
+            ElseIf x.cutoutDepth < 0 And bottomCNC = drillThroughBottom And -x.cutoutDepth >= partCNCUse.partThickness Then
                 If x.cutoutType = 1 Or x.cutoutType = 101 Then
                     writeVPocketCircle(w, x, bottomCNC)
                 ElseIf x.cutoutType = 2 Or x.cutoutType = 102 Then
@@ -434,7 +434,7 @@ Partial Module tcCNC
                 Else
                     workCBottom = workCBottom + 1
                 End If
-            ElseIf x.cutoutDepth < 0 And bottomCNC = drillThroughBottom And x.cutoutDepth >= partCNCUse.partThickness Then
+            ElseIf x.cutoutDepth < 0 And bottomCNC = drillThroughBottom And -x.cutoutDepth >= partCNCUse.partThickness Then
                 If x.cutoutType = 1 Or x.cutoutType = 101 Then
                     writeVPocketCircle(w, x, bottomCNC)
                 ElseIf x.cutoutType = 2 Or x.cutoutType = 102 Then
