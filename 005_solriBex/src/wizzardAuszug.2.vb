@@ -490,7 +490,7 @@ Partial Public Class wizzardAuszug
                                 ComboBoxEx18.Items.Add(.Item(zaehler).RefObjektWert)
                                 checkStrDrawerIDs(comboID) = .Item(zaehler).NodeID & "/" & .Item(zaehler).RefTop & "/" & .Item(zaehler).RefBottom
                                 If .Item(zaehler).IsDefaultWert = "J" Then
-                                    nodeCounter = zaehler
+                                    nodeCounter = ComboBoxEx8.Items.Count - 2
                                 End If
                             End If
                         ElseIf bedingung2 > 0 And .Item(zaehler).RefObjektTyp = nameTypSystemhoehe Then
@@ -506,7 +506,7 @@ Partial Public Class wizzardAuszug
                                 ComboBoxEx18.Items.Add(.Item(zaehler).RefObjektWert)
                                 checkStrDrawerIDs(comboID) = .Item(zaehler).NodeID & "/" & .Item(zaehler).RefTop & "/" & .Item(zaehler).RefBottom
                                 If .Item(zaehler).IsDefaultWert = "J" Then
-                                    nodeCounter = zaehler
+                                    nodeCounter = ComboBoxEx8.Items.Count - 2
                                 End If
                             End If
                         Else
@@ -514,7 +514,7 @@ Partial Public Class wizzardAuszug
                             ComboBoxEx18.Items.Add(.Item(zaehler).RefObjektWert)
                             checkStrDrawerIDs(comboID) = .Item(zaehler).NodeID & "/" & .Item(zaehler).RefTop & "/" & .Item(zaehler).RefBottom
                             If .Item(zaehler).IsDefaultWert = "J" Then
-                                nodeCounter = zaehler
+                                nodeCounter = ComboBoxEx8.Items.Count - 2
                             End If
                         End If
                         LabelX8.Text = .Item(zaehler).RefObjektTyp
@@ -523,7 +523,7 @@ Partial Public Class wizzardAuszug
                 If nodeCounter >= 0 Then
                     ComboBoxEx8.SelectedItem = ComboBoxEx8.Items(nodeCounter + 1) ' nodeCounter + 1
                     For zaehler As Integer = 0 To ComboBoxEx18.Items.Count - 1
-                        If ComboBoxEx18.Items(zaehler) = dataWizzard.Item(nodeCounter).RefObjektWert Then
+                        If ComboBoxEx18.Items(zaehler) = Split(ComboBoxEx8.Items(nodeCounter + 1), "/")(1) Then
                             ComboBoxEx18.SelectedItem = ComboBoxEx18.Items(zaehler)
                         End If
                     Next
@@ -587,7 +587,7 @@ Partial Public Class wizzardAuszug
                                 ComboBoxEx19.Items.Add(.Item(zaehler).RefObjektWert)
                                 checkStrDrawerIDs(comboID) = .Item(zaehler).NodeID & "/" & .Item(zaehler).RefTop & "/" & .Item(zaehler).RefBottom
                                 If .Item(zaehler).IsDefaultWert = "J" Then
-                                    nodeCounter = zaehler
+                                    nodeCounter = ComboBoxEx9.Items.Count - 2
                                 End If
                             End If
                         ElseIf bedingung2 > 0 And .Item(zaehler).RefObjektTyp = nameTypNennlaenge Then
@@ -600,7 +600,7 @@ Partial Public Class wizzardAuszug
                                 ComboBoxEx19.Items.Add(.Item(zaehler).RefObjektWert)
                                 checkStrDrawerIDs(comboID) = .Item(zaehler).NodeID & "/" & .Item(zaehler).RefTop & "/" & .Item(zaehler).RefBottom
                                 If .Item(zaehler).IsDefaultWert = "J" Then
-                                    nodeCounter = zaehler
+                                    nodeCounter = ComboBoxEx9.Items.Count - 2
                                 End If
                             End If
                         Else
@@ -608,7 +608,7 @@ Partial Public Class wizzardAuszug
                             ComboBoxEx19.Items.Add(.Item(zaehler).RefObjektWert)
                             checkStrDrawerIDs(comboID) = .Item(zaehler).NodeID & "/" & .Item(zaehler).RefTop & "/" & .Item(zaehler).RefBottom
                             If .Item(zaehler).IsDefaultWert = "J" Then
-                                nodeCounter = zaehler
+                                nodeCounter = ComboBoxEx9.Items.Count - 2
                             End If
                         End If
                         LabelX9.Text = .Item(zaehler).RefObjektTyp
@@ -617,7 +617,7 @@ Partial Public Class wizzardAuszug
                 If nodeCounter >= 0 Then
                     ComboBoxEx9.SelectedItem = ComboBoxEx9.Items(nodeCounter + 1) ' nodeCounter + 1
                     For zaehler As Integer = 0 To ComboBoxEx19.Items.Count - 1
-                        If ComboBoxEx19.Items(zaehler) = dataWizzard.Item(nodeCounter).RefObjektWert Then
+                        If ComboBoxEx19.Items(zaehler) = Split(ComboBoxEx9.Items(nodeCounter + 1), "/")(1) Then
                             ComboBoxEx19.SelectedItem = ComboBoxEx19.Items(zaehler)
                         End If
                     Next
