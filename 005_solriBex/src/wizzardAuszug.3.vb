@@ -133,6 +133,7 @@ Partial Public Class wizzardAuszug
             ' minus one.
             If bChoosing = False Then
                 fillComboBox(1)
+                ComboBoxEx2.Visible = True
                 bChoosing = True
             Else
                 ComboBoxEx2.Visible = False
@@ -314,7 +315,6 @@ Partial Public Class wizzardAuszug
                     ComboBoxEx3.Text = strBelastbarkeit
                 Else
                     ComboBoxEx3.Visible = True
-                    ComboBoxEx3.Text = strBelastbarkeit
                     If ComboBoxEx4.Text <> strFarbe Then
                         dataAuszug = dataAuszug.Where(Function(a As cncDrawers) a.drawerColor = ComboBoxEx4.Text).ToList
                     Else
@@ -328,7 +328,6 @@ Partial Public Class wizzardAuszug
                         ComboBoxEx4.Text = strFarbe
                     Else
                         ComboBoxEx4.Visible = True
-                        ComboBoxEx4.Text = strFarbe
                         If ComboBoxEx5.Text <> strOpenClose Then
                             dataAuszug = dataAuszug.Where(Function(a As cncDrawers) a.drawerOpenClose = ComboBoxEx5.Text).ToList
                         Else
@@ -342,7 +341,6 @@ Partial Public Class wizzardAuszug
                             ComboBoxEx5.Text = strOpenClose
                         Else
                             ComboBoxEx5.Visible = True
-                            ComboBoxEx5.Text = strOpenClose
                             If ComboBoxEx10.Text <> strFrontbefestigung Then
                                 dataAuszug = dataAuszug.Where(Function(a As cncDrawers) a.drawerFixture = ComboBoxEx10.Text).ToList
                             Else
@@ -356,7 +354,6 @@ Partial Public Class wizzardAuszug
                                 ComboBoxEx10.Text = strFrontbefestigung
                             Else
                                 ComboBoxEx10.Visible = True
-                                ComboBoxEx10.Text = strFrontbefestigung
                             End If
                         End If
                     End If
