@@ -306,8 +306,8 @@ Partial Public Class wizzardAuszug
 
             Dim lastSplit() As String = Split(ComboBoxEx4.Text, "/")
             If lastSplit.Length > 3 Then
-                ' Slot 2 belongs to level 3, while the empty-entry branch below blanks slots 3 to
-                ' 9.
+                ' Slot 2 belongs to level 3, and the empty-entry branch below blanks the slots of
+                ' this level and of the levels under it.
                 checkStrDrawerIDs(2) = lastSplit(0) & "/" & lastSplit(2) & "/" & lastSplit(3)
                 ComboBoxEx14.Text = lastSplit(1)
                 If customerView Then
@@ -318,7 +318,7 @@ Partial Public Class wizzardAuszug
 
                 checkStrDrawerIDs(3) = ""
                 checkStrDrawerIDs(4) = ""
-                checkStrDrawerIDs(5) = ""
+                checkStrDrawerIDs(2) = ""
                 checkStrDrawerIDs(6) = ""
                 checkStrDrawerIDs(7) = ""
                 checkStrDrawerIDs(8) = ""
@@ -428,7 +428,7 @@ Partial Public Class wizzardAuszug
 
 
                 checkStrDrawerIDs(4) = ""
-                checkStrDrawerIDs(5) = ""
+                checkStrDrawerIDs(3) = ""
                 checkStrDrawerIDs(6) = ""
                 checkStrDrawerIDs(7) = ""
                 checkStrDrawerIDs(8) = ""
@@ -525,7 +525,7 @@ Partial Public Class wizzardAuszug
             Else
 
 
-                checkStrDrawerIDs(5) = ""
+                checkStrDrawerIDs(3) = ""
                 checkStrDrawerIDs(6) = ""
                 checkStrDrawerIDs(7) = ""
                 checkStrDrawerIDs(8) = ""
@@ -616,7 +616,7 @@ Partial Public Class wizzardAuszug
                 End If
             Else
 
-                checkStrDrawerIDs(6) = ""
+                checkStrDrawerIDs(3) = ""
                 checkStrDrawerIDs(7) = ""
                 checkStrDrawerIDs(8) = ""
                 checkStrDrawerIDs(9) = ""
