@@ -102,10 +102,10 @@ Partial Public Class wizzardAuszug
         ComboBoxEx20.Visible = ComboBoxEx10.Visible
     End Sub
     Private Sub ComboBoxEx20_SelectedIndexChanged(sender As Object, e As EventArgs) Handles ComboBoxEx20.SelectedIndexChanged
-        ' Unlike the level 9 lookup, this match has no "/" delimiters, so any item containing the
-        ' text anywhere can be chosen, and the last match wins.
+        ' Like the level 9 lookup, items are matched on "/name/", so a name cannot match inside
+        ' another part, and the last match wins.
         For c As Integer = 0 To ComboBoxEx10.Items.Count - 1
-            If ComboBoxEx10.Items(c).Contains(ComboBoxEx20.Text) = True And ComboBoxEx20.Text <> "" Then ComboBoxEx10.Text = ComboBoxEx10.Items(c)
+            If ComboBoxEx10.Items(c).Contains("/" & ComboBoxEx20.Text & "/") = True And ComboBoxEx20.Text <> "" Then ComboBoxEx10.Text = ComboBoxEx10.Items(c)
         Next
     End Sub
 
