@@ -33,8 +33,9 @@ Partial Public Class wizzardAuszug
                 Dim sr As StreamReader
                 Dim datenZeile As String()
                 fs = New FileStream(pfadBGRObjektKetten, FileMode.Open, FileAccess.Read)
-                sr = New StreamReader(pfadBGRObjektKetten, System.Text.Encoding.Default)
+                sr = New StreamReader(fs, System.Text.Encoding.Default)
                 dataWizzardList = New List(Of BGRObjektKetten)
+                Try
                 Do While Not sr.EndOfStream
                     ' Each line must have at least nine fields, because indexes 0 to 8 are read. A
                     ' shorter or blank line throws. Val reads only the leading number and gives 0
@@ -55,7 +56,7 @@ Partial Public Class wizzardAuszug
                 fs.Dispose()
 
                 fs = New FileStream(pfadBGRObjektBedingungen, FileMode.Open, FileAccess.Read)
-                sr = New StreamReader(pfadBGRObjektBedingungen, System.Text.Encoding.Default)
+                sr = New StreamReader(fs, System.Text.Encoding.Default)
                 dataWizzardBedList = New List(Of BGRObjektBedingungen)
                 Do While Not sr.EndOfStream
                     datenZeile = Split(Trim(sr.ReadLine), ";")
@@ -68,7 +69,7 @@ Partial Public Class wizzardAuszug
                 fs.Dispose()
 
                 fs = New FileStream(pfadBGRMatBedingungen, FileMode.Open, FileAccess.Read)
-                sr = New StreamReader(pfadBGRMatBedingungen, System.Text.Encoding.Default)
+                sr = New StreamReader(fs, System.Text.Encoding.Default)
                 dataWizzardMatBedList = New List(Of BGRMatBedingungen)
                 Do While Not sr.EndOfStream
                     ' The quoted form turns "A","B","C" into A;B;C: each "," between fields
@@ -84,7 +85,7 @@ Partial Public Class wizzardAuszug
                 fs.Dispose()
 
                 fs = New FileStream(pfadBGRMatReferenzen, FileMode.Open, FileAccess.Read)
-                sr = New StreamReader(pfadBGRMatReferenzen, System.Text.Encoding.Default)
+                sr = New StreamReader(fs, System.Text.Encoding.Default)
                 dataWizzardMatRefList = New List(Of BGRObjektMatReferenz)
                 Do While Not sr.EndOfStream
                     datenZeile = Split(Replace(Replace(Trim(sr.ReadLine), Chr(34) + "," + Chr(34), ";"), Chr(34), ""), ";")
@@ -99,7 +100,7 @@ Partial Public Class wizzardAuszug
                 fs.Dispose()
 
                 fs = New FileStream(pfadBGRMatDatenReferenzen, FileMode.Open, FileAccess.Read)
-                sr = New StreamReader(pfadBGRMatDatenReferenzen, System.Text.Encoding.Default)
+                sr = New StreamReader(fs, System.Text.Encoding.Default)
                 dataWizzardMatDatenList = New List(Of BGRObjektMatDaten)
                 Do While Not sr.EndOfStream
                     datenZeile = Split(Replace(Replace(Trim(sr.ReadLine), Chr(34) + "," + Chr(34), ";"), Chr(34), ""), ";")
@@ -115,7 +116,7 @@ Partial Public Class wizzardAuszug
                 fs.Dispose()
 
                 fs = New FileStream(pfadBGRMatBearbeitungen, FileMode.Open, FileAccess.Read)
-                sr = New StreamReader(pfadBGRMatBearbeitungen, System.Text.Encoding.Default)
+                sr = New StreamReader(fs, System.Text.Encoding.Default)
                 dataWizzardBearbeitungenList = New List(Of BGRObjektBearbeitungen)
                 Do While Not sr.EndOfStream
                     ' Column 2 is not read. Lines need at least eleven fields.
@@ -132,8 +133,10 @@ Partial Public Class wizzardAuszug
                     dataWizzardBearbeitung.bearbMirror = datenZeile(10)
                     dataWizzardBearbeitungenList.Add(dataWizzardBearbeitung)
                 Loop
+                Finally
                 sr.Dispose()
                 fs.Dispose()
+                End Try
 
                 ComboBoxEx1.Visible = True
                 ComboBoxEx1.Items.Clear()
