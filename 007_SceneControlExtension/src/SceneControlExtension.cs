@@ -468,7 +468,8 @@ namespace SceneControlExtension
             // A, which the pointer loops below rely on; a 24 bpp source would otherwise shift
             // every offset.
             Bitmap rotatedBitmap = (Bitmap)bitmap.Clone(new Rectangle(0, 0, bitmap.Width, bitmap.Height),
-                PixelFormat.Format32bppPArgb);
+                PixelFormat.Format32bppArgb);
+            image.Dispose();
             // Rotate180FlipX is a vertical flip only: row 0 becomes the bottom row, matching
             // OpenGL's bottom-left texture origin, and width and height stay unchanged.
             rotatedBitmap.RotateFlip(RotateFlipType.Rotate180FlipX);
@@ -487,7 +488,7 @@ namespace SceneControlExtension
                 // must be unlocked before MakeTransparent or any other GDI+ call on it.
                 BitmapData bitmapData1 = rotatedBitmap.LockBits(new Rectangle(0, 0, rotatedBitmap.Width, rotatedBitmap.Height), ImageLockMode.ReadWrite, rotatedBitmap.PixelFormat);
 
-                // 32 / 8 = 4 bytes per pixel for both 32 bpp formats used here.
+                // 32 / 8 = 4 bytes per pixel for the 32 bpp format used here.
                 int bytesPerPixel = Image.GetPixelFormatSize(rotatedBitmap.PixelFormat) / 8;
                 int widthInBytes = bitmapData1.Width * bytesPerPixel;
                 byte* ptrFirstPixel = (byte*)bitmapData1.Scan0;
@@ -588,12 +589,14 @@ namespace SceneControlExtension
 
             material.Image = argbColors;
             material.Texture = new Texture();
-            // The GL texture is built from a separate non-premultiplied copy, while material.Image
-            // keeps the premultiplied values read above.
+            // The GL texture is built from a separate copy in the same non-premultiplied format
+            // as the values read above.
             imageWithoutAcrylic = (Bitmap)rotatedBitmap.Clone(new Rectangle(0, 0, rotatedBitmap.Width, rotatedBitmap.Height),
                 PixelFormat.Format32bppArgb);
 
             material.Texture.Create(SceneControl.Scene.OpenGL, imageWithoutAcrylic);
+            imageWithoutAcrylic.Dispose();
+            rotatedBitmap.Dispose();
 
             // add image to asset directory
             if (_assetDictionary.ContainsKey(material.TexturePath))
@@ -689,6 +692,7 @@ namespace SceneControlExtension
             // rotated 180 degrees vertical axis because image is rotated then
             Bitmap rotatedBitmap = (Bitmap)bitmap.Clone(new Rectangle(0, 0, bitmap.Width, bitmap.Height),
                 PixelFormat.Format32bppArgb);
+            image.Dispose();
             // Same vertical flip as above; this path clones to non-premultiplied ARGB and uploads
             // that bitmap directly.
             rotatedBitmap.RotateFlip(RotateFlipType.Rotate180FlipX);
@@ -794,6 +798,7 @@ namespace SceneControlExtension
             // The material keeps its Texture object and re-creates it in place, so every material
             // sharing this instance through UpdateTextures draws the new image.
             material.Texture.Create(SceneControl.Scene.OpenGL, rotatedBitmap);
+            rotatedBitmap.Dispose();
 
             stopwatch.Stop();
         }
