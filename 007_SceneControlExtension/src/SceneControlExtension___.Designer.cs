@@ -801,15 +801,18 @@ namespace SceneControlExtension
         {
             try
             {
-                var searcher = new ManagementObjectSearcher("SELECT * FROM Win32_DisplayConfiguration");
                 string description = string.Empty;
-                foreach (var process in searcher.Get())
+                using (var searcher = new ManagementObjectSearcher("SELECT * FROM Win32_DisplayConfiguration"))
+                using (var results = searcher.Get())
                 {
-                    foreach (var pro in process.Properties)
+                    foreach (var process in results)
                     {
-                        if (pro.Name == "Description")
+                        foreach (var pro in process.Properties)
                         {
-                            description = pro.Value.ToString();
+                            if (pro.Name == "Description")
+                            {
+                                description = pro.Value.ToString();
+                            }
                         }
                     }
                 }
@@ -1704,7 +1707,16 @@ namespace SceneControlExtension
             }
 
             // start parallel thread
-            _pathTracingWorker.RunWorkerAsync();
+            try
+            {
+                _pathTracingWorker.RunWorkerAsync();
+            }
+            catch (InvalidOperationException ex)
+            {
+                _logger.Info("Pathtracing background worker cannot be started - maybe previous process still running");
+                _logger.Debug(ex, "Pathtracing background worker cannot be started - maybe previous process still running");
+                return;
+            }
 
             // set render event handler
             SceneControl.OpenGL.Enable(OpenGL.GL_BLEND);
@@ -1913,8 +1925,11 @@ namespace SceneControlExtension
                         Interlocked.Increment(ref RayTracingProgress);
                     });
                 }
-                catch (Exception)
+                catch (Exception ex)
                 {
+                    _logger.Info("Multithreaded raytracing did not complete - image file is not written");
+                    _logger.Debug(ex, "Multithreaded raytracing did not complete - image file is not written");
+                    return;
                 }
             }
             else
@@ -1970,27 +1985,31 @@ namespace SceneControlExtension
             try
             {
                 // Create a Bitmap object from the data array.
-                Bitmap image = new Bitmap(width, height);
-                for (int y = 0; y < height; y++)
+                using (Bitmap image = new Bitmap(width, height))
                 {
-                    for (int x = 0; x < width; x++)
+                    for (int y = 0; y < height; y++)
                     {
-                        int index = 3 * width * y + 3 * x;
-                        Color pixel = Color.FromArgb(_rayTracerImagePixels[index], _rayTracerImagePixels[index + 1],
-                            _rayTracerImagePixels[index + 2]);
-                        image.SetPixel(x, y, pixel);
+                        for (int x = 0; x < width; x++)
+                        {
+                            int index = 3 * width * y + 3 * x;
+                            Color pixel = Color.FromArgb(_rayTracerImagePixels[index], _rayTracerImagePixels[index + 1],
+                                _rayTracerImagePixels[index + 2]);
+                            image.SetPixel(x, y, pixel);
+                        }
                     }
+
+                    image.RotateFlip(RotateFlipType.Rotate180FlipX);
+
+                    // Add text
+                    using (Graphics graphics = Graphics.FromImage(image))
+                    {
+                        graphics.DrawString(SceneSettings.TextOnImage, SceneSettings.TextOnImageFont,
+                            SceneSettings.TextOnImageColor, SceneSettings.TextOnImageOffset);
+                    }
+
+                    // Save image to file
+                    image.Save(filepath, SceneSettings.RayTracingImageFormat);
                 }
-
-                image.RotateFlip(RotateFlipType.Rotate180FlipX);
-
-                // Add text
-                Graphics graphics = Graphics.FromImage(image);
-                graphics.DrawString(SceneSettings.TextOnImage, SceneSettings.TextOnImageFont,
-                    SceneSettings.TextOnImageColor, SceneSettings.TextOnImageOffset);
-
-                // Save image to file
-                image.Save(filepath, SceneSettings.RayTracingImageFormat);
             }
             catch (Exception ex)
             {
