@@ -373,8 +373,9 @@ namespace PelvaTor
             SettingsOpenGLFramework = sceneSettings;
             _applicationPath = Application.StartupPath;
 
-            // The config is read before ViewerMode is set from the argument, so even with
-            // useViewerMode true the file is read here.
+            // ViewerMode is set from the argument before the config is read, so with
+            // useViewerMode true the file is not touched here.
+            ViewerMode = useViewerMode;
             InitFromConfigFile();
             UseOpenGLViewUpdateTimer = false;
 
@@ -389,16 +390,16 @@ namespace PelvaTor
         /// </summary>
         public void InitFromConfigFile()
         {
+            UsingDefaultValues = false;
             // No System interaction with viewer mode, using the default values
             if (ViewerMode)
             {
                 UsingDefaultValues = true;
-                return;
             }
             // Read failures only set UsingDefaultValues. Parsing still goes ahead with whatever
             // the map holds, and the second try block decides whether the built-in defaults are
             // used.
-            try
+            else try
             {
                 // Check for config.json
                 if (File.Exists(_applicationPath + "\\config.json"))
@@ -412,9 +413,10 @@ namespace PelvaTor
                 {
                     // If no config found, create a new config.json
                     string fileName = _applicationPath + "\\config.json";
-                    // On first start the map is still empty, so this writes "{}". Every lookup
-                    // below then returns an empty string, the numeric conversions throw, and the
-                    // defaults branch runs.
+                    // The new file starts with the built-in defaults, which the parse below reads
+                    // like any saved config.
+                    _configFileValues = new Dictionary<string, object>();
+                    InitDatabaseWithDefaults();
                     string json = JsonConvert.SerializeObject(_configFileValues, Formatting.Indented);
                     File.WriteAllText(fileName, json);
                 }
@@ -427,6 +429,8 @@ namespace PelvaTor
             // Any missing or malformed key aborts the whole parse. A missing key yields "", which
             // Convert.ToInt16 rejects, so one bad entry discards the entire file in favour of the
             // defaults.
+            for (int attempt = 0; attempt < 2; attempt++)
+            {
             try
             {
                 // Values must fit Int16 (-32768..32767). For example, a width of 40000 throws
@@ -455,11 +459,16 @@ namespace PelvaTor
                 }
 
                 dynamic imageFolder = GetValueByKey("RayTracingOutputFolder");
-                // The folder is concatenated directly with the file name below, so a configured
-                // folder must end with a path separator. BaseDirectory already does.
+                // The folder is concatenated directly with the file name below and wherever an
+                // image is rendered, so a configured folder gets a trailing path separator where
+                // it has none. BaseDirectory already has one.
                 if (imageFolder == "BaseDirectory" || imageFolder == string.Empty)
                 {
                     imageFolder = AppDomain.CurrentDomain.BaseDirectory.ToString(System.Globalization.CultureInfo.InstalledUICulture);
+                }
+                else if (!imageFolder.EndsWith("\\") && !imageFolder.EndsWith(Path.DirectorySeparatorChar.ToString()))
+                {
+                    imageFolder = imageFolder + Path.DirectorySeparatorChar;
                 }
                 RayTracingImageName = GetValueByKey("RayTracingImageName");
                 RayTracingImageFolder = imageFolder;
@@ -468,13 +477,13 @@ namespace PelvaTor
                 RayTracingImage = imageFolder + RayTracingImageName + "." + RayTracingImageFormat;
                 RayTracingImageWidth = Convert.ToInt16(GetValueByKey("RayTracingImageWidth"));
                 RayTracingImageHeight = Convert.ToInt16(GetValueByKey("RayTracingImageHeight"));
-                // The exponents are float properties but are read through Int16, so fractional
-                // parts are lost. A JSON 2.5 becomes 2 by rounding, and the string "2.5" throws.
-                MouseCameraRotationZaxisExponent = Convert.ToInt16(GetValueByKey("MouseCameraRotationZaxisExponent"));
-                MouseCameraRotationXYaxisExponent = Convert.ToInt16(GetValueByKey("MouseCameraRotationXYaxisExponent"));
-                MouseCameraPanXYaxisExponent = Convert.ToInt16(GetValueByKey("MouseCameraPanXYaxisExponent"));
-                MouseCameraPanZaxisExponent = Convert.ToInt16(GetValueByKey("MouseCameraPanZaxisExponent"));
-                MouseCameraWheelExponent = Convert.ToInt16(GetValueByKey("MouseCameraWheelExponent"));
+                // The exponents are float properties and are read as floats with the invariant
+                // culture, matching how saving writes them.
+                MouseCameraRotationZaxisExponent = Convert.ToSingle(GetValueByKey("MouseCameraRotationZaxisExponent"), CultureInfo.InvariantCulture);
+                MouseCameraRotationXYaxisExponent = Convert.ToSingle(GetValueByKey("MouseCameraRotationXYaxisExponent"), CultureInfo.InvariantCulture);
+                MouseCameraPanXYaxisExponent = Convert.ToSingle(GetValueByKey("MouseCameraPanXYaxisExponent"), CultureInfo.InvariantCulture);
+                MouseCameraPanZaxisExponent = Convert.ToSingle(GetValueByKey("MouseCameraPanZaxisExponent"), CultureInfo.InvariantCulture);
+                MouseCameraWheelExponent = Convert.ToSingle(GetValueByKey("MouseCameraWheelExponent"), CultureInfo.InvariantCulture);
 
                 UserMode = GetValueByKey("UserMode");
                 // Exact, case-sensitive match. Saving below normalises UserMode by substring
@@ -520,25 +529,26 @@ namespace PelvaTor
 
                 VRCameraDistance = Convert.ToInt16(GetValueByKey("VRCameraDistance"));
                 MaxRecursionDepth = Convert.ToInt16(GetValueByKey("MaxRecursionDepth"));
-                // Parsing uses the current thread culture, while saving writes with the invariant
-                // culture.
-                GlobalAmbientLight = (float)Convert.ToDouble(GetValueByKey("GlobalAmbientLight"));
+                // Parsing and saving both use the invariant culture.
+                GlobalAmbientLight = (float)Convert.ToDouble(GetValueByKey("GlobalAmbientLight"), CultureInfo.InvariantCulture);
                 IsUsingMultiThreading = Convert.ToBoolean(GetValueByKey("IsUsingMultiThreading"));
                 RayTracingImageToClipboard = Convert.ToBoolean(GetValueByKey("RayTracingImageToClipboard"));
                 DefaultAlphaVisibilityValue = Convert.ToInt16(GetValueByKey("DefaultAlphaVisibilityValue"));
                 TexturesShowGlassy = Convert.ToBoolean(GetValueByKey("TexturesShowGlassy"));
 
-                CardboardLenseCurvature = (float)Convert.ToDouble(GetValueByKey("CardboardLenseCurvature"));
+                CardboardLenseCurvature = (float)Convert.ToDouble(GetValueByKey("CardboardLenseCurvature"), CultureInfo.InvariantCulture);
+                break;
             }
             catch(Exception ex)
             {
-                // Clear before refilling, because InitDatabaseWithDefaults uses Add, which throws
-                // on keys that already exist.
-                _configFileValues.Clear();
-                // Only the map is refilled here. The properties keep whatever values were assigned
-                // before the failing key.
+                // Start from an empty map before refilling, because InitDatabaseWithDefaults uses
+                // Add, which throws on keys that already exist.
+                _configFileValues = new Dictionary<string, object>();
+                // The map is refilled here and the loop parses it once more, so the properties
+                // take the defaults.
                 InitDatabaseWithDefaults();
                 UsingDefaultValues = true;
+            }
             }
         }
 
