@@ -82,6 +82,8 @@ namespace PelvaTor.Forms
             var singleName = pathAndName.Last().Split('.');
             textBoxSettingsDefaultImageName.Text = singleName.First();
             //multi sampling
+            comboBoxSettingsDefaultMultisamplingPreview.Items.Clear();
+            comboBoxSettingsDefaultMultisamplingRenderer.Items.Clear();
             foreach (var item in _parent.comboBoxMultisampleValue.Items)
             {
                 comboBoxSettingsDefaultMultisamplingPreview.Items.Add(item);
@@ -142,9 +144,16 @@ namespace PelvaTor.Forms
                 case "en-US":
                     comboBoxAppLanguage.SelectedItem = comboItemLanguageEn_US;
                     break;
+                case "es-ES":
+                    comboBoxAppLanguage.SelectedItem = comboItemLanguageEs_ES;
+                    break;
+                case "fr-FR":
+                    comboBoxAppLanguage.SelectedItem = comboItemLanguageFr_FR;
+                    break;
             }
 
             //resolution
+            comboBoxSettingsImageResolution.Items.Clear();
             foreach (var item in _parent.comboBoxRenderResolution.Items)
             {
                 comboBoxSettingsImageResolution.Items.Add(item);
@@ -314,21 +323,24 @@ namespace PelvaTor.Forms
             {
                 // "Available MBytes" is in megabytes, so dividing by 1024 gives gigabytes, for
                 // example 3000 gives "2.93".
-                var pcRam = new PerformanceCounter("Memory", "Available MBytes");
-
-                var availMem = pcRam.NextValue();
-
-                //Win32_ComputerSystem WMI class
-                var mc = new ManagementObjectSearcher("Select * From Win32_ComputerSystem");
-
-                // Only the first Win32_ComputerSystem instance is used.
-                foreach (var o in mc.Get())
+                using (var pcRam = new PerformanceCounter("Memory", "Available MBytes"))
                 {
-                    var mo = (ManagementObject)o;
-                    // TotalPhysicalMemory is in bytes. Dividing by 1024 three times and rounding
-                    // gives whole GB, for example 17179869184 gives 16.
-                    double ram = Convert.ToDouble(mo["TotalPhysicalMemory"]);
-                    return ((int)Math.Round((ram / 1024 / 1024 / 1024)) + MultiLang.ml.ml_string(390, "GB (total) | ") + string.Format("{0:0.##}", (availMem / 1024)) + MultiLang.ml.ml_string(391, "GB (available)"));
+                    var availMem = pcRam.NextValue();
+
+                    //Win32_ComputerSystem WMI class
+                    using (var mc = new ManagementObjectSearcher("Select * From Win32_ComputerSystem"))
+                    using (var results = mc.Get())
+                    {
+                        // Only the first Win32_ComputerSystem instance is used.
+                        foreach (var o in results)
+                        {
+                            var mo = (ManagementObject)o;
+                            // TotalPhysicalMemory is in bytes. Dividing by 1024 three times and rounding
+                            // gives whole GB, for example 17179869184 gives 16.
+                            double ram = Convert.ToDouble(mo["TotalPhysicalMemory"]);
+                            return ((int)Math.Round((ram / 1024 / 1024 / 1024)) + MultiLang.ml.ml_string(390, "GB (total) | ") + string.Format("{0:0.##}", (availMem / 1024)) + MultiLang.ml.ml_string(391, "GB (available)"));
+                        }
+                    }
                 }
             }
             catch (Exception ex)
@@ -409,6 +421,14 @@ namespace PelvaTor.Forms
 
         private void ButtonSaveClick(object sender, EventArgs e)
         {
+            short vrCameraDistance;
+            double vrDistorsion;
+            double fontSize;
+            if (!short.TryParse(textBoxVRCameraDistance.Text, out vrCameraDistance) || !double.TryParse(textBoxVRDistorsion.Text, out vrDistorsion) || !double.TryParse(textBoxFontSize.Text, out fontSize) || !(fontSize > 0) || float.IsInfinity((float)fontSize))
+            {
+                System.Windows.Forms.MessageBox.Show("Please enter valid numbers for the VR and font size values.");
+                return;
+            }
             //Navigation
             _appSettings.MouseCameraRotationZaxisExponent = sliderZAxisRotation.Value;
             _appSettings.MouseCameraRotationXYaxisExponent = sliderXYAxisRotation.Value;
@@ -417,7 +437,12 @@ namespace PelvaTor.Forms
             _appSettings.MouseCameraWheelExponent = sliderMouseWheel.Value;
 
             //RayTracing
-            _appSettings.RayTracingImage = textBoxSettingsDefaultApplicationPath.Text + textBoxSettingsDefaultImageName.Text + "." + _appSettings.RayTracingImageFormat;
+            // Image paths are built by concatenating folder and name, so a typed folder gets a
+            // trailing path separator where it has none.
+            var folder = textBoxSettingsDefaultApplicationPath.Text;
+            if (folder != string.Empty && !folder.EndsWith("\\") && !folder.EndsWith(Path.DirectorySeparatorChar.ToString()))
+                folder = folder + Path.DirectorySeparatorChar;
+            _appSettings.RayTracingImage = folder + textBoxSettingsDefaultImageName.Text + "." + _appSettings.RayTracingImageFormat;
             // Index 0 and no selection both use the scene control's current width and height
             // rather than a fixed size.
             switch (comboBoxSettingsImageResolution.SelectedIndex)
@@ -432,7 +457,7 @@ namespace PelvaTor.Forms
                     break;
                 case 2:
                     _appSettings.RayTracingImageWidth = 800;
-                    _appSettings.RayTracingImageHeight = 480;
+                    _appSettings.RayTracingImageHeight = 450;
                     break;
                 case 3:
                     _appSettings.RayTracingImageWidth = 1280;
@@ -528,26 +553,26 @@ namespace PelvaTor.Forms
                     break;
             }
             _appSettings.AmbientIntensity = sliderAmbientIntensity.Value;
-            _appSettings.RayTracingImageFolder = textBoxSettingsDefaultApplicationPath.Text;
+            _appSettings.RayTracingImageFolder = folder;
             _appSettings.RayTracingImageName = textBoxSettingsDefaultImageName.Text;
             _appSettings.RayTracingBackColor = panelBackColorRayTracing.BackColor;
             _appSettings.OpenGLBackColor = panelBackColorOpenGL.BackColor;
             _appSettings.OpenGLLineColor = panelLineColorOpenGL.BackColor;
 
             //VR
-            _appSettings.VRCameraDistance = Convert.ToInt16(textBoxVRCameraDistance.Text);
-            _appSettings.CardboardLenseCurvature = (float)Convert.ToDouble(textBoxVRDistorsion.Text);
+            _appSettings.VRCameraDistance = vrCameraDistance;
+            _appSettings.CardboardLenseCurvature = (float)vrDistorsion;
 
             //TextOnImage
             _appSettings.SceneSettings.TextOnImageColor = new SolidBrush(panelFontColor.BackColor);
             // Only the size comes from the text box. Name and style are carried over from the
             // current font.
-            _appSettings.SceneSettings.TextOnImageFont = new Font(_appSettings.SceneSettings.TextOnImageFont.Name, (float)Convert.ToDouble(textBoxFontSize.Text), _appSettings.SceneSettings.TextOnImageFont.Style);
+            _appSettings.SceneSettings.TextOnImageFont = new Font(_appSettings.SceneSettings.TextOnImageFont.Name, (float)fontSize, _appSettings.SceneSettings.TextOnImageFont.Style);
 
             try
             {
-                // With no config file the message is shown, but the update is still attempted. The
-                // values assigned above stay in memory either way.
+                // With the defaults in use the message is shown, but the update is still attempted.
+                // The values assigned above stay in memory either way.
                 if (_appSettings.UsingDefaultValues)
                 {
                     System.Windows.Forms.MessageBox.Show(MultiLang.ml.ml_string(618, "Settings cannot be stored. There is no config file  available. Settings can be used until application restarts."));
@@ -592,14 +617,14 @@ namespace PelvaTor.Forms
 
         private void buttonChangeBackColorRayTracing_Click(object sender, EventArgs e)
         {
-            // The panel takes the dialog's colour whatever button closed it.
-            colorDialog.ShowDialog();
+            // The panel takes the dialog's colour only when it is closed with OK.
+            if (colorDialog.ShowDialog() != DialogResult.OK) return;
             panelBackColorRayTracing.BackColor = colorDialog.Color;
         }
 
         private void buttonChangeBackColorOpenGL_Click(object sender, EventArgs e)
         {
-            colorDialog.ShowDialog();
+            if (colorDialog.ShowDialog() != DialogResult.OK) return;
             panelBackColorOpenGL.BackColor = colorDialog.Color;
         }
 
@@ -607,31 +632,31 @@ namespace PelvaTor.Forms
         {
             // colorDialogLine is shared by the line colour and the font colour, so each dialog
             // opens on the colour last picked there.
-            colorDialogLine.ShowDialog();
+            if (colorDialogLine.ShowDialog() != DialogResult.OK) return;
             panelLineColorOpenGL.BackColor = colorDialogLine.Color;
         }
 
         private void buttonChangeFontColorOpenGL_Click(object sender, EventArgs e)
         {
-            colorDialogLine.ShowDialog();
+            if (colorDialogLine.ShowDialog() != DialogResult.OK) return;
             panelFontColor.BackColor = colorDialogLine.Color;
         }
 
         private void panelBackColorRayTracing_Click(object sender, EventArgs e)
         {
-            colorDialog.ShowDialog();
+            if (colorDialog.ShowDialog() != DialogResult.OK) return;
             panelBackColorRayTracing.BackColor = colorDialog.Color;
         }
 
         private void panelBackColorOpenGL_Click(object sender, EventArgs e)
         {
-            colorDialog.ShowDialog();
+            if (colorDialog.ShowDialog() != DialogResult.OK) return;
             panelBackColorOpenGL.BackColor = colorDialog.Color;
         }
 
         private void panelLineColorOpenGL_Click(object sender, EventArgs e)
         {
-            colorDialogLine.ShowDialog();
+            if (colorDialogLine.ShowDialog() != DialogResult.OK) return;
             panelLineColorOpenGL.BackColor = colorDialogLine.Color;
         }
     }
