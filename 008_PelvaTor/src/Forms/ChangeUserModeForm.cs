@@ -76,8 +76,9 @@ namespace PelvaTor.Forms
             }
             else if (textBoxKey.Text.Length >= 10)
             {
-                // Once the counter equals FalseEntryMax, the activate button is hidden rather than
-                // disabled.
+                buttonActivate.Enabled = false;
+                _appSettings.UserMode = _currentUserMode;
+                // Once the counter equals FalseEntryMax, the activate button is also hidden.
                 if (_falseEntryCounter < FalseEntryMax)
                 {
                     _falseEntryCounter++;
