@@ -192,6 +192,7 @@ namespace PelvaTor.Forms
         private void buttonRemoveGroup_Click(object sender, System.EventArgs e)
         {
             if (comboBoxTextureGroups.Items.Count <= 0) { return; }
+            if (comboBoxTextureGroups.SelectedItem == null) { return; }
 
             string currentTextureGroupName = comboBoxTextureGroups.SelectedItem.ToString();
             // TryGetValue leaves the list null when the name is missing.
