@@ -722,7 +722,7 @@ namespace PelvaTor
             this.sliderTextureAlpha.MouseUp += new System.Windows.Forms.MouseEventHandler(this.sliderTextureAlpha_MouseUp);
             this.sliderTextureAlpha.MouseEnter += new System.EventHandler(this.sliderTextureAlpha_MouseEnter);
             this.sliderTextureAlpha.MouseLeave += new System.EventHandler(this.sliderTextureAlpha_MouseLeave);
-            this.sliderTextureAlpha.VisibleChanged += new System.EventHandler(this.sliderTextureAlpha_ValueChanged);
+            this.sliderTextureAlpha.ValueChanged += new System.EventHandler(this.sliderTextureAlpha_ValueChanged);
             // 
             // itemContainerSceneTexture3_2
             // 
