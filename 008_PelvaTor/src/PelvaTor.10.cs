@@ -350,6 +350,12 @@ namespace PelvaTor
                                 return;
                             }
 
+                            if (GetTextureGroupNameByContainer(hitContainer) != string.Empty)
+                            {
+                                ProcessInfoMessageOnFooterPanel(ml.ml_string(291, "Element already part of another texture group"));
+                                return;
+                            }
+
                             var textureGroup = new List<PolygonContainer> { currentSelectedContainer, hitContainer };
                             var textureGroupPrefix = ml.ml_string(294, "MyTextureGroup");
                             // The suffix starts at the group count and counts up past names still
