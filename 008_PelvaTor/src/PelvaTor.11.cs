@@ -192,19 +192,21 @@ namespace PelvaTor
             {
                 var sphere = (SphereExtension)element;
                 // The sphere is removed from the OpenGL context before any change and created
-                // again at the end; both branches reach CreateInContext, but the early returns in
-                // the alpha branch leave the sphere destroyed.
+                // again at the end; both branches reach CreateInContext, and the early returns in
+                // the alpha branch create it again before returning.
                 sphere.DestroyInContext(SceneControlExtension.SceneControl.OpenGL);
 
                 if (updateAlphaChannel)
                 {
                     if (sphere.MaterialExt.HasVaryingAlphaChannelValues)
                     {
+                        sphere.CreateInContext(SceneControlExtension.SceneControl.OpenGL);
                         return;
                     }
 
                     if (sphere.MaterialExt == null)
                     {
+                        sphere.CreateInContext(SceneControlExtension.SceneControl.OpenGL);
                         return;
                     }
 
@@ -792,8 +794,9 @@ namespace PelvaTor
 
                 if (regBaseKey != null)
                 {
-                    _defaultTexturePath = regBaseKey.GetValue("TexturPfad").ToString();
+                    var texturePath = regBaseKey.GetValue("TexturPfad");
                     regBaseKey.Close();
+                    _defaultTexturePath = texturePath.ToString();
 
                     var directories = new List<string>(System.IO.Directory.EnumerateDirectories(_defaultTexturePath));
 
