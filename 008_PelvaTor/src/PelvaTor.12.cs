@@ -208,9 +208,10 @@ namespace PelvaTor
             _currentSelectedTextureGalleryPath = fbd.SelectedPath;
 
             // If the dialog returns its starting folder "C:\" unchanged, the gallery is not
-            // reloaded. The field still holds "C:\" afterwards and is not reset to oldPath.
+            // reloaded and the field is reset to oldPath.
             if (_currentSelectedTextureGalleryPath.Equals("C:\\"))
             {
+                _currentSelectedTextureGalleryPath = oldPath;
                 return;
             }
 
@@ -222,7 +223,7 @@ namespace PelvaTor
             {
                 ProcessInfoMessageOnFooterPanel(MultiLang.ml.ml_string(603,
                     "Gallery cannot be loaded - wrong path"));
-                // Restores the path only after a failed load, so the field keeps pointing at the
+                // Restores the path after a failed load, so the field keeps pointing at the
                 // last gallery that loaded.
                 _currentSelectedTextureGalleryPath = oldPath;
             }
