@@ -359,11 +359,11 @@ namespace PelvaTor
                                 {
                                     if (pol.MaterialExt != null)
                                     {
-                                        pol.MaterialExt.Texture = pol.MaterialExt.Texture;
-                                        pol.MaterialExt.Image = pol.MaterialExt.Image;
-                                        pol.MaterialExt.TexturePath = pol.MaterialExt.TexturePath;
-                                        pol.MaterialExt.ImageHeight = pol.MaterialExt.ImageHeight;
-                                        pol.MaterialExt.ImageWidth = pol.MaterialExt.ImageWidth;
+                                        pol.MaterialExt.Texture = polygon.MaterialExt.Texture;
+                                        pol.MaterialExt.Image = polygon.MaterialExt.Image;
+                                        pol.MaterialExt.TexturePath = polygon.MaterialExt.TexturePath;
+                                        pol.MaterialExt.ImageHeight = polygon.MaterialExt.ImageHeight;
+                                        pol.MaterialExt.ImageWidth = polygon.MaterialExt.ImageWidth;
                                         foreach (var tri in pol.Triangles)
                                         {
                                             tri.MaterialExt.Texture = pol.MaterialExt.Texture;
@@ -507,7 +507,7 @@ namespace PelvaTor
         {
             // Only the label follows the slider while it is dragged. The removal itself runs on
             // ValueChanged.
-            labelItemSliderRemoveBackground.Text = MultiLang.ml.ml_string(510, "Accuracy  |  ") + sliderItemTextureBackgroundRemoveAccuracy.Value;
+            labelItemSliderRemoveBackground.Text = MultiLang.ml.ml_string(510, "Accuracy  |  ") + e.NewValue;
         }
 
         private void sliderItemTextureBackgroundRemoveAccuracy_ValueChanged(object sender, EventArgs e)
@@ -585,11 +585,11 @@ namespace PelvaTor
                     sliderTextureAlpha.Enabled = false;
                 }
             }
-            catch (Exception)
+            catch (Exception ex)
             {
-                // On failure the footer shows the processing text, and the exception itself is not
-                // logged.
-                ProcessInfoMessageOnFooterPanel(MultiLang.ml.ml_string(511, "Background removal processing"));
+                // On failure the exception is logged and its message is shown on the footer.
+                _logger.Error(ex, MultiLang.ml.ml_string(511, "Background removal processing"));
+                ProcessInfoMessageOnFooterPanel(MultiLang.ml.ml_string(511, "Background removal processing") + ": " + ex.Message);
                 return;
             }
         }

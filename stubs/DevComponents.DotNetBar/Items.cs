@@ -15,7 +15,10 @@ namespace DevComponents.DotNetBar
     public delegate void CancelIntValueEventHandler(object sender, CancelIntValueEventArgs e);
 
     /// <summary>A value about to be taken; setting Cancel keeps the old one.</summary>
-    public class CancelIntValueEventArgs : CancelEventArgs { }
+    public class CancelIntValueEventArgs : CancelEventArgs
+    {
+        public int NewValue { get; set; }
+    }
 
     internal static class ItemImages
     {
@@ -258,7 +261,7 @@ namespace DevComponents.DotNetBar
             {
                 value = Math.Max(minimum, Math.Min(maximum, value));
                 if (this.value == value) return;
-                var e = new CancelIntValueEventArgs();
+                var e = new CancelIntValueEventArgs { NewValue = value };
                 ValueChanging?.Invoke(this, e);
                 if (e.Cancel) return;
                 this.value = value;
