@@ -94,7 +94,7 @@ namespace PelvaTor
                     var numberCams = comboBoxCameras.Items.Count;
                     labelFooterMessage.Text = _currentFooterMessage + ": " + textBoxFilename.Text + currentCam + "." + AppSettings.RayTracingImageFormat + " (" +
                                               Convert.ToInt16(progress) + "%)  " +
-                                              currentCam + " / " + numberCams;
+                                              (comboBoxCameras.Items.Cast<object>().Select(i => i.ToString()).ToList().IndexOf(currentCam) + 1) + " / " + numberCams;
                 }
                 else if (_leftImageIsRendering)
                 {
@@ -154,14 +154,13 @@ namespace PelvaTor
         {
             _fileObserverWatcher = new FileSystemWatcher();
 
-            // A bare file name has an empty directory. It is then watched in the startup folder,
-            // which matches how the relative path is resolved only when the working directory is
-            // that folder.
+            // A bare file name has an empty directory. It is then watched in the working
+            // directory, which is where the relative path is resolved when the file is loaded.
             var folder = Path.GetDirectoryName(_observedFile);
             string filename;
             if (folder == string.Empty)
             {
-                folder = Application.StartupPath;
+                folder = Directory.GetCurrentDirectory();
                 filename = _observedFile;
             }
             else
@@ -201,6 +200,9 @@ namespace PelvaTor
         private void LoadObservedFile()
         {
             UpdateAppStatusWindowsRegistry("3");
+            // Cleared before loading, so a broken file is not reloaded on every tick.
+            // The flag is only set again by the next change event, even one during this load.
+            _fileHasChanged = false;
             try
             {
                 _sceneIsLoading = true;
@@ -294,8 +296,15 @@ namespace PelvaTor
                 var regestry = Registry.CurrentUser.CreateSubKey("Software\\3DGENERATOR");
                 // Throws when the value is missing. The catch below then reports the load as
                 // failed.
-                var texturePath = regestry.GetValue("TexturPfad").ToString();
-                regestry.Close();
+                string texturePath;
+                try
+                {
+                    texturePath = regestry.GetValue("TexturPfad").ToString();
+                }
+                finally
+                {
+                    regestry.Close();
+                }
 
                 // change incomplete .\ texture path to full default texture paths
                 foreach (SceneElement element in SceneControlExtension.SceneControl.Scene.SceneContainer.Traverse())
@@ -448,9 +457,6 @@ namespace PelvaTor
             }
             finally
             {
-                // Runs even when loading fails, so a broken file is not reloaded on every tick.
-                // The flag is only set again by the next change event.
-                _fileHasChanged = false;
                 InvisibleFooterPanel();
                 // Assumes a current camera exists. If the first load fails before one is set, this
                 // throws from the finally block.
@@ -475,7 +481,7 @@ namespace PelvaTor
         }
 
         /// <summary>
-        /// The file counts as locked when it cannot be opened for exclusive read and write. A
+        /// The file counts as locked when it cannot be opened for exclusive reading. A
         /// missing file also counts as locked, so a deleted file is waited on until the timeout.
         /// </summary>
         protected virtual bool IsFileLocked(FileInfo file)
@@ -484,7 +490,7 @@ namespace PelvaTor
 
             try
             {
-                stream = file.Open(FileMode.Open, FileAccess.ReadWrite, FileShare.None);
+                stream = file.Open(FileMode.Open, FileAccess.Read, FileShare.None);
             }
             catch (IOException)
             {
@@ -531,9 +537,9 @@ namespace PelvaTor
 
         private void timerSilentUIProgress_Tick(object sender, EventArgs e)
         {
-            // A new progress window is created on every tick until it has been shown once. When
+            // The progress window is created once. When
             // progress is off it is never shown, but it still receives the updates.
-            if (!_progressWindowInitialized)
+            if (_progressWindow == null)
                 _progressWindow = new SilentUI();
             if (_showProgressWindow && !_progressWindowInitialized)
             {
@@ -589,6 +595,17 @@ namespace PelvaTor
                         foreach (PolygonExtension polygon in polyCont.Polygons)
                         {
                             polygon.MaterialExt.AlphaChannelValue = 76;
+
+                            if (polygon.MaterialExt.TexturePath != ".bmp")
+                            {
+                                var singleInCharList = polygon.MaterialExt.TexturePath.First();
+                                if (singleInCharList.ToString() == ".")
+                                {
+                                    string newTexturePathName = texturePath + polygon.MaterialExt.TexturePath.Substring(1,
+                                        polygon.MaterialExt.TexturePath.Length - 1);
+                                    polygon.MaterialExt.TexturePath = newTexturePathName;
+                                }
+                            }
                         }
                     }
                 }
