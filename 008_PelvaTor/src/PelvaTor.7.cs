@@ -159,7 +159,7 @@ namespace PelvaTor
             }
             else
             {
-                comboBoxSelectInterior.SelectedIndex = comboBoxIndex;
+                comboBoxSelectInterior.SelectedIndex = Math.Min(comboBoxIndex, comboBoxSelectInterior.Items.Count - 1);
             }
         }
 
@@ -302,7 +302,7 @@ namespace PelvaTor
             // Bounds are refreshed after the move, following the same condition as the scale and
             // rotation handlers.
             var portal = SceneControlExtension.SceneControl.Scene.SceneContainer.Children.OfType<BoundingContainer>().First();
-            if (portal != null && !portal.Children.Any(x => x.Equals(_objRootContainer)))
+            if (portal != null && portal.Children.Any(x => x.Equals(_objRootContainer)))
                 portal.SetBoundingValues();
         }
 
@@ -329,7 +329,7 @@ namespace PelvaTor
             // This runs even when the scale input was rejected, so bounds are refreshed on every
             // accepted keystroke path.
             var portal = SceneControlExtension.SceneControl.Scene.SceneContainer.Children.OfType<BoundingContainer>().First();
-            if (portal != null && !portal.Children.Any(x => x.Equals(_objRootContainer)))
+            if (portal != null && portal.Children.Any(x => x.Equals(_objRootContainer)))
                 portal.SetBoundingValues();
         }
 
@@ -365,7 +365,7 @@ namespace PelvaTor
             }
 
             var portal = SceneControlExtension.SceneControl.Scene.SceneContainer.Children.OfType<BoundingContainer>().First();
-            if (portal != null && !portal.Children.Any(x => x.Equals(_objRootContainer)))
+            if (portal != null && portal.Children.Any(x => x.Equals(_objRootContainer)))
                 portal.SetBoundingValues();
         }
 
