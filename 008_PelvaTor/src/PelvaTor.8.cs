@@ -114,7 +114,9 @@ namespace PelvaTor
                     sliderLightIntensity.Value = Convert.ToInt32(light.Intensity);
                     sliderLightIntensity.Text = light.Intensity.ToString(AppSettings.CurrentCulture);
 
-                    SetActiveLightSourceOutline(_currentSelectedLight);
+                    _activeLightSourceOutline.Children.Clear();
+                    if (light.IsEnabled)
+                        SetActiveLightSourceOutline(_currentSelectedLight);
                 }
                 else if (light.Name != "OpenGL Light0")
                 {
