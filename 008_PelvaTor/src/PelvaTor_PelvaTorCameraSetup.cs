@@ -241,27 +241,31 @@ namespace PelvaTor
         {
             try
             {
-                MailMessage mailMessage = new MailMessage();
-                mailMessage.To.Add("bugtracking@render-support.example");
-                mailMessage.Subject = ml.ml_string(475, "PelvaTor Benchmark Report");
-                mailMessage.From = new MailAddress("bugtracking@render-support.example");
-                mailMessage.IsBodyHtml = false;
-
-                StringBuilder s = new StringBuilder();
-                // Slots never filled by a run are still iterated. A null entry adds only a line
-                // break, so the report keeps one line per slot.
-                foreach (string resultLine in _benchmarkResults)
+                using (MailMessage mailMessage = new MailMessage())
                 {
-                    s.AppendLine(resultLine);
+                    mailMessage.To.Add("bugtracking@render-support.example");
+                    mailMessage.Subject = ml.ml_string(475, "PelvaTor Benchmark Report");
+                    mailMessage.From = new MailAddress("bugtracking@render-support.example");
+                    mailMessage.IsBodyHtml = false;
+
+                    StringBuilder s = new StringBuilder();
+                    // Slots never filled by a run are still iterated. A null entry adds only a line
+                    // break, so the report keeps one line per slot.
+                    foreach (string resultLine in _benchmarkResults)
+                    {
+                        s.AppendLine(resultLine);
+                    }
+
+                    mailMessage.Body = s.ToString();
+
+                    using (SmtpClient smtpClient = new SmtpClient())
+                    {
+                        smtpClient.Credentials = new System.Net.NetworkCredential("bugtracking@render-support.example", "<SMTP_PASSWORD>");
+                        smtpClient.Host = "smtp.render-support.example";
+                        // Send blocks the UI thread until the SMTP exchange finishes or fails.
+                        smtpClient.Send(mailMessage);
+                    }
                 }
-
-                mailMessage.Body = s.ToString();
-
-                SmtpClient smtpClient = new SmtpClient();
-                smtpClient.Credentials = new System.Net.NetworkCredential("bugtracking@render-support.example", "<SMTP_PASSWORD>");
-                smtpClient.Host = "smtp.render-support.example";
-                // Send blocks the UI thread until the SMTP exchange finishes or fails.
-                smtpClient.Send(mailMessage);
             }
             catch (Exception)
             {
@@ -586,11 +590,11 @@ namespace PelvaTor
 
                 // The camera sits on the +X axis at 2.5 times the larger of the Y and Z extents.
                 // For example, with height 4 and length 10, X = 25. Y is the vertical centre. Z is
-                // half of max.Z, which equals the Z centre only when min.Z is 0.
+                // the centre of the Z range.
                 camera.Position = new Vertex(
                     length > height ? length * 2.5f : height * 2.5f,
                     min.Y + height / 2,
-                    max.Z / 2);
+                    min.Z + length / 2);
 
 
                 // The target keeps the camera's Y and Z and moves X to 0, so the view looks
