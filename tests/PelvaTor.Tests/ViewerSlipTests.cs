@@ -393,5 +393,56 @@ namespace PelvaTor.Tests
             }
             finally { viewer.Dispose(); }
         }
+
+        [Fact]
+        public void TheSideViewOfAWallCabinetLooksAtTheMiddleOfItsHeight()
+        {
+            if (PelvaTorRun.RunInOwnProcess(this)) return;
+            // The sample cabinet hung on the wall: its parts from 1000 to 1720 mm instead of 0 to 720.
+            var form = Open(out _, xml => System.Text.RegularExpressions.Regex.Replace(xml, " z=\"(\\d+)\"",
+                m => " z=\"" + (int.Parse(m.Groups[1].Value) + 1000) + "\""));
+            try
+            {
+                var min = form.SceneControlExtension.GetMinimalSceneVertex();
+                var max = form.SceneControlExtension.GetMaximalSceneVertex();
+                Assert.Equal(10f, min.Z, 3);
+
+                PelvaTorRun.Call(form, "buttonCameraSetSideView_Click", null, EventArgs.Empty);
+
+                var camera = (LookAtCamera)form.SceneControlExtension.SceneControl.Scene.CurrentCamera;
+                Assert.Equal((min.Z + max.Z) / 2, camera.Position.Z, 3);
+                Assert.Equal(camera.Position.Z, camera.Target.Z, 3);
+            }
+            finally { form.Dispose(); }
+        }
+
+        [Fact]
+        public void ReleasingTheMouseRightAfterPressingItWhileContinuousPathTracingRunsKeepsTheViewer()
+        {
+            if (PelvaTorRun.RunInOwnProcess(this)) return;
+            var form = Open(out _);
+            var scene = form.SceneControlExtension;
+            try
+            {
+                // A right click on the path tracing icon starts continuous path tracing.
+                PelvaTorRun.Call(scene, "headerIconPathTracingMode_Click", null, new MouseEventArgs(MouseButtons.Right, 1, 5, 5, 0));
+                Assert.True(Field<BackgroundWorker>(scene, "_pathTracingWorker").IsBusy);
+
+                // Pressed and released at once: the cancelled worker has not ended yet.
+                PelvaTorRun.Call(scene, "sceneControl_MouseDown", null, new MouseEventArgs(MouseButtons.Left, 1, 100, 100, 0));
+                PelvaTorRun.Call(scene, "sceneControl_MouseUp", null, new MouseEventArgs(MouseButtons.Left, 1, 100, 100, 0));
+
+                Assert.True(PelvaTorRun.WaitFor(() => !Field<BackgroundWorker>(scene, "_pathTracingWorker").IsBusy, 60, PelvaTorRun.Pump), "path tracer still running");
+                Assert.True(form.Visible);
+                Assert.Empty(Application.OpenForms.OfType<Forms.SendCrashReport>());
+            }
+            finally
+            {
+                scene.StopRaytracing();
+                foreach (var report in Application.OpenForms.OfType<Forms.SendCrashReport>().ToList())
+                    report.Dispose();
+                form.Dispose();
+            }
+        }
     }
 }
