@@ -360,8 +360,9 @@ namespace PelvaTor
                             // ".\wood.bmp" give "C:\Tex\wood.bmp". The path ".bmp" on its own is
                             // always excluded from this replacement. An empty texture path would
                             // make First() throw.
-                            var valueTexturePath = key.GetValue("TexturPfad").ToString();
+                            var textureFolder = key.GetValue("TexturPfad");
                             key.Close();
+                            var valueTexturePath = textureFolder.ToString();
 
                             // traverse through all nodes of scene contrainer for element specific comparing
                             _logger.Info(MultiLang.ml.ml_string(334, "Traverse all scene elements from scene graph"));
