@@ -2,6 +2,7 @@ using System;
 using System.IO;
 using System.Linq;
 using System.Windows.Forms;
+using CoreExtension.CoreExtension;
 using CoreExtension.LightingExtension;
 using CoreExtension.PrimitivesExtension;
 using DevComponents.DotNetBar;
@@ -269,6 +270,151 @@ namespace PelvaTor.Tests
                 Assert.All(Part(form, "Deckel4").Polygons, p => Assert.Equal(picture.FullImageName, p.MaterialExt.TexturePath));
             }
             finally { form.Dispose(); }
+        }
+
+        [Fact]
+        public void TheTransparencySliderChangesTheChosenPartsTransparency()
+        {
+            if (PelvaTorRun.RunInOwnProcess(this)) return;
+            WithScene((form, folder) =>
+            {
+                Field<ComboBoxItem>(form, "comboBoxSceneElements").SelectedItem = "Deckel4";
+                PelvaTorRun.Pump();
+                var slider = Field<SliderItem>(form, "sliderTextureAlpha");
+
+                // The mouse is over the slider while its value moves to 40 (% visible).
+                PelvaTorRun.Call(form, "sliderTextureAlpha_MouseEnter", slider, EventArgs.Empty);
+                slider.Value = 40;
+                PelvaTorRun.Pump();
+
+                // 40 % visible: alpha 255 - round(255 * 0.4) = 153.
+                Assert.All(Part(form, "Deckel4").Polygons, p => Assert.Equal(153, p.MaterialExt.AlphaChannelValue));
+            });
+        }
+
+        [Fact]
+        public void AnExportGivenByFileNameAloneIsReloadedWhenItChanges()
+        {
+            if (PelvaTorRun.RunInOwnProcess(this)) return;
+            var folder = PelvaTorRun.NewSceneFolder();
+            PelvaTorRun.SetRegistry("TexturPfad", folder);
+            // Started in the export's folder with "-o OGL.xml".
+            Directory.SetCurrentDirectory(folder);
+            var form = PelvaTorRun.OpenObserver("OGL.xml");
+            try
+            {
+                var file = Path.Combine(folder, "OGL.xml");
+                var xml = File.ReadAllText(file);
+                var shelf = xml.Substring(xml.IndexOf("<Element Name=\"Boden3\""));
+                shelf = shelf.Substring(0, shelf.IndexOf("</Element>") + "</Element>".Length).Replace("Boden3", "Fachboden5");
+                File.WriteAllText(file, xml.Replace("</Session>", shelf + "\n</Session>"));
+
+                Assert.True(PelvaTorRun.WaitFor(() => form.SceneControlExtension.SceneControl.Scene.SceneContainer.Traverse<PolygonContainer>().Any(c => c.Name == "Fachboden5"), 30, PelvaTorRun.Pump), "no reload");
+            }
+            finally { form.Dispose(); }
+        }
+
+        [Fact]
+        public void ASilentRenderFindsTheTextureOfAGlassPart()
+        {
+            if (PelvaTorRun.RunInOwnProcess(this)) return;
+            var folder = PelvaTorRun.NewSceneFolder();
+            PelvaTorRun.SetRegistry("TexturPfad", folder);
+            var file = Path.Combine(folder, "OGL.xml");
+            // 3DGENERATOR names a glass shelf with "_Glasboden_"; its texture path is relative, as every other.
+            File.WriteAllText(file, File.ReadAllText(file).Replace("\"Boden3\"", "\"Boden_Glasboden_3\""));
+            var settings = new global::SceneControlExtension.SceneSettings
+            {
+                RayTracingImage = Path.Combine(folder, "render.Bmp"),
+                RayTracingImageFormat = System.Drawing.Imaging.ImageFormat.Bmp,
+                RayTracingImageWidth = 32,
+                RayTracingImageHeight = 24,
+                MultiSampling = 1,
+                TextOnImage = ""
+            };
+            var form = new global::PelvaTor.PelvaTor(file, settings, false);
+            try
+            {
+                // Past the texture paths: the ray tracing has started.
+                Assert.True(PelvaTorRun.WaitFor(() => Field<int>(form, "_progressWindowProgress") >= 10, 60), "the scene was not prepared");
+                var glass = form.SceneControlExtension.SceneControl.Scene.SceneContainer.Traverse<PolygonContainer>().Single(c => c.Name == "Boden_Glasboden_3");
+                Assert.All(glass.Polygons, p => Assert.Equal(folder + "\\holz.png", p.MaterialExt.TexturePath));
+                Assert.All(glass.Polygons, p => Assert.Equal(76, p.MaterialExt.AlphaChannelValue));
+            }
+            finally { form.Dispose(); }
+        }
+
+        [Fact]
+        public void RemovingTheLastOfTwoInteriorsKeepsTheOtherSelected()
+        {
+            if (PelvaTorRun.RunInOwnProcess(this)) return;
+            WithScene((form, folder) =>
+            {
+                var table = Path.Combine(folder, "tisch.obj");
+                File.WriteAllText(table, File.ReadAllText(Path.Combine(folder, "hocker.obj")).Replace("o Hocker", "o Tisch").Replace("g Sitz", "g Platte"));
+                var list = Field<ComboBoxItem>(form, "comboBoxSelectInterior");
+                Func<string[]> names = () => list.Items.Cast<object>().Select(i => i.ToString()).ToArray();
+                PelvaTorRun.AnswerFileDialogs(Path.Combine(folder, "hocker.obj"));
+                PelvaTorRun.Call(form, "buttonAddInterior_Click", null, EventArgs.Empty);
+                var stool = names();
+                PelvaTorRun.AnswerFileDialogs(table);
+                PelvaTorRun.Call(form, "buttonAddInterior_Click", null, EventArgs.Empty);
+                Assert.Equal("Platte", names().Last());
+
+                // The last one in the list is chosen and removed.
+                list.SelectedIndex = list.Items.Count - 1;
+                PelvaTorRun.Call(form, "buttonRemoveInterior_Click", null, EventArgs.Empty);
+
+                Assert.Equal(stool, names());
+                Assert.Equal(stool.Length - 1, list.SelectedIndex);
+            });
+        }
+
+        [Fact]
+        public void MovingAnInteriorRecomputesTheSceneBounds()
+        {
+            if (PelvaTorRun.RunInOwnProcess(this)) return;
+            WithScene((form, folder) =>
+            {
+                PelvaTorRun.AnswerFileDialogs(Path.Combine(folder, "hocker.obj"));
+                PelvaTorRun.Call(form, "buttonAddInterior_Click", null, EventArgs.Empty);
+                var portal = form.SceneControlExtension.SceneControl.Scene.SceneContainer.Children.OfType<BoundingContainer>().First();
+                var list = Field<ComboBoxItem>(form, "comboBoxSelectInterior");
+                list.SelectedIndex = 0;
+                PelvaTorRun.Pump();
+
+                // The stool (4 units wide) moves to x = 100 (typed in hundredths).
+                Field<TextBoxItem>(form, "textBoxInteriorPositionX").Text = "10000";
+                PelvaTorRun.Pump();
+
+                Assert.Equal(104f, portal.MaxVertex.X, 3);
+            });
+        }
+
+        [Fact]
+        public void RenderingAllCamerasCountsTheCameraInTheFooter()
+        {
+            if (PelvaTorRun.RunInOwnProcess(this)) return;
+            WithScene((form, folder) =>
+            {
+                form.AppSettings.RayTracingImageFolder = folder + Path.DirectorySeparatorChar;
+                Field<TextBoxItem>(form, "textBoxFilename").Text = "all";
+                Field<ComboBoxItem>(form, "comboBoxCameras").SelectedIndex = 0;
+                PelvaTorRun.Call(form, "buttonAddCamera_Click", null, EventArgs.Empty);
+                Field<SwitchButtonItem>(form, "switchButtonRenderAllCameras").Value = true;
+                Field<ComboBoxItem>(form, "comboBoxRenderResolution").SelectedIndex = 1;
+                PelvaTorRun.Pump();
+
+                PelvaTorRun.Call(form, "buttonRaytraceToFile_Click", null, EventArgs.Empty);
+
+                // The footer counts the camera being rendered: "1 / 2", then "2 / 2".
+                var footer = Field<LabelX>(form, "labelFooterMessage");
+                var seen = new System.Collections.Generic.HashSet<string>();
+                Assert.True(PelvaTorRun.WaitFor(() => File.Exists(Path.Combine(folder, "all_2.png")) && !form.SceneControlExtension.SceneRenderingIsRunning, 240,
+                    () => { PelvaTorRun.Pump(); seen.Add(footer.Text); }), "no second image");
+                Assert.Contains(seen, t => t.EndsWith("%)  1 / 2"));
+                Assert.Contains(seen, t => t.EndsWith("%)  2 / 2"));
+            });
         }
     }
 }
