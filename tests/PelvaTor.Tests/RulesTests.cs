@@ -59,14 +59,14 @@ namespace PelvaTor.Tests
         }
 
         [Fact]
-        public void WithoutASettingsFileAnEmptyOneIsWrittenAndDefaultsAreUsed()
+        public void WithoutASettingsFileOneWithTheDefaultsIsWrittenAndUsed()
         {
             if (PelvaTorRun.RunInOwnProcess(this)) return;
             WithConfig(null, file =>
             {
                 var settings = new AppSettings();
-                Assert.True(settings.UsingDefaultValues);
-                Assert.Equal("{}", File.ReadAllText(file));
+                Assert.False(settings.UsingDefaultValues);
+                Assert.Equal("MeinBild", (string)Newtonsoft.Json.Linq.JObject.Parse(File.ReadAllText(file))["RayTracingImageName"]);
             });
         }
 
