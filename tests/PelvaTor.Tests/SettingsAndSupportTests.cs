@@ -1,6 +1,8 @@
 using System;
+using System.Globalization;
 using System.IO;
 using System.Linq;
+using System.Threading;
 using System.Windows.Forms;
 using DevComponents.DotNetBar;
 using DevComponents.DotNetBar.Controls;
@@ -79,6 +81,128 @@ namespace PelvaTor.Tests
             Assert.False(activate.Visible);
             dialog.Dispose();
             Assert.Equal(before, settings.UserMode);
+        }
+
+        [Fact]
+        public void AKeyMadeWrongAfterAValidOneTakesTheModeBack()
+        {
+            if (PelvaTorRun.RunInOwnProcess(this)) return;
+            var settings = new AppSettings();
+            var before = settings.UserMode;
+
+            var dialog = new Forms.ChangeUserModeForm(settings);
+            dialog.Show();
+            var key = Field<TextBoxX>(dialog, "textBoxKey");
+            var activate = Field<ButtonX>(dialog, "buttonActivate");
+            key.Text = "ADMIN_KEY_";
+            Assert.Equal("Admin", settings.UserMode);
+            key.Text = "ADMIN_KEY_1";
+            Assert.False(activate.Enabled);
+            Assert.Equal(before, settings.UserMode);
+            dialog.Dispose();
+        }
+
+        /// <summary>config.json beside PelvaTor; RunInOwnProcess puts the shipped one back afterwards.</summary>
+        private static string ConfigFile => Path.Combine(Application.StartupPath, "config.json");
+
+        [Fact]
+        public void AnEmptySettingsFileStartsOnTheDefaults()
+        {
+            if (PelvaTorRun.RunInOwnProcess(this)) return;
+            File.WriteAllText(ConfigFile, "");
+            var settings = new AppSettings();
+            Assert.True(settings.UsingDefaultValues);
+            Assert.Equal("Viewer", settings.UserMode);
+            Assert.Equal("de-DE", settings.CurrentCulture.Name);
+            Assert.Equal(AppDomain.CurrentDomain.BaseDirectory + "MeinBild.Png", settings.RayTracingImage);
+        }
+
+        [Fact]
+        public void DecimalSettingsReadBackUnderAGermanCulture()
+        {
+            if (PelvaTorRun.RunInOwnProcess(this)) return;
+            Thread.CurrentThread.CurrentCulture = CultureInfo.CreateSpecificCulture("de-DE");
+            // Saving writes decimals with a point, as here.
+            File.WriteAllText(ConfigFile, File.ReadAllText(ConfigFile)
+                .Replace("\"MouseCameraWheelExponent\": \"1000\"", "\"MouseCameraWheelExponent\": \"1000.5\"")
+                .Replace("\"CardboardLenseCurvature\": \"3\"", "\"CardboardLenseCurvature\": \"2.5\""));
+            var settings = new AppSettings();
+            Assert.False(settings.UsingDefaultValues);
+            Assert.Equal(0.55f, settings.GlobalAmbientLight);
+            Assert.Equal(2.5f, settings.CardboardLenseCurvature);
+            Assert.Equal(1000.5f, settings.MouseCameraWheelExponent);
+        }
+
+        [Fact]
+        public void InViewerModeNoSettingsFileIsWritten()
+        {
+            if (PelvaTorRun.RunInOwnProcess(this)) return;
+            File.Delete(ConfigFile);
+            var settings = new AppSettings(new SceneControlExtension.SceneSettings(), true);
+            Assert.False(File.Exists(ConfigFile));
+            Assert.True(settings.UsingDefaultValues);
+            Assert.Equal("Viewer", settings.UserMode);
+        }
+
+        [Fact]
+        public void AnOutputFolderWithoutTrailingSeparatorHoldsTheImage()
+        {
+            if (PelvaTorRun.RunInOwnProcess(this)) return;
+            var folder = Path.Combine(Path.GetTempPath(), "renders");
+            File.WriteAllText(ConfigFile, File.ReadAllText(ConfigFile).Replace("\"BaseDirectory\"", "\"" + folder + "\""));
+            var settings = new AppSettings();
+            Assert.Equal(Path.Combine(folder, "MeinBild.Png"), settings.RayTracingImage);
+            Assert.Equal(folder + Path.DirectorySeparatorChar, settings.RayTracingImageFolder);
+        }
+
+        [Fact]
+        public void SavingTheSettingsFormKeepsTheLanguageTheResolutionAndATypedFolder()
+        {
+            if (PelvaTorRun.RunInOwnProcess(this)) return;
+            var form = Open(out var folder);
+            try
+            {
+                form.AppSettings.CurrentCulture = CultureInfo.CreateSpecificCulture("es-ES");
+                form.AppSettings.RayTracingImageWidth = 800;
+                form.AppSettings.RayTracingImageHeight = 450;
+                // Opened without the viewer's closing handler, which would ask about a new language.
+                var settings = new Forms.AppSettingsForm(form);
+                settings.Show();
+                Field<TextBoxX>(settings, "textBoxSettingsDefaultApplicationPath").Text = folder;
+                PelvaTorRun.Call(settings, "ButtonSaveClick", null, EventArgs.Empty);
+
+                Assert.Equal("es-ES", form.AppSettings.CurrentCulture.Name);
+                Assert.Equal(450, form.AppSettings.RayTracingImageHeight);
+                Assert.Equal(folder + Path.DirectorySeparatorChar, form.AppSettings.RayTracingImageFolder);
+                var saved = JObject.Parse(File.ReadAllText(ConfigFile));
+                Assert.Equal("es-ES", (string)saved["Language"]);
+                Assert.Equal("450", (string)saved["RayTracingImageHeight"]);
+            }
+            finally { form.Dispose(); }
+        }
+
+        [Fact]
+        public void AnInvalidNumberInTheSettingsFormIsRefusedAndNothingIsChanged()
+        {
+            if (PelvaTorRun.RunInOwnProcess(this)) return;
+            var form = Open(out _);
+            try
+            {
+                var kept = File.ReadAllText(ConfigFile);
+                var wheel = form.AppSettings.MouseCameraWheelExponent;
+                var settings = new Forms.AppSettingsForm(form);
+                settings.Show();
+                Field<Slider>(settings, "sliderMouseWheel").Value = 1500;
+                Field<TextBoxX>(settings, "textBoxVRCameraDistance").Text = "250 mm";
+
+                var boxes = PelvaTorRun.AnswerMessageBoxes(DialogResult.OK);
+                PelvaTorRun.Call(settings, "ButtonSaveClick", null, EventArgs.Empty);
+                Assert.Single(boxes);
+                Assert.Equal(wheel, form.AppSettings.MouseCameraWheelExponent);
+                Assert.Equal(kept, File.ReadAllText(ConfigFile));
+                Assert.False(settings.IsDisposed);
+            }
+            finally { form.Dispose(); }
         }
 
         [Fact]
