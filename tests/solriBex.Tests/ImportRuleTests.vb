@@ -88,6 +88,70 @@ Public Class ImportRuleTests
         Assert.StartsWith(CStr(row.Cells(1).Value) & "$Zargen;1/0/1;1/0/1;20/1/102;21/20/45;22/21/2;23/22/130;24/23/45;26/24/550;", globalVars.cabParameterList(0).cabAreaList(2).cabAreaParameters.fronts(0).drawerName)
     End Sub
 
+    ''' <summary>
+    ''' A copy of the stand-in partner catalogue (stubs/PartnerCatalogue) in its own folder beside the program, with
+    ''' rows put into its chain file before the row of node beforeNode; gives the folder as m3BaugruppenPfad takes it.
+    ''' </summary>
+    Private Shared Function PartnerCatalogueWith(folder As String, beforeNode As Integer, ParamArray rows() As String) As String
+        Dim source As String = Path.Combine(Application.StartupPath, "PartnerCatalogue")
+        Dim target As String = Path.Combine(Application.StartupPath, folder)
+        Directory.CreateDirectory(target)
+        For Each f As String In Directory.GetFiles(source, "*.csv")
+            File.Copy(f, Path.Combine(target, Path.GetFileName(f)), True)
+        Next
+        Dim chain As New List(Of String)(File.ReadAllLines(Path.Combine(source, "BGRObjektKetten.csv")))
+        chain.InsertRange(chain.FindIndex(Function(l) l.StartsWith("N;" & beforeNode & ";")), rows)
+        File.WriteAllLines(Path.Combine(target, "BGRObjektKetten.csv"), chain)
+        Return Application.StartupPath & "\" & folder
+    End Function
+
+    <Fact>
+    Public Sub RunnerWizardTakesTheDefaultSystemHeightWhenARowItDoesNotListComesFirst()
+        If TestRun.RunInOwnProcess(Me) Then Return
+        Start()
+        ' Under the width 12,5: a row of the type "Systemhöhe" itself, which the wizard lists only where the
+        ' condition file matches (it never does here), a listed 40 and the default 35.
+        globalVars.m3BaugruppenPfad = PartnerCatalogueWith("PartnerCatalogueHeights", 14,
+                                                           "N;17;Zargen;13;30;Systemhöhe;30;N;N",
+                                                           "N;18;Zargen;13;40;Systemhöhe mm;40;N;N")
+        globalVars.startPelraTo = True
+
+        Dim wizard As wizzardAuszug = Global.solriBex.My.MyProject.Forms.wizzardAuszug
+        wizard.useCase = 0
+        wizard.Show()
+        wizard.ComboBoxEx1.Text = "Zargen"
+        Application.DoEvents()
+
+        Assert.Equal({"", "18/40/13/40/Systemhöhe mm", "14/35/13/35/Systemhöhe mm"}, wizard.ComboBoxEx8.Items.Cast(Of String))
+        Assert.Equal("14/35/13/35/Systemhöhe mm", wizard.ComboBoxEx8.Text)
+        Assert.Equal("35", wizard.ComboBoxEx18.Text)
+    End Sub
+
+    <Fact>
+    Public Sub RunnerWizardPicksTheLastLevelByItsWholeName()
+        If TestRun.RunInOwnProcess(Me) Then Return
+        Start()
+        ' Two drives under the nominal length 450, the one name the start of the other.
+        globalVars.m3BaugruppenPfad = PartnerCatalogueWith("PartnerCatalogueDrives", 16,
+                                                           "N;31;Zargen;15;1;Antrieb;Tip-On;N;N",
+                                                           "N;32;Zargen;15;2;Antrieb;Tip-On Blumotion;N;N")
+        globalVars.startPelraTo = True
+
+        Dim wizard As wizzardAuszug = Global.solriBex.My.MyProject.Forms.wizzardAuszug
+        wizard.useCase = 0
+        wizard.Show()
+        wizard.ComboBoxEx1.Text = "Zargen"
+        wizard.ComboBoxEx9.SelectedItem = wizard.ComboBoxEx9.Items.Cast(Of String).Single(Function(s) s.Contains("/450/"))
+        ' The name list beside the last level (customer view).
+        wizard.ComboBoxEx20.SelectedItem = "Tip-On"
+        Application.DoEvents()
+
+        Assert.Equal("31/Tip-On/15/1/Antrieb", wizard.ComboBoxEx10.Text)
+        Assert.True(wizard.Button1.Enabled)
+        wizard.Button1.PerformClick()
+        Assert.EndsWith(" - Tip-On$Zargen;1/0/1;1/0/1;10/1/101;11/10/25;12/11/1;13/12/125;14/13/35;15/14/450;31/15/1", globalVars.cabParameterList(0).cabDrawerName)
+    End Sub
+
     <Fact>
     Public Sub RunnerWizardOpenedAgainKeepsItsColumns()
         If TestRun.RunInOwnProcess(Me) Then Return
