@@ -47,14 +47,14 @@ Partial Module tcCNC
                     ' Mirror X for a rebate milled from below. tx1 holds the old x2 because x2 is
                     ' overwritten first, which keeps x1 <= x2. Example: pl 800, add length 10,
                     ' 100..300 gives 490..690.
-                    x2 = valFromString(eVar.pl) - Val(INIAddLength) - x1
-                    x1 = valFromString(eVar.pl) - Val(INIAddLength) - tx1
+                    x2 = valFromString(eVar.pl) - valFromString(INIAddLength) - x1
+                    x1 = valFromString(eVar.pl) - valFromString(INIAddLength) - tx1
                     If CNC2NoEdgesWithPremillEdgeMM Then
                         ' Undo the mirror above, then mirror about pl alone, so the add length is
                         ' not subtracted. The net result is x1 = pl - old x2 and x2 = pl - old x1.
                         ' Example: pl 800 with 100..300 gives 500..700.
-                        x1 = valFromString(eVar.pl) - Val(INIAddLength) - x1
-                        x2 = valFromString(eVar.pl) - Val(INIAddLength) - x2
+                        x1 = valFromString(eVar.pl) - valFromString(INIAddLength) - x1
+                        x2 = valFromString(eVar.pl) - valFromString(INIAddLength) - x2
                         x1 = valFromString(eVar.pl) - x1
                         x2 = valFromString(eVar.pl) - x2
 
