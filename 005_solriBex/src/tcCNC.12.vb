@@ -86,15 +86,15 @@ Partial Module tcCNC
             Dim xES As Double = xE
 
             If (premillEdge And premillEdgeMM > 0) Then
-                xE = valFromString(eVar.pl) - Val(INIAddLength) - xA
-                xA = valFromString(eVar.pl) - Val(INIAddLength) - xES
+                xE = valFromString(eVar.pl) - valFromString(INIAddLength) - xA
+                xA = valFromString(eVar.pl) - valFromString(INIAddLength) - xES
 
                 ' Together with the mirror above, these four steps amount to a plain mirror about
                 ' eVar.pl that keeps the order of the ends. Example: pl 600, INIAddLength 10, xA
                 ' 100 and xE 150 become 440/490, then 150/100, then 450/500.
                 If (CNC2NoEdgesWithPremillEdgeMM = True) Then
-                    xA = valFromString(eVar.pl) - Val(INIAddLength) - xA
-                    xE = valFromString(eVar.pl) - Val(INIAddLength) - xE
+                    xA = valFromString(eVar.pl) - valFromString(INIAddLength) - xA
+                    xE = valFromString(eVar.pl) - valFromString(INIAddLength) - xE
                     xA = valFromString(eVar.pl) - xA
                     xE = valFromString(eVar.pl) - xE
 
