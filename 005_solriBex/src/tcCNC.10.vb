@@ -71,15 +71,15 @@ Partial Module tcCNC
                 'Annahme alle Vorbohrung sind nicht umgedreht
 
                 If premillEdge And premillEdgeMM > 0 Then
-                    bDr = cabMath.valFromString(eVar.pl) - Val(INIAddLength) - bDr
-                    bDr1 = cabMath.valFromString(eVar.pl) - Val(INIAddLength) - bDr1
+                    bDr = cabMath.valFromString(eVar.pl) - cabMath.valFromString(INIAddLength) - bDr
+                    bDr1 = cabMath.valFromString(eVar.pl) - cabMath.valFromString(INIAddLength) - bDr1
                     If CNC2NoEdgesWithPremillEdgeMM = True Then
                         ' Mirroring twice returns the input position, so the net effect in this
                         ' branch is one mirror about pl without the INIAddLength allowance. For
                         ' example, with pl 600, INIAddLength 10 and bDr 100, the steps give 490,
                         ' then 100, then 500.
-                        bDr = cabMath.valFromString(eVar.pl) - Val(INIAddLength) - bDr
-                        bDr1 = cabMath.valFromString(eVar.pl) - Val(INIAddLength) - bDr1
+                        bDr = cabMath.valFromString(eVar.pl) - cabMath.valFromString(INIAddLength) - bDr
+                        bDr1 = cabMath.valFromString(eVar.pl) - cabMath.valFromString(INIAddLength) - bDr1
 
                         bDr = cabMath.valFromString(eVar.pl) - bDr
                         bDr1 = cabMath.valFromString(eVar.pl) - bDr1
@@ -130,8 +130,8 @@ Partial Module tcCNC
                         bDr = bDr - cabMath.valFromString(partCNCUse.partListArray(16))
                         bDr1 = bDr1 - cabMath.valFromString(partCNCUse.partListArray(16))
                     ElseIf fromBelow = 5 Or fromBelow = 6 Then
-                        bDr = cabMath.valFromString(eVar.pl) - Val(INIAddLength) - bDr
-                        bDr1 = cabMath.valFromString(eVar.pl) - Val(INIAddLength) - bDr1
+                        bDr = cabMath.valFromString(eVar.pl) - cabMath.valFromString(INIAddLength) - bDr
+                        bDr1 = cabMath.valFromString(eVar.pl) - cabMath.valFromString(INIAddLength) - bDr1
                         bDr = bDr - cabMath.valFromString(partCNCUse.partListArray(10))
                         bDr1 = bDr1 - cabMath.valFromString(partCNCUse.partListArray(10))
                     End If
@@ -202,11 +202,11 @@ Partial Module tcCNC
                     sRichtung = "<HoleRight>"
                 End If
                 If premillEdge And premillEdgeMM > 0 Then
-                    bDr = cabMath.valFromString(eVar.pl) - Val(INIAddLength) - bDr
-                    bDr1 = cabMath.valFromString(eVar.pl) - Val(INIAddLength) - bDr1
+                    bDr = cabMath.valFromString(eVar.pl) - cabMath.valFromString(INIAddLength) - bDr
+                    bDr1 = cabMath.valFromString(eVar.pl) - cabMath.valFromString(INIAddLength) - bDr1
                     If CNC2NoEdgesWithPremillEdgeMM = True Then
-                        bDr = cabMath.valFromString(eVar.pl) - Val(INIAddLength) - bDr
-                        bDr1 = cabMath.valFromString(eVar.pl) - Val(INIAddLength) - bDr1
+                        bDr = cabMath.valFromString(eVar.pl) - cabMath.valFromString(INIAddLength) - bDr
+                        bDr1 = cabMath.valFromString(eVar.pl) - cabMath.valFromString(INIAddLength) - bDr1
 
                         bDr = cabMath.valFromString(eVar.pl) - bDr
                         bDr1 = cabMath.valFromString(eVar.pl) - bDr1
@@ -298,9 +298,8 @@ Partial Module tcCNC
             End If
             ' For useEvoAlt 1, front and back holes shift X by partListArray(16).
             If useEvoAlt = 1 AndAlso (sRichtung = "<HoleBack>" Or sRichtung = "<HoleFront>") Then bDr = bDr - cabMath.valFromString(partCNCUse.partListArray(16))
-            ' iniAddWidthAngle must be numeric text, or CDbl throws.
             If Not partCNCUse.angleFrontprop = 0 And InStr(INIAddWidth, "/") <> 0 Then
-                cDr = cDr + CDbl(iniAddWidthAngle)
+                cDr = cDr + cabMath.valFromString(iniAddWidthAngle)
             End If
             ' Double.ToString follows the current culture, so a comma decimal separator is
             ' replaced by a dot. A value of 568.12345 is written as "568.123".
