@@ -122,4 +122,37 @@ Public Class ExportRuleTests
         File.Delete(Path.Combine(Application.StartupPath, "TimerDrawCNC.log"))
     End Sub
 
+    <Fact>
+    Public Sub PremilledBottomProgramGetsTheRawSizeOfAnEdgeWrittenWithADecimalComma()
+        If TestRun.RunInOwnProcess(Me) Then Return
+        TestRun.StartBehindLicenceCheck()
+        ' Boards formatted on the CNC with edges premilled by 2 mm; the bottom program leaves the
+        ' edges off (CNC2NoEdges), so each edged side adds the premilling less its edge.
+        INI.Schreiben("CNC", "Format", "TRUE", globalVars.iniTelteDex)
+        INI.Schreiben("CNC", "PremillEdge", "TRUE", globalVars.iniTelteDex)
+        INI.Schreiben("CNC", "KAMPremillMM", "2", globalVars.iniTelteDex)
+        INI.Schreiben("CNC", "CNC2NoEdges", "TRUE", globalVars.iniTelteDex)
+        ExportJobTests.StartWithDrawnCabinet()
+        Dim side As cabParts = globalVars.cabParameterList(0).cabPartList.First(Function(p) p.partName = cabConstants.nameSeiteLinks)
+        ' A 0.5 mm edge on one end, as a system with a decimal comma lists it.
+        side.partListArray(16) = "0,5"
+        Dim dir As String = ExportJobTests.EmptyFolder("cncpremill")
+        Dim template As String = Path.Combine(dir, "test.tccnc")
+        File.WriteAllLines(template, {"CNC test layout", "Ext=txt", "</Para>", "<Header>", "RAW $PLRT$ $PBRT$", "</Header>"})
+        INI.Schreiben("CNC", "Export", template, globalVars.iniTelteDex)
+        INI.Schreiben("CNC", "Export_Layout", template, globalVars.iniTelteDex)
+        INI.Schreiben("CNC", "Export_Path", dir, globalVars.iniTelteDex)
+        Global.solriBex.My.MyProject.Forms.partDisplay.cncWriteFindCNCPath()
+
+        ' The top program formats the board, then the bottom program follows; a name starting
+        ' with CNCVARSUNTEN keeps it although it has no work of its own.
+        tcCNC.partCNCUse = cabMath.placePartOnXY(side)
+        tcCNC.writeTop(Path.Combine(dir, "side"))
+        tcCNC.writeBottom(dir & "\CNCVARSUNTEN")
+
+        Assert.Contains("RAW 620 560", File.ReadAllText(Path.Combine(dir, "side.txt")))
+        Assert.Contains("RAW 621.5 560", File.ReadAllText(Path.Combine(dir, "CNCVARSUNTEN.txt")))
+        Directory.Delete(dir, True)
+    End Sub
+
 End Class
