@@ -817,7 +817,7 @@ Partial Module tcCNC
                             workCBottom = workCBottom + 1
                         End If
 
-                    ElseIf dc1.cutoutDepth < 0 And bottomCNC = mitreTop And (dc1.cutoutDepth >= partCNCUse.partThickness Or dc1.cutoutDepth = 1) Then
+                    ElseIf dc1.cutoutDepth < 0 And bottomCNC = mitreTop And (-dc1.cutoutDepth >= partCNCUse.partThickness Or dc1.cutoutDepth = 1) Then
                         If dc1.cutoutType = 1 Or dc1.cutoutType = 101 Then
                             writeVPocketCircle(w, dc1, bottomCNC)
                         ElseIf dc1.cutoutType = 2 Or dc1.cutoutType = 102 Then
@@ -1471,7 +1471,7 @@ Partial Module tcCNC
                             workCBottom = workCBottom + 1
                         End If
 
-                    ElseIf dc1.cutoutDepth < 0 And bottomCNC = mitreTop And (dc1.cutoutDepth >= partCNCUse.partThickness Or dc1.cutoutDepth = 1) Then
+                    ElseIf dc1.cutoutDepth < 0 And bottomCNC = mitreTop And (-dc1.cutoutDepth >= partCNCUse.partThickness Or dc1.cutoutDepth = 1) Then
                         If dc1.cutoutType = 1 Or dc1.cutoutType = 101 Then
                             writeVPocketCircle(w, dc1, bottomCNC)
                         ElseIf dc1.cutoutType = 2 Or dc1.cutoutType = 102 Then
