@@ -320,4 +320,82 @@ Public Class ExportJobTests
         Assert.Equal(entities("2DPlan_1.dxf"), entities("2DPlan_2.dxf"))
     End Sub
 
+    ''' <summary>
+    ''' Writes the CNC programs of the drawn cabinet, top and bottom (name "_B"), with a layout of
+    ''' the given parameter lines and sections; gives the lines of each program by its file name.
+    ''' </summary>
+    Private Shared Function CncPrograms(folder As String, paras As String(), sections As String()) As Dictionary(Of String, String())
+        Dim dir As String = EmptyFolder(folder)
+        Dim template As String = Path.Combine(dir, "test.tccnc")
+        File.WriteAllLines(template, {"CNC test layout", "Ext=txt"}.Concat(paras).Concat({"</Para>", "<Header>", "PART $NAME$", "</Header>"}).Concat(sections))
+        INI.Schreiben("CNC", "Export", template, globalVars.iniTelteDex)
+        INI.Schreiben("CNC", "Export_Layout", template, globalVars.iniTelteDex)
+        INI.Schreiben("CNC", "Export_Layout_Bottom", template, globalVars.iniTelteDex)
+        INI.Schreiben("CNC", "Export_Path", dir, globalVars.iniTelteDex)
+        AnswerDialogsWith("")
+        MainForm.writeCNC()
+        Return Directory.GetFiles(dir, "*.txt", SearchOption.AllDirectories).ToDictionary(Function(f) Path.GetFileName(f), Function(f) File.ReadAllLines(f))
+    End Function
+
+    <Fact>
+    Public Sub CncWithNoHoleTwiceWritesARepeatedHoleOnceOnEveryBoard()
+        If TestRun.RunInOwnProcess(Me) Then Return
+        TestRun.StartBehindLicenceCheck()
+        INI.Schreiben("CNC", "Format", "TRUE", globalVars.iniTelteDex)
+        INI.Schreiben("CNC", "noHoleTwice", "1", globalVars.iniTelteDex)
+        StartWithDrawnCabinet()
+        ' Top and bottom board each get the same 5 mm hole twice, 200/100 from their corner.
+        For Each board In globalVars.cabParameterList(0).cabPartList.Where(Function(p) p.partName = cabConstants.nameBodenOben Or p.partName = cabConstants.nameBodenUnten)
+            Dim corner As vec3DTC = board.partPolygonTop(0)
+            For i As Integer = 1 To 2
+                board.partDrillings.Add(New cabParts.Drilling(corner.x + 200, corner.y + 100, corner.z, corner.x + 200, corner.y + 100, corner.z - 12, 5, 12, "hole", 1000))
+            Next
+        Next
+
+        ' Plain layout, and the TLF layout (Sort=3), which writes each hole again in its Works section.
+        For Each sort As String In {"Sort=0", "Sort=3"}
+            Dim programs = CncPrograms("cncholes", {sort}, {"<HoleV>", "HOLE $X$ $Y$ $T$", "</HoleV>", "<HoleVWorks>", "WORKHOLE $X$ $Y$ $T$", "</HoleVWorks>"})
+            For Each board As String In {"_BodenOben.txt", "_BodenUnten.txt"}
+                Dim lines As String() = programs.Single(Function(p) p.Key.EndsWith(board)).Value
+                Assert.Equal(1, lines.Count(Function(l) l = "HOLE 200 100 12"))
+                If sort = "Sort=3" Then Assert.Equal(1, lines.Count(Function(l) l = "WORKHOLE 200 100 12"))
+            Next
+        Next
+    End Sub
+
+    <Fact>
+    Public Sub CncWritesACutoutThroughFromBelowIntoTheProgramForThroughWork()
+        If TestRun.RunInOwnProcess(Me) Then Return
+        TestRun.StartBehindLicenceCheck()
+        INI.Schreiben("CNC", "Format", "TRUE", globalVars.iniTelteDex)
+        StartWithDrawnCabinet()
+        ' A round cutout through the 19 mm top board, given from its other face (depth -19), as the
+        ' part window stores it. The board has no other work, so through work goes to the top program.
+        Dim cutout As New cabParts.Cutout With {.cutoutType = 1, .cutoutDepth = -19, .cutoutCornerRadius = 30, .cutoutString = "Kreis - 200 / 150 / 30 / 0 / -19"}
+        cutout.cutoutVertices.Add(New vec3DTC(200, 150, 0))
+        globalVars.cabParameterList(0).cabPartList.First(Function(p) p.partName = cabConstants.nameBodenOben).partCutouts.Add(cutout)
+
+        ' Plain layout, and the TLF layout (Sort=3).
+        For Each sort As String In {"Sort=0", "Sort=3"}
+            Dim programs = CncPrograms("cnccutout", {sort}, {"<PocketCircle>", "CIRCLE $X$ $Y$ $T$", "</PocketCircle>"})
+            Assert.Contains("CIRCLE 200 150 19", programs.Single(Function(p) p.Key.EndsWith("_BodenOben.txt")).Value)
+        Next
+    End Sub
+
+    <Fact>
+    Public Sub CncWritesAHoleOfFullDepthFractionAsThroughHole()
+        If TestRun.RunInOwnProcess(Me) Then Return
+        TestRun.StartBehindLicenceCheck()
+        INI.Schreiben("CNC", "Format", "TRUE", globalVars.iniTelteDex)
+        StartWithDrawnCabinet()
+        ' Depth 1 is the whole thickness of the board.
+        Dim board As cabParts = globalVars.cabParameterList(0).cabPartList.First(Function(p) p.partName = cabConstants.nameBodenOben)
+        Dim corner As vec3DTC = board.partPolygonTop(0)
+        board.partDrillings.Add(New cabParts.Drilling(corner.x + 100, corner.y + 100, corner.z, corner.x + 100, corner.y + 100, corner.z - 1, 8, 1, "hole", 1000))
+
+        Dim programs = CncPrograms("cncthrough", {"Sort=0"}, {"<HoleV>", "HOLE $X$ $Y$ $T$", "</HoleV>", "<HoleVThrough>", "THROUGH $X$ $Y$ $T$", "</HoleVThrough>"})
+
+        Assert.Contains("THROUGH 100 100 19", programs.Single(Function(p) p.Key.EndsWith("_BodenOben.txt")).Value)
+    End Sub
+
 End Class
