@@ -104,5 +104,39 @@ namespace PelvaTor.Tests
             }
             finally { form.Dispose(); }
         }
+
+        [Fact]
+        public void ATextureLoadedOnASinglePolygonEverywhereReachesThePartsThatSharedItsTexture()
+        {
+            if (PelvaTorRun.RunInOwnProcess(this)) return;
+            var folder = PelvaTorRun.NewSceneFolder();
+            PelvaTorRun.SetRegistry("TexturPfad", folder);
+            var form = PelvaTorRun.OpenObserver(Path.Combine(folder, "OGL.xml"));
+            try
+            {
+                var scene = form.SceneControlExtension.SceneControl.Scene.SceneContainer;
+                var shared = scene.Traverse<PolygonContainer>().First().Polygons.Last().MaterialExt.TexturePath;
+                var parts = scene.Traverse<PolygonContainer>().Where(c => c.Polygons.Last().MaterialExt.TexturePath == shared).ToArray();
+                Assert.True(parts.Length > 1);
+
+                // A single polygon (as a scene file holds one) with the parts' texture.
+                var panel = new PolygonExtension(parts[0].Polygons.Last().OutlineVertices()) { Name = "Blende" };
+                panel.MaterialExt.TexturePath = shared;
+                scene.AddChild(panel);
+                PelvaTorRun.Call(form, "AddComboboxValues");
+                Field<ComboBoxItem>(form, "comboBoxSceneElements").SelectedItem = "Blende";
+                PelvaTorRun.Pump();
+                Field<CheckBoxItem>(form, "checkBoxChangeEverywhere").Checked = true;
+
+                var image = Path.Combine(folder, "eiche.png");
+                File.Copy(Path.Combine(folder, "holz.png"), image);
+                PelvaTorRun.AnswerFileDialogs(image);
+                PelvaTorRun.Call(form, "buttonLoadTexture_Click", null, EventArgs.Empty);
+
+                Assert.Equal(image, panel.MaterialExt.TexturePath);
+                Assert.All(parts.SelectMany(c => c.Polygons), p => Assert.Equal(image, p.MaterialExt.TexturePath));
+            }
+            finally { form.Dispose(); }
+        }
     }
 }

@@ -1,6 +1,7 @@
 using System;
 using System.IO;
 using System.Runtime.Serialization;
+using CoreExtension.PrimitivesExtension;
 using Xunit;
 
 namespace PelvaTor.Tests
@@ -86,6 +87,27 @@ namespace PelvaTor.Tests
                 Assert.True(locked(file + ".missing"));
             }
             finally { PelvaTorRun.DeleteFolder(Path.GetDirectoryName(file)); }
+        }
+
+        [Fact]
+        public void ASphereWithoutItsBackgroundStaysDrawnWhenGlassyModeChangesTheAlpha()
+        {
+            if (PelvaTorRun.RunInOwnProcess(this)) return;
+            var folder = PelvaTorRun.NewSceneFolder();
+            PelvaTorRun.SetRegistry("TexturPfad", folder);
+            var form = PelvaTorRun.OpenObserver(Path.Combine(folder, "OGL.xml"));
+            try
+            {
+                // A lamp shade whose texture background was removed (varying alpha values).
+                var shade = new SphereExtension { Name = "Lampe", Radius = 100 };
+                shade.MaterialExt.HasVaryingAlphaChannelValues = true;
+                form.SceneControlExtension.SceneControl.Scene.SceneContainer.AddChild(shade);
+                shade.CreateInContext(form.SceneControlExtension.SceneControl.OpenGL);
+
+                PelvaTorRun.Call(form, "buttonItemSetModeGlassy_Click", null, EventArgs.Empty);
+                Assert.True(shade.IsCreatedInContext);
+            }
+            finally { form.Dispose(); }
         }
     }
 }
