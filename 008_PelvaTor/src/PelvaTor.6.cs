@@ -586,50 +586,26 @@ namespace PelvaTor
             {
                 // Elements whose names mark glass, and textures named glas.jpg, get an alpha of 76
                 // out of 255 so they render see-through.
-                if (element.Name.Contains("_Glas_") || element.Name.Contains("_Glasboden_") ||
-                    element.Name.Contains("_GlasTuer_"))
+                var isGlass = element.Name.Contains("_Glas_") || element.Name.Contains("_Glasboden_") ||
+                    element.Name.Contains("_GlasTuer_");
+                PolygonContainer polyCont = element as PolygonContainer;
+                if (polyCont != null)
                 {
-                    PolygonContainer polyCont = element as PolygonContainer;
-                    if (polyCont != null)
+                    foreach (PolygonExtension polygon in polyCont.Polygons)
                     {
-                        foreach (PolygonExtension polygon in polyCont.Polygons)
+                        if (isGlass || polygon.MaterialExt.TexturePath.Contains("glas.jpg"))
                         {
                             polygon.MaterialExt.AlphaChannelValue = 76;
-
-                            if (polygon.MaterialExt.TexturePath != ".bmp")
-                            {
-                                var singleInCharList = polygon.MaterialExt.TexturePath.First();
-                                if (singleInCharList.ToString() == ".")
-                                {
-                                    string newTexturePathName = texturePath + polygon.MaterialExt.TexturePath.Substring(1,
-                                        polygon.MaterialExt.TexturePath.Length - 1);
-                                    polygon.MaterialExt.TexturePath = newTexturePathName;
-                                }
-                            }
                         }
-                    }
-                }
-                else
-                {
-                    PolygonContainer polyCont = element as PolygonContainer;
-                    if (polyCont != null)
-                    {
-                        foreach (PolygonExtension polygon in polyCont.Polygons)
-                        {
-                            if (polygon.MaterialExt.TexturePath.Contains("glas.jpg"))
-                            {
-                                polygon.MaterialExt.AlphaChannelValue = 76;
-                            }
 
-                            if (polygon.MaterialExt.TexturePath != ".bmp")
+                        if (polygon.MaterialExt.TexturePath != ".bmp")
+                        {
+                            var singleInCharList = polygon.MaterialExt.TexturePath.First();
+                            if (singleInCharList.ToString() == ".")
                             {
-                                var singleInCharList = polygon.MaterialExt.TexturePath.First();
-                                if (singleInCharList.ToString() == ".")
-                                {
-                                    string newTexturePathName = texturePath + polygon.MaterialExt.TexturePath.Substring(1,
-                                        polygon.MaterialExt.TexturePath.Length - 1);
-                                    polygon.MaterialExt.TexturePath = newTexturePathName;
-                                }
+                                string newTexturePathName = texturePath + polygon.MaterialExt.TexturePath.Substring(1,
+                                    polygon.MaterialExt.TexturePath.Length - 1);
+                                polygon.MaterialExt.TexturePath = newTexturePathName;
                             }
                         }
                     }
