@@ -260,40 +260,35 @@ namespace PelvaTor
             outlineLine1.Color = new GLColor(1, 0, 0, 1f);
             outlineLine1.IsEnabled = true;
             outlineLine1.Name = "LightSourceOutline";
-            var leftSrcOutline = outlineLine1;
-            _lightSourcesOutlines.AddChild(leftSrcOutline);
+            _lightSourcesOutlines.AddChild(outlineLine1);
 
             var outlineLine2 = new Line {Start = light.Position, End = new Vertex(light.Position.X - (0.5f + 1.0f * (light.Intensity / 5000)), light.Position.Y, light.Position.Z - (0.5f + 1.0f * (light.Intensity / 5000)))};
             outlineLine2.LineWidth = 1.0f;
             outlineLine2.Color = new GLColor(1, 0, 0, 1f);
             outlineLine2.IsEnabled = true;
             outlineLine2.Name = "LightSourceOutline";
-            var topLeftSrcOutline = outlineLine2;
-            _lightSourcesOutlines.AddChild(topLeftSrcOutline);
+            _lightSourcesOutlines.AddChild(outlineLine2);
 
             var outlineLine3 = new Line {Start = light.Position, End = new Vertex(light.Position.X + (0.5f + 1.0f * (light.Intensity / 5000)), light.Position.Y, light.Position.Z - (0.5f + 1.0f * (light.Intensity / 5000)))};
             outlineLine3.LineWidth = 1.0f;
             outlineLine3.Color = new GLColor(1, 0, 0, 1f);
             outlineLine3.IsEnabled = true;
             outlineLine3.Name = "LightSourceOutline";
-            var topRightSrcOutline = outlineLine3;
-            _lightSourcesOutlines.AddChild(topRightSrcOutline);
+            _lightSourcesOutlines.AddChild(outlineLine3);
 
             var outlineLine4 = new Line { Start = light.Position, End = new Vertex(light.Position.X, light.Position.Y - (0.5f + 1.0f * (light.Intensity / 5000)), light.Position.Z - (0.5f + 1.0f * (light.Intensity / 5000))) };
             outlineLine4.LineWidth = 1.0f;
             outlineLine4.Color = new GLColor(1, 0, 0, 1f);
             outlineLine4.IsEnabled = true;
             outlineLine4.Name = "LightSourceOutline";
-            var bottomRightSrcOutline = outlineLine4;
-            _lightSourcesOutlines.AddChild(bottomRightSrcOutline);
+            _lightSourcesOutlines.AddChild(outlineLine4);
 
             var outlineLine5 = new Line { Start = light.Position, End = new Vertex(light.Position.X, light.Position.Y + (0.5f + 1.0f * (light.Intensity / 5000)), light.Position.Z - (0.5f + 1.0f * (light.Intensity / 5000))) };
             outlineLine5.LineWidth = 1.0f;
             outlineLine5.Color = new GLColor(1, 0, 0, 1f);
             outlineLine5.IsEnabled = true;
             outlineLine5.Name = "LightSourceOutline";
-            var bottomLeftSrcOutline = outlineLine5;
-            _lightSourcesOutlines.AddChild(bottomLeftSrcOutline);
+            _lightSourcesOutlines.AddChild(outlineLine5);
         }
 
         /// <summary>
@@ -307,40 +302,35 @@ namespace PelvaTor
             outlineLine1.Color = new GLColor(1, 1, 0, 1f);
             outlineLine1.IsEnabled = true;
             outlineLine1.Name = "LightSourceOutline";
-            var leftSrcOutline = outlineLine1;
-            _activeLightSourceOutline.AddChild(leftSrcOutline);
+            _activeLightSourceOutline.AddChild(outlineLine1);
 
             var outlineLine2 = new Line { Start = light.Position, End = new Vertex(light.Position.X - (0.5f + 1.0f * (light.Intensity / 5000)), light.Position.Y, light.Position.Z - (0.5f + 1.0f * (light.Intensity / 5000))) };
             outlineLine2.LineWidth = 1.0f;
             outlineLine2.Color = new GLColor(1, 1, 0, 1f);
             outlineLine2.IsEnabled = true;
             outlineLine2.Name = "LightSourceOutline";
-            var topLeftSrcOutline = outlineLine2;
-            _activeLightSourceOutline.AddChild(topLeftSrcOutline);
+            _activeLightSourceOutline.AddChild(outlineLine2);
 
             var outlineLine3 = new Line { Start = light.Position, End = new Vertex(light.Position.X + (0.5f + 1.0f * (light.Intensity / 5000)), light.Position.Y, light.Position.Z - (0.5f + 1.0f * (light.Intensity / 5000))) };
             outlineLine3.LineWidth = 1.0f;
             outlineLine3.Color = new GLColor(1, 1, 0, 1f);
             outlineLine3.IsEnabled = true;
             outlineLine3.Name = "LightSourceOutline";
-            var topRightSrcOutline = outlineLine3;
-            _activeLightSourceOutline.AddChild(topRightSrcOutline);
+            _activeLightSourceOutline.AddChild(outlineLine3);
 
             var outlineLine4 = new Line { Start = light.Position, End = new Vertex(light.Position.X, light.Position.Y - (0.5f + 1.0f * (light.Intensity / 5000)), light.Position.Z - (0.5f + 1.0f * (light.Intensity / 5000))) };
             outlineLine4.LineWidth = 1.0f;
             outlineLine4.Color = new GLColor(1, 1, 0, 1f);
             outlineLine4.IsEnabled = true;
             outlineLine4.Name = "LightSourceOutline";
-            var bottomRightSrcOutline = outlineLine4;
-            _activeLightSourceOutline.AddChild(bottomRightSrcOutline);
+            _activeLightSourceOutline.AddChild(outlineLine4);
 
             var outlineLine5 = new Line { Start = light.Position, End = new Vertex(light.Position.X, light.Position.Y + (0.5f + 1.0f * (light.Intensity / 5000)), light.Position.Z - (0.5f + 1.0f * (light.Intensity / 5000))) };
             outlineLine5.LineWidth = 1.0f;
             outlineLine5.Color = new GLColor(1, 1, 0, 1f);
             outlineLine5.IsEnabled = true;
             outlineLine5.Name = "LightSourceOutline";
-            var bottomLeftSrcOutline = outlineLine5;
-            _activeLightSourceOutline.AddChild(bottomLeftSrcOutline);
+            _activeLightSourceOutline.AddChild(outlineLine5);
         }
 
         private void timerUpdateRayTracingProgress_Tick(object sender, EventArgs e)
