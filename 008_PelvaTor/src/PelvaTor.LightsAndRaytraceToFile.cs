@@ -253,7 +253,7 @@ namespace PelvaTor
             // Each marker arm has the length 0.5 + Intensity / 5000, so an intensity of 5000 gives
             // 1.5. The arms drop that far in Z from the light, one straight down and four leaning
             // toward -X, +X, -Y and +Y, which draws a pyramid outline.
-            var outlineLine1 = new Line {Start = light.Position , End = new Vertex(light.Position.X, light.Position.Y, light.Position.Z - (0.5f + 1.0f * (light.Intensity / 5000)))};
+            var outlineLine1 = new Line {Start = light.Position , End = new Vertex(light.Position.X, light.Position.Y, light.Position.Z - (RayLenghtLightOutline + 1.0f * (light.Intensity / 5000)))};
             outlineLine1.LineWidth = 1.0f;
             // Red marks lights that are not selected. The selected light is drawn in yellow by
             // SetActiveLightSourceOutline.
@@ -262,28 +262,28 @@ namespace PelvaTor
             outlineLine1.Name = "LightSourceOutline";
             _lightSourcesOutlines.AddChild(outlineLine1);
 
-            var outlineLine2 = new Line {Start = light.Position, End = new Vertex(light.Position.X - (0.5f + 1.0f * (light.Intensity / 5000)), light.Position.Y, light.Position.Z - (0.5f + 1.0f * (light.Intensity / 5000)))};
+            var outlineLine2 = new Line {Start = light.Position, End = new Vertex(light.Position.X - (RayLenghtLightOutline + 1.0f * (light.Intensity / 5000)), light.Position.Y, light.Position.Z - (RayLenghtLightOutline + 1.0f * (light.Intensity / 5000)))};
             outlineLine2.LineWidth = 1.0f;
             outlineLine2.Color = new GLColor(1, 0, 0, 1f);
             outlineLine2.IsEnabled = true;
             outlineLine2.Name = "LightSourceOutline";
             _lightSourcesOutlines.AddChild(outlineLine2);
 
-            var outlineLine3 = new Line {Start = light.Position, End = new Vertex(light.Position.X + (0.5f + 1.0f * (light.Intensity / 5000)), light.Position.Y, light.Position.Z - (0.5f + 1.0f * (light.Intensity / 5000)))};
+            var outlineLine3 = new Line {Start = light.Position, End = new Vertex(light.Position.X + (RayLenghtLightOutline + 1.0f * (light.Intensity / 5000)), light.Position.Y, light.Position.Z - (RayLenghtLightOutline + 1.0f * (light.Intensity / 5000)))};
             outlineLine3.LineWidth = 1.0f;
             outlineLine3.Color = new GLColor(1, 0, 0, 1f);
             outlineLine3.IsEnabled = true;
             outlineLine3.Name = "LightSourceOutline";
             _lightSourcesOutlines.AddChild(outlineLine3);
 
-            var outlineLine4 = new Line { Start = light.Position, End = new Vertex(light.Position.X, light.Position.Y - (0.5f + 1.0f * (light.Intensity / 5000)), light.Position.Z - (0.5f + 1.0f * (light.Intensity / 5000))) };
+            var outlineLine4 = new Line { Start = light.Position, End = new Vertex(light.Position.X, light.Position.Y - (RayLenghtLightOutline + 1.0f * (light.Intensity / 5000)), light.Position.Z - (RayLenghtLightOutline + 1.0f * (light.Intensity / 5000))) };
             outlineLine4.LineWidth = 1.0f;
             outlineLine4.Color = new GLColor(1, 0, 0, 1f);
             outlineLine4.IsEnabled = true;
             outlineLine4.Name = "LightSourceOutline";
             _lightSourcesOutlines.AddChild(outlineLine4);
 
-            var outlineLine5 = new Line { Start = light.Position, End = new Vertex(light.Position.X, light.Position.Y + (0.5f + 1.0f * (light.Intensity / 5000)), light.Position.Z - (0.5f + 1.0f * (light.Intensity / 5000))) };
+            var outlineLine5 = new Line { Start = light.Position, End = new Vertex(light.Position.X, light.Position.Y + (RayLenghtLightOutline + 1.0f * (light.Intensity / 5000)), light.Position.Z - (RayLenghtLightOutline + 1.0f * (light.Intensity / 5000))) };
             outlineLine5.LineWidth = 1.0f;
             outlineLine5.Color = new GLColor(1, 0, 0, 1f);
             outlineLine5.IsEnabled = true;
@@ -297,35 +297,35 @@ namespace PelvaTor
         /// </summary>
         private void SetActiveLightSourceOutline(LightExtension light)
         {
-            var outlineLine1 = new Line { Start = light.Position, End = new Vertex(light.Position.X, light.Position.Y, light.Position.Z - (0.5f + 1.0f * (light.Intensity / 5000))) };
+            var outlineLine1 = new Line { Start = light.Position, End = new Vertex(light.Position.X, light.Position.Y, light.Position.Z - (RayLenghtLightOutline + 1.0f * (light.Intensity / 5000))) };
             outlineLine1.LineWidth = 1.0f;
             outlineLine1.Color = new GLColor(1, 1, 0, 1f);
             outlineLine1.IsEnabled = true;
             outlineLine1.Name = "LightSourceOutline";
             _activeLightSourceOutline.AddChild(outlineLine1);
 
-            var outlineLine2 = new Line { Start = light.Position, End = new Vertex(light.Position.X - (0.5f + 1.0f * (light.Intensity / 5000)), light.Position.Y, light.Position.Z - (0.5f + 1.0f * (light.Intensity / 5000))) };
+            var outlineLine2 = new Line { Start = light.Position, End = new Vertex(light.Position.X - (RayLenghtLightOutline + 1.0f * (light.Intensity / 5000)), light.Position.Y, light.Position.Z - (RayLenghtLightOutline + 1.0f * (light.Intensity / 5000))) };
             outlineLine2.LineWidth = 1.0f;
             outlineLine2.Color = new GLColor(1, 1, 0, 1f);
             outlineLine2.IsEnabled = true;
             outlineLine2.Name = "LightSourceOutline";
             _activeLightSourceOutline.AddChild(outlineLine2);
 
-            var outlineLine3 = new Line { Start = light.Position, End = new Vertex(light.Position.X + (0.5f + 1.0f * (light.Intensity / 5000)), light.Position.Y, light.Position.Z - (0.5f + 1.0f * (light.Intensity / 5000))) };
+            var outlineLine3 = new Line { Start = light.Position, End = new Vertex(light.Position.X + (RayLenghtLightOutline + 1.0f * (light.Intensity / 5000)), light.Position.Y, light.Position.Z - (RayLenghtLightOutline + 1.0f * (light.Intensity / 5000))) };
             outlineLine3.LineWidth = 1.0f;
             outlineLine3.Color = new GLColor(1, 1, 0, 1f);
             outlineLine3.IsEnabled = true;
             outlineLine3.Name = "LightSourceOutline";
             _activeLightSourceOutline.AddChild(outlineLine3);
 
-            var outlineLine4 = new Line { Start = light.Position, End = new Vertex(light.Position.X, light.Position.Y - (0.5f + 1.0f * (light.Intensity / 5000)), light.Position.Z - (0.5f + 1.0f * (light.Intensity / 5000))) };
+            var outlineLine4 = new Line { Start = light.Position, End = new Vertex(light.Position.X, light.Position.Y - (RayLenghtLightOutline + 1.0f * (light.Intensity / 5000)), light.Position.Z - (RayLenghtLightOutline + 1.0f * (light.Intensity / 5000))) };
             outlineLine4.LineWidth = 1.0f;
             outlineLine4.Color = new GLColor(1, 1, 0, 1f);
             outlineLine4.IsEnabled = true;
             outlineLine4.Name = "LightSourceOutline";
             _activeLightSourceOutline.AddChild(outlineLine4);
 
-            var outlineLine5 = new Line { Start = light.Position, End = new Vertex(light.Position.X, light.Position.Y + (0.5f + 1.0f * (light.Intensity / 5000)), light.Position.Z - (0.5f + 1.0f * (light.Intensity / 5000))) };
+            var outlineLine5 = new Line { Start = light.Position, End = new Vertex(light.Position.X, light.Position.Y + (RayLenghtLightOutline + 1.0f * (light.Intensity / 5000)), light.Position.Z - (RayLenghtLightOutline + 1.0f * (light.Intensity / 5000))) };
             outlineLine5.LineWidth = 1.0f;
             outlineLine5.Color = new GLColor(1, 1, 0, 1f);
             outlineLine5.IsEnabled = true;
