@@ -556,27 +556,24 @@ namespace PelvaTor
 
             foreach (var c in container)
             {
-                if (c is PolygonContainer)
+                if (c is PolygonContainer polygonContainer)
                 {
-                    var polyC = c as PolygonContainer;
-                    polyC.Polygons.Last().UpdateUVs();
-                    polyC.Polygons.First().UpdateUVs();
-                    polyC.Unfreeze(SceneControlExtension.SceneControl.OpenGL);
+                    polygonContainer.Polygons.Last().UpdateUVs();
+                    polygonContainer.Polygons.First().UpdateUVs();
+                    polygonContainer.Unfreeze(SceneControlExtension.SceneControl.OpenGL);
                 }
-                else if (c is PolygonExtension)
+                else if (c is PolygonExtension polygon)
                 {
-                    var polyC = c as PolygonExtension;
-                    polyC.UpdateUVs();
-                    polyC.Unfreeze(SceneControlExtension.SceneControl.OpenGL);
+                    polygon.UpdateUVs();
+                    polygon.Unfreeze(SceneControlExtension.SceneControl.OpenGL);
                 }
-                else if (c is SphereExtension)
+                else if (c is SphereExtension sphere)
                 {
-                    var polyC = c as SphereExtension;
                     // The sphere is destroyed in the GL context before its UVs change and
                     // recreated afterwards, so the new coordinates are used.
-                    polyC.DestroyInContext(SceneControlExtension.SceneControl.OpenGL);
-                    polyC.UpdateUVs();
-                    polyC.CreateInContext(SceneControlExtension.SceneControl.OpenGL);
+                    sphere.DestroyInContext(SceneControlExtension.SceneControl.OpenGL);
+                    sphere.UpdateUVs();
+                    sphere.CreateInContext(SceneControlExtension.SceneControl.OpenGL);
                 }
             }
         }
