@@ -229,7 +229,7 @@ namespace PelvaTor
             UncheckModeButtons();
 
             // show loading info message on footer panel
-            ProcessMessageOnFooterPanel(MultiLang.ml.ml_string(HeightOffset, "Switching to Glassy Mode"));
+            ProcessMessageOnFooterPanel(MultiLang.ml.ml_string(173, "Switching to Glassy Mode"));
 
             // switch visualization mode to shaded with call of the method in the scene control extension
             SceneControlExtension.SetModeGouraudShading();
