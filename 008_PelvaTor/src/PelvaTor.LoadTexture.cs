@@ -36,7 +36,7 @@ namespace PelvaTor
             {
                 // The dialog shows all files, so the file type is checked by extension after
                 // selection rather than by the filter.
-                OpenFileDialog f = new OpenFileDialog
+                OpenFileDialog openFileDialog = new OpenFileDialog
                 {
                     Filter = @"All files (*.*)|*.*"
                 };
@@ -46,17 +46,15 @@ namespace PelvaTor
                 // footer, and the handler does not rethrow.
                 try
                 {
-                    if (f.ShowDialog() == DialogResult.OK)
+                    if (openFileDialog.ShowDialog() == DialogResult.OK)
                     {
-                        var _selectedFileName = f.FileName;
-                        if (_currentSelectedSceneElement is PolygonContainer)
+                        var selectedFileName = openFileDialog.FileName;
+                        if (_currentSelectedSceneElement is PolygonContainer container)
                         {
-                            var container = _currentSelectedSceneElement as PolygonContainer;
-
                             // Path.GetExtension returns null only for a null path; a file without
                             // an extension yields an empty string, which fails the type check
                             // below and gets the same message.
-                            var extension = Path.GetExtension(_selectedFileName);
+                            var extension = Path.GetExtension(selectedFileName);
                             if (extension == null)
                             {
                                 ProcessInfoMessageOnFooterPanel(MultiLang.ml.ml_string(505,
@@ -82,14 +80,14 @@ namespace PelvaTor
                                     // both levels.
                                     foreach (var p in container.Polygons)
                                     {
-                                        p.MaterialExt.TexturePath = _selectedFileName;
+                                        p.MaterialExt.TexturePath = selectedFileName;
                                         p.MaterialExt.HasVaryingAlphaChannelValues = false;
                                         // Each element gets the same reset values: alpha variation
                                         // off and a background-removal range of 50.
                                         p.MaterialExt.TransparentBackgroundRemovalValueRange = 50;
                                         foreach (var t in p.Triangles)
                                         {
-                                            t.MaterialExt.TexturePath = _selectedFileName;
+                                            t.MaterialExt.TexturePath = selectedFileName;
                                             t.MaterialExt.HasVaryingAlphaChannelValues = false;
                                             t.MaterialExt.TransparentBackgroundRemovalValueRange = 50;
                                         }
@@ -111,11 +109,9 @@ namespace PelvaTor
                                 }
                             }
                         }
-                        else if (_currentSelectedSceneElement is PolygonExtension)
+                        else if (_currentSelectedSceneElement is PolygonExtension polygon)
                         {
-                            var container = _currentSelectedSceneElement as PolygonExtension;
-
-                            var extension = Path.GetExtension(_selectedFileName);
+                            var extension = Path.GetExtension(selectedFileName);
                             if (extension == null)
                             {
                                 ProcessInfoMessageOnFooterPanel(MultiLang.ml.ml_string(505,
@@ -131,12 +127,12 @@ namespace PelvaTor
 
                                     // The old path must be read before it is overwritten on the
                                     // next line.
-                                    var originTexturePath = container.MaterialExt.TexturePath;
-                                    container.MaterialExt.TexturePath = _selectedFileName;
-                                    container.MaterialExt.HasVaryingAlphaChannelValues = false;
-                                    container.MaterialExt.TransparentBackgroundRemovalValueRange = 50;
+                                    var originTexturePath = polygon.MaterialExt.TexturePath;
+                                    polygon.MaterialExt.TexturePath = selectedFileName;
+                                    polygon.MaterialExt.HasVaryingAlphaChannelValues = false;
+                                    polygon.MaterialExt.TransparentBackgroundRemovalValueRange = 50;
                                     sliderTextureAlpha.Enabled = true;
-                                    ChangeTexture(container, originTexturePath,false);
+                                    ChangeTexture(polygon, originTexturePath,false);
                                 }
                                 else
                                 {
@@ -145,11 +141,9 @@ namespace PelvaTor
                                 }
                             }
                         }
-                        else if (_currentSelectedSceneElement is SphereExtension)
+                        else if (_currentSelectedSceneElement is SphereExtension sphere)
                         {
-                            var container = _currentSelectedSceneElement as SphereExtension;
-
-                            var extension = Path.GetExtension(_selectedFileName);
+                            var extension = Path.GetExtension(selectedFileName);
                             if (extension == null)
                             {
                                 ProcessInfoMessageOnFooterPanel(MultiLang.ml.ml_string(505,
@@ -165,12 +159,12 @@ namespace PelvaTor
 
                                     // The old path must be read before it is overwritten on the
                                     // next line.
-                                    var originTexturePath = container.MaterialExt.TexturePath;
-                                    container.MaterialExt.TexturePath = _selectedFileName;
-                                    container.MaterialExt.HasVaryingAlphaChannelValues = false;
-                                    container.MaterialExt.TransparentBackgroundRemovalValueRange = 50;
+                                    var originTexturePath = sphere.MaterialExt.TexturePath;
+                                    sphere.MaterialExt.TexturePath = selectedFileName;
+                                    sphere.MaterialExt.HasVaryingAlphaChannelValues = false;
+                                    sphere.MaterialExt.TransparentBackgroundRemovalValueRange = 50;
                                     sliderTextureAlpha.Enabled = true;
-                                    ChangeTexture(container, originTexturePath,false);
+                                    ChangeTexture(sphere, originTexturePath,false);
                                 }
                                 else
                                 {
