@@ -205,7 +205,7 @@ namespace PelvaTor
 					this.sliderTextureAlpha.Enabled = !lastPolygon.MaterialExt.HasVaryingAlphaChannelValues;
 
 					this.switchButtonSceneElementVisibility.Value = polyTemp.IsEnabled;
-					this.sliderItemTextureBackgroundRemoveAccuracy.Value = (int)lastPolygon.MaterialExt.TransparentBackgroundRemovalValueRange;
+					this.sliderItemTextureBackgroundRemoveAccuracy.Value = lastPolygon.MaterialExt.TransparentBackgroundRemovalValueRange;
 
 					_comboBoxSelectedIndexHasChanged = false;
 				}
@@ -227,7 +227,7 @@ namespace PelvaTor
 					this.sliderTextureAlpha.Text = this.sliderTextureAlpha.Value.ToString();
 					this.sliderTextureAlpha.Enabled = !polyTemp.MaterialExt.HasVaryingAlphaChannelValues;
 					this.switchButtonSceneElementVisibility.Value = polyTemp.IsEnabled;
-					this.sliderItemTextureBackgroundRemoveAccuracy.Value = (int)polyTemp.MaterialExt.TransparentBackgroundRemovalValueRange;
+					this.sliderItemTextureBackgroundRemoveAccuracy.Value = polyTemp.MaterialExt.TransparentBackgroundRemovalValueRange;
 
 					_comboBoxSelectedIndexHasChanged = false;
 
@@ -250,7 +250,7 @@ namespace PelvaTor
 					this.sliderTextureAlpha.Text = this.sliderTextureAlpha.Value.ToString();
 					this.sliderTextureAlpha.Enabled = !sphereTemp.MaterialExt.HasVaryingAlphaChannelValues;
 					this.switchButtonSceneElementVisibility.Value = sphereTemp.IsEnabled;
-					this.sliderItemTextureBackgroundRemoveAccuracy.Value = (int)sphereTemp.MaterialExt.TransparentBackgroundRemovalValueRange;
+					this.sliderItemTextureBackgroundRemoveAccuracy.Value = sphereTemp.MaterialExt.TransparentBackgroundRemovalValueRange;
 
 					_comboBoxSelectedIndexHasChanged = false;
 				}
