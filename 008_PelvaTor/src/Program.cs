@@ -82,7 +82,7 @@ namespace PelvaTor
 
                 var silentUIMode = false;
                 var defFileLocation = "";
-                var se = new SceneSettings();
+                var sceneSettings = new SceneSettings();
                 logger.Debug("SceneSetting.cs is created successfully");
 
                 var convertRayTracingImageResultToGrayByDefault = false;
@@ -109,14 +109,14 @@ namespace PelvaTor
                             silentUIMode = true;
                             defFileLocation = args[i + 1];
 
-                            se.RayTracingImageFormat = ImageFormat.Bmp;
+                            sceneSettings.RayTracingImageFormat = ImageFormat.Bmp;
                             // The image name gets the format name as its extension, so "render"
                             // becomes "render.Bmp".
-                            se.RayTracingImage = args[i + 2] + "." + se.RayTracingImageFormat;
-                            se.RayTracingImageWidth = Convert.ToInt32(args[i + 3]);
-                            se.RayTracingImageHeight = Convert.ToInt32(args[i + 4]);
-                            se.MultiSampling = Convert.ToInt32(args[i + 5]);
-                            se.TextOnImage = "";
+                            sceneSettings.RayTracingImage = args[i + 2] + "." + sceneSettings.RayTracingImageFormat;
+                            sceneSettings.RayTracingImageWidth = Convert.ToInt32(args[i + 3]);
+                            sceneSettings.RayTracingImageHeight = Convert.ToInt32(args[i + 4]);
+                            sceneSettings.MultiSampling = Convert.ToInt32(args[i + 5]);
+                            sceneSettings.TextOnImage = "";
                             // "0" gives false and any other integer gives true.
                             convertRayTracingImageResultToGrayByDefault = Convert.ToBoolean(Convert.ToInt16(args[i + 6]));
                             break;
@@ -138,14 +138,14 @@ namespace PelvaTor
                         logger.Debug("DebuggerForm started");
                     }
                     //startup form
-                    var _pelvator = new PelvaTor(folder, left, top); //load TurnCAD app
-                    _pelvator.Show();
+                    var pelvator = new PelvaTor(folder, left, top); //load TurnCAD app
+                    pelvator.Show();
                     logger.Debug("PelvaTor started");
                     //debug console
                     if (AdminConsoleForm != null)
                     {
                         // Closing the main form also closes the debug console.
-                        _pelvator.FormClosed += AdminConsoleForm.CloseConsoleForm;
+                        pelvator.FormClosed += AdminConsoleForm.CloseConsoleForm;
                     }
                     //start app
                     Application.Run();
@@ -166,7 +166,7 @@ namespace PelvaTor
                     logger.Debug("PelvaTor SilentMode will start to process");
                     // Nothing here shows or keeps the form; the constructor alone drives the
                     // silent render.
-                    new PelvaTor(defFileLocation, se, convertRayTracingImageResultToGrayByDefault); //load TurnCAD app silent mode
+                    new PelvaTor(defFileLocation, sceneSettings, convertRayTracingImageResultToGrayByDefault); //load TurnCAD app silent mode
                     Application.Run();
                     logger.Debug("PelvaTor initialized and running in SilentMode");
                 }
@@ -175,8 +175,8 @@ namespace PelvaTor
                     Application.EnableVisualStyles();
                     Application.SetCompatibleTextRenderingDefault(false);
                     //startup form
-                    var _pelvator = new PelvaTor(true);
-                    _pelvator.Show();
+                    var pelvator = new PelvaTor(true);
+                    pelvator.Show();
                     logger.Debug("PelvaTor started");
 
 
