@@ -297,7 +297,7 @@ namespace Obdatix.NCAD.Automation
                 Marshal.Copy(text, 0, buffer, text.Length);
                 COPYDATASTRUCT cds = new COPYDATASTRUCT { dwData = new IntPtr(notification), cbData = text.Length, lpData = buffer };
                 Marshal.StructureToPtr(cds, copyData, false);
-                Message m = Message.Create(_messageForm.Handle, NcadConnection.WM_COPYDATA, new IntPtr(_connection.Hwnd.ToInt64()), copyData);
+                Message m = Message.Create(_messageForm.Handle, NcadConnection.WM_COPYDATA, _connection.Hwnd, copyData);
                 _messageForm.Receive(ref m);
             }
             finally

@@ -32,7 +32,7 @@ namespace Obdatix.NCAD.Automation
             get
             {
                 // A missing key yields null instead of throwing.
-                return (T)((_items.TryGetValue(key, out T value)) ? value : null);
+                return _items.TryGetValue(key, out T value) ? value : null;
             }
             internal set
             {
