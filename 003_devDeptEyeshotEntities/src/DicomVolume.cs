@@ -772,7 +772,7 @@ namespace devDept.Eyeshot.Entities
         /// <returns>A clone copy of current item.</returns>
         public override object Clone()
         {
-            return new DicomVolume((DicomVolume)this, false);
+            return new DicomVolume(this, false);
         }
 
         /// <summary>
@@ -782,7 +782,7 @@ namespace devDept.Eyeshot.Entities
         public override object CloneWithTessellation()
         {
             // A tessellation is worth keeping only when no full regen is pending.
-            return new DicomVolume((DicomVolume)this, RegenMode != regenType.RegenAndCompile);
+            return new DicomVolume(this, RegenMode != regenType.RegenAndCompile);
         }
 
         /// <summary>
