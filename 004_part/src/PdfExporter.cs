@@ -40,7 +40,7 @@ internal sealed class PdfExporter
 
             // A zero code means success. Any other code is reported through messages and null is
             // returned.
-            uint errorCode = exporter.exportToPRCStreams((PRCExportParams)exportParams, streams);
+            uint errorCode = exporter.exportToPRCStreams(exportParams, streams);
             if (errorCode != 0u)
             {
                 string errorText = exporter.exportPdfErrorCode(errorCode);
