@@ -322,7 +322,7 @@ namespace devDept.Eyeshot.Entities
             set
             {
                 transferFunctionKeys = value;
-                SetTransferFunctionDirty(true);
+                SetTransferTextureDirty(true);
 
                 // Same rule as SliceData: a stronger pending regen is kept.
                 if (RegenMode == regenType.NotNeeded)
@@ -426,7 +426,7 @@ namespace devDept.Eyeshot.Entities
             // The mode is recorded only after sampling succeeds, so an exception from a custom
             // curve leaves the previous mode in place.
             SetTransferFunctionInterpolationMode(transferFunctionInterpolationMode);
-            SetTransferFunctionDirty(true);
+            SetTransferTextureDirty(true);
 
             if (RegenMode == regenType.NotNeeded)
             {
@@ -437,7 +437,7 @@ namespace devDept.Eyeshot.Entities
         /// <summary>
         /// True when the volume texture is missing or has been marked dirty by SliceData.
         /// </summary>
-        private bool TransferFunctionDirty()
+        private bool VolumeTextureDirty()
         {
             return _volumeTexture == null || _volumeTextureIsDirty;
         }
@@ -451,12 +451,12 @@ namespace devDept.Eyeshot.Entities
         /// True when the transfer texture is missing or has been marked dirty by the keys or the
         /// curve.
         /// </summary>
-        private bool TransferStructureDirty()
+        private bool TransferTextureDirty()
         {
             return _transferTexture == null || _transferTextureIsDirty;
         }
 
-        private void SetTransferFunctionDirty(bool value)
+        private void SetTransferTextureDirty(bool value)
         {
             _transferTextureIsDirty = value;
         }
@@ -502,14 +502,14 @@ namespace devDept.Eyeshot.Entities
         {
             // Each texture is rebuilt only when it is missing or marked dirty, and the old one is
             // disposed before being replaced.
-            if (TransferStructureDirty())
+            if (TransferTextureDirty())
             {
                 _transferTexture?.Dispose();
                 _transferTexture = rc.CreateTexture1D(CreateTransferFunction(), textureFilteringFunctionType.Linear, textureFilteringFunctionType.Linear, true, false);
-                SetTransferFunctionDirty(false);
+                SetTransferTextureDirty(false);
             }
 
-            if (TransferFunctionDirty())
+            if (VolumeTextureDirty())
             {
                 _volumeTexture?.Dispose();
                 _volumeTexture = rc.CreateTexture3D(this.SliceData, textureFilteringFunctionType.Linear, textureFilteringFunctionType.Linear);
