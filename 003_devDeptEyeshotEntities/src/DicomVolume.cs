@@ -684,7 +684,7 @@ namespace devDept.Eyeshot.Entities
         /// </summary>
         private static float[] CreateVerticesArray(Point3D volumeExtent, Transformation transformation)
         {
-            int floatIndex;
+            int cornerIndex;
             var xPos = volumeExtent.X;
             var yPos = volumeExtent.Y;
             var zPos = volumeExtent.Z;
@@ -700,17 +700,17 @@ namespace devDept.Eyeshot.Entities
                     new Point3D(-xPos, yPos, zPos),
             };
 
-            float[] _cubeVertices = new float[8 * 3];
+            float[] cubeVertices = new float[8 * 3];
 
-            for (floatIndex = 0; floatIndex < 8; floatIndex++)
+            for (cornerIndex = 0; cornerIndex < 8; cornerIndex++)
             {
-                volumeCubeVertices[floatIndex].TransformBy(transformation);
-                _cubeVertices[floatIndex * 3] = (float)volumeCubeVertices[floatIndex].X;
-                _cubeVertices[floatIndex * 3 + 1] = (float)volumeCubeVertices[floatIndex].Y;
-                _cubeVertices[floatIndex * 3 + 2] = (float)volumeCubeVertices[floatIndex].Z;
+                volumeCubeVertices[cornerIndex].TransformBy(transformation);
+                cubeVertices[cornerIndex * 3] = (float)volumeCubeVertices[cornerIndex].X;
+                cubeVertices[cornerIndex * 3 + 1] = (float)volumeCubeVertices[cornerIndex].Y;
+                cubeVertices[cornerIndex * 3 + 2] = (float)volumeCubeVertices[cornerIndex].Z;
             }
 
-            return _cubeVertices;
+            return cubeVertices;
         }
 
         /// <summary>
