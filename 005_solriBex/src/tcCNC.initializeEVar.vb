@@ -74,9 +74,9 @@ Partial Module tcCNC
             End If
         End If
         If INIRotate90 = "11" And workSide = 2 And INIHDrillInOwnFile = "True" Then
-            Dim bubu As String = eVar.pl
+            Dim lengthBeforeSwap As String = eVar.pl
             eVar.pl = eVar.pb
-            eVar.pb = bubu
+            eVar.pb = lengthBeforeSwap
         End If
 
     End Sub

@@ -281,7 +281,7 @@ Partial Module tcCNC
             pmpcnt1 = pmpcnt1
         End If
         contourC = firstContour
-        Dim usAsO As Integer = useASaw
+        Dim useASawAtStart As Integer = useASaw
         Do While contourC <= lastContour
             Dim usePosX As Double
             Dim usePosY As Double
@@ -719,8 +719,8 @@ whileNext:
                         End If
                         ' The angular-saw flag is restored at each contour end, after the
                         ' next-point check may have cleared it.
-                        useASaw = usAsO
-                        contourNum = 2 'When is usAso = 0 again = if lastpunkt is a radius.
+                        useASaw = useASawAtStart
+                        contourNum = 2 'When is useASawAtStart = 0 again = if lastpunkt is a radius.
                     Else
                         If contourC > lastContour Then
                             contourNum = 2
