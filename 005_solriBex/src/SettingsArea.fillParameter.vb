@@ -20,10 +20,10 @@ Partial Public Class SettingsArea
         ' Searches the active cabinet's area list for areas whose areaIDString equals the node
         ' name. Only the count of matches is used to decide whether to apply the grid. The values
         ' themselves are written to useNTCA, not to the matched element.
-        Dim temp_aaa = cabParameterList(cabParameterActive).cabAreaList.Where(Function(p) p.cabAreaParameters.areaIDString = idName).ToList
+        Dim matchingAreas = cabParameterList(cabParameterActive).cabAreaList.Where(Function(p) p.cabAreaParameters.areaIDString = idName).ToList
         ' With no matching area, no row is applied and no backup is written. Execution falls
         ' through to the redraw below.
-        If temp_aaa.Count > 0 Then
+        If matchingAreas.Count > 0 Then
 
 
             ' Rows are handled strictly in grid order, top to bottom. When two rows write the same
@@ -359,8 +359,8 @@ Partial Public Class SettingsArea
                         ' the row's cell value is ignored. Clearing first means unchecked patterns
                         ' are removed and nothing is added twice across calls.
                         useNTCA.cabAreaParameters.freePatterns.Clear()
-                        For iiiz As Integer = 0 To CheckedListBox1.CheckedItems.Count - 1
-                            Dim selCNCFP = CheckedListBox1.CheckedItems(iiiz).ToString
+                        For checkedIndex As Integer = 0 To CheckedListBox1.CheckedItems.Count - 1
+                            Dim selCNCFP = CheckedListBox1.CheckedItems(checkedIndex).ToString
                             ' Patterns are matched by freePatternName and only the first match is
                             ' added. A checked name with no pattern in cabCNCFreePatternList is
                             ' skipped without error.
