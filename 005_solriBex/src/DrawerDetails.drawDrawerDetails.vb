@@ -203,20 +203,20 @@ Partial Public Class DrawerDetails
                         finalX1 = cabMath.solveEquation(cncExpXX)
                     End If
                     If zn.holePosYEval.StartsWith("=") Then
-                        Dim siEE As String = Mid(Replace(UCase(zn.holePosYEval), "$PLY$", plz), 2)
+                        Dim cncExpYY As String = Mid(Replace(UCase(zn.holePosYEval), "$PLY$", plz), 2)
                         ' Only for reference 6 or 26 does $LY$ take the TextBoxX11 value instead
                         ' of 500.
                         If zn.holeReferenceID = 6 Or zn.holeReferenceID = 26 Then
-                            siEE = Replace(UCase(siEE), "$LY$", plz)
+                            cncExpYY = Replace(UCase(cncExpYY), "$LY$", plz)
                         Else
-                            siEE = Replace(UCase(siEE), "$LY$", 500)
+                            cncExpYY = Replace(UCase(cncExpYY), "$LY$", 500)
                         End If
-                        siEE = Replace(UCase(siEE), "0.5Y", 500 / 2)
-                        finalY1 = cabMath.solveEquation(siEE)
+                        cncExpYY = Replace(UCase(cncExpYY), "0.5Y", 500 / 2)
+                        finalY1 = cabMath.solveEquation(cncExpYY)
                     End If
                     If zn.holePosZEval.StartsWith("=") Then
-                        Dim siZZ As String = Replace(UCase((Mid(Replace(UCase(zn.holePosZEval), "$LZ$", 1000), 2))), "0.5Z", 1000 / 2)
-                        finalZ1 = cabMath.solveEquation(Replace(UCase(siZZ), "$PLZ$", markerPosZ.ToString & "+" & Val(Replace(TextBoxX7.Text, ",", "."))))
+                        Dim cncExpZZ As String = Replace(UCase((Mid(Replace(UCase(zn.holePosZEval), "$LZ$", 1000), 2))), "0.5Z", 1000 / 2)
+                        finalZ1 = cabMath.solveEquation(Replace(UCase(cncExpZZ), "$PLZ$", markerPosZ.ToString & "+" & Val(Replace(TextBoxX7.Text, ",", "."))))
                     End If
                     zm.Translate(500 - finalX1, finalY1, finalZ1)
                     zm.EntityData = New partDetails(0, holeMeshAdded, "hole", 0, 0, 0, 0, 0, 0, 0, 0)

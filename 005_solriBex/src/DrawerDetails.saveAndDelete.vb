@@ -133,8 +133,8 @@ Partial Public Class DrawerDetails
                     ' The new entry is cleared first so it holds exactly the holes of
                     ' currentDrawer, added in the same order.
                     cabCNCDrawersList(cabCNCDrawersList.Count - 1).drawerHoles.Clear()
-                    For protz As Integer = 0 To currentDrawer.Count - 1
-                        cabCNCDrawersList(cabCNCDrawersList.Count - 1).drawerHoles.Add(currentDrawer(protz))
+                    For holeIndex As Integer = 0 To currentDrawer.Count - 1
+                        cabCNCDrawersList(cabCNCDrawersList.Count - 1).drawerHoles.Add(currentDrawer(holeIndex))
                     Next
                     ' drawerMake 1 stores TextBoxX9/10/11 as wooden-drawer values. Any other value
                     ' stores them as system-drawer values, so the same boxes mean different things

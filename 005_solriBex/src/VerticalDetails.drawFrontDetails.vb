@@ -226,30 +226,30 @@ Partial Public Class VerticalDetails
         Dim nCylinder As Integer = 0
         Dim holeLen As Double
         Dim holePosZ As Double
-        For Each ck In createConnector
+        For Each connectorHole In createConnector
             ' A depth above 1 is a literal length. A depth of exactly 1 means the full 19 panel
             ' thickness.
-            If ck.holeDepth > 1 Then
-                holeLen = ck.holeDepth
-            ElseIf ck.holeDepth = 1 Then
+            If connectorHole.holeDepth > 1 Then
+                holeLen = connectorHole.holeDepth
+            ElseIf connectorHole.holeDepth = 1 Then
                 holeLen = 19
             End If
 
             ' A Z position strictly between 0 and 1 is a fraction of the 19 thickness, so 0.5
             ' gives 9.5. Other values are used as given.
-            If ck.holePosZ > 0 And ck.holePosZ < 1 Then
-                holePosZ = 19 * ck.holePosZ
+            If connectorHole.holePosZ > 0 And connectorHole.holePosZ < 1 Then
+                holePosZ = 19 * connectorHole.holePosZ
             Else
-                holePosZ = ck.holePosZ
+                holePosZ = connectorHole.holePosZ
             End If
 
 
-            box = Mesh.CreateCylinder(ck.holeDiameter / 2, holeLen, 8)
+            box = Mesh.CreateCylinder(connectorHole.holeDiameter / 2, holeLen, 8)
             ' Turns the hole by 90 degrees times direction.x about Y. 0 keeps it along Z, 1 points
             ' it along +X and -1 along -X.
-            box.Rotate((Math.PI / 2) * ck.holeDirection.x, New Vector3D(0, 1, 0))
+            box.Rotate((Math.PI / 2) * connectorHole.holeDirection.x, New Vector3D(0, 1, 0))
             ' Hole positions are offsets from the corner point (19, 50, 81).
-            box.Translate(19 + ck.holePosX, 50 + ck.holePosY, 81 + holePosZ)
+            box.Translate(19 + connectorHole.holePosX, 50 + connectorHole.holePosY, 81 + holePosZ)
 
             ' The running index is stored in the tag and matches holeSelected, which links a drawn
             ' cylinder to its list entry.
