@@ -455,7 +455,7 @@ Partial Module tcCNC
             writer = New StreamWriter(tempStream, useEncoding)
             While Not reader.EndOfStream
                 line = Trim(reader.ReadLine())
-                line = Replace(line, "$CNCFILE" & CStr(2) & "$", "")
+                line = Replace(line, "$CNCFILE2$", "")
                 writer.WriteLine(line)
             End While
             writer.Close()

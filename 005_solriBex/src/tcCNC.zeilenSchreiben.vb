@@ -166,8 +166,7 @@ Partial Module tcCNC
         End If
         If PVChecked And BereichAktuell.ToUpper.StartsWith("<" + PVCPartString.ToUpper + ">") Then
             For Each pvc As String In PVCString
-                Dim ois As String = pvc
-                partDisplay.ListBox2.Items.Add(ois & " = " & replaceVar(pvc))
+                partDisplay.ListBox2.Items.Add(pvc & " = " & replaceVar(pvc))
             Next
         End If
         If isTelteDexSerialnumber And INI.Lesen("CNC", "WriteTCCNCArea", iniTelteDex) = "1" Then
