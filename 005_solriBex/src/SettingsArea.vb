@@ -71,8 +71,6 @@ Partial Public Class SettingsArea
     ''' raises the Load event only after all of that has been done.
     ''' </summary>
     Protected Overrides Sub OnLoad(ByVal e As System.EventArgs)
-        Dim pathFile As String = ""
-        pathFile = texturePathName
         ' The control and its graphics are created explicitly, so they exist before the material
         ' and the display options are applied to the viewport.
         viewportLayout1.CreateControl()

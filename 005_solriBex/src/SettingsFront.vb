@@ -52,7 +52,6 @@ Partial Public Class SettingsFront
     End Sub
 
     Protected Overrides Sub OnLoad(e As EventArgs)
-        Dim materialPath As String = texturePathName
 
 
         ' The control and its graphics are created first so the material, shading options and

@@ -40,7 +40,6 @@ Partial Public Class VerticalDetails
     ''' VerticalDetails_Load runs against a ready viewport with no entities.
     ''' </summary>
     Protected Overrides Sub OnLoad(e As EventArgs)
-        Dim texturePathName As String = globalVars.texturePathName
 
         ViewportLayout1.CreateControl()
         ViewportLayout1.CreateGraphics()
