@@ -39,10 +39,10 @@ Partial Module cabDrawingMiddle
         If Math.Abs(cabParameterList(cabParameterActive).partType(8).partTypeThicknessGes - 2 * cabParameterList(cabParameterActive).partType(8).partTypeThickness) < 0.01 Then
             cabThicknessGesA2MH = cabParameterList(cabParameterActive).partType(8).partTypeThicknessGes / 2
         End If
-        Dim minDist As Integer '#8179
-        minDist = Val(INI.Lesen("Design", "FontAtBackMinDist", globalVars.iniTelteDex)) '#8179
-        Dim cntSum As Double '#1179
-        Dim areaWidthNr1 As Double '#4259
+        Dim minDist As Integer
+        minDist = Val(INI.Lesen("Design", "FontAtBackMinDist", globalVars.iniTelteDex))
+        Dim cntSum As Double
+        Dim areaWidthNr1 As Double
         Dim idCAParentSub As Integer
         Dim idCASub As Integer
         If msC <> 0 Then
@@ -58,7 +58,7 @@ Partial Module cabDrawingMiddle
             levelArea = cabParameterList(cabParameterActive).cabAreaList(idCAParentc).idLevelprop + 1
             If cabParameterList(cabParameterActive).cabAreaList(idCAParentc).idSubAreaprop >= 10 Then cabParameterList(cabParameterActive).cabAreaList(idCAParentc).idSubAreaprop = cabParameterList(cabParameterActive).cabAreaList(idCAParentc).idSubAreaprop
             Dim idCASubc As Integer
-            Dim cntSumSub As Double 'Summe der Bereiche sub#5533
+            Dim cntSumSub As Double 'Summe der Bereiche sub
             cntSum = 0
             cntSumSub = 0
             ' This first pass only collects middle-side thicknesses and weights. Widths depend on
@@ -248,7 +248,7 @@ Partial Module cabDrawingMiddle
         areaID = cabParameterList(cabParameterActive).cabAreaList(idCAParentc).cabAreaParameters.areaIDString
         Dim areaHeightLevel As Double
         Dim sectionHeights As New List(Of Double)
-        Dim cntSum As Double '#1179
+        Dim cntSum As Double
         Dim areaHeightSub As Double
         ' The root area is not stacked when cabParaNoVDprop is positive and area 1's
         ' overlapVerticalBack is above -100.
@@ -270,14 +270,14 @@ Partial Module cabDrawingMiddle
         areaHeight = areaHeightLevel - areaZ
         levelArea = cabParameterList(cabParameterActive).cabAreaList(idCAParentc).idLevelprop
         cntSum = 0
-        areaHeightSub = 0 '#6456
+        areaHeightSub = 0
         Dim posCA As Double
         posCA = areaZ
         ' The first pass sums shelf thicknesses and compartment weights, because the heights
         ' depend on both totals.
         For cntSub = 0 To msC
             If cabParameterList(cabParameterActive).cabAreaList(idCAParentc).idSubAreaprop >= 10 Then
-                areaID = cabParameterList(cabParameterActive).cabAreaList(idCAParentc).cabAreaParameters.areaIDString & "_" & cntSub + 1 & "ri" '#5489 
+                areaID = cabParameterList(cabParameterActive).cabAreaList(idCAParentc).cabAreaParameters.areaIDString & "_" & cntSub + 1 & "ri"
             Else
                 areaID = cabParameterList(cabParameterActive).cabAreaList(idCAParentc).cabAreaParameters.areaIDString & "_" & cntSub + 1 & "i"
             End If
@@ -330,14 +330,14 @@ Partial Module cabDrawingMiddle
         Next cntSub
         Dim sideVertBase As Boolean
         Dim sideVertLast As Boolean
-        sideVertBase = True : sideVertLast = False 'more Material Parts #4790150
+        sideVertBase = True : sideVertLast = False 'more Material Parts
         Dim areaYFront As Double
         Dim areaDepthB As Double
         Dim areaDepthOffset As Double
         Dim areaYDiffTop As Double
         areaYFront = areaY
         areaDepthB = areaDepth
-        If msC = 0 Then cntSum = 0 '#3945
+        If msC = 0 Then cntSum = 0
         For cntCol = 0 To msC
             If cabParameterList(cabParameterActive).cabAreaList(idCAParentc).idSubAreaprop >= 10 Then
                 areaID = cabParameterList(cabParameterActive).cabAreaList(idCAParentc).cabAreaParameters.areaIDString & "_" & cntCol + 1 & "ri"
@@ -361,7 +361,6 @@ Partial Module cabDrawingMiddle
                     areaHeight = cabAreaParameterList(0).areaHeight * areaHeight
                 End If
             End If
-            '#4250 Begin
             If cabAreaParameterList.Count > 0 Then
                 ' The saved offsetBack is added to the base depth with its sign, at every level.
                 areaDepthOffset = cabAreaParameterList(0).offsetBack
@@ -369,11 +368,9 @@ Partial Module cabDrawingMiddle
             Else
                 areaDepth = areaDepthB
             End If
-            '#4250 End
-            If cntCol = msC Then sideVertLast = True 'more Material Parts #4790150 
+            If cntCol = msC Then sideVertLast = True 'more Material Parts
             ' A single compartment always takes the full parent height, whatever height was saved.
             If msC = 0 Then areaHeight = areaHeightLevel - areaZ
-            '#5741 begin
             If cabParameterList(cabParameterActive).cabAreaList(idCAParentc).cabAreaParameters.yDiffTopFront <> 0 And cabParameterList(cabParameterActive).cabAreaList(idCAParentc).cabAreaParameters.yDiffFront <> cabParameterList(cabParameterActive).cabAreaList(idCAParentc).cabAreaParameters.yDiffTopFront And cabParameterList(cabParameterActive).cabAreaList(idCAParentc).cabAreaParameters.yDiffTopFront * -1 < cabParameterList(cabParameterActive).cabAreaList(idCAParentc).depthprop Then
                 ' The front of each compartment moves by the share of (yDiffTopFront - yDiffFront)
                 ' that its top reaches of the parent height. Example: difference 100, parent
@@ -382,7 +379,7 @@ Partial Module cabDrawingMiddle
                 areaYDiffTop = (cabParameterList(cabParameterActive).cabAreaList(idCAParentc).cabAreaParameters.yDiffTopFront - cabParameterList(cabParameterActive).cabAreaList(idCAParentc).cabAreaParameters.yDiffFront) * (areaHeight + posCA - cabParameterList(cabParameterActive).cabAreaList(idCAParentc).posZprop) / cabParameterList(cabParameterActive).cabAreaList(idCAParentc).heightprop
                 areaY = areaYFront + areaYDiffTop
                 areaDepth = areaDepthB - areaYDiffTop
-            End If '#5741 end
+            End If
             If cabParameterList(cabParameterActive).cabAreaList(idCAParentc).idSubAreaprop >= 10 Then
                 areaID = cabParameterList(cabParameterActive).cabAreaList(idCAParentc).cabAreaParameters.areaIDString & "_" & cntCol + 1 & "ri"
                 cabDrawing.cabInteriorAreaListAdd(cntCol + 1, globalVars.idCAc, idCAParentc, levelArea, 0, 2, sideVertBase, sideVertLast, areaX, areaY, posCA, areaWidth, areaDepth, areaHeight, idColumn, idRow, cabParameterList(cabParameterActive).cabAreaList(idCAParentc).idSubAreaprop, areaID)
@@ -392,8 +389,8 @@ Partial Module cabDrawingMiddle
 
             ' sectionHeights holds one entry per shelf, msC in all, so the last compartment must
             ' not advance posCA or the lookup would run past the end of the list.
-            If cntCol < msC Then '#7725
-                posCA = posCA + sectionHeights(cntCol) + areaHeight '#4031
+            If cntCol < msC Then
+                posCA = posCA + sectionHeights(cntCol) + areaHeight
             End If
             sideVertBase = False
         Next cntCol
