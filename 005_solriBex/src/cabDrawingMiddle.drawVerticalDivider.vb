@@ -615,12 +615,12 @@ Partial Module cabDrawingMiddle
                     'V5.4.14.0 13.08.2024
                     'Fehler vorderen Abstand liegende Vollauszug
 
-                    Dim checkAreaC1 As New Predicate(Of cabArea)(AddressOf cabIDPredicate1)
+                    Dim checkAreaC1 As New Predicate(Of cabArea)(AddressOf reachesAcrossDivider)
 
                     Dim cabAreaCheck As List(Of cabArea)
                     cabAreaCheck = cabParameterList(cabParameterActive).cabAreaList.FindAll(checkAreaC1)
 
-                    ' An area without fronts looks at the areas matched by cabIDPredicate1. The
+                    ' An area without fronts looks at the areas matched by reachesAcrossDivider. The
                     ' first one with a type 90 front adds partType 31 once.
                     If cabAreaCheck.Count > 0 Then
                         For ij = 0 To cabAreaCheck.Count - 1
@@ -711,7 +711,7 @@ Partial Module cabDrawingMiddle
                 'V3.8.5.12 20.09.2016
                 If cabParameterList(cabParameterActive).cabAreaList.Count > 1 And leftDickeAdd > 1 And lj = leftDickeAdd Then
 
-                    Dim checkAreaC1 As New Predicate(Of cabArea)(AddressOf cabIDPredicate1)
+                    Dim checkAreaC1 As New Predicate(Of cabArea)(AddressOf reachesAcrossDivider)
 
                     Dim cabAreaCheck As List(Of cabArea)
                     cabAreaCheck = cabParameterList(cabParameterActive).cabAreaList.FindAll(checkAreaC1)
@@ -769,7 +769,7 @@ Partial Module cabDrawingMiddle
                             End If
                         End If
 
-                        Dim checkArea2 As New Predicate(Of cabArea)(AddressOf cabIDPredicate2)
+                        Dim checkArea2 As New Predicate(Of cabArea)(AddressOf liesRightOfDivider)
 
                         Dim cabAreaCheck2 As List(Of cabArea)
                         cabAreaCheck2 = cabParameterList(cabParameterActive).cabAreaList.FindAll(checkArea2)
@@ -815,7 +815,7 @@ Partial Module cabDrawingMiddle
                 ElseIf cabParameterList(cabParameterActive).cabAreaList.Count > 1 And leftDickeAdd > 1 And lj = 1 And cabArea.idLevelprop < 2 Then 'V3.8.5.7 - Code 411
                     Dim cabAreaSort As List(Of cabArea)
 
-                    Dim checkAreaC1 As New Predicate(Of cabArea)(AddressOf cabIDPredicate1)
+                    Dim checkAreaC1 As New Predicate(Of cabArea)(AddressOf reachesAcrossDivider)
 
                     Dim cabAreaCheck As List(Of cabArea)
                     cabAreaCheck = cabParameterList(cabParameterActive).cabAreaList.FindAll(checkAreaC1)
@@ -863,7 +863,7 @@ Partial Module cabDrawingMiddle
                         End If
 
 
-                        Dim checkArea2 As New Predicate(Of cabArea)(AddressOf cabIDPredicate3)
+                        Dim checkArea2 As New Predicate(Of cabArea)(AddressOf liesLeftOfDivider)
                         Dim cabAreaCheck2 As List(Of cabArea)
                         cabAreaCheck2 = cabParameterList(cabParameterActive).cabAreaList.FindAll(checkArea2)
 

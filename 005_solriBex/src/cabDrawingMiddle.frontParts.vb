@@ -282,20 +282,20 @@ Partial Module cabDrawingMiddle
     End Function
 
     ''' <summary>Areas that reach across the divider, so the divider is broken where they are.</summary>
-    Private Function cabIDPredicate1(a As cabArea) As Boolean
+    Private Function reachesAcrossDivider(a As cabArea) As Boolean
         Dim divX As Double = dividerArea.posXprop + dividerArea.widthprop
         Return overlapsDividerHeight(a) AndAlso a.posXprop < divX - 1 AndAlso a.posXprop + a.widthprop > divX + 1
     End Function
 
     ''' <summary>Areas right of the divider: their left side is the divider.</summary>
-    Private Function cabIDPredicate2(a As cabArea) As Boolean
+    Private Function liesRightOfDivider(a As cabArea) As Boolean
         Dim divX As Double = dividerArea.posXprop + dividerArea.widthprop
         Dim thick As Double = globalVars.cabParameterList(globalVars.cabParameterActive).partType(cabConstants.nameMittelSeiteID).partTypeThickness
         Return overlapsDividerHeight(a) AndAlso a.posXprop >= divX - 1 AndAlso a.posXprop <= divX + thick + 1
     End Function
 
     ''' <summary>Areas left of the divider: their right side is the divider.</summary>
-    Private Function cabIDPredicate3(a As cabArea) As Boolean
+    Private Function liesLeftOfDivider(a As cabArea) As Boolean
         Dim divX As Double = dividerArea.posXprop + dividerArea.widthprop
         Return overlapsDividerHeight(a) AndAlso Math.Abs(a.posXprop + a.widthprop - divX) <= 1
     End Function
