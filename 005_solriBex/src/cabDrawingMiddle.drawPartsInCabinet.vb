@@ -296,7 +296,7 @@ Partial Module cabDrawingMiddle
                                 ' base panel thickness, partType(48), so it reaches the panel's
                                 ' top.
                                 cabDrawing.drawPart(overlapBottomLeft, (globalVars.cabParameterList(globalVars.cabParameterActive).cabPosYprop - globalVars.cabDepth) + globalVars.cabParameterList(globalVars.cabParameterActive).cabPlinthOffsetFront - overlapBottomWidth, 0,
-                                    overlapBottomWidthX, overlapBottomWidth, globalVars.cabParameterList(globalVars.cabParameterActive).cabPlinthHeight + globalVars.cabParameterList(globalVars.cabParameterActive).partType(48).partTypeThicknessGes, 0, nameSockel, "XZ", 0, CStr(0), 0, 0, 0, 0, 0, 0)
+                                    overlapBottomWidthX, overlapBottomWidth, globalVars.cabParameterList(globalVars.cabParameterActive).cabPlinthHeight + globalVars.cabParameterList(globalVars.cabParameterActive).partType(48).partTypeThicknessGes, 0, nameSockel, "XZ", 0, "0", 0, 0, 0, 0, 0, 0)
                             End If
 
                             'left 
