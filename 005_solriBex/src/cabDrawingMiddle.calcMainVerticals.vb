@@ -206,15 +206,15 @@ Partial Module cabDrawingMiddle
 
         breite = posXpropO
 
-        Dim mstdm As Double = globalVars.cabParameterList(globalVars.cabParameterActive).partType(8).partTypeThickness
+        Dim middleSideThickness As Double = globalVars.cabParameterList(globalVars.cabParameterActive).partType(8).partTypeThickness
 
         If globalVars.cabParameterList(globalVars.cabParameterActive).cabDetailMS = 1 Then
-            mstdm = globalVars.cabParameterList(globalVars.cabParameterActive).partType(8).partTypeThickness
+            middleSideThickness = globalVars.cabParameterList(globalVars.cabParameterActive).partType(8).partTypeThickness
         ElseIf globalVars.cabParameterList(globalVars.cabParameterActive).cabDetailMS = 2 Then
-            mstdm = globalVars.cabParameterList(globalVars.cabParameterActive).partType(29).partTypeThickness + globalVars.cabParameterList(globalVars.cabParameterActive).partType(30).partTypeThickness
+            middleSideThickness = globalVars.cabParameterList(globalVars.cabParameterActive).partType(29).partTypeThickness + globalVars.cabParameterList(globalVars.cabParameterActive).partType(30).partTypeThickness
             ' A double middle side has a fixed thickness, so the saved-part sums from the first
             ' pass are replaced.
-            bodmasPO = msC * mstdm
+            bodmasPO = msC * middleSideThickness
         End If
 
         For con As Integer = 0 To msC
@@ -228,8 +228,8 @@ Partial Module cabDrawingMiddle
                 Dim breiteE As Double = cabWidth
                 ' With double middle sides and equal fronts, the share is measured from the outer
                 ' faces of the outer sides. Each fixed compartment also takes one middle-side
-                ' thickness, and each share compartment loses mstdm further down.
-                lCalc = (globalVars.cabParameterList(globalVars.cabParameterActive).cabAreaList(0).widthprop + cabParameterList(cabParameterActive).partType(5).partTypeThickness + cabParameterList(cabParameterActive).partType(6).partTypeThickness - (arAreas + zwTeilL * mstdm)) / bTR
+                ' thickness, and each share compartment loses middleSideThickness further down.
+                lCalc = (globalVars.cabParameterList(globalVars.cabParameterActive).cabAreaList(0).widthprop + cabParameterList(cabParameterActive).partType(5).partTypeThickness + cabParameterList(cabParameterActive).partType(6).partTypeThickness - (arAreas + zwTeilL * middleSideThickness)) / bTR
             End If
 
             Dim backupList1 As List(Of cabAreaParameter) =
@@ -250,10 +250,10 @@ Partial Module cabDrawingMiddle
 
             If globalVars.cabParameterList(globalVars.cabParameterActive).cabDetailMS = 2 And globalVars.cabParameterList(globalVars.cabParameterActive).cabEqualFronts = True Then
                 If backupList1.Count = 0 Then
-                    lCalc = lCalc - mstdm
+                    lCalc = lCalc - middleSideThickness
                 ElseIf backupList1(0).areaWidth > 10 Then
                 Else
-                    lCalc = lCalc - mstdm
+                    lCalc = lCalc - middleSideThickness
                 End If
             End If
 
@@ -396,7 +396,7 @@ Partial Module cabDrawingMiddle
             If globalVars.cabParameterList(globalVars.cabParameterActive).cabDetailMS = 1 Then
                 breite = breite + list1(con) + lCalc
             Else
-                breite = breite + mstdm + lCalc
+                breite = breite + middleSideThickness + lCalc
             End If
 
             fBB = False

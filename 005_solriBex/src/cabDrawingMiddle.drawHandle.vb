@@ -687,31 +687,31 @@ Partial Module cabDrawingMiddle
                         ' 0°, Y measured from -roomDepth1 at 270°, and -X as Y at 90°. In Z the
                         ' front must span from the handle Z up to the second hole's Z. At 270°
                         ' only the handle Z is tested against both bounds.
-                        For Each fipi As Integer In ca.idFrontprop
+                        For Each idFrontPart As Integer In ca.idFrontprop
                             If globalVars.cabParameterList(globalVars.cabParameterActive).cabAngleZprop = 0 Then 'LEFT
 
-                                If (globalVars.cabParameterList(globalVars.cabParameterActive).cabPartList(fipi).posXprop < hposXSFront) And (globalVars.cabParameterList(globalVars.cabParameterActive).cabPartList(fipi).posXprop + globalVars.cabParameterList(globalVars.cabParameterActive).cabPartList(fipi).lengthXprop > hposXSFront) _
-                                        And (globalVars.cabParameterList(globalVars.cabParameterActive).cabPartList(fipi).posZprop < handleposHandleZ) And (globalVars.cabParameterList(globalVars.cabParameterActive).cabPartList(fipi).posZprop + globalVars.cabParameterList(globalVars.cabParameterActive).cabPartList(fipi).lengthZprop > heightHandleTopFirst) Then
-                                    testID = fipi
+                                If (globalVars.cabParameterList(globalVars.cabParameterActive).cabPartList(idFrontPart).posXprop < hposXSFront) And (globalVars.cabParameterList(globalVars.cabParameterActive).cabPartList(idFrontPart).posXprop + globalVars.cabParameterList(globalVars.cabParameterActive).cabPartList(idFrontPart).lengthXprop > hposXSFront) _
+                                        And (globalVars.cabParameterList(globalVars.cabParameterActive).cabPartList(idFrontPart).posZprop < handleposHandleZ) And (globalVars.cabParameterList(globalVars.cabParameterActive).cabPartList(idFrontPart).posZprop + globalVars.cabParameterList(globalVars.cabParameterActive).cabPartList(idFrontPart).lengthZprop > heightHandleTopFirst) Then
+                                    testID = idFrontPart
                                     Exit For
                                 End If
 
                             ElseIf globalVars.cabParameterList(globalVars.cabParameterActive).cabAngleZprop = 270 Then 'TOP
-                                If (globalVars.cabParameterList(globalVars.cabParameterActive).cabPartList(fipi).posYprop < -1 * cabDimensions.roomDepth1 + hposXSFront) And (globalVars.cabParameterList(globalVars.cabParameterActive).cabPartList(fipi).posYprop + globalVars.cabParameterList(globalVars.cabParameterActive).cabPartList(fipi).lengthYprop > -1 * cabDimensions.roomDepth1 + hposXSFront) _
-                                    And (globalVars.cabParameterList(globalVars.cabParameterActive).cabPartList(fipi).posZprop < handleposHandleZ) And (globalVars.cabParameterList(globalVars.cabParameterActive).cabPartList(fipi).posZprop + globalVars.cabParameterList(globalVars.cabParameterActive).cabPartList(fipi).lengthZprop > handleposHandleZ) Then
-                                    testID = fipi
+                                If (globalVars.cabParameterList(globalVars.cabParameterActive).cabPartList(idFrontPart).posYprop < -1 * cabDimensions.roomDepth1 + hposXSFront) And (globalVars.cabParameterList(globalVars.cabParameterActive).cabPartList(idFrontPart).posYprop + globalVars.cabParameterList(globalVars.cabParameterActive).cabPartList(idFrontPart).lengthYprop > -1 * cabDimensions.roomDepth1 + hposXSFront) _
+                                    And (globalVars.cabParameterList(globalVars.cabParameterActive).cabPartList(idFrontPart).posZprop < handleposHandleZ) And (globalVars.cabParameterList(globalVars.cabParameterActive).cabPartList(idFrontPart).posZprop + globalVars.cabParameterList(globalVars.cabParameterActive).cabPartList(idFrontPart).lengthZprop > handleposHandleZ) Then
+                                    testID = idFrontPart
                                     Exit For
                                 End If
 
                             ElseIf globalVars.cabParameterList(globalVars.cabParameterActive).cabAngleZprop = 90 Then  'RIGHT
-                                If (globalVars.cabParameterList(globalVars.cabParameterActive).cabPartList(fipi).posYprop < -1 * hposXSFront) And (globalVars.cabParameterList(globalVars.cabParameterActive).cabPartList(fipi).posYprop + globalVars.cabParameterList(globalVars.cabParameterActive).cabPartList(fipi).lengthYprop > -1 * hposXSFront) _
-                                        And (globalVars.cabParameterList(globalVars.cabParameterActive).cabPartList(fipi).posZprop < handleposHandleZ) And (globalVars.cabParameterList(globalVars.cabParameterActive).cabPartList(fipi).posZprop + globalVars.cabParameterList(globalVars.cabParameterActive).cabPartList(fipi).lengthZprop > heightHandleTopFirst) Then
-                                    testID = fipi
+                                If (globalVars.cabParameterList(globalVars.cabParameterActive).cabPartList(idFrontPart).posYprop < -1 * hposXSFront) And (globalVars.cabParameterList(globalVars.cabParameterActive).cabPartList(idFrontPart).posYprop + globalVars.cabParameterList(globalVars.cabParameterActive).cabPartList(idFrontPart).lengthYprop > -1 * hposXSFront) _
+                                        And (globalVars.cabParameterList(globalVars.cabParameterActive).cabPartList(idFrontPart).posZprop < handleposHandleZ) And (globalVars.cabParameterList(globalVars.cabParameterActive).cabPartList(idFrontPart).posZprop + globalVars.cabParameterList(globalVars.cabParameterActive).cabPartList(idFrontPart).lengthZprop > heightHandleTopFirst) Then
+                                    testID = idFrontPart
                                     Exit For
                                 End If
                             Else
-                                If (globalVars.cabParameterList(globalVars.cabParameterActive).cabPartList(fipi).posZprop < handleposHandleZ) And (globalVars.cabParameterList(globalVars.cabParameterActive).cabPartList(fipi).posZprop + globalVars.cabParameterList(globalVars.cabParameterActive).cabPartList(fipi).lengthZprop > heightHandleTopFirst) Then
-                                    testID = fipi
+                                If (globalVars.cabParameterList(globalVars.cabParameterActive).cabPartList(idFrontPart).posZprop < handleposHandleZ) And (globalVars.cabParameterList(globalVars.cabParameterActive).cabPartList(idFrontPart).posZprop + globalVars.cabParameterList(globalVars.cabParameterActive).cabPartList(idFrontPart).lengthZprop > heightHandleTopFirst) Then
+                                    testID = idFrontPart
                                     Exit For
                                 End If
                             End If
@@ -755,15 +755,15 @@ Partial Module cabDrawingMiddle
                     'Extra Blende in vorne
 
                     If hsizeHandleDepth < hsizeHandleThickness And ca.idFrontprop.Count > 1 Then
-                        For Each fipi As Integer In ca.idFrontprop
+                        For Each idFrontPart As Integer In ca.idFrontprop
                             If globalVars.cabParameterList(globalVars.cabParameterActive).cabAngleZprop = 0 Then 'LEFT
-                                If (globalVars.cabParameterList(globalVars.cabParameterActive).cabPartList(fipi).lengthYprop > globalVars.cabParameterList(globalVars.cabParameterActive).cabPartList(fipi).lengthXprop) And (globalVars.cabParameterList(globalVars.cabParameterActive).cabPartList(fipi).posZprop < handleposHandleZ) And (globalVars.cabParameterList(globalVars.cabParameterActive).cabPartList(fipi).posZprop + globalVars.cabParameterList(globalVars.cabParameterActive).cabPartList(fipi).lengthZprop > heightHandleTopFirst) And Not (rightSpecial) Then
-                                    testID = fipi
+                                If (globalVars.cabParameterList(globalVars.cabParameterActive).cabPartList(idFrontPart).lengthYprop > globalVars.cabParameterList(globalVars.cabParameterActive).cabPartList(idFrontPart).lengthXprop) And (globalVars.cabParameterList(globalVars.cabParameterActive).cabPartList(idFrontPart).posZprop < handleposHandleZ) And (globalVars.cabParameterList(globalVars.cabParameterActive).cabPartList(idFrontPart).posZprop + globalVars.cabParameterList(globalVars.cabParameterActive).cabPartList(idFrontPart).lengthZprop > heightHandleTopFirst) And Not (rightSpecial) Then
+                                    testID = idFrontPart
                                     Exit For
                                 End If
                             Else
-                                If (globalVars.cabParameterList(globalVars.cabParameterActive).cabPartList(fipi).partName <> cabConstants.nameFrontBlende) And (globalVars.cabParameterList(globalVars.cabParameterActive).cabPartList(fipi).lengthXprop > globalVars.cabParameterList(globalVars.cabParameterActive).cabPartList(fipi).lengthYprop) And (globalVars.cabParameterList(globalVars.cabParameterActive).cabPartList(fipi).posZprop < handleposHandleZ) And (globalVars.cabParameterList(globalVars.cabParameterActive).cabPartList(fipi).posZprop + globalVars.cabParameterList(globalVars.cabParameterActive).cabPartList(fipi).lengthZprop > heightHandleTopFirst) Then
-                                    testID = fipi
+                                If (globalVars.cabParameterList(globalVars.cabParameterActive).cabPartList(idFrontPart).partName <> cabConstants.nameFrontBlende) And (globalVars.cabParameterList(globalVars.cabParameterActive).cabPartList(idFrontPart).lengthXprop > globalVars.cabParameterList(globalVars.cabParameterActive).cabPartList(idFrontPart).lengthYprop) And (globalVars.cabParameterList(globalVars.cabParameterActive).cabPartList(idFrontPart).posZprop < handleposHandleZ) And (globalVars.cabParameterList(globalVars.cabParameterActive).cabPartList(idFrontPart).posZprop + globalVars.cabParameterList(globalVars.cabParameterActive).cabPartList(idFrontPart).lengthZprop > heightHandleTopFirst) Then
+                                    testID = idFrontPart
                                     Exit For
                                 End If
                             End If

@@ -474,23 +474,23 @@ Partial Module cabDrawingMiddle
                                     If holes.holeReferenceID >= 20 Then cabParameterList_cabPartList_partDrillings_Add(globalVars.cabParameterActive, idL, New cabParts.Drilling(referencePosX1 + holes.holePosX, referencePosY2 + hY, referencePosZ1 + hZ, CDbl(referencePosX1 + holes.holePosX + -1 * holes.holeDirection.x * holes.holeDepth), referencePosY2 + hY, referencePosZ1 + hZ, holes.holeDiameter, holes.holeDepth, createHinge.lidName & "_" & CStr(index), hTyp))
                                 End If
                             ElseIf Math.Abs(holes.holeDirection.y) = 1 Then
-                                Dim sginy As Integer = holes.holeDirection.y
+                                Dim signY As Integer = holes.holeDirection.y
                                 ' In a sub area the drilling direction is flipped, so a pattern
                                 ' hole drilling +Y drills -Y here and takes the lower branch.
                                 If cabAreaIn.idSubAreaprop >= 10 Then
                                     referencePosY2 = referencePosY2 - globalVars.cabParameterList(globalVars.cabParameterActive).cabPartList(idF).partThickness
-                                    sginy = sginy * -1
+                                    signY = signY * -1
                                     hTyp = 1001
                                 End If
-                                If sginy = 1 Then
+                                If signY = 1 Then
                                     hTyp = 1001
                                     Dim hX = holes.holePosX
                                     If holes.holePosXEval.StartsWith("=") Then
                                         hX = solveEquation(replaceVarInString(holes.holePosXEval, cabAreaIn.idCAprop, globalVars.cabParameterActive, idF))
                                     End If
-                                    cabParameterList_cabPartList_partDrillings_Add(globalVars.cabParameterActive, idF, New cabParts.Drilling(referencePosX1 + hX, referencePosY2 + holes.holePosY, referencePosZ1 + holes.holePosZ, CDbl(referencePosX1 + hX), CDbl(referencePosY2 + holes.holePosY + sginy * holes.holeDepth), CDbl(referencePosZ1 + holes.holePosZ), holes.holeDiameter, holes.holeDepth, createHinge.lidName & "_" & CStr(index), hTyp))
-                                    If holes.holeReferenceID >= 20 Then cabParameterList_cabPartList_partDrillings_Add(globalVars.cabParameterActive, idF, New cabParts.Drilling(referencePosX2 - hX, referencePosY2 + holes.holePosY, referencePosZ1 + holes.holePosZ, CDbl(referencePosX2 - hX), CDbl(referencePosY2 + holes.holePosY + sginy * holes.holeDepth), CDbl(referencePosZ1 + holes.holePosZ), holes.holeDiameter, holes.holeDepth, createHinge.lidName & "_" & CStr(index), hTyp))
-                                ElseIf sginy = -1 And idF > -1 Then
+                                    cabParameterList_cabPartList_partDrillings_Add(globalVars.cabParameterActive, idF, New cabParts.Drilling(referencePosX1 + hX, referencePosY2 + holes.holePosY, referencePosZ1 + holes.holePosZ, CDbl(referencePosX1 + hX), CDbl(referencePosY2 + holes.holePosY + signY * holes.holeDepth), CDbl(referencePosZ1 + holes.holePosZ), holes.holeDiameter, holes.holeDepth, createHinge.lidName & "_" & CStr(index), hTyp))
+                                    If holes.holeReferenceID >= 20 Then cabParameterList_cabPartList_partDrillings_Add(globalVars.cabParameterActive, idF, New cabParts.Drilling(referencePosX2 - hX, referencePosY2 + holes.holePosY, referencePosZ1 + holes.holePosZ, CDbl(referencePosX2 - hX), CDbl(referencePosY2 + holes.holePosY + signY * holes.holeDepth), CDbl(referencePosZ1 + holes.holePosZ), holes.holeDiameter, holes.holeDepth, createHinge.lidName & "_" & CStr(index), hTyp))
+                                ElseIf signY = -1 And idF > -1 Then
                                     ' A hole below the current front's bottom (negative or
                                     ' variable Z) with several fronts in the area is moved to the
                                     ' second-to-last front. If idF already was that front, the Z
@@ -517,13 +517,13 @@ Partial Module cabDrawingMiddle
                                     If dpt > 0.0 And dpt <= 1.0 Then
                                         dpt = dpt * globalVars.cabParameterList(globalVars.cabParameterActive).cabPartList(idF).partThickness
                                     End If
-                                    cabParameterList_cabPartList_partDrillings_Add(globalVars.cabParameterActive, idF, New cabParts.Drilling(referencePosX1 + hX, referencePosY2 + holes.holePosY, referencePosZ1 + holes.holePosZ, CDbl(referencePosX1 + hX), CDbl(referencePosY2 + holes.holePosY + sginy * dpt), CDbl(referencePosZ1 + holes.holePosZ), holes.holeDiameter, dpt, createHinge.lidName & "_" & CStr(index), hTyp))
+                                    cabParameterList_cabPartList_partDrillings_Add(globalVars.cabParameterActive, idF, New cabParts.Drilling(referencePosX1 + hX, referencePosY2 + holes.holePosY, referencePosZ1 + holes.holePosZ, CDbl(referencePosX1 + hX), CDbl(referencePosY2 + holes.holePosY + signY * dpt), CDbl(referencePosZ1 + holes.holePosZ), holes.holeDiameter, dpt, createHinge.lidName & "_" & CStr(index), hTyp))
                                     ' On a frame entry the mirrored hole goes into the next part
                                     ' (idF + 1) instead of the same front.
                                     If holes.holeReferenceID >= 20 And globalVars.cabParameterList(globalVars.cabParameterActive).cabPartList(idF).idPartStr.Contains("RahmenLLIDo") Then
-                                        cabParameterList_cabPartList_partDrillings_Add(globalVars.cabParameterActive, idF + 1, New cabParts.Drilling(referencePosX2 - holes.holePosX, referencePosY2 + holes.holePosY, referencePosZ1 + holes.holePosZ, CDbl(referencePosX2 - holes.holePosX), CDbl(referencePosY2 + holes.holePosY + sginy * dpt), CDbl(referencePosZ1 + holes.holePosZ), holes.holeDiameter, dpt, createHinge.lidName & "_" & CStr(index), hTyp))
+                                        cabParameterList_cabPartList_partDrillings_Add(globalVars.cabParameterActive, idF + 1, New cabParts.Drilling(referencePosX2 - holes.holePosX, referencePosY2 + holes.holePosY, referencePosZ1 + holes.holePosZ, CDbl(referencePosX2 - holes.holePosX), CDbl(referencePosY2 + holes.holePosY + signY * dpt), CDbl(referencePosZ1 + holes.holePosZ), holes.holeDiameter, dpt, createHinge.lidName & "_" & CStr(index), hTyp))
                                     ElseIf holes.holeReferenceID >= 20 Then
-                                        cabParameterList_cabPartList_partDrillings_Add(globalVars.cabParameterActive, idF, New cabParts.Drilling(referencePosX2 - holes.holePosX, referencePosY2 + holes.holePosY, referencePosZ1 + holes.holePosZ, CDbl(referencePosX2 - holes.holePosX), CDbl(referencePosY2 + holes.holePosY + sginy * dpt), CDbl(referencePosZ1 + holes.holePosZ), holes.holeDiameter, dpt, createHinge.lidName & "_" & CStr(index), hTyp))
+                                        cabParameterList_cabPartList_partDrillings_Add(globalVars.cabParameterActive, idF, New cabParts.Drilling(referencePosX2 - holes.holePosX, referencePosY2 + holes.holePosY, referencePosZ1 + holes.holePosZ, CDbl(referencePosX2 - holes.holePosX), CDbl(referencePosY2 + holes.holePosY + signY * dpt), CDbl(referencePosZ1 + holes.holePosZ), holes.holeDiameter, dpt, createHinge.lidName & "_" & CStr(index), hTyp))
                                     End If
                                 End If
                             ElseIf Math.Abs(holes.holeDirection.z) = 1 Then
