@@ -69,18 +69,18 @@ Partial Module cabDrawingMiddle
         End If
 
 
-        Dim partPosY = globalVars.cabParameterList(globalVars.cabParameterActive).cabPartList.Count - 1
+        Dim idLidPart = globalVars.cabParameterList(globalVars.cabParameterActive).cabPartList.Count - 1
 
         If globalVars.cabParameterList(globalVars.cabParameterActive).cabPufferDrill Then
             If cabAreaIn.idFrontprop.Count > 0 Then
-                partPosY = cabAreaIn.idFrontprop(0)
+                idLidPart = cabAreaIn.idFrontprop(0)
             Else
                 ' Without front ids, puffer drilling uses the third-from-last part.
-                partPosY -= 2
+                idLidPart -= 2
             End If
 
-        ElseIf globalVars.cabParameterList(globalVars.cabParameterActive).cabPartList(partPosY).idPartStr.ToUpper.Contains("PROFILEE\") Then
-            partPosY = globalVars.cabParameterList(globalVars.cabParameterActive).cabPartList.Count - 2
+        ElseIf globalVars.cabParameterList(globalVars.cabParameterActive).cabPartList(idLidPart).idPartStr.ToUpper.Contains("PROFILEE\") Then
+            idLidPart = globalVars.cabParameterList(globalVars.cabParameterActive).cabPartList.Count - 2
         End If
 
         ' The lid holes need a lid definition, so nothing is drilled without one. This exit comes
@@ -159,22 +159,22 @@ Partial Module cabDrawingMiddle
 
 
         Dim tmpfX = doorWidth
-        Dim partPointAX = globalVars.cabParameterList(globalVars.cabParameterActive).cabPartList(partPosY).partPolygonBottom(0).x
-        Dim partPointBX = globalVars.cabParameterList(globalVars.cabParameterActive).cabPartList(partPosY).partPolygonBottom(1).x
+        Dim partPointAX = globalVars.cabParameterList(globalVars.cabParameterActive).cabPartList(idLidPart).partPolygonBottom(0).x
+        Dim partPointBX = globalVars.cabParameterList(globalVars.cabParameterActive).cabPartList(idLidPart).partPolygonBottom(1).x
 
 
         ' A bottom edge that is not level, with more than 6 points, is measured by its x extent
         ' rather than by its first two points.
-        If globalVars.cabParameterList(globalVars.cabParameterActive).cabPartList(partPosY).partPolygonBottom(0).z <> globalVars.cabParameterList(globalVars.cabParameterActive).cabPartList(partPosY).partPolygonBottom(1).z And globalVars.cabParameterList(globalVars.cabParameterActive).cabPartList(partPosY).partPolygonBottom.Count > 6 Then
+        If globalVars.cabParameterList(globalVars.cabParameterActive).cabPartList(idLidPart).partPolygonBottom(0).z <> globalVars.cabParameterList(globalVars.cabParameterActive).cabPartList(idLidPart).partPolygonBottom(1).z And globalVars.cabParameterList(globalVars.cabParameterActive).cabPartList(idLidPart).partPolygonBottom.Count > 6 Then
             Dim xmin = 9999.0
             Dim xmax = -9999.0
 
-            For iPP = 0 To globalVars.cabParameterList(globalVars.cabParameterActive).cabPartList(partPosY).partPolygonBottom.Count - 1
-                If globalVars.cabParameterList(globalVars.cabParameterActive).cabPartList(partPosY).partPolygonBottom(iPP).x < xmin Then
-                    xmin = globalVars.cabParameterList(globalVars.cabParameterActive).cabPartList(partPosY).partPolygonBottom(iPP).x
+            For iPP = 0 To globalVars.cabParameterList(globalVars.cabParameterActive).cabPartList(idLidPart).partPolygonBottom.Count - 1
+                If globalVars.cabParameterList(globalVars.cabParameterActive).cabPartList(idLidPart).partPolygonBottom(iPP).x < xmin Then
+                    xmin = globalVars.cabParameterList(globalVars.cabParameterActive).cabPartList(idLidPart).partPolygonBottom(iPP).x
                 End If
-                If globalVars.cabParameterList(globalVars.cabParameterActive).cabPartList(partPosY).partPolygonBottom(iPP).x > xmax Then
-                    xmax = globalVars.cabParameterList(globalVars.cabParameterActive).cabPartList(partPosY).partPolygonBottom(iPP).x
+                If globalVars.cabParameterList(globalVars.cabParameterActive).cabPartList(idLidPart).partPolygonBottom(iPP).x > xmax Then
+                    xmax = globalVars.cabParameterList(globalVars.cabParameterActive).cabPartList(idLidPart).partPolygonBottom(iPP).x
                 End If
             Next
 
@@ -184,14 +184,14 @@ Partial Module cabDrawingMiddle
 
 
         tmpfX = partPointBX - doorPosX
-        If globalVars.cabParameterList(globalVars.cabParameterActive).cabPartList(partPosY).partName.Contains(cabConstants.nameFrame) Then
-            tmpfX += globalVars.cabParameterList(globalVars.cabParameterActive).cabPartList(partPosY).lengthZprop
+        If globalVars.cabParameterList(globalVars.cabParameterActive).cabPartList(idLidPart).partName.Contains(cabConstants.nameFrame) Then
+            tmpfX += globalVars.cabParameterList(globalVars.cabParameterActive).cabPartList(idLidPart).lengthZprop
         End If
         ' For a cabinet turned by 90 or 270, the span is the y distance of the first two points.
         ' This replaces the x-based span and the frame addition.
         If globalVars.cabParameterList(globalVars.cabParameterActive).cabAngleZprop = 90 Or globalVars.cabParameterList(globalVars.cabParameterActive).cabAngleZprop = 270 Then
-            partPointAX = globalVars.cabParameterList(globalVars.cabParameterActive).cabPartList(partPosY).partPolygonBottom(0).y
-            partPointBX = globalVars.cabParameterList(globalVars.cabParameterActive).cabPartList(partPosY).partPolygonBottom(1).y
+            partPointAX = globalVars.cabParameterList(globalVars.cabParameterActive).cabPartList(idLidPart).partPolygonBottom(0).y
+            partPointBX = globalVars.cabParameterList(globalVars.cabParameterActive).cabPartList(idLidPart).partPolygonBottom(1).y
             tmpfX = Math.Abs(partPointBX - partPointAX)
         End If
 
