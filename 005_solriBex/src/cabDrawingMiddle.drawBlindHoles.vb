@@ -12,7 +12,7 @@ Partial Module cabDrawingMiddle
     ''' cabAreaIn. With doorHingePos 1, holes are measured from the left reference X; with 2, they
     ''' are mirrored from the right reference X. Z is never mirrored.
     ''' </summary>
-    Public Sub drawBlindHolesMiddle(ByVal cabAreaIn As cabArea, ByVal createHinge As cncCover, ByVal referencePosXL1 As Double, ByVal referencePosXR1 As Double, ByVal referencePosXL2 As Double, ByVal referencePosXR2 As Double, ByVal referencePosY1 As Double, ByVal referencePosZ1 As Double, ByVal doorHingePos As Integer)
+    Public Sub drawBlindHolesMiddle(ByVal cabAreaIn As cabArea, ByVal createCover As cncCover, ByVal referencePosXL1 As Double, ByVal referencePosXR1 As Double, ByVal referencePosXL2 As Double, ByVal referencePosXR2 As Double, ByVal referencePosY1 As Double, ByVal referencePosZ1 As Double, ByVal doorHingePos As Integer)
         Dim referencePosXL As Double = referencePosXL1
         Dim referencePosXR As Double = referencePosXR1
         Dim referencePosY As Double = referencePosY1
@@ -61,14 +61,14 @@ Partial Module cabDrawingMiddle
                 ' The hinge is added to the parts list once per call, before its holes. It is also
                 ' added when doorHingePos is neither 1 nor 2, and in that case no holes are
                 ' drilled.
-                addHWtoPartList(createHinge.coverName, createHinge.coverPrice, createHinge.coverDescription, createHinge.coverDescription, "", False)
+                addHWtoPartList(createCover.coverName, createCover.coverPrice, createCover.coverDescription, createCover.coverDescription, "", False)
 
 
                 ' cup counts every hole in coverHoles, including holes that produce no drilling.
                 ' The name suffix is therefore the hole's index in the list, e.g. coverName_0,
                 ' coverName_1.
                 Dim cup As Integer = 0
-                For Each hole In createHinge.coverHoles
+                For Each hole In createCover.coverHoles
                     ' Hole reference ID 0 measures X from the second reference pair and ID 1 from
                     ' the first. Any other ID keeps the pair the previous hole left, starting from
                     ' the first pair. Y and Z always use the first references.
@@ -110,7 +110,7 @@ Partial Module cabDrawingMiddle
                                                                                                                     referencePosY + cYmove + multy * hole.holePosY, _
                                                                                                                     referencePosZ + hole.holePosZ, _
                                                                                                                     hole.holeDiameter, hole.holeDepth,
-                                                                                                                    createHinge.coverName & "_" & cup, _
+                                                                                                                    createCover.coverName & "_" & cup, _
                                                                                                                     hingeCup))
                             ElseIf hole.holeDirection.x = -1 Then
                                 hingeCup = 1001
@@ -127,7 +127,7 @@ Partial Module cabDrawingMiddle
                                                                                                                     referencePosY + cYmove + multy * hole.holePosY, _
                                                                                                                     referencePosZ + hole.holePosZ, _
                                                                                                                     hole.holeDiameter, hole.holeDepth,
-                                                                                                                    createHinge.coverName & "_" & cup, _
+                                                                                                                    createCover.coverName & "_" & cup, _
                                                                                                                     hingeCup))
                             End If
 
@@ -150,7 +150,7 @@ Partial Module cabDrawingMiddle
                                                                                                                     referencePosY + cYmove + multy * hole.holePosY + multy * hole.holeDirection.y * hole.holeDepth, _
                                                                                                                     referencePosZ + hole.holePosZ, _
                                                                                                                     hole.holeDiameter, hole.holeDepth,
-                                                                                                                    createHinge.coverName & "_" & cup, _
+                                                                                                                    createCover.coverName & "_" & cup, _
                                                                                                                     hingeCup))
                             ElseIf hole.holeDirection.y = -1 Then
                                 hingeCup = 1000
@@ -165,7 +165,7 @@ Partial Module cabDrawingMiddle
                                                                                                                     referencePosY + cYmove + multy * hole.holePosY + multy * hole.holeDirection.y * hole.holeDepth, _
                                                                                                                     referencePosZ + hole.holePosZ, _
                                                                                                                     hole.holeDiameter, hole.holeDepth,
-                                                                                                                    createHinge.coverName & "_" & cup, _
+                                                                                                                    createCover.coverName & "_" & cup, _
                                                                                                                     hingeCup))
                             End If
                         End If
@@ -190,7 +190,7 @@ Partial Module cabDrawingMiddle
                                                                                                                     referencePosY + cYmove + multy * hole.holePosY, _
                                                                                                                     referencePosZ + hole.holePosZ, _
                                                                                                                     hole.holeDiameter, hole.holeDepth,
-                                                                                                                    createHinge.coverName & "_" & cup, _
+                                                                                                                    createCover.coverName & "_" & cup, _
                                                                                                                     hingeCup))
                             ElseIf hole.holeDirection.x = 1 Then
                                 hingeCup = 1001
@@ -208,7 +208,7 @@ Partial Module cabDrawingMiddle
                                                                                                                     referencePosY + cYmove + multy * hole.holePosY, _
                                                                                                                     referencePosZ + hole.holePosZ, _
                                                                                                                     hole.holeDiameter, hole.holeDepth,
-                                                                                                                    createHinge.coverName & "_" & cup, _
+                                                                                                                    createCover.coverName & "_" & cup, _
                                                                                                                     hingeCup))
                             End If
 
@@ -226,7 +226,7 @@ Partial Module cabDrawingMiddle
                                                                                                                     referencePosY + cYmove + multy * hole.holePosY + multy * hole.holeDirection.y * hole.holeDepth, _
                                                                                                                     referencePosZ + hole.holePosZ, _
                                                                                                                     hole.holeDiameter, hole.holeDepth,
-                                                                                                                    createHinge.coverName & "_" & cup, _
+                                                                                                                    createCover.coverName & "_" & cup, _
                                                                                                                     hingeCup))
                             ElseIf hole.holeDirection.y = -1 Then
                                 hingeCup = 1000
@@ -241,7 +241,7 @@ Partial Module cabDrawingMiddle
                                                                                                                     referencePosY + cYmove + multy * hole.holePosY + multy * hole.holeDirection.y * hole.holeDepth, _
                                                                                                                     referencePosZ + hole.holePosZ, _
                                                                                                                     hole.holeDiameter, hole.holeDepth,
-                                                                                                                    createHinge.coverName & "_" & cup, _
+                                                                                                                    createCover.coverName & "_" & cup, _
                                                                                                                     hingeCup))
                             End If
                         End If

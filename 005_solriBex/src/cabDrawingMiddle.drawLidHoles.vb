@@ -8,7 +8,7 @@ Partial Module cabDrawingMiddle
     ''' all holes. doorHingePos decides how hole Z offsets are applied: downward from Z2 for 1,
     ''' upward from Z1 for 2 to 4. Other values list the hardware but drill nothing.
     ''' </summary>
-    Public Sub drawLidHolesMiddle(cabAreaIn As cabArea, createHinge As cncLid, referencePosZL1 As Double, referencePosZR1 As Double, referencePosZL2 As Double, referencePosZR2 As Double, referencePosY1 As Double, referencePosX1 As Double, doorHingePos As Integer)
+    Public Sub drawLidHolesMiddle(cabAreaIn As cabArea, createLid As cncLid, referencePosZL1 As Double, referencePosZR1 As Double, referencePosZL2 As Double, referencePosZR2 As Double, referencePosY1 As Double, referencePosX1 As Double, doorHingePos As Integer)
         Dim referencePosZ2 = referencePosZL1 'to fix ZR to use HoleReference L1 or R1
         Dim referencePosZ1 = referencePosZR1 'to fix ZR to use HoleReference L1 or R1
         Dim referencePosY2 = referencePosY1  'to fix ZR to use HoleReference L1 or R1
@@ -43,13 +43,13 @@ Partial Module cabDrawingMiddle
             ' Names of the form "prefix>limit" are variant families. Any catalog lid whose name
             ' contains the prefix is a candidate, and the number after ">" is the limit it must
             ' stay below.
-            If createHinge.lidName.Contains(">") Then
-                Dim temp() As String = Split(createHinge.lidName, ">")
+            If createLid.lidName.Contains(">") Then
+                Dim temp() As String = Split(createLid.lidName, ">")
                 If temp.Length > 0 Then
                     Dim templist = (From elem In globalVars.cabCNCLidList Where elem.lidName.Contains(temp(0))).ToList
                     Dim stList = (From e In templist Order By e.lidName).ToList
                     Dim lidmax = valFromString(globalVars.cabParameterList(globalVars.cabParameterActive).cabPartList(idF).partListArray(38))
-                    ' Every variant that passes its limit check overwrites createHinge, so the
+                    ' Every variant that passes its limit check overwrites createLid, so the
                     ' last passing entry in name order wins. The sort is by string, so the list
                     ' order decides which variant is chosen. Example: front height 500 with
                     ' variants "X>300" and "X>450": both limits are below 500, and "X>450" sorts
@@ -63,7 +63,7 @@ Partial Module cabDrawingMiddle
                         If temp1.Length > 1 AndAlso temp1(1).ToUpper.Contains("KG") And checkVersionOK(202316) Then
                             If temp1.Length > 1 Then
                                 If valFromString(temp1(1)) < lidmax Then
-                                    createHinge = elem
+                                    createLid = elem
                                 End If
                             End If
                         Else
@@ -74,7 +74,7 @@ Partial Module cabDrawingMiddle
                                 ' relies on that part list order.
                                 If globalVars.cabParameterList(globalVars.cabParameterActive).cabPartList(idF).partName.Contains(nameFrame) Then highlid = globalVars.cabParameterList(globalVars.cabParameterActive).cabPartList(idF - 1).lengthZprop
                                 If valFromString(temp1(1)) < highlid Then
-                                    createHinge = elem
+                                    createLid = elem
                                 End If
                             End If
                         End If
@@ -138,7 +138,7 @@ Partial Module cabDrawingMiddle
                     Dim yVA = globalVars.cabParameterList(globalVars.cabParameterActive).cabAreaList(globalVars.cabParameterList(globalVars.cabParameterActive).cabPartList(idF).idParentAreaprop).posZprop
                     Dim hVA = globalVars.cabParameterList(globalVars.cabParameterActive).cabAreaList(globalVars.cabParameterList(globalVars.cabParameterActive).cabPartList(idF).idParentAreaprop).heightprop
                     If cabAreaIn.idFrontprop.Count > 1 Or Not globalVars.cabParameterList(globalVars.cabParameterActive).cabHingeOnlayNameLid.Contains("Blum Aventos HF") Then
-                        addHWtoPartList(createHinge.lidName, createHinge.lidPrice, createHinge.lidDescription, 0, gewicht, True)
+                        addHWtoPartList(createLid.lidName, createLid.lidPrice, createLid.lidDescription, 0, gewicht, True)
                         ' This reads the last entry of the part list. It must be the hardware line
                         ' that addHWtoPartList just added above. '#' is treated like ',' and
                         ' m3OBJStr is stripped before splitting, and at least ten fields are
@@ -146,7 +146,7 @@ Partial Module cabDrawingMiddle
                         Dim ha() As String = Split(Replace(Replace(globalVars.cabParameterList(globalVars.cabParameterActive).cabPartList.Last.partListArray(globalVars.m3OBJIDPartlist), "#", ","), globalVars.m3OBJStr, ""), ",")
                         ' findKlappen is skipped while the mouse is moving.
                         If globalVars.movingMouse = False And ha.Length >= 10 Then
-                            PelraTo.findKlappen(New String() {ha(0), ha(1), ha(2), ha(3), ha(4), ha(5), ha(6), ha(7), ha(8), ha(9)}, cabAreaIn.idCAprop, createHinge, globalVars.cabParameterList(globalVars.cabParameterActive).cabPartList(idF).partWidth, 0.0, globalVars.cabParameterList(globalVars.cabParameterActive).cabPartList(idF).lengthZprop, globalVars.cabParameterList(globalVars.cabParameterActive).cabPartList(idF).posZprop)
+                            PelraTo.findKlappen(New String() {ha(0), ha(1), ha(2), ha(3), ha(4), ha(5), ha(6), ha(7), ha(8), ha(9)}, cabAreaIn.idCAprop, createLid, globalVars.cabParameterList(globalVars.cabParameterActive).cabPartList(idF).partWidth, 0.0, globalVars.cabParameterList(globalVars.cabParameterActive).cabPartList(idF).lengthZprop, globalVars.cabParameterList(globalVars.cabParameterActive).cabPartList(idF).posZprop)
 
                         End If
 
@@ -163,14 +163,14 @@ Partial Module cabDrawingMiddle
             Else
                 ' Without PelraTo the description is also passed as a number, so CDbl throws if
                 ' lidDescription is not numeric.
-                addHWtoPartList(createHinge.lidName, createHinge.lidPrice, createHinge.lidDescription, CDbl(createHinge.lidDescription), "", False)
+                addHWtoPartList(createLid.lidName, createLid.lidPrice, createLid.lidDescription, CDbl(createLid.lidDescription), "", False)
             End If
 
             Dim ignorePart As Boolean = False
             ' This is stored after the variant choice, so the open angle belongs to the variant
             ' actually used.
-            globalVars.cabParameterList(globalVars.cabParameterActive).cabHingeOnlayNameLidOpenAngle = createHinge.lidOpenInfo
-            For Each holes In createHinge.patternHoles
+            globalVars.cabParameterList(globalVars.cabParameterActive).cabHingeOnlayNameLidOpenAngle = createLid.lidOpenInfo
+            For Each holes In createLid.patternHoles
                 ignorePart = False
                 ' Holes without a direction are skipped, since the drilling block reads
                 ' holeDirection components.
@@ -401,12 +401,12 @@ Partial Module cabDrawingMiddle
                         If Math.Abs(holes.holeDirection.x) = 1 Then
                             If holes.holeDirection.x = -1 Then
                                 hTyp = 1000
-                                cabParameterList_cabPartList_partDrillings_Add(globalVars.cabParameterActive, idL, New cabParts.Drilling(referencePosX1 + holes.holePosX, referencePosY2 + holes.holePosY, referencePosZ2 - holes.holePosZ, CDbl(referencePosX1 + holes.holePosX + holes.holeDirection.x * holes.holeDepth), referencePosY2 + holes.holePosY, referencePosZ2 - holes.holePosZ, holes.holeDiameter, holes.holeDepth, createHinge.lidName & "_" & CStr(index), hTyp))
-                                If holes.holeReferenceID >= 20 Then cabParameterList_cabPartList_partDrillings_Add(globalVars.cabParameterActive, idR, New cabParts.Drilling(referencePosX2 + holes.holePosX, referencePosY2 + holes.holePosY, referencePosZ2 - holes.holePosZ, CDbl(referencePosX2 + holes.holePosX + -1 * holes.holeDirection.x * holes.holeDepth), referencePosY2 + holes.holePosY, referencePosZ2 - holes.holePosZ, holes.holeDiameter, holes.holeDepth, createHinge.lidName & "_" & CStr(index), hTyp))
+                                cabParameterList_cabPartList_partDrillings_Add(globalVars.cabParameterActive, idL, New cabParts.Drilling(referencePosX1 + holes.holePosX, referencePosY2 + holes.holePosY, referencePosZ2 - holes.holePosZ, CDbl(referencePosX1 + holes.holePosX + holes.holeDirection.x * holes.holeDepth), referencePosY2 + holes.holePosY, referencePosZ2 - holes.holePosZ, holes.holeDiameter, holes.holeDepth, createLid.lidName & "_" & CStr(index), hTyp))
+                                If holes.holeReferenceID >= 20 Then cabParameterList_cabPartList_partDrillings_Add(globalVars.cabParameterActive, idR, New cabParts.Drilling(referencePosX2 + holes.holePosX, referencePosY2 + holes.holePosY, referencePosZ2 - holes.holePosZ, CDbl(referencePosX2 + holes.holePosX + -1 * holes.holeDirection.x * holes.holeDepth), referencePosY2 + holes.holePosY, referencePosZ2 - holes.holePosZ, holes.holeDiameter, holes.holeDepth, createLid.lidName & "_" & CStr(index), hTyp))
                             ElseIf holes.holeDirection.x = 1 Then
                                 hTyp = 1001
-                                cabParameterList_cabPartList_partDrillings_Add(globalVars.cabParameterActive, idR, New cabParts.Drilling(referencePosX2 + holes.holePosX, referencePosY2 + holes.holePosY, referencePosZ2 - holes.holePosZ, CDbl(referencePosX2 + holes.holePosX + holes.holeDirection.x * holes.holeDepth), referencePosY2 + holes.holePosY, referencePosZ2 - holes.holePosZ, holes.holeDiameter, holes.holeDepth, createHinge.lidName & "_" & CStr(index), hTyp))
-                                If holes.holeReferenceID >= 20 Then cabParameterList_cabPartList_partDrillings_Add(globalVars.cabParameterActive, idL, New cabParts.Drilling(referencePosX1 + holes.holePosX, referencePosY2 + holes.holePosY, referencePosZ2 - holes.holePosZ, CDbl(referencePosX1 + holes.holePosX + -1 * holes.holeDirection.x * holes.holeDepth), referencePosY2 + holes.holePosY, referencePosZ2 - holes.holePosZ, holes.holeDiameter, holes.holeDepth, createHinge.lidName & "_" & CStr(index), hTyp))
+                                cabParameterList_cabPartList_partDrillings_Add(globalVars.cabParameterActive, idR, New cabParts.Drilling(referencePosX2 + holes.holePosX, referencePosY2 + holes.holePosY, referencePosZ2 - holes.holePosZ, CDbl(referencePosX2 + holes.holePosX + holes.holeDirection.x * holes.holeDepth), referencePosY2 + holes.holePosY, referencePosZ2 - holes.holePosZ, holes.holeDiameter, holes.holeDepth, createLid.lidName & "_" & CStr(index), hTyp))
+                                If holes.holeReferenceID >= 20 Then cabParameterList_cabPartList_partDrillings_Add(globalVars.cabParameterActive, idL, New cabParts.Drilling(referencePosX1 + holes.holePosX, referencePosY2 + holes.holePosY, referencePosZ2 - holes.holePosZ, CDbl(referencePosX1 + holes.holePosX + -1 * holes.holeDirection.x * holes.holeDepth), referencePosY2 + holes.holePosY, referencePosZ2 - holes.holePosZ, holes.holeDiameter, holes.holeDepth, createLid.lidName & "_" & CStr(index), hTyp))
                             End If
                         ElseIf Math.Abs(holes.holeDirection.y) = 1 Then  '
                             If holes.holeDirection.y = 1 Then
@@ -420,28 +420,28 @@ Partial Module cabDrawingMiddle
                                 hTyp = 1001
                                 ' Holes into the front run along Y. IDs of 20 and above add a
                                 ' second hole at the same distance in from X2 on the same front.
-                                cabParameterList_cabPartList_partDrillings_Add(globalVars.cabParameterActive, idF, New cabParts.Drilling(referencePosX1 + holes.holePosX, referencePosY2 + holes.holePosY, referencePosZ2 - holes.holePosZ, CDbl(referencePosX1 + holes.holePosX), CDbl(referencePosY2 + holes.holePosY + holes.holeDirection.y * holes.holeDepth), CDbl(referencePosZ2 - holes.holePosZ), holes.holeDiameter, holes.holeDepth, createHinge.lidName & "_" & CStr(index), hTyp))
-                                If holes.holeReferenceID >= 20 Then cabParameterList_cabPartList_partDrillings_Add(globalVars.cabParameterActive, idF, New cabParts.Drilling(referencePosX2 - holes.holePosX, referencePosY2 + holes.holePosY, referencePosZ2 - holes.holePosZ, CDbl(referencePosX2 - holes.holePosX), CDbl(referencePosY2 + holes.holePosY + holes.holeDirection.y * holes.holeDepth), CDbl(referencePosZ2 - holes.holePosZ), holes.holeDiameter, holes.holeDepth, createHinge.lidName & "_" & CStr(index), hTyp))
+                                cabParameterList_cabPartList_partDrillings_Add(globalVars.cabParameterActive, idF, New cabParts.Drilling(referencePosX1 + holes.holePosX, referencePosY2 + holes.holePosY, referencePosZ2 - holes.holePosZ, CDbl(referencePosX1 + holes.holePosX), CDbl(referencePosY2 + holes.holePosY + holes.holeDirection.y * holes.holeDepth), CDbl(referencePosZ2 - holes.holePosZ), holes.holeDiameter, holes.holeDepth, createLid.lidName & "_" & CStr(index), hTyp))
+                                If holes.holeReferenceID >= 20 Then cabParameterList_cabPartList_partDrillings_Add(globalVars.cabParameterActive, idF, New cabParts.Drilling(referencePosX2 - holes.holePosX, referencePosY2 + holes.holePosY, referencePosZ2 - holes.holePosZ, CDbl(referencePosX2 - holes.holePosX), CDbl(referencePosY2 + holes.holePosY + holes.holeDirection.y * holes.holeDepth), CDbl(referencePosZ2 - holes.holePosZ), holes.holeDiameter, holes.holeDepth, createLid.lidName & "_" & CStr(index), hTyp))
                             ElseIf holes.holeDirection.y = -1 Then
                                 hTyp = 1000
                                 Dim hx = holes.holePosX
                                 If holes.holePosXEval.StartsWith("=") Then
                                     hx = solveEquation(replaceVarInString(holes.holePosXEval.ToString, cabAreaIn.idCAprop, globalVars.cabParameterActive, idF))
                                 End If
-                                cabParameterList_cabPartList_partDrillings_Add(globalVars.cabParameterActive, idF, New cabParts.Drilling(referencePosX1 + hx, referencePosY2 + holes.holePosY, referencePosZ2 - holes.holePosZ, CDbl(referencePosX1 + hx), CDbl(referencePosY2 + holes.holePosY + holes.holeDirection.y * holes.holeDepth), CDbl(referencePosZ2 - holes.holePosZ), holes.holeDiameter, holes.holeDepth, createHinge.lidName & "_" & CStr(index), hTyp))
-                                If holes.holeReferenceID >= 20 Then cabParameterList_cabPartList_partDrillings_Add(globalVars.cabParameterActive, idF, New cabParts.Drilling(referencePosX2 - holes.holePosX, referencePosY2 + holes.holePosY, referencePosZ2 - holes.holePosZ, CDbl(referencePosX2 - holes.holePosX), CDbl(referencePosY2 + holes.holePosY + holes.holeDirection.y * holes.holeDepth), CDbl(referencePosZ2 - holes.holePosZ), holes.holeDiameter, holes.holeDepth, createHinge.lidName & "_" & CStr(index), hTyp))
+                                cabParameterList_cabPartList_partDrillings_Add(globalVars.cabParameterActive, idF, New cabParts.Drilling(referencePosX1 + hx, referencePosY2 + holes.holePosY, referencePosZ2 - holes.holePosZ, CDbl(referencePosX1 + hx), CDbl(referencePosY2 + holes.holePosY + holes.holeDirection.y * holes.holeDepth), CDbl(referencePosZ2 - holes.holePosZ), holes.holeDiameter, holes.holeDepth, createLid.lidName & "_" & CStr(index), hTyp))
+                                If holes.holeReferenceID >= 20 Then cabParameterList_cabPartList_partDrillings_Add(globalVars.cabParameterActive, idF, New cabParts.Drilling(referencePosX2 - holes.holePosX, referencePosY2 + holes.holePosY, referencePosZ2 - holes.holePosZ, CDbl(referencePosX2 - holes.holePosX), CDbl(referencePosY2 + holes.holePosY + holes.holeDirection.y * holes.holeDepth), CDbl(referencePosZ2 - holes.holePosZ), holes.holeDiameter, holes.holeDepth, createLid.lidName & "_" & CStr(index), hTyp))
                             End If
                         ElseIf Math.Abs(holes.holeDirection.z) = 1 Then  '
                             ' In this mode -Z drills the top from Z1 and +Z drills the bottom from
                             ' Z2. The doorHingePos 2 to 4 branch below uses the opposite signs.
                             If holes.holeDirection.z = -1 Then
                                 hTyp = 1001
-                                cabParameterList_cabPartList_partDrillings_Add(globalVars.cabParameterActive, idT, New cabParts.Drilling(referencePosX1 + holes.holePosX, referencePosY2 + holes.holePosY, referencePosZ1 - holes.holePosZ, CDbl(referencePosX1 + holes.holePosX), CDbl(referencePosY2 + holes.holePosY), CDbl(referencePosZ1 - (holes.holePosZ) - holes.holeDirection.z * holes.holeDepth), holes.holeDiameter, holes.holeDepth, createHinge.lidName & "_" & CStr(index), hTyp))
-                                If holes.holeReferenceID >= 20 Then cabParameterList_cabPartList_partDrillings_Add(globalVars.cabParameterActive, idT, New cabParts.Drilling(referencePosX2 - holes.holePosX, referencePosY2 + holes.holePosY, referencePosZ1 - holes.holePosZ, CDbl(referencePosX2 - holes.holePosX), CDbl(referencePosY2 + holes.holePosY), CDbl(referencePosZ1 - (holes.holePosZ) - holes.holeDirection.z * holes.holeDepth), holes.holeDiameter, holes.holeDepth, createHinge.lidName & "_" & CStr(index), hTyp))
+                                cabParameterList_cabPartList_partDrillings_Add(globalVars.cabParameterActive, idT, New cabParts.Drilling(referencePosX1 + holes.holePosX, referencePosY2 + holes.holePosY, referencePosZ1 - holes.holePosZ, CDbl(referencePosX1 + holes.holePosX), CDbl(referencePosY2 + holes.holePosY), CDbl(referencePosZ1 - (holes.holePosZ) - holes.holeDirection.z * holes.holeDepth), holes.holeDiameter, holes.holeDepth, createLid.lidName & "_" & CStr(index), hTyp))
+                                If holes.holeReferenceID >= 20 Then cabParameterList_cabPartList_partDrillings_Add(globalVars.cabParameterActive, idT, New cabParts.Drilling(referencePosX2 - holes.holePosX, referencePosY2 + holes.holePosY, referencePosZ1 - holes.holePosZ, CDbl(referencePosX2 - holes.holePosX), CDbl(referencePosY2 + holes.holePosY), CDbl(referencePosZ1 - (holes.holePosZ) - holes.holeDirection.z * holes.holeDepth), holes.holeDiameter, holes.holeDepth, createLid.lidName & "_" & CStr(index), hTyp))
                             ElseIf holes.holeDirection.z = 1 Then
                                 hTyp = 1000
-                                cabParameterList_cabPartList_partDrillings_Add(globalVars.cabParameterActive, idB, New cabParts.Drilling(referencePosX1 + holes.holePosX, referencePosY2 + holes.holePosY, referencePosZ2 - holes.holePosZ, CDbl(referencePosX1 + holes.holePosX), CDbl(referencePosY2 + holes.holePosY), CDbl(referencePosZ2 - (holes.holePosZ) - holes.holeDirection.z * holes.holeDepth), holes.holeDiameter, holes.holeDepth, createHinge.lidName & "_" & CStr(index), hTyp))
-                                If holes.holeReferenceID >= 20 Then cabParameterList_cabPartList_partDrillings_Add(globalVars.cabParameterActive, idB, New cabParts.Drilling(referencePosX2 - holes.holePosX, referencePosY2 + holes.holePosY, referencePosZ2 - holes.holePosZ, CDbl(referencePosX2 - holes.holePosX), CDbl(referencePosY2 + holes.holePosY), CDbl(referencePosZ2 - (holes.holePosZ) - holes.holeDirection.z * holes.holeDepth), holes.holeDiameter, holes.holeDepth, createHinge.lidName & "_" & CStr(index), hTyp))
+                                cabParameterList_cabPartList_partDrillings_Add(globalVars.cabParameterActive, idB, New cabParts.Drilling(referencePosX1 + holes.holePosX, referencePosY2 + holes.holePosY, referencePosZ2 - holes.holePosZ, CDbl(referencePosX1 + holes.holePosX), CDbl(referencePosY2 + holes.holePosY), CDbl(referencePosZ2 - (holes.holePosZ) - holes.holeDirection.z * holes.holeDepth), holes.holeDiameter, holes.holeDepth, createLid.lidName & "_" & CStr(index), hTyp))
+                                If holes.holeReferenceID >= 20 Then cabParameterList_cabPartList_partDrillings_Add(globalVars.cabParameterActive, idB, New cabParts.Drilling(referencePosX2 - holes.holePosX, referencePosY2 + holes.holePosY, referencePosZ2 - holes.holePosZ, CDbl(referencePosX2 - holes.holePosX), CDbl(referencePosY2 + holes.holePosY), CDbl(referencePosZ2 - (holes.holePosZ) - holes.holeDirection.z * holes.holeDepth), holes.holeDiameter, holes.holeDepth, createLid.lidName & "_" & CStr(index), hTyp))
                             End If
                         End If
                     ElseIf doorHingePos = 2 Or doorHingePos = 3 Or doorHingePos = 4 Then 'side right
@@ -466,12 +466,12 @@ Partial Module cabDrawingMiddle
                                 End If
                                 If holes.holeDirection.x = -1 Then
                                     hTyp = 1000
-                                    cabParameterList_cabPartList_partDrillings_Add(globalVars.cabParameterActive, idL, New cabParts.Drilling(referencePosX1 + holes.holePosX, referencePosY2 + hY, referencePosZ1 + hZ, CDbl(referencePosX1 + holes.holePosX + holes.holeDirection.x * holes.holeDepth), referencePosY2 + hY, referencePosZ1 + hZ, holes.holeDiameter, holes.holeDepth, createHinge.lidName & "_" & CStr(index), hTyp))
-                                    If holes.holeReferenceID >= 20 Then cabParameterList_cabPartList_partDrillings_Add(globalVars.cabParameterActive, idR, New cabParts.Drilling(referencePosX2 + holes.holePosX, referencePosY2 + hY, referencePosZ1 + hZ, CDbl(referencePosX2 + holes.holePosX + -1 * holes.holeDirection.x * holes.holeDepth), referencePosY2 + hY, referencePosZ1 + hZ, holes.holeDiameter, holes.holeDepth, createHinge.lidName & "_" & CStr(index), hTyp))
+                                    cabParameterList_cabPartList_partDrillings_Add(globalVars.cabParameterActive, idL, New cabParts.Drilling(referencePosX1 + holes.holePosX, referencePosY2 + hY, referencePosZ1 + hZ, CDbl(referencePosX1 + holes.holePosX + holes.holeDirection.x * holes.holeDepth), referencePosY2 + hY, referencePosZ1 + hZ, holes.holeDiameter, holes.holeDepth, createLid.lidName & "_" & CStr(index), hTyp))
+                                    If holes.holeReferenceID >= 20 Then cabParameterList_cabPartList_partDrillings_Add(globalVars.cabParameterActive, idR, New cabParts.Drilling(referencePosX2 + holes.holePosX, referencePosY2 + hY, referencePosZ1 + hZ, CDbl(referencePosX2 + holes.holePosX + -1 * holes.holeDirection.x * holes.holeDepth), referencePosY2 + hY, referencePosZ1 + hZ, holes.holeDiameter, holes.holeDepth, createLid.lidName & "_" & CStr(index), hTyp))
                                 ElseIf holes.holeDirection.x = 1 Then
                                     hTyp = 1001
-                                    cabParameterList_cabPartList_partDrillings_Add(globalVars.cabParameterActive, idR, New cabParts.Drilling(referencePosX2 + holes.holePosX, referencePosY2 + hY, referencePosZ1 + hZ, CDbl(referencePosX2 + holes.holePosX + holes.holeDirection.x * holes.holeDepth), referencePosY2 + hY, referencePosZ1 + hZ, holes.holeDiameter, holes.holeDepth, createHinge.lidName & "_" & CStr(index), hTyp))
-                                    If holes.holeReferenceID >= 20 Then cabParameterList_cabPartList_partDrillings_Add(globalVars.cabParameterActive, idL, New cabParts.Drilling(referencePosX1 + holes.holePosX, referencePosY2 + hY, referencePosZ1 + hZ, CDbl(referencePosX1 + holes.holePosX + -1 * holes.holeDirection.x * holes.holeDepth), referencePosY2 + hY, referencePosZ1 + hZ, holes.holeDiameter, holes.holeDepth, createHinge.lidName & "_" & CStr(index), hTyp))
+                                    cabParameterList_cabPartList_partDrillings_Add(globalVars.cabParameterActive, idR, New cabParts.Drilling(referencePosX2 + holes.holePosX, referencePosY2 + hY, referencePosZ1 + hZ, CDbl(referencePosX2 + holes.holePosX + holes.holeDirection.x * holes.holeDepth), referencePosY2 + hY, referencePosZ1 + hZ, holes.holeDiameter, holes.holeDepth, createLid.lidName & "_" & CStr(index), hTyp))
+                                    If holes.holeReferenceID >= 20 Then cabParameterList_cabPartList_partDrillings_Add(globalVars.cabParameterActive, idL, New cabParts.Drilling(referencePosX1 + holes.holePosX, referencePosY2 + hY, referencePosZ1 + hZ, CDbl(referencePosX1 + holes.holePosX + -1 * holes.holeDirection.x * holes.holeDepth), referencePosY2 + hY, referencePosZ1 + hZ, holes.holeDiameter, holes.holeDepth, createLid.lidName & "_" & CStr(index), hTyp))
                                 End If
                             ElseIf Math.Abs(holes.holeDirection.y) = 1 Then
                                 Dim signY As Integer = holes.holeDirection.y
@@ -488,8 +488,8 @@ Partial Module cabDrawingMiddle
                                     If holes.holePosXEval.StartsWith("=") Then
                                         hX = solveEquation(replaceVarInString(holes.holePosXEval, cabAreaIn.idCAprop, globalVars.cabParameterActive, idF))
                                     End If
-                                    cabParameterList_cabPartList_partDrillings_Add(globalVars.cabParameterActive, idF, New cabParts.Drilling(referencePosX1 + hX, referencePosY2 + holes.holePosY, referencePosZ1 + holes.holePosZ, CDbl(referencePosX1 + hX), CDbl(referencePosY2 + holes.holePosY + signY * holes.holeDepth), CDbl(referencePosZ1 + holes.holePosZ), holes.holeDiameter, holes.holeDepth, createHinge.lidName & "_" & CStr(index), hTyp))
-                                    If holes.holeReferenceID >= 20 Then cabParameterList_cabPartList_partDrillings_Add(globalVars.cabParameterActive, idF, New cabParts.Drilling(referencePosX2 - hX, referencePosY2 + holes.holePosY, referencePosZ1 + holes.holePosZ, CDbl(referencePosX2 - hX), CDbl(referencePosY2 + holes.holePosY + signY * holes.holeDepth), CDbl(referencePosZ1 + holes.holePosZ), holes.holeDiameter, holes.holeDepth, createHinge.lidName & "_" & CStr(index), hTyp))
+                                    cabParameterList_cabPartList_partDrillings_Add(globalVars.cabParameterActive, idF, New cabParts.Drilling(referencePosX1 + hX, referencePosY2 + holes.holePosY, referencePosZ1 + holes.holePosZ, CDbl(referencePosX1 + hX), CDbl(referencePosY2 + holes.holePosY + signY * holes.holeDepth), CDbl(referencePosZ1 + holes.holePosZ), holes.holeDiameter, holes.holeDepth, createLid.lidName & "_" & CStr(index), hTyp))
+                                    If holes.holeReferenceID >= 20 Then cabParameterList_cabPartList_partDrillings_Add(globalVars.cabParameterActive, idF, New cabParts.Drilling(referencePosX2 - hX, referencePosY2 + holes.holePosY, referencePosZ1 + holes.holePosZ, CDbl(referencePosX2 - hX), CDbl(referencePosY2 + holes.holePosY + signY * holes.holeDepth), CDbl(referencePosZ1 + holes.holePosZ), holes.holeDiameter, holes.holeDepth, createLid.lidName & "_" & CStr(index), hTyp))
                                 ElseIf signY = -1 And idF > -1 Then
                                     ' A hole below the current front's bottom (negative or
                                     ' variable Z) with several fronts in the area is moved to the
@@ -517,13 +517,13 @@ Partial Module cabDrawingMiddle
                                     If dpt > 0.0 And dpt <= 1.0 Then
                                         dpt = dpt * globalVars.cabParameterList(globalVars.cabParameterActive).cabPartList(idF).partThickness
                                     End If
-                                    cabParameterList_cabPartList_partDrillings_Add(globalVars.cabParameterActive, idF, New cabParts.Drilling(referencePosX1 + hX, referencePosY2 + holes.holePosY, referencePosZ1 + holes.holePosZ, CDbl(referencePosX1 + hX), CDbl(referencePosY2 + holes.holePosY + signY * dpt), CDbl(referencePosZ1 + holes.holePosZ), holes.holeDiameter, dpt, createHinge.lidName & "_" & CStr(index), hTyp))
+                                    cabParameterList_cabPartList_partDrillings_Add(globalVars.cabParameterActive, idF, New cabParts.Drilling(referencePosX1 + hX, referencePosY2 + holes.holePosY, referencePosZ1 + holes.holePosZ, CDbl(referencePosX1 + hX), CDbl(referencePosY2 + holes.holePosY + signY * dpt), CDbl(referencePosZ1 + holes.holePosZ), holes.holeDiameter, dpt, createLid.lidName & "_" & CStr(index), hTyp))
                                     ' On a frame entry the mirrored hole goes into the next part
                                     ' (idF + 1) instead of the same front.
                                     If holes.holeReferenceID >= 20 And globalVars.cabParameterList(globalVars.cabParameterActive).cabPartList(idF).idPartStr.Contains("RahmenLLIDo") Then
-                                        cabParameterList_cabPartList_partDrillings_Add(globalVars.cabParameterActive, idF + 1, New cabParts.Drilling(referencePosX2 - holes.holePosX, referencePosY2 + holes.holePosY, referencePosZ1 + holes.holePosZ, CDbl(referencePosX2 - holes.holePosX), CDbl(referencePosY2 + holes.holePosY + signY * dpt), CDbl(referencePosZ1 + holes.holePosZ), holes.holeDiameter, dpt, createHinge.lidName & "_" & CStr(index), hTyp))
+                                        cabParameterList_cabPartList_partDrillings_Add(globalVars.cabParameterActive, idF + 1, New cabParts.Drilling(referencePosX2 - holes.holePosX, referencePosY2 + holes.holePosY, referencePosZ1 + holes.holePosZ, CDbl(referencePosX2 - holes.holePosX), CDbl(referencePosY2 + holes.holePosY + signY * dpt), CDbl(referencePosZ1 + holes.holePosZ), holes.holeDiameter, dpt, createLid.lidName & "_" & CStr(index), hTyp))
                                     ElseIf holes.holeReferenceID >= 20 Then
-                                        cabParameterList_cabPartList_partDrillings_Add(globalVars.cabParameterActive, idF, New cabParts.Drilling(referencePosX2 - holes.holePosX, referencePosY2 + holes.holePosY, referencePosZ1 + holes.holePosZ, CDbl(referencePosX2 - holes.holePosX), CDbl(referencePosY2 + holes.holePosY + signY * dpt), CDbl(referencePosZ1 + holes.holePosZ), holes.holeDiameter, dpt, createHinge.lidName & "_" & CStr(index), hTyp))
+                                        cabParameterList_cabPartList_partDrillings_Add(globalVars.cabParameterActive, idF, New cabParts.Drilling(referencePosX2 - holes.holePosX, referencePosY2 + holes.holePosY, referencePosZ1 + holes.holePosZ, CDbl(referencePosX2 - holes.holePosX), CDbl(referencePosY2 + holes.holePosY + signY * dpt), CDbl(referencePosZ1 + holes.holePosZ), holes.holeDiameter, dpt, createLid.lidName & "_" & CStr(index), hTyp))
                                     End If
                                 End If
                             ElseIf Math.Abs(holes.holeDirection.z) = 1 Then
@@ -531,12 +531,12 @@ Partial Module cabDrawingMiddle
                                 ' from the Z references.
                                 If holes.holeDirection.z = 1 Then
                                     hTyp = 1001
-                                    cabParameterList_cabPartList_partDrillings_Add(globalVars.cabParameterActive, idT, New cabParts.Drilling(referencePosX1 + holes.holePosX, referencePosY2 + holes.holePosY, referencePosZ1 - holes.holePosZ, CDbl(referencePosX1 + holes.holePosX), CDbl(referencePosY2 + holes.holePosY), CDbl(referencePosZ1 - (holes.holePosZ) + holes.holeDirection.z * holes.holeDepth), holes.holeDiameter, holes.holeDepth, createHinge.lidName & "_" & CStr(index), hTyp))
-                                    If holes.holeReferenceID >= 20 Then cabParameterList_cabPartList_partDrillings_Add(globalVars.cabParameterActive, idT, New cabParts.Drilling(referencePosX2 - holes.holePosX, referencePosY2 + holes.holePosY, referencePosZ1 - holes.holePosZ, CDbl(referencePosX2 - holes.holePosX), CDbl(referencePosY2 + holes.holePosY), CDbl(referencePosZ1 - (holes.holePosZ) + holes.holeDirection.z * holes.holeDepth), holes.holeDiameter, holes.holeDepth, createHinge.lidName & "_" & CStr(index), hTyp))
+                                    cabParameterList_cabPartList_partDrillings_Add(globalVars.cabParameterActive, idT, New cabParts.Drilling(referencePosX1 + holes.holePosX, referencePosY2 + holes.holePosY, referencePosZ1 - holes.holePosZ, CDbl(referencePosX1 + holes.holePosX), CDbl(referencePosY2 + holes.holePosY), CDbl(referencePosZ1 - (holes.holePosZ) + holes.holeDirection.z * holes.holeDepth), holes.holeDiameter, holes.holeDepth, createLid.lidName & "_" & CStr(index), hTyp))
+                                    If holes.holeReferenceID >= 20 Then cabParameterList_cabPartList_partDrillings_Add(globalVars.cabParameterActive, idT, New cabParts.Drilling(referencePosX2 - holes.holePosX, referencePosY2 + holes.holePosY, referencePosZ1 - holes.holePosZ, CDbl(referencePosX2 - holes.holePosX), CDbl(referencePosY2 + holes.holePosY), CDbl(referencePosZ1 - (holes.holePosZ) + holes.holeDirection.z * holes.holeDepth), holes.holeDiameter, holes.holeDepth, createLid.lidName & "_" & CStr(index), hTyp))
                                 ElseIf holes.holeDirection.z = -1 Then
                                     hTyp = 1000
-                                    cabParameterList_cabPartList_partDrillings_Add(globalVars.cabParameterActive, idB, New cabParts.Drilling(referencePosX1 + holes.holePosX, referencePosY2 + holes.holePosY, referencePosZ2 - holes.holePosZ, CDbl(referencePosX1 + holes.holePosX), CDbl(referencePosY2 + holes.holePosY), CDbl(referencePosZ2 - (holes.holePosZ) + holes.holeDirection.z * holes.holeDepth), holes.holeDiameter, holes.holeDepth, createHinge.lidName & "_" & CStr(index), hTyp))
-                                    If holes.holeReferenceID >= 20 Then cabParameterList_cabPartList_partDrillings_Add(globalVars.cabParameterActive, idB, New cabParts.Drilling(referencePosX2 - holes.holePosX, referencePosY2 + holes.holePosY, referencePosZ2 - holes.holePosZ, CDbl(referencePosX2 - holes.holePosX), CDbl(referencePosY2 + holes.holePosY), CDbl(referencePosZ2 - (holes.holePosZ) + holes.holeDirection.z * holes.holeDepth), holes.holeDiameter, holes.holeDepth, createHinge.lidName & "_" & CStr(index), hTyp))
+                                    cabParameterList_cabPartList_partDrillings_Add(globalVars.cabParameterActive, idB, New cabParts.Drilling(referencePosX1 + holes.holePosX, referencePosY2 + holes.holePosY, referencePosZ2 - holes.holePosZ, CDbl(referencePosX1 + holes.holePosX), CDbl(referencePosY2 + holes.holePosY), CDbl(referencePosZ2 - (holes.holePosZ) + holes.holeDirection.z * holes.holeDepth), holes.holeDiameter, holes.holeDepth, createLid.lidName & "_" & CStr(index), hTyp))
+                                    If holes.holeReferenceID >= 20 Then cabParameterList_cabPartList_partDrillings_Add(globalVars.cabParameterActive, idB, New cabParts.Drilling(referencePosX2 - holes.holePosX, referencePosY2 + holes.holePosY, referencePosZ2 - holes.holePosZ, CDbl(referencePosX2 - holes.holePosX), CDbl(referencePosY2 + holes.holePosY), CDbl(referencePosZ2 - (holes.holePosZ) + holes.holeDirection.z * holes.holeDepth), holes.holeDiameter, holes.holeDepth, createLid.lidName & "_" & CStr(index), hTyp))
                                 End If
                             End If
                         End If

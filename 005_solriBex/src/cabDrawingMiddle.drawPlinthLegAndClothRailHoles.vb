@@ -21,7 +21,7 @@ Partial Module cabDrawingMiddle
     ''' Adds the drillings for one plinth leg to the matching side, bottom or plinth panel and lists
     ''' the leg on the part list. legPosition selects how the hole pattern is mirrored or rotated.
     ''' </summary>
-    Public Sub drawPlinthLegHolesMiddle(cabAreaIn As cabArea, createHinge As cncPlinthLeg, referencePosZL1 As Double, referencePosZR1 As Double, referencePosZL2 As Double, referencePosZR2 As Double, referencePosY1 As Double, referencePosX1 As Double, legPosition As Integer)
+    Public Sub drawPlinthLegHolesMiddle(cabAreaIn As cabArea, createPlinthLeg As cncPlinthLeg, referencePosZL1 As Double, referencePosZR1 As Double, referencePosZL2 As Double, referencePosZR2 As Double, referencePosY1 As Double, referencePosX1 As Double, legPosition As Integer)
         Dim positionZL, positionY, positionX, positionAngle As Double
         Dim bohrDepth As Double = 0
         Dim idRight, idLeft, idBottom, idBack As Integer
@@ -56,14 +56,14 @@ Partial Module cabDrawingMiddle
             idBack = cabAreaIn.idTopprop.Last
         End If
         Dim legName As String
-        legName = createHinge.legName
+        legName = createPlinthLeg.legName
         ' Without a leg name, the entry is named from the family and heights, e.g. family F, min
         ' 100 and height 150 give "F_100/150".
         If legName = "" Then
-            legName = createHinge.legFamilyName & "_" & createHinge.legHeightMin & "/" & createHinge.legHeight
+            legName = createPlinthLeg.legFamilyName & "_" & createPlinthLeg.legHeightMin & "/" & createPlinthLeg.legHeight
         End If
         ' One entry is added per call, so each leg position lists its own leg.
-        addHWtoPartList(legName, createHinge.legPrice, createHinge.legDescription, 0, "", False)
+        addHWtoPartList(legName, createPlinthLeg.legPrice, createPlinthLeg.legDescription, 0, "", False)
         Dim bohrAdd As Integer
         Dim lengthC As Double
         Dim startPosX As Double
@@ -116,7 +116,7 @@ Partial Module cabDrawingMiddle
         ' referencePosX1 is overwritten for every hole, so the X passed in is kept here and reused
         ' for reference IDs 0 and 1.
         startPosX = referencePosX1
-        For Each bohr In createHinge.patternHoles
+        For Each bohr In createPlinthLeg.patternHoles
             ' The per-hole search below may switch idBottom to another bottom panel. It is
             ' restored at the end of each pass, so every hole starts from the bottom chosen for
             ' the whole leg.
@@ -223,10 +223,10 @@ Partial Module cabDrawingMiddle
             If Math.Abs(bohr.holeDirection.x) = 1 Then
                 If bohrDirection = 1.0 And idRight >= 0 Then
                     bohrAdd = 1000
-                    changeVarsUI.cabParameterList_cabPartList_partDrillings_Add(cabParameterActive, idRight, New Drilling(positionX + bohrPosXc, positionY + bohrPosYc, positionZL + bohr.holePosZ, positionX + bohrPosXc + bohrDirection * bohr.holeDepth, positionY + bohrPosYc, positionZL + bohr.holePosZ, bohr.holeDiameter, bohr.holeDepth, createHinge.legName & "_" & cellCons, bohrAdd))
+                    changeVarsUI.cabParameterList_cabPartList_partDrillings_Add(cabParameterActive, idRight, New Drilling(positionX + bohrPosXc, positionY + bohrPosYc, positionZL + bohr.holePosZ, positionX + bohrPosXc + bohrDirection * bohr.holeDepth, positionY + bohrPosYc, positionZL + bohr.holePosZ, bohr.holeDiameter, bohr.holeDepth, createPlinthLeg.legName & "_" & cellCons, bohrAdd))
                 ElseIf bohrDirection = -1.0 And idLeft >= 0 Then
                     bohrAdd = 1001
-                    changeVarsUI.cabParameterList_cabPartList_partDrillings_Add(cabParameterActive, idLeft, New Drilling(referencePosX1 + bohrPosXc, positionY + bohrPosYc, positionZL + bohr.holePosZ, referencePosX1 + bohrPosXc + bohrDirection * bohr.holeDepth, positionY + bohrPosYc, positionZL + bohr.holePosZ, bohr.holeDiameter, bohr.holeDepth, createHinge.legName & "_" & cellCons, bohrAdd))
+                    changeVarsUI.cabParameterList_cabPartList_partDrillings_Add(cabParameterActive, idLeft, New Drilling(referencePosX1 + bohrPosXc, positionY + bohrPosYc, positionZL + bohr.holePosZ, referencePosX1 + bohrPosXc + bohrDirection * bohr.holeDepth, positionY + bohrPosYc, positionZL + bohr.holePosZ, bohr.holeDiameter, bohr.holeDepth, createPlinthLeg.legName & "_" & cellCons, bohrAdd))
                 End If
             ElseIf (Math.Abs(bohr.holeDirection.z) = 1) Then
                 Dim bohrGehrung As Double
@@ -250,18 +250,18 @@ Partial Module cabDrawingMiddle
                     ' left side for leg positions 1 and 4, the right side for 2 and 3.
                     If bohr.holeReferenceID = 5 And idLeft >= 0 And (legPosition = 1 Or legPosition = 4) Then
                         bohrAdd = 0
-                        changeVarsUI.cabParameterList_cabPartList_partDrillings_Add(cabParameterActive, idLeft, New Drilling(referencePosX1 + bohrPosXc, positionY + bohrPosYc, positionZL + bohr.holePosZ, referencePosX1 + bohrPosXc, positionY + bohrPosYc, positionZL + bohr.holePosZ + bohr.holeDirection.z * bohrGehrung, bohr.holeDiameter, bohrGehrung, createHinge.legName & "_" & cellCons, bohrAdd))
+                        changeVarsUI.cabParameterList_cabPartList_partDrillings_Add(cabParameterActive, idLeft, New Drilling(referencePosX1 + bohrPosXc, positionY + bohrPosYc, positionZL + bohr.holePosZ, referencePosX1 + bohrPosXc, positionY + bohrPosYc, positionZL + bohr.holePosZ + bohr.holeDirection.z * bohrGehrung, bohr.holeDiameter, bohrGehrung, createPlinthLeg.legName & "_" & cellCons, bohrAdd))
                     ElseIf bohr.holeReferenceID = 5 And idRight >= 0 And (legPosition = 2 Or legPosition = 3) Then
                         bohrAdd = 0
-                        changeVarsUI.cabParameterList_cabPartList_partDrillings_Add(cabParameterActive, idRight, New Drilling(referencePosX1 + bohrPosXc, positionY + bohrPosYc, positionZL + bohr.holePosZ, referencePosX1 + bohrPosXc, positionY + bohrPosYc, positionZL + bohr.holePosZ + bohr.holeDirection.z * bohrGehrung, bohr.holeDiameter, bohrGehrung, createHinge.legName & "_" & cellCons, bohrAdd))
+                        changeVarsUI.cabParameterList_cabPartList_partDrillings_Add(cabParameterActive, idRight, New Drilling(referencePosX1 + bohrPosXc, positionY + bohrPosYc, positionZL + bohr.holePosZ, referencePosX1 + bohrPosXc, positionY + bohrPosYc, positionZL + bohr.holePosZ + bohr.holeDirection.z * bohrGehrung, bohr.holeDiameter, bohrGehrung, createPlinthLeg.legName & "_" & cellCons, bohrAdd))
                     Else
                         bohrAdd = 1001
-                        changeVarsUI.cabParameterList_cabPartList_partDrillings_Add(cabParameterActive, idBottom, New Drilling(positionX + bohrPosXc, positionY + bohrPosYc, positionZL + bohr.holePosZ, positionX + bohrPosXc, positionY + bohrPosYc, positionZL + bohr.holePosZ + bohr.holeDirection.z * bohrGehrung, bohr.holeDiameter, bohrGehrung, createHinge.legName & "_" & cellCons, bohrAdd))
+                        changeVarsUI.cabParameterList_cabPartList_partDrillings_Add(cabParameterActive, idBottom, New Drilling(positionX + bohrPosXc, positionY + bohrPosYc, positionZL + bohr.holePosZ, positionX + bohrPosXc, positionY + bohrPosYc, positionZL + bohr.holePosZ + bohr.holeDirection.z * bohrGehrung, bohr.holeDiameter, bohrGehrung, createPlinthLeg.legName & "_" & cellCons, bohrAdd))
                     End If
                 ElseIf bohr.holeDirection.z = -1.0 And idBottom >= 0 Then
                     bohrAdd = 1000
                     If bohrGehrung > 0.0 And bohrGehrung <= 1.0 Then bohrGehrung = cabParameterList(cabParameterActive).cabPartList(idBottom).lengthZprop * bohrGehrung
-                    changeVarsUI.cabParameterList_cabPartList_partDrillings_Add(cabParameterActive, idBottom, New Drilling(positionX + bohrPosXc, positionY + bohrPosYc, positionZL + bohr.holePosZ, positionX + bohrPosXc, positionY + bohrPosYc, positionZL + bohr.holePosZ + bohr.holeDirection.z * bohrGehrung, bohr.holeDiameter, bohrGehrung, createHinge.legName & "_" & cellCons, bohrAdd))
+                    changeVarsUI.cabParameterList_cabPartList_partDrillings_Add(cabParameterActive, idBottom, New Drilling(positionX + bohrPosXc, positionY + bohrPosYc, positionZL + bohr.holePosZ, positionX + bohrPosXc, positionY + bohrPosYc, positionZL + bohr.holePosZ + bohr.holeDirection.z * bohrGehrung, bohr.holeDiameter, bohrGehrung, createPlinthLeg.legName & "_" & cellCons, bohrAdd))
                 End If
 
 
@@ -277,7 +277,7 @@ Partial Module cabDrawingMiddle
     ''' Adds the cloth rail drillings to the side and top panels of an area and puts the rail on the
     ''' part list.
     ''' </summary>
-    Public Sub drawClothRailHolesMiddle(cabAreaIn As cabArea, createHinge As cncClothRail, referencePosZL1 As Double, referencePosZR1 As Double, referencePosZL2 As Double, referencePosZR2 As Double, referencePosY1 As Double, referencePosX1 As Double)
+    Public Sub drawClothRailHolesMiddle(cabAreaIn As cabArea, createClothRail As cncClothRail, referencePosZL1 As Double, referencePosZR1 As Double, referencePosZL2 As Double, referencePosZR2 As Double, referencePosY1 As Double, referencePosX1 As Double)
         Dim positionZL, positionY, positionZR As Double
         Dim idLeft, idRight, idTop, bohrAdd As Integer
         positionZL = referencePosZL1
@@ -305,7 +305,7 @@ Partial Module cabDrawingMiddle
         ' shelf distance of referencePosX1. The last match wins.
         If cabAreaIn.idTopprop.Count >= 1 Then
             For Each cabPartID As Integer In cabAreaIn.idTopprop
-                If Math.Abs(cabParameterList(cabParameterActive).cabPartList(cabPartID).posZprop - (referencePosZL1 + createHinge.clothRailDistTop)) < 0.01 And
+                If Math.Abs(cabParameterList(cabParameterActive).cabPartList(cabPartID).posZprop - (referencePosZL1 + createClothRail.clothRailDistTop)) < 0.01 And
                     Math.Abs(cabParameterList(cabParameterActive).cabPartList(cabPartID).posXprop - referencePosX1) < cabParameterList(cabParameterActive).cabShelfDist + 0.01 Then
                     idTop = cabPartID
                 End If
@@ -320,30 +320,30 @@ Partial Module cabDrawingMiddle
             idTop = 0
         End If
         Dim panelNamePrice As String
-        panelNamePrice = createHinge.clothRailPrice
+        panelNamePrice = createClothRail.clothRailPrice
         ' A per-unit price on part type 18 replaces the rail's own price.
         If cabParameterList(cabParameterActive).partType(18).partTypePanel.panelPricePerUnit > 0.0 Then
             panelNamePrice = cabParameterList(cabParameterActive).partType(18).partTypePanel.panelPricePerUnit
         End If
         Dim panelName As String
-        panelName = createHinge.clothRailName
+        panelName = createClothRail.clothRailName
         If Not startPelraTo AndAlso cabParameterList(cabParameterActive).partType(18).partTypePanel.panelPricePerUnit = 0 Then
-            addHWtoPartList(createHinge.clothRailName, createHinge.clothRailPrice, createHinge.clothRailDescription, 0, "", False)
+            addHWtoPartList(createClothRail.clothRailName, createClothRail.clothRailPrice, createClothRail.clothRailDescription, 0, "", False)
         End If
         ' Interior type 3 lists the rail by length: the area width minus the side gap at both
         ' ends, e.g. 800 - 2 × 10 = 780.
         If cabAreaIn.cabAreaParameters.interiors(0).typeID = 3 Then
             If startPelraTo Then
-                addHWtoPartList(createHinge.clothRailName, createHinge.clothRailPrice, createHinge.clothRailDescription, cabAreaIn.widthprop - createHinge.clothRailDistSide * 2.0, cabAreaIn.widthprop - createHinge.clothRailDistSide * 2.0, True)
+                addHWtoPartList(createClothRail.clothRailName, createClothRail.clothRailPrice, createClothRail.clothRailDescription, cabAreaIn.widthprop - createClothRail.clothRailDistSide * 2.0, cabAreaIn.widthprop - createClothRail.clothRailDistSide * 2.0, True)
             ElseIf cabParameterList(cabParameterActive).partType(18).partTypePanel.panelPricePerUnit > 0.0 Then
-                addHWtoPartList(createHinge.clothRailName, panelNamePrice, createHinge.clothRailDescription, cabAreaIn.widthprop - createHinge.clothRailDistSide * 2.0, "", False)
+                addHWtoPartList(createClothRail.clothRailName, panelNamePrice, createClothRail.clothRailDescription, cabAreaIn.widthprop - createClothRail.clothRailDistSide * 2.0, "", False)
 
             Else
-                addHWtoPartList(nameClothRail, panelNamePrice, createHinge.clothRailDescription, cabAreaIn.widthprop - createHinge.clothRailDistSide * 2.0, "", False)
-                addHWtoPartList(createHinge.clothRailName, createHinge.clothRailPrice, createHinge.clothRailDescription, 0, "", False)
+                addHWtoPartList(nameClothRail, panelNamePrice, createClothRail.clothRailDescription, cabAreaIn.widthprop - createClothRail.clothRailDistSide * 2.0, "", False)
+                addHWtoPartList(createClothRail.clothRailName, createClothRail.clothRailPrice, createClothRail.clothRailDescription, 0, "", False)
             End If
         End If
-        For Each bohr In createHinge.patternHoles
+        For Each bohr In createClothRail.patternHoles
             ' IDs other than 0 and 1 keep the heights of the previous hole, including the mirrored
             ' IDs from 20 up.
             If bohr.holeReferenceID = 0 Then
@@ -371,19 +371,19 @@ Partial Module cabDrawingMiddle
 
                 If bohr.holeDirection.x = 1.0 Then
                     bohrAdd = 1000
-                    changeVarsUI.cabParameterList_cabPartList_partDrillings_Add(cabParameterActive, idRight, New Drilling(referencePosX1 + bohr.holePosX, positionY + bohr.holePosY, positionZL + bohr.holePosZ, referencePosX1 + bohr.holePosX + bohr.holeDirection.x * bohrGehrung, positionY + bohr.holePosY, positionZL + bohr.holePosZ, bohr.holeDiameter, bohrGehrung, createHinge.clothRailName & "_" & cellCons, bohrAdd))
+                    changeVarsUI.cabParameterList_cabPartList_partDrillings_Add(cabParameterActive, idRight, New Drilling(referencePosX1 + bohr.holePosX, positionY + bohr.holePosY, positionZL + bohr.holePosZ, referencePosX1 + bohr.holePosX + bohr.holeDirection.x * bohrGehrung, positionY + bohr.holePosY, positionZL + bohr.holePosZ, bohr.holeDiameter, bohrGehrung, createClothRail.clothRailName & "_" & cellCons, bohrAdd))
 
                 ElseIf bohr.holeDirection.x = -1.0 Then
                     bohrAdd = 1001
-                    changeVarsUI.cabParameterList_cabPartList_partDrillings_Add(cabParameterActive, idLeft, New Drilling(referencePosX1 + bohr.holePosX, positionY + bohr.holePosY, positionZL + bohr.holePosZ, referencePosX1 + bohr.holePosX + bohr.holeDirection.x * bohrGehrung, positionY + bohr.holePosY, positionZL + bohr.holePosZ, bohr.holeDiameter, bohrGehrung, createHinge.clothRailName & "_" & cellCons, bohrAdd))
+                    changeVarsUI.cabParameterList_cabPartList_partDrillings_Add(cabParameterActive, idLeft, New Drilling(referencePosX1 + bohr.holePosX, positionY + bohr.holePosY, positionZL + bohr.holePosZ, referencePosX1 + bohr.holePosX + bohr.holeDirection.x * bohrGehrung, positionY + bohr.holePosY, positionZL + bohr.holePosZ, bohr.holeDiameter, bohrGehrung, createClothRail.clothRailName & "_" & cellCons, bohrAdd))
                 End If
             ElseIf (Math.Abs(bohr.holeDirection.z) = 1) Then
                 If bohr.holeDirection.z = 1.0 Then
                     bohrAdd = 1001
-                    changeVarsUI.cabParameterList_cabPartList_partDrillings_Add(cabParameterActive, idTop, New Drilling(referencePosX1 + bohr.holePosX, positionY + bohr.holePosY, positionZL + bohr.holePosZ, referencePosX1 + bohr.holePosX, positionY + bohr.holePosY, positionZL + bohr.holePosZ + bohr.holeDirection.z * bohrGehrung, bohr.holeDiameter, bohrGehrung, createHinge.clothRailName & "_" & cellCons, bohrAdd))
+                    changeVarsUI.cabParameterList_cabPartList_partDrillings_Add(cabParameterActive, idTop, New Drilling(referencePosX1 + bohr.holePosX, positionY + bohr.holePosY, positionZL + bohr.holePosZ, referencePosX1 + bohr.holePosX, positionY + bohr.holePosY, positionZL + bohr.holePosZ + bohr.holeDirection.z * bohrGehrung, bohr.holeDiameter, bohrGehrung, createClothRail.clothRailName & "_" & cellCons, bohrAdd))
                 ElseIf bohr.holeDirection.z = -1.0 Then
                     bohrAdd = 1000
-                    changeVarsUI.cabParameterList_cabPartList_partDrillings_Add(cabParameterActive, idTop, New Drilling(referencePosX1 + bohr.holePosX, positionY + bohr.holePosY, positionZL + bohr.holePosZ, referencePosX1 + bohr.holePosX, positionY + bohr.holePosY, positionZL + bohr.holePosZ + bohr.holeDirection.z * bohrGehrung, bohr.holeDiameter, bohrGehrung, createHinge.clothRailName & "_" & cellCons, bohrAdd))
+                    changeVarsUI.cabParameterList_cabPartList_partDrillings_Add(cabParameterActive, idTop, New Drilling(referencePosX1 + bohr.holePosX, positionY + bohr.holePosY, positionZL + bohr.holePosZ, referencePosX1 + bohr.holePosX, positionY + bohr.holePosY, positionZL + bohr.holePosZ + bohr.holeDirection.z * bohrGehrung, bohr.holeDiameter, bohrGehrung, createClothRail.clothRailName & "_" & cellCons, bohrAdd))
                 End If
 
             End If
@@ -395,15 +395,15 @@ Partial Module cabDrawingMiddle
                     If bohr.holeDirection.x = -1.0 Then
                         bohrAdd = 1000
                         Dim minX As Double = cabAreaIn.posXprop + cabAreaIn.widthprop
-                        changeVarsUI.cabParameterList_cabPartList_partDrillings_Add(cabParameterActive, idRight, New Drilling(minX - bohr.holePosX, positionY + bohr.holePosY, positionZR + bohr.holePosZ, minX - bohr.holePosX - bohr.holeDirection.x * bohrGehrung, positionY + bohr.holePosY, positionZR + bohr.holePosZ, bohr.holeDiameter, bohrGehrung, createHinge.clothRailName & "_" & cellCons, bohrAdd))
+                        changeVarsUI.cabParameterList_cabPartList_partDrillings_Add(cabParameterActive, idRight, New Drilling(minX - bohr.holePosX, positionY + bohr.holePosY, positionZR + bohr.holePosZ, minX - bohr.holePosX - bohr.holeDirection.x * bohrGehrung, positionY + bohr.holePosY, positionZR + bohr.holePosZ, bohr.holeDiameter, bohrGehrung, createClothRail.clothRailName & "_" & cellCons, bohrAdd))
                     End If
                 ElseIf Math.Abs(bohr.holeDirection.z) = 1 Then
                     If bohr.holeDirection.z = 1.0 Then
                         bohrAdd = 1001
-                        changeVarsUI.cabParameterList_cabPartList_partDrillings_Add(cabParameterActive, idTop, New Drilling(cabAreaIn.posXprop + cabAreaIn.widthprop - bohr.holePosX, positionY + bohr.holePosY, positionZL + bohr.holePosZ, cabAreaIn.posXprop + cabAreaIn.widthprop - bohr.holePosX, positionY + bohr.holePosY, positionZL + bohr.holePosZ + bohr.holeDirection.z * bohrGehrung, bohr.holeDiameter, bohrGehrung, createHinge.clothRailName & "_" & cellCons, bohrAdd))
+                        changeVarsUI.cabParameterList_cabPartList_partDrillings_Add(cabParameterActive, idTop, New Drilling(cabAreaIn.posXprop + cabAreaIn.widthprop - bohr.holePosX, positionY + bohr.holePosY, positionZL + bohr.holePosZ, cabAreaIn.posXprop + cabAreaIn.widthprop - bohr.holePosX, positionY + bohr.holePosY, positionZL + bohr.holePosZ + bohr.holeDirection.z * bohrGehrung, bohr.holeDiameter, bohrGehrung, createClothRail.clothRailName & "_" & cellCons, bohrAdd))
                     ElseIf bohr.holeDirection.z = -1.0 Then
                         bohrAdd = 1000
-                        changeVarsUI.cabParameterList_cabPartList_partDrillings_Add(cabParameterActive, idTop, New Drilling(cabAreaIn.posXprop + cabAreaIn.widthprop - bohr.holePosX, positionY + bohr.holePosY, positionZL + bohr.holePosZ, cabAreaIn.posXprop + cabAreaIn.widthprop - bohr.holePosX, positionY + bohr.holePosY, positionZL + bohr.holePosZ + bohr.holeDirection.z * bohrGehrung, bohr.holeDiameter, bohrGehrung, createHinge.clothRailName & "_" & cellCons, bohrAdd))
+                        changeVarsUI.cabParameterList_cabPartList_partDrillings_Add(cabParameterActive, idTop, New Drilling(cabAreaIn.posXprop + cabAreaIn.widthprop - bohr.holePosX, positionY + bohr.holePosY, positionZL + bohr.holePosZ, cabAreaIn.posXprop + cabAreaIn.widthprop - bohr.holePosX, positionY + bohr.holePosY, positionZL + bohr.holePosZ + bohr.holeDirection.z * bohrGehrung, bohr.holeDiameter, bohrGehrung, createClothRail.clothRailName & "_" & cellCons, bohrAdd))
 
                     End If
 
