@@ -18,10 +18,10 @@ Partial Module cabDrawingMiddle
         Dim referencePosY As Double = referencePosY1
         Dim referencePosZ As Double = referencePosZ1
 
-        Dim hingeCup As Integer
-        Dim blindPosXL As Integer
-        Dim blindPosXR As Integer
-        Dim blindPosFront As Integer
+        Dim drillFace As Integer
+        Dim idLeftPart As Integer
+        Dim idRightPart As Integer
+        Dim idFrontPart As Integer
 
         Dim kl95Error As Integer = 0
         ' If the area lacks a left panel, a right panel or a front, the hinge is neither listed as
@@ -33,9 +33,9 @@ Partial Module cabDrawingMiddle
         If kl95Error = 0 Then
             ' The first entry of each list is the default target. Only the front can be replaced
             ' by the search below; the side panels always use their first entry.
-            blindPosXL = cabAreaIn.idLeftprop(0)
-            blindPosXR = cabAreaIn.idRightprop(0)
-            blindPosFront = cabAreaIn.idFrontprop(0)
+            idLeftPart = cabAreaIn.idLeftprop(0)
+            idRightPart = cabAreaIn.idRightprop(0)
+            idFrontPart = cabAreaIn.idFrontprop(0)
 
             If cabAreaIn.idFrontprop.Count >= 1 Then
                 If doorHingePos = 1 Then
@@ -45,7 +45,7 @@ Partial Module cabDrawingMiddle
                         ' loop does not stop at a match, so the last match wins. With no match,
                         ' the first front is kept.
                         If Math.Abs(cabParameterList(cabParameterActive).cabPartList(index).posXprop - referencePosXL1) < 0.01 And cabParameterList(cabParameterActive).cabPartList(index).posZprop < referencePosZ1 And cabParameterList(cabParameterActive).cabPartList(index).posZprop + cabParameterList(cabParameterActive).cabPartList(index).lengthZprop > referencePosZ1 Then
-                            blindPosFront = index
+                            idFrontPart = index
                         End If
                     Next
                 ElseIf doorHingePos = 2 Then
@@ -53,7 +53,7 @@ Partial Module cabDrawingMiddle
                         ' This is the same selection for a right hinge, matched on the front's
                         ' right edge posX + partWidth against referencePosXR1.
                         If Math.Abs(cabParameterList(cabParameterActive).cabPartList(index).posXprop + cabParameterList(cabParameterActive).cabPartList(index).partWidth - referencePosXR1) < 0.01 And cabParameterList(cabParameterActive).cabPartList(index).posZprop < referencePosZ1 And cabParameterList(cabParameterActive).cabPartList(index).posZprop + cabParameterList(cabParameterActive).cabPartList(index).lengthZprop > referencePosZ1 Then
-                            blindPosFront = index
+                            idFrontPart = index
                         End If
                     Next
                 End If
@@ -90,7 +90,7 @@ Partial Module cabDrawingMiddle
                         ' cup.
                         If Math.Abs(hole.holeDirection.x) = 1 Then
                             If hole.holeDirection.x = 1 Then
-                                hingeCup = 1000
+                                drillFace = 1000
 
                                 ' Sub-areas numbered 10 and above mirror the hole Y offset and
                                 ' shift it back by the total thickness of part type 12. Example:
@@ -103,7 +103,7 @@ Partial Module cabDrawingMiddle
                                 ' A Drilling takes a start point, an end point, diameter, depth,
                                 ' name and a code. X-direction holes keep Y and Z fixed and move X
                                 ' by the depth. +X drillings go to the right panel with code 1000.
-                                cabParameterList_cabPartList_partDrillings_Add(cabParameterActive, blindPosXR, New cabParts.Drilling(referencePosXL + hole.holePosX, _
+                                cabParameterList_cabPartList_partDrillings_Add(cabParameterActive, idRightPart, New cabParts.Drilling(referencePosXL + hole.holePosX, _
                                                                                                                    referencePosY + cYmove + multy * hole.holePosY, _
                                                                                                                     referencePosZ + hole.holePosZ, _
                                                                                                                     referencePosXL + hole.holePosX + hole.holeDirection.x * hole.holeDepth, _
@@ -111,16 +111,16 @@ Partial Module cabDrawingMiddle
                                                                                                                     referencePosZ + hole.holePosZ, _
                                                                                                                     hole.holeDiameter, hole.holeDepth,
                                                                                                                     createCover.coverName & "_" & cup, _
-                                                                                                                    hingeCup))
+                                                                                                                    drillFace))
                             ElseIf hole.holeDirection.x = -1 Then
-                                hingeCup = 1001
+                                drillFace = 1001
                                 If cabAreaIn.idSubAreaprop >= 10 Then
                                     multy = -1
                                     cYmove = -1 * cabParameterList(cabParameterActive).partType(12).partTypeThicknessGes
                                 End If
 
                                 ' -X drillings go to the left panel with code 1001.
-                                cabParameterList_cabPartList_partDrillings_Add(cabParameterActive, blindPosXL, New cabParts.Drilling(referencePosXL + hole.holePosX, _
+                                cabParameterList_cabPartList_partDrillings_Add(cabParameterActive, idLeftPart, New cabParts.Drilling(referencePosXL + hole.holePosX, _
                                                                                                                    referencePosY + cYmove + multy * hole.holePosY, _
                                                                                                                     referencePosZ + hole.holePosZ, _
                                                                                                                     referencePosXL + hole.holePosX + hole.holeDirection.x * hole.holeDepth, _
@@ -128,14 +128,14 @@ Partial Module cabDrawingMiddle
                                                                                                                     referencePosZ + hole.holePosZ, _
                                                                                                                     hole.holeDiameter, hole.holeDepth,
                                                                                                                     createCover.coverName & "_" & cup, _
-                                                                                                                    hingeCup))
+                                                                                                                    drillFace))
                             End If
 
                         ElseIf Math.Abs(hole.holeDirection.y) = 1 Then
                             ' The code follows the hole's own Y direction, not the direction after
                             ' the sub-area flip.
                             If hole.holeDirection.y = 1 Then
-                                hingeCup = 1001
+                                drillFace = 1001
                                 If cabAreaIn.idSubAreaprop >= 10 Then
                                     multy = -1
                                     cYmove = -1 * cabParameterList(cabParameterActive).partType(12).partTypeThicknessGes
@@ -143,7 +143,7 @@ Partial Module cabDrawingMiddle
                                 ' For Y-direction holes, multy also flips the drilling direction.
                                 ' In a sub-area, a +Y hole of depth 12 starting at -39 ends at
                                 ' -51.
-                                cabParameterList_cabPartList_partDrillings_Add(cabParameterActive, blindPosFront, New cabParts.Drilling(referencePosXL + hole.holePosX, _
+                                cabParameterList_cabPartList_partDrillings_Add(cabParameterActive, idFrontPart, New cabParts.Drilling(referencePosXL + hole.holePosX, _
                                                                                                                    referencePosY + cYmove + multy * hole.holePosY, _
                                                                                                                     referencePosZ + hole.holePosZ, _
                                                                                                                     referencePosXL + hole.holePosX, _
@@ -151,14 +151,14 @@ Partial Module cabDrawingMiddle
                                                                                                                     referencePosZ + hole.holePosZ, _
                                                                                                                     hole.holeDiameter, hole.holeDepth,
                                                                                                                     createCover.coverName & "_" & cup, _
-                                                                                                                    hingeCup))
+                                                                                                                    drillFace))
                             ElseIf hole.holeDirection.y = -1 Then
-                                hingeCup = 1000
+                                drillFace = 1000
                                 If cabAreaIn.idSubAreaprop >= 10 Then
                                     multy = -1
                                     cYmove = -1 * cabParameterList(cabParameterActive).partType(12).partTypeThicknessGes
                                 End If
-                                cabParameterList_cabPartList_partDrillings_Add(cabParameterActive, blindPosFront, New cabParts.Drilling(referencePosXL + hole.holePosX, _
+                                cabParameterList_cabPartList_partDrillings_Add(cabParameterActive, idFrontPart, New cabParts.Drilling(referencePosXL + hole.holePosX, _
                                                                                                                    referencePosY + cYmove + multy * hole.holePosY, _
                                                                                                                     referencePosZ + hole.holePosZ, _
                                                                                                                     referencePosXL + hole.holePosX, _
@@ -166,13 +166,13 @@ Partial Module cabDrawingMiddle
                                                                                                                     referencePosZ + hole.holePosZ, _
                                                                                                                     hole.holeDiameter, hole.holeDepth,
                                                                                                                     createCover.coverName & "_" & cup, _
-                                                                                                                    hingeCup))
+                                                                                                                    drillFace))
                             End If
                         End If
                     ElseIf doorHingePos = 2 Then
                         If Math.Abs(hole.holeDirection.x) = 1 Then
                             If hole.holeDirection.x = -1 Then
-                                hingeCup = 1000
+                                drillFace = 1000
 
                                 If cabAreaIn.idSubAreaprop >= 10 Then
                                     multy = -1
@@ -183,7 +183,7 @@ Partial Module cabDrawingMiddle
                                 ' direction x = -1 therefore drills in +X into the right panel.
                                 ' Example: referencePosXR 600, holePosX 22 and depth 13 give a
                                 ' drilling from X 578 to 591.
-                                cabParameterList_cabPartList_partDrillings_Add(cabParameterActive, blindPosXR, New cabParts.Drilling(referencePosXR - hole.holePosX, _
+                                cabParameterList_cabPartList_partDrillings_Add(cabParameterActive, idRightPart, New cabParts.Drilling(referencePosXR - hole.holePosX, _
                                                                                                                    referencePosY + cYmove + multy * hole.holePosY, _
                                                                                                                     referencePosZ + hole.holePosZ, _
                                                                                                                     referencePosXR - hole.holePosX - hole.holeDirection.x * hole.holeDepth, _
@@ -191,9 +191,9 @@ Partial Module cabDrawingMiddle
                                                                                                                     referencePosZ + hole.holePosZ, _
                                                                                                                     hole.holeDiameter, hole.holeDepth,
                                                                                                                     createCover.coverName & "_" & cup, _
-                                                                                                                    hingeCup))
+                                                                                                                    drillFace))
                             ElseIf hole.holeDirection.x = 1 Then
-                                hingeCup = 1001
+                                drillFace = 1001
                                 If cabAreaIn.idSubAreaprop >= 10 Then
                                     multy = -1
                                     cYmove = -1 * cabParameterList(cabParameterActive).partType(12).partTypeThicknessGes
@@ -201,7 +201,7 @@ Partial Module cabDrawingMiddle
                                 ' After mirroring, direction x = +1 drills in -X, so it lands on
                                 ' the left panel with the same code 1001 as the left-hinge -X
                                 ' case.
-                                cabParameterList_cabPartList_partDrillings_Add(cabParameterActive, blindPosXL, New cabParts.Drilling(referencePosXR - hole.holePosX, _
+                                cabParameterList_cabPartList_partDrillings_Add(cabParameterActive, idLeftPart, New cabParts.Drilling(referencePosXR - hole.holePosX, _
                                                                                                                    referencePosY + cYmove + multy * hole.holePosY, _
                                                                                                                     referencePosZ + hole.holePosZ, _
                                                                                                                     referencePosXR - hole.holePosX - hole.holeDirection.x * hole.holeDepth, _
@@ -209,17 +209,17 @@ Partial Module cabDrawingMiddle
                                                                                                                     referencePosZ + hole.holePosZ, _
                                                                                                                     hole.holeDiameter, hole.holeDepth,
                                                                                                                     createCover.coverName & "_" & cup, _
-                                                                                                                    hingeCup))
+                                                                                                                    drillFace))
                             End If
 
                         ElseIf Math.Abs(hole.holeDirection.y) = 1 Then
                             If hole.holeDirection.y = 1 Then
-                                hingeCup = 1001
+                                drillFace = 1001
                                 If cabAreaIn.idSubAreaprop >= 10 Then
                                     multy = -1
                                     cYmove = -1 * cabParameterList(cabParameterActive).partType(12).partTypeThicknessGes
                                 End If
-                                cabParameterList_cabPartList_partDrillings_Add(cabParameterActive, blindPosFront, New cabParts.Drilling(referencePosXR - hole.holePosX, _
+                                cabParameterList_cabPartList_partDrillings_Add(cabParameterActive, idFrontPart, New cabParts.Drilling(referencePosXR - hole.holePosX, _
                                                                                                                    referencePosY + cYmove + multy * hole.holePosY, _
                                                                                                                     referencePosZ + hole.holePosZ, _
                                                                                                                     referencePosXR - hole.holePosX, _
@@ -227,14 +227,14 @@ Partial Module cabDrawingMiddle
                                                                                                                     referencePosZ + hole.holePosZ, _
                                                                                                                     hole.holeDiameter, hole.holeDepth,
                                                                                                                     createCover.coverName & "_" & cup, _
-                                                                                                                    hingeCup))
+                                                                                                                    drillFace))
                             ElseIf hole.holeDirection.y = -1 Then
-                                hingeCup = 1000
+                                drillFace = 1000
                                 If cabAreaIn.idSubAreaprop >= 10 Then
                                     multy = -1
                                     cYmove = -1 * cabParameterList(cabParameterActive).partType(12).partTypeThicknessGes
                                 End If
-                                cabParameterList_cabPartList_partDrillings_Add(cabParameterActive, blindPosFront, New cabParts.Drilling(referencePosXR - hole.holePosX, _
+                                cabParameterList_cabPartList_partDrillings_Add(cabParameterActive, idFrontPart, New cabParts.Drilling(referencePosXR - hole.holePosX, _
                                                                                                                    referencePosY + cYmove + multy * hole.holePosY, _
                                                                                                                     referencePosZ + hole.holePosZ, _
                                                                                                                     referencePosXR - hole.holePosX, _
@@ -242,7 +242,7 @@ Partial Module cabDrawingMiddle
                                                                                                                     referencePosZ + hole.holePosZ, _
                                                                                                                     hole.holeDiameter, hole.holeDepth,
                                                                                                                     createCover.coverName & "_" & cup, _
-                                                                                                                    hingeCup))
+                                                                                                                    drillFace))
                             End If
                         End If
                     End If
