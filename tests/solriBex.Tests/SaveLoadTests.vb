@@ -15,7 +15,7 @@ Public Class SaveLoadTests
         If TestRun.RunInOwnProcess(Me) Then Return
         TestRun.StartBehindLicenceCheck()
 
-        ' One cabinet, added the way the start adds its first one (TelteDex2017.28.vb OnLoad:
+        ' One cabinet, added the way the start adds its first one (TelteDex2017.OnLoad.vb OnLoad:
         ' addCabinetParameters(1000, 2000, 500, 0, 0, False, ...)), here with other sizes.
         globalVars.cabParameterList.Clear()
         cabDrawing.addCabinetParameters("800", "1800", "560", "1", "2", True, 0)

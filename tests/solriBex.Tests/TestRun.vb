@@ -93,7 +93,7 @@ Public Module TestRun
 
     ''' <summary>
     ''' The state the start leaves behind the licence check, made the way OnLoad makes it
-    ''' (TelteDex2017.28.vb): the INI beside the program (BaseColor2024 answered, 0 = the classic
+    ''' (TelteDex2017.OnLoad.vb): the INI beside the program (BaseColor2024 answered, 0 = the classic
     ''' design, so the constructor asks nothing), the catalogue file names and folders and the texture files (Session.Load
     ''' tells a project from a catalogue by them), the language file (its texts name the parts the
     ''' drawing code compares), what OnLoad sets before the licence check (the ini* values, drawingDepth 100, the
