@@ -40,127 +40,126 @@ Partial Public Class TelteDex2017
         Catch ex As Exception
             Exit Sub
         End Try
-        Dim cdu As partDetails = findPartDetailsUnderMouse()
-        If cdu IsNot Nothing Then
-            If cdu.partNameprop = "hole" Then
+        Dim clickedPart As partDetails = findPartDetailsUnderMouse()
+        If clickedPart IsNot Nothing Then
+            If clickedPart.partNameprop = "hole" Then
                 If checkVersionOK(202511) Then
-                    Dim cdm As String = useLanguage.MoveConnectorLanguage
-                    If startPelraTo Then cdm = "y-Versatz (-1 = löschen, Leer = Standard)"
+                    Dim promptText As String = useLanguage.MoveConnectorLanguage
+                    If startPelraTo Then promptText = "y-Versatz (-1 = löschen, Leer = Standard)"
                     ' Parts ending in "TB" are moved along z, so the axis letter in the prompt is
                     ' swapped.
-                    If cdu.partIDStr.EndsWith("TB") Then
-                        cdm = Replace(cdm, "y", "z")
+                    If clickedPart.partIDStr.EndsWith("TB") Then
+                        promptText = Replace(promptText, "y", "z")
                     End If
                     ' InputBox returns an empty string on Cancel as well, so cancelling is handled
                     ' like an empty entry and resets the offset to the standard value.
-                    Dim cdm2 As String = InputBox(cdm, "", "0")
-                    Dim cdm1() As String = Split(cdu.partIDStr, infoTrenner)
-                    Dim cdn As String
-                    cdn = ""
-                    If cdu.partIDStr.EndsWith("TB") Then
-                        Dim cdm0 As String = cdm1.Last
+                    Dim offsetInput As String = InputBox(promptText, "", "0")
+                    Dim idFields() As String = Split(clickedPart.partIDStr, infoTrenner)
+                    Dim offsetKey As String
+                    offsetKey = ""
+                    If clickedPart.partIDStr.EndsWith("TB") Then
                         ' The first field holds 1-based cabinet and part numbers, so 1 is
                         ' subtracted to get list indexes.
-                        Dim cdm5() As String = Split(cdm1.First, "_")
+                        Dim cabAndPartNumbers() As String = Split(idFields.First, "_")
                         ' The ID ends with three "/"-separated numbers. Val turns a missing or
-                        ' non-numeric value into 0, so a hole number of 0 gives cdm9 = -1, and no
+                        ' non-numeric value into 0, so a hole number of 0 gives hingeSlot = -1, and no
                         ' single slot is written.
-                        Dim cdm3() As String = Split(Split(cdm1.Last, "_").Last, "/")
-                        Dim cdm4 As Integer = CInt(Val(cdm3(0)))
-                        Dim cdm9 As Integer = CInt(Val(cdm3(0)) - 1)
-                        Dim cdm7 As Integer = CInt(Val(cdm3(1)))
-                        Dim cdm6 As Integer = (cabParameterList(CInt(Val(cdm5(0)) - 1)).cabPartList(CInt(Val(cdm5(1)) - 1))).idParentAreaprop
-                        Dim cdm8 As Integer = CInt(Val(cdm3(2)))
-                        If cdm2 = "" Then
+                        Dim hingeFields() As String = Split(Split(idFields.Last, "_").Last, "/")
+                        Dim hingeNumber As Integer = CInt(Val(hingeFields(0)))
+                        Dim hingeSlot As Integer = CInt(Val(hingeFields(0)) - 1)
+                        Dim noOfHinge As Integer = CInt(Val(hingeFields(1)))
+                        Dim hingeAreaID As Integer = (cabParameterList(CInt(Val(cabAndPartNumbers(0)) - 1)).cabPartList(CInt(Val(cabAndPartNumbers(1)) - 1))).idParentAreaprop
+                        Dim frontIndex As Integer = CInt(Val(hingeFields(2)))
+                        If offsetInput = "" Then
                             ' An empty entry clears all ten slots, 0 to 9, of doorHingeDistMoveZ.
                             For i = 0 To 9
-                                cabParameterList(cdu.partCabParameterActive).cabAreaList(cdm6).cabAreaParameters.fronts(cdm8).doorHingeDistMoveZ(i) = 0
+                                cabParameterList(clickedPart.partCabParameterActive).cabAreaList(hingeAreaID).cabAreaParameters.fronts(frontIndex).doorHingeDistMoveZ(i) = 0
                             Next
-                        ElseIf cdm9 = cdm7 + 1 Then
-                            cabParameterList(cdu.partCabParameterActive).cabAreaList(cdm6).cabAreaParameters.fronts(cdm8).doorHingeDistMoveZ(9) = valFromString(cdm2)
-                        ElseIf cdm9 >= 0 Then
-                            cabParameterList(cdu.partCabParameterActive).cabAreaList(cdm6).cabAreaParameters.fronts(cdm8).doorHingeDistMoveZ(cdm9) = valFromString(cdm2)
+                        ElseIf hingeSlot = noOfHinge + 1 Then
+                            cabParameterList(clickedPart.partCabParameterActive).cabAreaList(hingeAreaID).cabAreaParameters.fronts(frontIndex).doorHingeDistMoveZ(9) = valFromString(offsetInput)
+                        ElseIf hingeSlot >= 0 Then
+                            cabParameterList(clickedPart.partCabParameterActive).cabAreaList(hingeAreaID).cabAreaParameters.fronts(frontIndex).doorHingeDistMoveZ(hingeSlot) = valFromString(offsetInput)
                         End If
-                    ElseIf cdu.partIDStr.EndsWith("RoH") And checkVersionOK(202619) Then
-                        cdn = cdu.partIDStr
-                        Dim cdp() As String = Split(cdn, "\")
-                        Dim cdq As List(Of cabPartsParameter) = cabPartsBackupList.Where(Function(b) b.partIDStr = cdn).ToList
-                        If cdm2 = "" Then
-                            If cdp.Length > 2 Then
-                                cabPartsBackupList.RemoveAll(Function(b) b.partIDStr IsNot Nothing AndAlso b.partIDStr.StartsWith(cdn))
+                    ElseIf clickedPart.partIDStr.EndsWith("RoH") And checkVersionOK(202619) Then
+                        offsetKey = clickedPart.partIDStr
+                        Dim keyPath() As String = Split(offsetKey, "\")
+                        Dim existingEntries As List(Of cabPartsParameter) = cabPartsBackupList.Where(Function(b) b.partIDStr = offsetKey).ToList
+                        If offsetInput = "" Then
+                            If keyPath.Length > 2 Then
+                                cabPartsBackupList.RemoveAll(Function(b) b.partIDStr IsNot Nothing AndAlso b.partIDStr.StartsWith(offsetKey))
                             End If
-                        ElseIf cdq.Count > 0 Then
-                            cdq(0).offsetPosY = valFromString(cdm2)
-                            cdq(0).cabParameterActiveID = cabParameterActive
+                        ElseIf existingEntries.Count > 0 Then
+                            existingEntries(0).offsetPosY = valFromString(offsetInput)
+                            existingEntries(0).cabParameterActiveID = cabParameterActive
                         Else
                             ' The next two lines set values on the last list entry, so this call
                             ' must append the new entry at the end of cabPartsBackupList.
-                            cabPartsBackup(New cabPartsParameter(cdn, "", "", "", "", "", "", ""))
-                            cabPartsBackupList(cabPartsBackupList.Count - 1).offsetPosY = valFromString(cdm2)
+                            cabPartsBackup(New cabPartsParameter(offsetKey, "", "", "", "", "", "", ""))
+                            cabPartsBackupList(cabPartsBackupList.Count - 1).offsetPosY = valFromString(offsetInput)
                             cabPartsBackupList(cabPartsBackupList.Count - 1).cabParameterActiveID = cabParameterActive
                         End If
                     Else
-                        If cdm1.Length > 1 Then
-                            Dim cdm4() As String = Split(cdm1(1), "_")
+                        If idFields.Length > 1 Then
+                            Dim connFields() As String = Split(idFields(1), "_")
 
                             If cabCNCFreePatternList.Where(Function(b) b.freePatternName = "idStrStr(1)").ToList.Count > 0 Then
-                                If cdm2 = "" Then
+                                If offsetInput = "" Then
                                 End If
                             Else
-                                If cdm4.Length > 2 Then
+                                If connFields.Length > 2 Then
                                     ' The last "_" field is the index of the connection area. That
                                     ' area's two part IDs become part of the stored key, so the
                                     ' offset stays tied to this pair of parts.
-                                    Dim cdm6 As Integer = (cabParameterList(cabParameterActive).cabConnectionAreas(valFromString(cdm4(cdm4.Length - 1))).connectionAreaPartID1)
-                                    Dim cdm7 As Integer = (cabParameterList(cabParameterActive).cabConnectionAreas(valFromString(cdm4(cdm4.Length - 1))).connectionAreaPartID2)
+                                    Dim connPartID1 As Integer = (cabParameterList(cabParameterActive).cabConnectionAreas(valFromString(connFields(connFields.Length - 1))).connectionAreaPartID1)
+                                    Dim connPartID2 As Integer = (cabParameterList(cabParameterActive).cabConnectionAreas(valFromString(connFields(connFields.Length - 1))).connectionAreaPartID2)
                                     ' With more than four fields, the key is rebuilt from all
                                     ' fields except the last three. For example,
-                                    ' {"a","b","c","d","e","7"} gives cdm8 = 2, so cdn = "a_b_c",
+                                    ' {"a","b","c","d","e","7"} gives keyFieldCount = 2, so offsetKey = "a_b_c",
                                     ' then the separator, then "d". A leading empty field means
                                     ' the ID started with "_", and only fields 1 to 3 are kept.
-                                    If cdm4.Length > 4 Then
-                                        If cdm4(0) = "" Then
-                                            cdn = "_" & cdm4(1) & "_" & cdm4(2) & "_" & cdm4(3) & infoTrenner & cdm4(4)
+                                    If connFields.Length > 4 Then
+                                        If connFields(0) = "" Then
+                                            offsetKey = "_" & connFields(1) & "_" & connFields(2) & "_" & connFields(3) & infoTrenner & connFields(4)
                                         Else
-                                            cdn = cdm4(0)
-                                            Dim cdm8 As Integer = cdm4.Length - 4
-                                            For i = 1 To cdm8
-                                                cdn &= "_" & cdm4(i)
+                                            offsetKey = connFields(0)
+                                            Dim keyFieldCount As Integer = connFields.Length - 4
+                                            For i = 1 To keyFieldCount
+                                                offsetKey &= "_" & connFields(i)
                                             Next
-                                            cdn &= infoTrenner & cdm4(cdm8 + 1)
+                                            offsetKey &= infoTrenner & connFields(keyFieldCount + 1)
                                         End If
-                                        cdn &= infoTrenner & cabParameterList(cabParameterActive).cabPartList(cdm6).idPartStr & infoTrenner & cabParameterList(cabParameterActive).cabPartList(cdm7).idPartStr
-                                        cdn &= infoTrenner & cabParameterList(cabParameterActive).cabPartList(cdm6).idParentAreaprop & infoTrenner & cabParameterList(cabParameterActive).cabPartList(cdm7).idParentAreaprop
+                                        offsetKey &= infoTrenner & cabParameterList(cabParameterActive).cabPartList(connPartID1).idPartStr & infoTrenner & cabParameterList(cabParameterActive).cabPartList(connPartID2).idPartStr
+                                        offsetKey &= infoTrenner & cabParameterList(cabParameterActive).cabPartList(connPartID1).idParentAreaprop & infoTrenner & cabParameterList(cabParameterActive).cabPartList(connPartID2).idParentAreaprop
                                     Else
-                                        cdn = cdm4(0) & infoTrenner & cdm4(1)
-                                        cdn &= infoTrenner & cabParameterList(cabParameterActive).cabPartList(cdm6).idPartStr & infoTrenner & cabParameterList(cabParameterActive).cabPartList(cdm7).idPartStr
-                                        cdn &= infoTrenner & cabParameterList(cabParameterActive).cabPartList(cdm6).idParentAreaprop & infoTrenner & cabParameterList(cabParameterActive).cabPartList(cdm7).idParentAreaprop
+                                        offsetKey = connFields(0) & infoTrenner & connFields(1)
+                                        offsetKey &= infoTrenner & cabParameterList(cabParameterActive).cabPartList(connPartID1).idPartStr & infoTrenner & cabParameterList(cabParameterActive).cabPartList(connPartID2).idPartStr
+                                        offsetKey &= infoTrenner & cabParameterList(cabParameterActive).cabPartList(connPartID1).idParentAreaprop & infoTrenner & cabParameterList(cabParameterActive).cabPartList(connPartID2).idParentAreaprop
 
                                     End If
                                 End If
                             End If
                         End If
 
-                        ' cdn stays empty when no key could be built, and in that case nothing is
+                        ' offsetKey stays empty when no key could be built, and in that case nothing is
                         ' stored or removed.
-                        If cdn.Length > 2 Then
+                        If offsetKey.Length > 2 Then
                             ' Entries with a Nothing ID get an empty string so that the StartsWith
                             ' calls below do not throw on them.
-                            Dim cds As List(Of cabPartsParameter) = cabPartsBackupList.Where(Function(b) b.partIDStr Is Nothing).ToList
-                            If cds.Count > 0 Then
-                                For i = 0 To cds.Count - 1
-                                    cds(i).partIDStr = ""
+                            Dim entriesWithoutID As List(Of cabPartsParameter) = cabPartsBackupList.Where(Function(b) b.partIDStr Is Nothing).ToList
+                            If entriesWithoutID.Count > 0 Then
+                                For i = 0 To entriesWithoutID.Count - 1
+                                    entriesWithoutID(i).partIDStr = ""
                                 Next
                             End If
-                            Dim cdr As List(Of cabPartsParameter) = cabPartsBackupList.Where(Function(b) b.partIDStr = cdn).ToList
-                            If cdm2 = "" Then
-                                cabPartsBackupList.RemoveAll(Function(b) b.partIDStr.StartsWith(cdn))
-                            ElseIf cdr.Count > 0 Then
-                                cdr(0).offsetPosY = valFromString(cdm2)
-                                cdr(0).cabParameterActiveID = cabParameterActive
+                            Dim existingEntries As List(Of cabPartsParameter) = cabPartsBackupList.Where(Function(b) b.partIDStr = offsetKey).ToList
+                            If offsetInput = "" Then
+                                cabPartsBackupList.RemoveAll(Function(b) b.partIDStr.StartsWith(offsetKey))
+                            ElseIf existingEntries.Count > 0 Then
+                                existingEntries(0).offsetPosY = valFromString(offsetInput)
+                                existingEntries(0).cabParameterActiveID = cabParameterActive
                             Else
-                                cabPartsBackup(New cabPartsParameter(cdn, "", "", "", "", "", "", ""))
-                                cabPartsBackupList(cabPartsBackupList.Count - 1).offsetPosY = valFromString(cdm2)
+                                cabPartsBackup(New cabPartsParameter(offsetKey, "", "", "", "", "", "", ""))
+                                cabPartsBackupList(cabPartsBackupList.Count - 1).offsetPosY = valFromString(offsetInput)
                                 cabPartsBackupList(cabPartsBackupList.Count - 1).cabParameterActiveID = cabParameterActive
                             End If
                         End If
@@ -171,8 +170,8 @@ Partial Public Class TelteDex2017
                     drawCabinetLocal(0)
                     Exit Sub
                 End If
-            ElseIf Mid(cdu.partNameprop, 1, 5) = "Arrow" Then
-                If cdu.partNameprop = "ArrowCabWidth" Then
+            ElseIf Mid(clickedPart.partNameprop, 1, 5) = "Arrow" Then
+                If clickedPart.partNameprop = "ArrowCabWidth" Then
                     ' Only unrotated cabinets are stretched. For example, roomWidth 3000 and
                     ' cabPosX 600 give a width of 2400. Rotated cabinets are only redrawn.
                     If cabParameterList(cabParameterActive).cabAngleZprop = 0 Then
@@ -181,7 +180,7 @@ Partial Public Class TelteDex2017
                     redrawActiveOnly = 3
                     drawCabinetLocal(0)
                     Exit Sub
-                ElseIf cdu.partNameprop = "ArrowCabEndLeft" Then
+                ElseIf clickedPart.partNameprop = "ArrowCabEndLeft" Then
                     If cabParameterList(cabParameterActive).cabAngleZprop = 0 Then
                         cabParameterList_cabEndLeftprop(5)
                         ' The end length runs from the cabinet's Y position to the room depth on
@@ -191,7 +190,7 @@ Partial Public Class TelteDex2017
                     redrawActiveOnly = 3
                     drawCabinetLocal(0)
                     Exit Sub
-                ElseIf cdu.partNameprop = "ArrowCabEndRight" Then
+                ElseIf clickedPart.partNameprop = "ArrowCabEndRight" Then
                     If cabParameterList(cabParameterActive).cabAngleZprop = 0 Then
                         cabParameterList_cabEndRightprop(5)
                         cabParameterList_cabEndRightLengthprop(roomDepth2 - cabParameterList(cabParameterActive).cabPosYprop)
@@ -204,10 +203,10 @@ Partial Public Class TelteDex2017
                 ' The color is kept so that the next double-click can restore it.
                 entSelectedFixColorOri = entityIndexLastColor
                 ent.Color = Color.FromArgb(255, 0, 0)
-                entSelectedPD = cdu
+                entSelectedPD = clickedPart
                 ' The clicked part's cabinet becomes the active one, and the lookups below depend
                 ' on that.
-                cabParameterActive = cdu.partCabParameterActive
+                cabParameterActive = clickedPart.partCabParameterActive
 
 
                 If cabVerticesSelectedTo.Count > 0 Then
@@ -238,11 +237,11 @@ Partial Public Class TelteDex2017
                     partDisplay.TextBoxX22.Visible = False
                     partDisplay.SuperTabItem2.Visible = False
                 End If
-                If cdu.partIDprop > -1 Then
+                If clickedPart.partIDprop > -1 Then
                     partDisplay.SuperTabItem1.Visible = False
-                    entityIndexInPartlist = cdu.partIDprop
-                    Dim cdq As List(Of cabParts) = cabParameterList(cabParameterActive).cabPartList.Where(Function(a) a.idPartCAD = entityIndexInPartlist And a.partType < 998).ToList
-                    If cdq.Count > 0 Then
+                    entityIndexInPartlist = clickedPart.partIDprop
+                    Dim clickedParts As List(Of cabParts) = cabParameterList(cabParameterActive).cabPartList.Where(Function(a) a.idPartCAD = entityIndexInPartlist And a.partType < 998).ToList
+                    If clickedParts.Count > 0 Then
                         partDisplay.useRotateToX = True
                         ' TopMost stays on while the window opens and draws, and is turned off
                         ' afterwards so the window does not stay above other windows.
@@ -251,11 +250,9 @@ Partial Public Class TelteDex2017
                         partDisplay.Show()
                         partDisplay.TopMost = True
 
-                        partDisplay.drawPart(cdq, 0)
+                        partDisplay.drawPart(clickedParts, 0)
                         partDisplay.TopMost = False
 
-                    Else
-                        Dim cdl As List(Of cabParts) = cabParameterList(cabParameterActive).cabPartList.Where(Function(a) a.idPartCAD = entityIndexInPartlist).ToList
                     End If
                 End If
 
