@@ -24,13 +24,13 @@ Partial Public Class TelteDex2017
     Private Sub writeQuickOPT(ByVal QOPTPath As String)
         Dim delim As String = " "
         ' The old parts file is deleted so that each export starts from an empty file.
-        Dim monito1 As String = QOPTPath + "\qteile.par"
-        If File.Exists(monito1) Then
-            Kill(monito1)
+        Dim parFile As String = QOPTPath + "\qteile.par"
+        If File.Exists(parFile) Then
+            Kill(parFile)
         End If
 
-        Dim monito1Stream As New FileStream(monito1, FileMode.Create, FileAccess.Write)
-        Dim monito1Writer As New StreamWriter(monito1Stream, System.Text.Encoding.Default)
+        Dim parStream As New FileStream(parFile, FileMode.Create, FileAccess.Write)
+        Dim parWriter As New StreamWriter(parStream, System.Text.Encoding.Default)
 
         ' The header line uses the customer and info text only when a customer name is set;
         ' otherwise it uses the fixed name.
@@ -39,7 +39,7 @@ Partial Public Class TelteDex2017
             nameProjectNameStr = "/N " + nameProjectCustomerStr + " " + nameProjectInfoStr
         End If
 
-        monito1Writer.WriteLine(nameProjectNameStr)
+        parWriter.WriteLine(nameProjectNameStr)
 
         'QuickOPT Layout Option
         If INI.Lesen("BrararioOPT", "QuickOptID", iniTelteDex) = "1" Then
@@ -81,47 +81,47 @@ Partial Public Class TelteDex2017
 
         Dim qparstr As String = ""      'Kantendefinition
         For i As Integer = 0 To DataGridView1.Rows.Count - 1
-            Dim monito1Str As String = "/T"
+            Dim partLine As String = "/T"
             ' Columns 0 to 6 are written bare and later columns in double quotes, all separated by
             ' single spaces, for example /T 600 400 19 2 "Eiche" …
             For j As Integer = 0 To DataGridView1.Columns.Count - 1
                 If j < 7 Then
-                    monito1Str = monito1Str & delim & DataGridView1.Item(j, i).Value
+                    partLine = partLine & delim & DataGridView1.Item(j, i).Value
                 Else
-                    monito1Str = monito1Str & delim & """" & DataGridView1.Item(j, i).Value & """"
+                    partLine = partLine & delim & """" & DataGridView1.Item(j, i).Value & """"
                 End If
             Next
 
             If nameProjectCustomerStr <> "" Then
-                monito1Str += delim + """" + nameProjectCustomerStr + """" + delim + """" + nameProjectInfoStr + """"
+                partLine += delim + """" + nameProjectCustomerStr + """" + delim + """" + nameProjectInfoStr + """"
             End If
             ' Column 8 holds the material name. In the Pro version each distinct name is collected
             ' once as ";name;", so after A and B the list reads ";A;;B;".
             If Not qparstr.Contains(";" & DataGridView1.Item(8, i).Value & ";") And DataGridView1.Item(8, i).Value <> "" And isProVersion Then
                 qparstr = qparstr & ";" & DataGridView1.Item(8, i).Value & ";"
             End If
-            If Replace(monito1Str, delim, "") <> "" And DataGridView1.Item(8, i).Value <> "" Then
+            If Replace(partLine, delim, "") <> "" And DataGridView1.Item(8, i).Value <> "" Then
                 ' Rows containing "Profil_" and rows with no material are left out of the parts
                 ' file.
-                If Not monito1Str.Contains("Profil_") Then
-                    monito1Writer.WriteLine(monito1Str)
+                If Not partLine.Contains("Profil_") Then
+                    parWriter.WriteLine(partLine)
                 End If
             End If
         Next
 
-        monito1Writer.Close()
-        monito1Stream.Close()
+        parWriter.Close()
+        parStream.Close()
 
         'Kantendefinition holen für Teile
         Dim qpartstr As String = ";"
-        monito1 = QOPTPath + "\qplatten.par"
-        Dim monito1Reader As StreamReader = New StreamReader(monito1, System.Text.Encoding.Default)
-        Dim charray() As String = Split(monito1Reader.ReadLine, """")  'Line Read
+        parFile = QOPTPath + "\qplatten.par"
+        Dim parReader As StreamReader = New StreamReader(parFile, System.Text.Encoding.Default)
+        Dim charray() As String = Split(parReader.ReadLine, """")  'Line Read
         If charray.Length > 1 Then
             qpartstr += charray(1) + ";"
         End If
-        While Not monito1Reader.EndOfStream
-            charray = Split(monito1Reader.ReadLine, """")  'Line Read
+        While Not parReader.EndOfStream
+            charray = Split(parReader.ReadLine, """")  'Line Read
             If charray.Length > 1 Then
                 qpartstr += charray(1) + ";"
             End If
@@ -130,16 +130,16 @@ Partial Public Class TelteDex2017
         ' splitting qparstr match the first branch below and are skipped.
         qpartstr += ";"
 
-        monito1Reader.Close()
-        monito1Reader.Dispose()
+        parReader.Close()
+        parReader.Dispose()
 
         ' The reader is closed before this point so that the same file can be reopened for
         ' appending.
-        monito1Stream = New FileStream(monito1, FileMode.Append, FileAccess.Write)
-        monito1Writer = New StreamWriter(monito1Stream, System.Text.Encoding.Default)
+        parStream = New FileStream(parFile, FileMode.Append, FileAccess.Write)
+        parWriter = New StreamWriter(parStream, System.Text.Encoding.Default)
 
-        Dim epl() As String = Split(qparstr, ";")
-        For Each singlePart As String In epl
+        Dim materialNames() As String = Split(qparstr, ";")
+        For Each singlePart As String In materialNames
             'Zuerst Platten
             Dim singlePanelList = (From x In cabPanelList Where x.panelName = singlePart).ToList
             Dim singleVeneerList = (From x In cabVeneerList Where x.veneerName = singlePart).ToList
@@ -156,7 +156,7 @@ Partial Public Class TelteDex2017
                     End If
                     ' Comma decimals are turned into points, so a length of 2800,5 is written as
                     ' 2800.5.
-                    monito1Writer.WriteLine("/P" + " " + Replace(singlePanelList(0).panelRawLength.ToString, ",", ".") + delim + Replace(singlePanelList(0).panelRawWidth.ToString, ",", ".") + delim + Replace(singlePanelList(0).panelThickness.ToString, ",", ".") + QOPTplattenstr)
+                    parWriter.WriteLine("/P" + " " + Replace(singlePanelList(0).panelRawLength.ToString, ",", ".") + delim + Replace(singlePanelList(0).panelRawWidth.ToString, ",", ".") + delim + Replace(singlePanelList(0).panelThickness.ToString, ",", ".") + QOPTplattenstr)
                 End If
             ElseIf singleVeneerList.Count > 0 Then
                 ' Veneers with no raw length are not written to the material file.
@@ -175,8 +175,8 @@ Partial Public Class TelteDex2017
             End If
         Next
 
-        monito1Writer.Close()
-        monito1Stream.Close()
+        parWriter.Close()
+        parStream.Close()
 
         If IO.File.Exists(QOPTPath + "\QOPT.exe") Then
             Try
