@@ -309,62 +309,62 @@ Partial Public Class TelteDex2017
                         Dim needsToRecalculate As Boolean
                         If checkVersionOK(202952) And needsToRecalculate = True Then
                             For Each p In cabParameterList(cabParameterActive).partType.Where(Function(a) (a.partTypePanel.panelName.StartsWith("$") And a.partTypePanel.panelName.EndsWith("$"))).ToList
-                                Dim nblum As Integer, idm As Double
+                                Dim varMatIndex As Integer, idm As Double
                                 idm = Val(Mid(p.partTypePanel.panelName, 3)) - 1
-                                nblum = idm + 1
+                                varMatIndex = idm + 1
                                 p.partTypeThickness = 20
                                 p.partTypeThicknessGes = 20
-                                If cabParameterList(cabParameterActive).varMatThickness(nblum) > 0 Then
-                                    p.partTypeThickness = cabParameterList(cabParameterActive).varMatThickness(nblum)
-                                    p.partTypeThicknessGes = cabParameterList(cabParameterActive).varMatThickness(nblum)
+                                If cabParameterList(cabParameterActive).varMatThickness(varMatIndex) > 0 Then
+                                    p.partTypeThickness = cabParameterList(cabParameterActive).varMatThickness(varMatIndex)
+                                    p.partTypeThicknessGes = cabParameterList(cabParameterActive).varMatThickness(varMatIndex)
                                 End If
-                                If cabParameterList(cabParameterActive).varMatTexture(nblum) <> "" Then
-                                    p.partTypeMaterialName = cabParameterList(cabParameterActive).varMatTexture(nblum)
-                                    p.partTypeTexture = cabParameterList(cabParameterActive).varMatTexture(nblum)
+                                If cabParameterList(cabParameterActive).varMatTexture(varMatIndex) <> "" Then
+                                    p.partTypeMaterialName = cabParameterList(cabParameterActive).varMatTexture(varMatIndex)
+                                    p.partTypeTexture = cabParameterList(cabParameterActive).varMatTexture(varMatIndex)
                                 End If
                             Next
                             For Each p In cabParameterList(cabParameterActive).partType.Where(Function(a) (a.partTypeEdgeFront.edgeName IsNot Nothing)).ToList.Where(Function(a) (a.partTypeEdgeFront.edgeName.StartsWith("$") And a.partTypeEdgeFront.edgeName.EndsWith("$"))).ToList
-                                Dim nblum As Integer, idm As Double
+                                Dim varMatIndex As Integer, idm As Double
                                 idm = Val(Mid(p.partTypeEdgeFront.edgeName, 3)) - 1
-                                nblum = idm + 1 + maxVarMat
-                                If cabParameterList(cabParameterActive).varMatThickness(nblum) > 0 Then
-                                    p.partTypeEdgeFront.edgeThickness = cabParameterList(cabParameterActive).varMatThickness(nblum)
+                                varMatIndex = idm + 1 + maxVarMat
+                                If cabParameterList(cabParameterActive).varMatThickness(varMatIndex) > 0 Then
+                                    p.partTypeEdgeFront.edgeThickness = cabParameterList(cabParameterActive).varMatThickness(varMatIndex)
                                 End If
-                                If cabParameterList(cabParameterActive).varMatTexture(nblum) <> "" Then
-                                    p.partTypeEdgeFront.edgeTexture = cabParameterList(cabParameterActive).varMatTexture(nblum)
+                                If cabParameterList(cabParameterActive).varMatTexture(varMatIndex) <> "" Then
+                                    p.partTypeEdgeFront.edgeTexture = cabParameterList(cabParameterActive).varMatTexture(varMatIndex)
                                 End If
                             Next
                             For Each p In cabParameterList(cabParameterActive).partType.Where(Function(a) (a.partTypeEdgeBack.edgeName IsNot Nothing)).ToList.Where(Function(a) (a.partTypeEdgeBack.edgeName.StartsWith("$") And a.partTypeEdgeBack.edgeName.EndsWith("$"))).ToList
-                                Dim nblum As Integer, idm As Double
+                                Dim varMatIndex As Integer, idm As Double
                                 idm = Val(Mid(p.partTypeEdgeBack.edgeName, 3)) - 1
-                                nblum = idm + 1 + maxVarMat
-                                If cabParameterList(cabParameterActive).varMatThickness(nblum) > 0 Then
-                                    p.partTypeEdgeBack.edgeThickness = cabParameterList(cabParameterActive).varMatThickness(nblum)
+                                varMatIndex = idm + 1 + maxVarMat
+                                If cabParameterList(cabParameterActive).varMatThickness(varMatIndex) > 0 Then
+                                    p.partTypeEdgeBack.edgeThickness = cabParameterList(cabParameterActive).varMatThickness(varMatIndex)
                                 End If
-                                If cabParameterList(cabParameterActive).varMatTexture(nblum) <> "" Then
-                                    p.partTypeEdgeBack.edgeTexture = cabParameterList(cabParameterActive).varMatTexture(nblum)
+                                If cabParameterList(cabParameterActive).varMatTexture(varMatIndex) <> "" Then
+                                    p.partTypeEdgeBack.edgeTexture = cabParameterList(cabParameterActive).varMatTexture(varMatIndex)
                                 End If
                             Next
                             For Each p In cabParameterList(cabParameterActive).partType.Where(Function(a) (a.partTypeEdgeLeft.edgeName IsNot Nothing)).ToList.Where(Function(a) (a.partTypeEdgeLeft.edgeName.StartsWith("$") And a.partTypeEdgeLeft.edgeName.EndsWith("$"))).ToList
-                                Dim nblum As Integer, idm As Double
+                                Dim varMatIndex As Integer, idm As Double
                                 idm = Val(Mid(p.partTypeEdgeLeft.edgeName, 3)) - 1
-                                nblum = idm + 1 + maxVarMat
-                                If cabParameterList(cabParameterActive).varMatThickness(nblum) > 0 Then
-                                    p.partTypeEdgeLeft.edgeThickness = cabParameterList(cabParameterActive).varMatThickness(nblum)
+                                varMatIndex = idm + 1 + maxVarMat
+                                If cabParameterList(cabParameterActive).varMatThickness(varMatIndex) > 0 Then
+                                    p.partTypeEdgeLeft.edgeThickness = cabParameterList(cabParameterActive).varMatThickness(varMatIndex)
                                 End If
-                                If cabParameterList(cabParameterActive).varMatTexture(nblum) <> "" Then
-                                    p.partTypeEdgeLeft.edgeTexture = cabParameterList(cabParameterActive).varMatTexture(nblum)
+                                If cabParameterList(cabParameterActive).varMatTexture(varMatIndex) <> "" Then
+                                    p.partTypeEdgeLeft.edgeTexture = cabParameterList(cabParameterActive).varMatTexture(varMatIndex)
                                 End If
                             Next
                             For Each p In cabParameterList(cabParameterActive).partType.Where(Function(a) (a.partTypeEdgeRight.edgeName IsNot Nothing)).ToList.Where(Function(a) (a.partTypeEdgeRight.edgeName.StartsWith("$") And a.partTypeEdgeRight.edgeName.EndsWith("$"))).ToList
-                                Dim nblum As Integer, idm As Double
+                                Dim varMatIndex As Integer, idm As Double
                                 idm = Val(Mid(p.partTypeEdgeRight.edgeName, 3)) - 1
-                                nblum = idm + 1 + maxVarMat
-                                If cabParameterList(cabParameterActive).varMatThickness(nblum) > 0 Then
-                                    p.partTypeEdgeRight.edgeThickness = cabParameterList(cabParameterActive).varMatThickness(nblum)
+                                varMatIndex = idm + 1 + maxVarMat
+                                If cabParameterList(cabParameterActive).varMatThickness(varMatIndex) > 0 Then
+                                    p.partTypeEdgeRight.edgeThickness = cabParameterList(cabParameterActive).varMatThickness(varMatIndex)
                                 End If
-                                If cabParameterList(cabParameterActive).varMatTexture(nblum) <> "" Then
-                                    p.partTypeEdgeRight.edgeTexture = cabParameterList(cabParameterActive).varMatTexture(nblum)
+                                If cabParameterList(cabParameterActive).varMatTexture(varMatIndex) <> "" Then
+                                    p.partTypeEdgeRight.edgeTexture = cabParameterList(cabParameterActive).varMatTexture(varMatIndex)
                                 End If
                             Next
 

@@ -335,10 +335,10 @@ Partial Public Class TelteDex2017
                     If globalVars.cabParameterList(cabParameterListID).cabEndLeftNoVerticalsprop > 0 And globalVars.cabParameterList(cabParameterListID).cabEndLeftLengthprop > globalVars.cabParameterList(cabParameterListID).cabParaDepthprop + globalVars.cabParameterList(cabParameterListID).cabEndLeftNoVerticalsprop * globalVars.cabParameterList(cabParameterListID).msThicknessGes * 2 Then
                         ' The area that ends the corner extension is noVerticals past
                         ' firstAreaIDLeft. The count check keeps that index inside cabAreaList.
-                        Dim vdas = globalVars.cabParameterList(cabParameterListID).firstAreaIDLeft + globalVars.cabParameterList(cabParameterListID).cabEndLeftNoVerticalsprop
-                        If globalVars.cabParameterList(cabParameterListID).cabAreaList.Count > vdas Then
+                        Dim cornerEndAreaID = globalVars.cabParameterList(cabParameterListID).firstAreaIDLeft + globalVars.cabParameterList(cabParameterListID).cabEndLeftNoVerticalsprop
+                        If globalVars.cabParameterList(cabParameterListID).cabAreaList.Count > cornerEndAreaID Then
 
-                            Dim extension As Double = globalVars.cabParameterList(cabParameterListID).cabAreaList(vdas).posYprop + globalVars.cabParameterList(cabParameterListID).cabAreaList(vdas).depthprop
+                            Dim extension As Double = globalVars.cabParameterList(cabParameterListID).cabAreaList(cornerEndAreaID).posYprop + globalVars.cabParameterList(cabParameterListID).cabAreaList(cornerEndAreaID).depthprop
                             drawLinearDim(Plane.YX, posx + 0, posY + globalVars.cabParameterList(cabParameterListID).cabAreaList(0).posYprop + globalVars.cabDepth, posZ + 0, posx + 0, posY + extension, posZ + 0, posx + 350, posY + extension / 2, posZ + 0, textHeight, True, "cabEndLeftAngleprop")
 
                             If globalVars.cabParameterList(cabParameterListID).cabEndRightAngleprop <> 0 And globalVars.cabParameterList(cabParameterListID).cabEndRightAngleprop <> 90 Then

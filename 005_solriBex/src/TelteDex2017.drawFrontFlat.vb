@@ -62,12 +62,12 @@ Partial Public Class TelteDex2017
             Model1.LineTypes.Add(nameDashDash, New Single() {10, -10, 10, -10})
         End If
         If drawCondition = True Then
-            Dim nri As Integer = Val(partnameSplit(0)) - 1 'Nr des Parameterrecords
-            Dim npg As Integer = Val(partnameSplit(1)) - 1 'NR des Item in cabPartList()
-            If cabParameterList(nri).cabPartList.Count > npg Then
+            Dim cabIdx As Integer = Val(partnameSplit(0)) - 1 'Nr des Parameterrecords
+            Dim partIdx As Integer = Val(partnameSplit(1)) - 1 'NR des Item in cabPartList()
+            If cabParameterList(cabIdx).cabPartList.Count > partIdx Then
                 Dim partFlag As Boolean
                 ' Parts belonging to the room are not drawn, except holes.
-                If cabParameterList(nri).cabPartList(npg).partOfRoom = True And thisPartDetails.partNameprop <> "hole" Then
+                If cabParameterList(cabIdx).cabPartList(partIdx).partOfRoom = True And thisPartDetails.partNameprop <> "hole" Then
                     partFlag = True
                 Else
                     partFlag = False
@@ -75,7 +75,7 @@ Partial Public Class TelteDex2017
                 If partFlag = False Then
                     ' The closing call with 1 at the end pairs with this one; keep both around the
                     ' drawing steps.
-                    rotateW12an0(nri, entC, npg, -1)
+                    rotateW12an0(cabIdx, entC, partIdx, -1)
                     Dim lc As New List(Of ICurve)
                     lc.Clear()
                     ' A hole whose X and Z box sizes are equal is drawn as a circle with diameter
@@ -90,45 +90,45 @@ Partial Public Class TelteDex2017
                             Dim crcl As ICurve = New Circle(circleCenter.X, circleCenter.Y, 0, .BoxSize.Z / 2)
                             lc.Add(crcl)
                         End With
-                    ElseIf cabParameterList(nri).cabPartList(npg).partOrientation = "XY" Then
+                    ElseIf cabParameterList(cabIdx).cabPartList(partIdx).partOrientation = "XY" Then
 
                         ' The order is bottom 0, bottom 1, top 1, top 0. This walks the quad
                         ' around its edge, so the four lines never cross.
                         Dim pnts2ls(3, 1) As Double
-                        pnts2ls(0, 0) = cabParameterList(nri).cabPartList(npg).partPolygonBottom(0).x '### polylines Koordinaten
-                        pnts2ls(1, 0) = cabParameterList(nri).cabPartList(npg).partPolygonBottom(1).x
-                        pnts2ls(2, 0) = cabParameterList(nri).cabPartList(npg).partPolygonTop(1).x
-                        pnts2ls(3, 0) = cabParameterList(nri).cabPartList(npg).partPolygonTop(0).x
-                        pnts2ls(0, 1) = cabParameterList(nri).cabPartList(npg).partPolygonBottom(0).z
-                        pnts2ls(1, 1) = cabParameterList(nri).cabPartList(npg).partPolygonBottom(1).z
-                        pnts2ls(2, 1) = cabParameterList(nri).cabPartList(npg).partPolygonTop(1).z
-                        pnts2ls(3, 1) = cabParameterList(nri).cabPartList(npg).partPolygonTop(0).z
+                        pnts2ls(0, 0) = cabParameterList(cabIdx).cabPartList(partIdx).partPolygonBottom(0).x '### polylines Koordinaten
+                        pnts2ls(1, 0) = cabParameterList(cabIdx).cabPartList(partIdx).partPolygonBottom(1).x
+                        pnts2ls(2, 0) = cabParameterList(cabIdx).cabPartList(partIdx).partPolygonTop(1).x
+                        pnts2ls(3, 0) = cabParameterList(cabIdx).cabPartList(partIdx).partPolygonTop(0).x
+                        pnts2ls(0, 1) = cabParameterList(cabIdx).cabPartList(partIdx).partPolygonBottom(0).z
+                        pnts2ls(1, 1) = cabParameterList(cabIdx).cabPartList(partIdx).partPolygonBottom(1).z
+                        pnts2ls(2, 1) = cabParameterList(cabIdx).cabPartList(partIdx).partPolygonTop(1).z
+                        pnts2ls(3, 1) = cabParameterList(cabIdx).cabPartList(partIdx).partPolygonTop(0).z
                         lc.Add(New Line(pnts2ls(0, 0), pnts2ls(0, 1), 0, pnts2ls(1, 0), pnts2ls(1, 1), 0))
                         lc.Add(New Line(pnts2ls(1, 0), pnts2ls(1, 1), 0, pnts2ls(2, 0), pnts2ls(2, 1), 0))
                         lc.Add(New Line(pnts2ls(2, 0), pnts2ls(2, 1), 0, pnts2ls(3, 0), pnts2ls(3, 1), 0))
                         lc.Add(New Line(pnts2ls(3, 0), pnts2ls(3, 1), 0, pnts2ls(0, 0), pnts2ls(0, 1), 0))
-                    ElseIf cabParameterList(nri).cabPartList(npg).partOrientation = "XZ" Then
+                    ElseIf cabParameterList(cabIdx).cabPartList(partIdx).partOrientation = "XZ" Then
                         ' This adds Count-1 segments between consecutive bottom points. The
                         ' outline closes only if the polygon's last point repeats its first.
-                        Dim pnts2lsX(cabParameterList(nri).cabPartList(npg).partPolygonBottom.Count - 1) As Double
-                        Dim pnts2lsZ(cabParameterList(nri).cabPartList(npg).partPolygonBottom.Count - 1) As Double
-                        For iT As Integer = 0 To cabParameterList(nri).cabPartList(npg).partPolygonBottom.Count - 2
-                            pnts2lsX(iT) = cabParameterList(nri).cabPartList(npg).partPolygonBottom(iT).x '### polylines Koordinaten
-                            pnts2lsZ(iT) = cabParameterList(nri).cabPartList(npg).partPolygonBottom(iT).z
-                            lc.Add(New Line(pnts2lsX(iT), pnts2lsZ(iT), 0, cabParameterList(nri).cabPartList(npg).partPolygonBottom(iT + 1).x, cabParameterList(nri).cabPartList(npg).partPolygonBottom(iT + 1).z, 0))
+                        Dim pnts2lsX(cabParameterList(cabIdx).cabPartList(partIdx).partPolygonBottom.Count - 1) As Double
+                        Dim pnts2lsZ(cabParameterList(cabIdx).cabPartList(partIdx).partPolygonBottom.Count - 1) As Double
+                        For iT As Integer = 0 To cabParameterList(cabIdx).cabPartList(partIdx).partPolygonBottom.Count - 2
+                            pnts2lsX(iT) = cabParameterList(cabIdx).cabPartList(partIdx).partPolygonBottom(iT).x '### polylines Koordinaten
+                            pnts2lsZ(iT) = cabParameterList(cabIdx).cabPartList(partIdx).partPolygonBottom(iT).z
+                            lc.Add(New Line(pnts2lsX(iT), pnts2lsZ(iT), 0, cabParameterList(cabIdx).cabPartList(partIdx).partPolygonBottom(iT + 1).x, cabParameterList(cabIdx).cabPartList(partIdx).partPolygonBottom(iT + 1).z, 0))
                         Next
-                    ElseIf cabParameterList(nri).cabPartList(npg).partOrientation = "YZ" Then
+                    ElseIf cabParameterList(cabIdx).cabPartList(partIdx).partOrientation = "YZ" Then
                         ' Here the order is bottom 0, top 0, top 1, bottom 1, which differs from
                         ' XY so the loop still runs around the edge.
                         Dim pnts2ls(3, 1) As Double
-                        pnts2ls(0, 0) = cabParameterList(nri).cabPartList(npg).partPolygonBottom(0).x '### polylines Koordinaten
-                        pnts2ls(1, 0) = cabParameterList(nri).cabPartList(npg).partPolygonTop(0).x
-                        pnts2ls(2, 0) = cabParameterList(nri).cabPartList(npg).partPolygonTop(1).x
-                        pnts2ls(3, 0) = cabParameterList(nri).cabPartList(npg).partPolygonBottom(1).x
-                        pnts2ls(0, 1) = cabParameterList(nri).cabPartList(npg).partPolygonBottom(0).z
-                        pnts2ls(1, 1) = cabParameterList(nri).cabPartList(npg).partPolygonTop(0).z
-                        pnts2ls(2, 1) = cabParameterList(nri).cabPartList(npg).partPolygonTop(1).z
-                        pnts2ls(3, 1) = cabParameterList(nri).cabPartList(npg).partPolygonBottom(1).z
+                        pnts2ls(0, 0) = cabParameterList(cabIdx).cabPartList(partIdx).partPolygonBottom(0).x '### polylines Koordinaten
+                        pnts2ls(1, 0) = cabParameterList(cabIdx).cabPartList(partIdx).partPolygonTop(0).x
+                        pnts2ls(2, 0) = cabParameterList(cabIdx).cabPartList(partIdx).partPolygonTop(1).x
+                        pnts2ls(3, 0) = cabParameterList(cabIdx).cabPartList(partIdx).partPolygonBottom(1).x
+                        pnts2ls(0, 1) = cabParameterList(cabIdx).cabPartList(partIdx).partPolygonBottom(0).z
+                        pnts2ls(1, 1) = cabParameterList(cabIdx).cabPartList(partIdx).partPolygonTop(0).z
+                        pnts2ls(2, 1) = cabParameterList(cabIdx).cabPartList(partIdx).partPolygonTop(1).z
+                        pnts2ls(3, 1) = cabParameterList(cabIdx).cabPartList(partIdx).partPolygonBottom(1).z
                         lc.Add(New Line(pnts2ls(0, 0), pnts2ls(0, 1), 0, pnts2ls(1, 0), pnts2ls(1, 1), 0))
                         lc.Add(New Line(pnts2ls(1, 0), pnts2ls(1, 1), 0, pnts2ls(2, 0), pnts2ls(2, 1), 0))
                         lc.Add(New Line(pnts2ls(2, 0), pnts2ls(2, 1), 0, pnts2ls(3, 0), pnts2ls(3, 1), 0))
@@ -149,33 +149,33 @@ Partial Public Class TelteDex2017
                     rgn1 = New Entities.Region(cc1)
                     Dim colrF As Color = Color.Green
                     ' Moves the outline so the cabinet position becomes the origin.
-                    cc1.Translate(-cabParameterList(nri).cabPosXprop, -cabParameterList(nri).cabPosZprop, 0)
-                    Dim partIndex As Integer = cabParameterList(nri).cabPartList(npg).partType
-                    Dim partGroupID As Integer = cabParameterList(nri).partType(partIndex).partTypeGroupID
+                    cc1.Translate(-cabParameterList(cabIdx).cabPosXprop, -cabParameterList(cabIdx).cabPosZprop, 0)
+                    Dim partIndex As Integer = cabParameterList(cabIdx).cabPartList(partIdx).partType
+                    Dim partGroupID As Integer = cabParameterList(cabIdx).partType(partIndex).partTypeGroupID
                     ' Group 2 is blue, 1 is red and 0 is gray. Any other group stays green.
                     If partGroupID = 2 Then colrF = Color.Blue
                     If partGroupID = 1 Then colrF = Color.Red
                     If partGroupID = 0 Then colrF = Color.Gray
-                    Dim ca As cabArea = cabParameterList(nri).cabAreaList(cabParameterList(nri).cabPartList(npg).idParentAreaprop)
+                    Dim ca As cabArea = cabParameterList(cabIdx).cabAreaList(cabParameterList(cabIdx).cabPartList(partIdx).idParentAreaprop)
 
                     ' A negative cuty is the section position. A part whose Y span crosses it
                     ' becomes a cut part. Example: cuty -300, posY -500 and lengthY 400 give a
                     ' span of -500 to -100, which crosses -300, so the part turns pink.
-                    If cuty < 0 And cabParameterList(nri).cabPartList(npg).posYprop < cuty And
-                            cabParameterList(nri).cabPartList(npg).posYprop +
-                            cabParameterList(nri).cabPartList(npg).lengthYprop > cuty Then
-                        If cabParameterList(nri).cabPartList(npg).posYprop +
-                            cabParameterList(nri).cabPartList(npg).lengthYprop < cuty Then Exit Sub
+                    If cuty < 0 And cabParameterList(cabIdx).cabPartList(partIdx).posYprop < cuty And
+                            cabParameterList(cabIdx).cabPartList(partIdx).posYprop +
+                            cabParameterList(cabIdx).cabPartList(partIdx).lengthYprop > cuty Then
+                        If cabParameterList(cabIdx).cabPartList(partIdx).posYprop +
+                            cabParameterList(cabIdx).cabPartList(partIdx).lengthYprop < cuty Then Exit Sub
                         colrF = Color.Pink
                         ' -9998 and -9999 mark cut and hidden parts. They must stay below zero so
                         ' they never match a real group ID, which is 0 or more at the add step.
                         partGroupID = -9998
                     ElseIf (ca.cabAreaParameters.fronts.Count > 0 And ca.idCI = 0) Or
-                            cabParameterList(nri).cabAreaList(ca.idParentCAprop).cabAreaParameters.fronts.Count > 0 Or
-                            cabParameterList(nri).cabAreaList(cabParameterList(nri).cabAreaList(ca.idParentCAprop).idParentCAprop).cabAreaParameters.fronts.Count > 0 Then
+                            cabParameterList(cabIdx).cabAreaList(ca.idParentCAprop).cabAreaParameters.fronts.Count > 0 Or
+                            cabParameterList(cabIdx).cabAreaList(cabParameterList(cabIdx).cabAreaList(ca.idParentCAprop).idParentCAprop).cabAreaParameters.fronts.Count > 0 Then
                         ' Parts with posY below the area's posY keep their group colour. The
                         ' others are drawn dashed orange as hidden.
-                        If cabParameterList(nri).cabPartList(npg).posYprop < ca.posYprop Then
+                        If cabParameterList(cabIdx).cabPartList(partIdx).posYprop < ca.posYprop Then
                             'back parts
                         Else
                             colrF = Color.Orange
@@ -183,7 +183,7 @@ Partial Public Class TelteDex2017
                             partGroupID = -9999
                         End If
                     ElseIf thisPartDetails.partNameprop = nameSockel And
-                        cabParameterList(nri).cabPartList(npg).partOrientation = "YZ" Then
+                        cabParameterList(cabIdx).cabPartList(partIdx).partOrientation = "YZ" Then
                         'For the socket luring
                         colrF = Color.Orange
                         cc1.LineTypeName = nameDashDash
@@ -224,7 +224,7 @@ Partial Public Class TelteDex2017
                     ' below is anchored on its bounding box, which already includes moveZ.
                     Dim entCDim As Integer = Model1.Entities.Count - 1
                     'Sockelabschnittsmaß eintragen
-                    If cabParameterList(nri).cabPartList(npg).partName = nameSockel And arrayDims(0) <> 0 Then
+                    If cabParameterList(cabIdx).cabPartList(partIdx).partName = nameSockel And arrayDims(0) <> 0 Then
                         If arrayDimsH(0) <> 0 Then
                             oldDimH = arrayDimsH(0)
                         End If
@@ -253,7 +253,7 @@ Partial Public Class TelteDex2017
                         oldDimH = oldDimHLater
                     End If
                     'Blendeobenabschnittsmaß eintragen
-                    If cabParameterList(nri).cabPartList(npg).partName = nameBlendeOben And arrayDims(1) <> 0 Then
+                    If cabParameterList(cabIdx).cabPartList(partIdx).partName = nameBlendeOben And arrayDims(1) <> 0 Then
                         If arrayDimsH(1) <> 0 Then
                             oldDimH = arrayDimsH(1)
                         End If
@@ -282,8 +282,8 @@ Partial Public Class TelteDex2017
                         ' the outline's left edge.
                         Dim fD As New devDept.Eyeshot.Entities.LinearDim(Plane.YX,
                                 New Point3D(Model1.Entities(entCDim).BoxMin.X + arrayDims(2), 0, Model1.Entities(entCDim).BoxMin.Z),
-                                New Point3D(Model1.Entities(entCDim).BoxMin.X + arrayDims(2), 0 + cabParameterList(nri).cabParaHeightprop, Model1.Entities(entCDim).BoxMin.Z),
-                                New Point3D(Model1.Entities(entCDim).BoxMin.X, 0 + cabParameterList(nri).cabParaHeightprop / 2, Model1.Entities(entCDim).BoxMin.Z),
+                                New Point3D(Model1.Entities(entCDim).BoxMin.X + arrayDims(2), 0 + cabParameterList(cabIdx).cabParaHeightprop, Model1.Entities(entCDim).BoxMin.Z),
+                                New Point3D(Model1.Entities(entCDim).BoxMin.X, 0 + cabParameterList(cabIdx).cabParaHeightprop / 2, Model1.Entities(entCDim).BoxMin.Z),
                                 oldDimH)
                         If iniIsInch.ToUpper = "INCH" Then
                             fD.TextOverride = convertMMToInch(fD.Distance.ToString)
@@ -304,8 +304,8 @@ Partial Public Class TelteDex2017
                         ' text point.
                         Dim fD As New devDept.Eyeshot.Entities.LinearDim(Plane.XY,
                                 New Point3D(0, 0, Model1.Entities(entCDim).BoxMin.Z),
-                                New Point3D(0 + cabParameterList(nri).cabParaWidthprop, 0, Model1.Entities(entCDim).BoxMin.Z),
-                                New Point3D(0 + cabParameterList(nri).cabParaWidthprop / 2, 0 + arrayDims(3), Model1.Entities(entCDim).BoxMin.Z),
+                                New Point3D(0 + cabParameterList(cabIdx).cabParaWidthprop, 0, Model1.Entities(entCDim).BoxMin.Z),
+                                New Point3D(0 + cabParameterList(cabIdx).cabParaWidthprop / 2, 0 + arrayDims(3), Model1.Entities(entCDim).BoxMin.Z),
                                 oldDimH)
                         If iniIsInch.ToUpper = "INCH" Then
                             fD.TextOverride = convertMMToInch(fD.Distance.ToString)
@@ -329,45 +329,45 @@ Partial Public Class TelteDex2017
                         If arrayDimsH(5) <> 0 Then
                             oldDimH = arrayDimsH(5)
                         End If
-                        For iV As Integer = 0 To cabParameterList(nri).cabAreaList.Count - 1
+                        For iV As Integer = 0 To cabParameterList(cabIdx).cabAreaList.Count - 1
                             ' Only areas with no dividers and idCI 0 get a dimension, and only
                             ' when first in their row or with divider direction 2. Each one draws
                             ' a vertical dimension over the area's height.
-                            If cabParameterList(nri).cabAreaList(iV).cabAreaParameters.noHDivider = 0 And
-                                cabParameterList(nri).cabAreaList(iV).cabAreaParameters.noVDivider = 0 And
-                                cabParameterList(nri).cabAreaList(iV).cabAreaParameters.noHDividerInterior = 0 And
-                                (cabParameterList(nri).cabAreaList(iV).firstInRowprop = True Or cabParameterList(nri).cabAreaList(iV).directionDividersprop = 2) And
-                                cabParameterList(nri).cabAreaList(iV).idCI = 0 Then
+                            If cabParameterList(cabIdx).cabAreaList(iV).cabAreaParameters.noHDivider = 0 And
+                                cabParameterList(cabIdx).cabAreaList(iV).cabAreaParameters.noVDivider = 0 And
+                                cabParameterList(cabIdx).cabAreaList(iV).cabAreaParameters.noHDividerInterior = 0 And
+                                (cabParameterList(cabIdx).cabAreaList(iV).firstInRowprop = True Or cabParameterList(cabIdx).cabAreaList(iV).directionDividersprop = 2) And
+                                cabParameterList(cabIdx).cabAreaList(iV).idCI = 0 Then
                                 'x
-                                Dim px = cabParameterList(nri).cabAreaList(iV).posXprop - cabParameterList(nri).cabPosXprop +
-                               cabParameterList(nri).cabAreaList(iV).widthprop / 4 + arrayDims(5)
-                                If cabParameterList(nri).cabAreaList(iV).cabAreaParameters.noVDivider > 0 Then
-                                    px = cabParameterList(nri).cabAreaList(cabParameterList(nri).cabAreaList(iV).idParentCAprop).posXprop - cabParameterList(nri).cabPosXprop +
-                               cabParameterList(nri).cabAreaList(cabParameterList(nri).cabAreaList(iV).idParentCAprop).widthprop / 4 + arrayDims(5)
+                                Dim px = cabParameterList(cabIdx).cabAreaList(iV).posXprop - cabParameterList(cabIdx).cabPosXprop +
+                               cabParameterList(cabIdx).cabAreaList(iV).widthprop / 4 + arrayDims(5)
+                                If cabParameterList(cabIdx).cabAreaList(iV).cabAreaParameters.noVDivider > 0 Then
+                                    px = cabParameterList(cabIdx).cabAreaList(cabParameterList(cabIdx).cabAreaList(iV).idParentCAprop).posXprop - cabParameterList(cabIdx).cabPosXprop +
+                               cabParameterList(cabIdx).cabAreaList(cabParameterList(cabIdx).cabAreaList(iV).idParentCAprop).widthprop / 4 + arrayDims(5)
                                 End If
                                 'y
-                                Dim py = cabParameterList(nri).cabAreaList(iV).posZprop - cabParameterList(nri).cabPosZprop
+                                Dim py = cabParameterList(cabIdx).cabAreaList(iV).posZprop - cabParameterList(cabIdx).cabPosZprop
                                 'z 
                                 Dim pz = Model1.Entities(entCDim).BoxMin.Z
-                                Dim px2 = cabParameterList(nri).cabAreaList(iV).posXprop - cabParameterList(nri).cabPosXprop +
-                               cabParameterList(nri).cabAreaList(iV).widthprop / 4 + arrayDims(5)
-                                If cabParameterList(nri).cabAreaList(iV).cabAreaParameters.noVDivider > 0 Then
-                                    px = cabParameterList(nri).cabAreaList(cabParameterList(nri).cabAreaList(iV).idParentCAprop).posXprop - cabParameterList(nri).cabPosXprop +
-                               cabParameterList(nri).cabAreaList(cabParameterList(nri).cabAreaList(iV).idParentCAprop).widthprop / 4 + arrayDims(5)
+                                Dim px2 = cabParameterList(cabIdx).cabAreaList(iV).posXprop - cabParameterList(cabIdx).cabPosXprop +
+                               cabParameterList(cabIdx).cabAreaList(iV).widthprop / 4 + arrayDims(5)
+                                If cabParameterList(cabIdx).cabAreaList(iV).cabAreaParameters.noVDivider > 0 Then
+                                    px = cabParameterList(cabIdx).cabAreaList(cabParameterList(cabIdx).cabAreaList(iV).idParentCAprop).posXprop - cabParameterList(cabIdx).cabPosXprop +
+                               cabParameterList(cabIdx).cabAreaList(cabParameterList(cabIdx).cabAreaList(iV).idParentCAprop).widthprop / 4 + arrayDims(5)
                                 End If
-                                Dim py2 = cabParameterList(nri).cabAreaList(iV).posZprop - cabParameterList(nri).cabPosZprop +
-                               cabParameterList(nri).cabAreaList(iV).heightprop
+                                Dim py2 = cabParameterList(cabIdx).cabAreaList(iV).posZprop - cabParameterList(cabIdx).cabPosZprop +
+                               cabParameterList(cabIdx).cabAreaList(iV).heightprop
                                 Dim pz2 = Model1.Entities(entCDim).BoxMin.Z
                                 ' The text point X leaves out arrayDims(5), so the text sits at a
                                 ' quarter of the width.
-                                Dim px3 = cabParameterList(nri).cabAreaList(iV).posXprop - cabParameterList(nri).cabPosXprop +
-                               cabParameterList(nri).cabAreaList(iV).widthprop / 4
-                                If cabParameterList(nri).cabAreaList(iV).cabAreaParameters.noVDivider > 0 Then
-                                    px = cabParameterList(nri).cabAreaList(cabParameterList(nri).cabAreaList(iV).idParentCAprop).posXprop - cabParameterList(nri).cabPosXprop +
-                               cabParameterList(nri).cabAreaList(cabParameterList(nri).cabAreaList(iV).idParentCAprop).widthprop / 4 + arrayDims(5)
+                                Dim px3 = cabParameterList(cabIdx).cabAreaList(iV).posXprop - cabParameterList(cabIdx).cabPosXprop +
+                               cabParameterList(cabIdx).cabAreaList(iV).widthprop / 4
+                                If cabParameterList(cabIdx).cabAreaList(iV).cabAreaParameters.noVDivider > 0 Then
+                                    px = cabParameterList(cabIdx).cabAreaList(cabParameterList(cabIdx).cabAreaList(iV).idParentCAprop).posXprop - cabParameterList(cabIdx).cabPosXprop +
+                               cabParameterList(cabIdx).cabAreaList(cabParameterList(cabIdx).cabAreaList(iV).idParentCAprop).widthprop / 4 + arrayDims(5)
                                 End If
-                                Dim py3 = cabParameterList(nri).cabAreaList(iV).posZprop - cabParameterList(nri).cabPosZprop +
-                               cabParameterList(nri).cabAreaList(iV).heightprop / 2
+                                Dim py3 = cabParameterList(cabIdx).cabAreaList(iV).posZprop - cabParameterList(cabIdx).cabPosZprop +
+                               cabParameterList(cabIdx).cabAreaList(iV).heightprop / 2
                                 Dim pz3 = Model1.Entities(entCDim).BoxMin.Z
                                 Dim fD As New devDept.Eyeshot.Entities.LinearDim(Plane.YX,
                                 New Point3D(px, py, pz),
@@ -396,27 +396,27 @@ Partial Public Class TelteDex2017
                             If arrayDimsH(6) <> 0 Then
                                 oldDimH = arrayDimsH(6)
                             End If
-                            For iV As Integer = 0 To cabParameterList(nri).cabAreaList.Count - 1
+                            For iV As Integer = 0 To cabParameterList(cabIdx).cabAreaList.Count - 1
                                 ' Same filter as the height dimensions, but with divider direction
                                 ' 1. Each area gets a horizontal width dimension at a quarter of
                                 ' its height plus arrayDims(6).
-                                If cabParameterList(nri).cabAreaList(iV).cabAreaParameters.noHDivider = 0 And
-                                cabParameterList(nri).cabAreaList(iV).cabAreaParameters.noVDivider = 0 And
-                                cabParameterList(nri).cabAreaList(iV).cabAreaParameters.noHDividerInterior = 0 And
-                                (cabParameterList(nri).cabAreaList(iV).firstInRowprop = True Or cabParameterList(nri).cabAreaList(iV).directionDividersprop = 1) And
-                                cabParameterList(nri).cabAreaList(iV).idCI = 0 Then
+                                If cabParameterList(cabIdx).cabAreaList(iV).cabAreaParameters.noHDivider = 0 And
+                                cabParameterList(cabIdx).cabAreaList(iV).cabAreaParameters.noVDivider = 0 And
+                                cabParameterList(cabIdx).cabAreaList(iV).cabAreaParameters.noHDividerInterior = 0 And
+                                (cabParameterList(cabIdx).cabAreaList(iV).firstInRowprop = True Or cabParameterList(cabIdx).cabAreaList(iV).directionDividersprop = 1) And
+                                cabParameterList(cabIdx).cabAreaList(iV).idCI = 0 Then
                                     'x
-                                    Dim px = cabParameterList(nri).cabAreaList(iV).posXprop - cabParameterList(nri).cabPosXprop
+                                    Dim px = cabParameterList(cabIdx).cabAreaList(iV).posXprop - cabParameterList(cabIdx).cabPosXprop
                                     'y
-                                    Dim py = cabParameterList(nri).cabAreaList(iV).posZprop - cabParameterList(nri).cabPosZprop +
-                               cabParameterList(nri).cabAreaList(iV).heightprop / 4 + arrayDims(6)
+                                    Dim py = cabParameterList(cabIdx).cabAreaList(iV).posZprop - cabParameterList(cabIdx).cabPosZprop +
+                               cabParameterList(cabIdx).cabAreaList(iV).heightprop / 4 + arrayDims(6)
                                     'z 
                                     Dim pz = Model1.Entities(entCDim).BoxMin.Z
                                     Dim fD As New devDept.Eyeshot.Entities.LinearDim(Plane.XY,
                                 New Point3D(px, py, pz),
-                                New Point3D(px + cabParameterList(nri).cabAreaList(iV).widthprop, py, pz),
-                                New Point3D(px + cabParameterList(nri).cabAreaList(iV).widthprop / 2, cabParameterList(nri).cabAreaList(iV).posZprop - cabParameterList(nri).cabPosZprop +
-                               cabParameterList(nri).cabAreaList(iV).heightprop / 4, pz),
+                                New Point3D(px + cabParameterList(cabIdx).cabAreaList(iV).widthprop, py, pz),
+                                New Point3D(px + cabParameterList(cabIdx).cabAreaList(iV).widthprop / 2, cabParameterList(cabIdx).cabAreaList(iV).posZprop - cabParameterList(cabIdx).cabPosZprop +
+                               cabParameterList(cabIdx).cabAreaList(iV).heightprop / 4, pz),
                                 oldDimH)
 
                                     If iniIsInch.ToUpper = "INCH" Then
@@ -438,7 +438,7 @@ Partial Public Class TelteDex2017
                     For indEntD = entCount0 To Model1.Entities.Count - 1
                         Model1.Entities(indEntD).Selected = True
                     Next
-                    rotateW12an0(nri, entC, npg, 1)
+                    rotateW12an0(cabIdx, entC, partIdx, 1)
                 End If
             End If
         End If
