@@ -507,20 +507,19 @@ Partial Public Class TelteDex2017
             Dim MDNameTempZipF = Application.StartupPath & "\TempFileM3F.zip"
 
 
-            Dim Chgelog = Application.StartupPath & "\Changelog.txt", Chgelognew = Application.StartupPath & "\ChangelogLast.txt"
+            Dim changelogFile = Application.StartupPath & "\Changelog.txt", lastChangelogFile = Application.StartupPath & "\ChangelogLast.txt"
 
             Try
                 ' A new Changelog.txt is shown once. It becomes ChangelogLast.txt, the original is
                 ' deleted, and the copy is opened with its associated program. Any failure in this
                 ' step is ignored.
-                If System.IO.File.Exists(Chgelog) Then
-                    If System.IO.File.Exists(Chgelognew) Then
-                        Kill(Chgelognew)
+                If System.IO.File.Exists(changelogFile) Then
+                    If System.IO.File.Exists(lastChangelogFile) Then
+                        Kill(lastChangelogFile)
                     End If
-                    System.IO.File.Copy(Chgelog, Chgelognew)
-                    Kill(Chgelog)
-                    Dim philes As System.Diagnostics.Process
-                    philes = System.Diagnostics.Process.Start(Chgelognew)
+                    System.IO.File.Copy(changelogFile, lastChangelogFile)
+                    Kill(changelogFile)
+                    System.Diagnostics.Process.Start(lastChangelogFile)
 
                 End If
 
@@ -1080,10 +1079,10 @@ Partial Public Class TelteDex2017
             ' The percent value is mapped onto 0 to 255 and rounded on assignment to Integer: 50
             ' gives 127.5, stored as 128. The result is kept between 1 and 255, so 0 or less
             ' becomes 1.
-            Dim wer As Integer = Int(Val(ambientLight1)) / 100 * 255
-            If wer <= 0 Then wer = 1
-            If wer > 255 Then wer = 255
-            ambientLight = Drawing.Color.FromArgb(255, CInt(wer), CInt(wer), CInt(wer))
+            Dim ambientLevel As Integer = Int(Val(ambientLight1)) / 100 * 255
+            If ambientLevel <= 0 Then ambientLevel = 1
+            If ambientLevel > 255 Then ambientLevel = 255
+            ambientLight = Drawing.Color.FromArgb(255, ambientLevel, ambientLevel, ambientLevel)
         End If
         'end 27.07.21
         writeLogFile("Listen füllen")
