@@ -19,7 +19,7 @@ Partial Public Class TelteDex2017
     Private Function calcCutSize(cabPart As cabParts) As Double
         ' 	Schneidemass berechnen
         Dim cabPartTemp As cabParts = cabPart
-        Dim patifix, tempaddLength, tempaddWidth, tempSawLength, tempSawWidth As Double
+        Dim trimMargin, tempaddLength, tempaddWidth, tempSawLength, tempSawWidth As Double
         Dim noDecimal, cutMinX, cutRest, cutRestTemp, cutMinY As Integer
         Dim partBaseName As String = Replace(cabPartTemp.partListArray(1), " / " & "Übermaß!", "")
 
@@ -219,14 +219,14 @@ Partial Public Class TelteDex2017
         ' The margin comes from BrararioOPT.ini in the program folder and is overridden by a positive
         ' value in iniTelteDex. It falls back to 20 only when both entries are empty, so an
         ' explicit "0" gives no margin.
-        patifix = Val(INI.Lesen("Zuschnitt", "Saummass", Application.StartupPath & "\BrararioOPT.ini"))
+        trimMargin = Val(INI.Lesen("Zuschnitt", "Saummass", Application.StartupPath & "\BrararioOPT.ini"))
         '20 190709 Probe im Programm-Ordner nicht vorhanden
         If Val(INI.Lesen("BrararioOPT", "Saummass", iniTelteDex)) > 0 Then
-            patifix = Val(INI.Lesen("BrararioOPT", "Saummass", iniTelteDex))
+            trimMargin = Val(INI.Lesen("BrararioOPT", "Saummass", iniTelteDex))
         End If
 
         If INI.Lesen("Zuschnitt", "Saummass", Application.StartupPath & "\BrararioOPT.ini") = "" And INI.Lesen("BrararioOPT", "Saummass", iniTelteDex) = "" Then
-            patifix = 20
+            trimMargin = 20
         End If
 
 
@@ -253,25 +253,25 @@ Partial Public Class TelteDex2017
                         cabPartTemp.partIsTooBig = True
                         cabPartTemp.partNameFull = " Maß: " & tempMinWidth & " Max.: " & teileTooMaxBig
                     ElseIf c(0).panelRotateable = 1 Then
-                        If length - (2 * patifix) < tempMinWidth Then
+                        If length - (2 * trimMargin) < tempMinWidth Then
                             cabPartTemp.partIsTooBig = True
-                            cabPartTemp.partNameFull = " Maß: " & tempMinWidth & " Max.: " & (length - (2 * patifix)).ToString
-                        ElseIf length - (2 * patifix) < tempMaxLength And width - (2 * patifix) < tempMaxLength Then
+                            cabPartTemp.partNameFull = " Maß: " & tempMinWidth & " Max.: " & (length - (2 * trimMargin)).ToString
+                        ElseIf length - (2 * trimMargin) < tempMaxLength And width - (2 * trimMargin) < tempMaxLength Then
                             cabPartTemp.partIsTooBig = True
-                            cabPartTemp.partNameFull = " Maß: " & tempMaxLength & " Max.: " & (length - (2 * patifix)).ToString
-                        ElseIf width - (2 * patifix) < tempMaxLength And width - (2 * patifix) < tempMinWidth Then
+                            cabPartTemp.partNameFull = " Maß: " & tempMaxLength & " Max.: " & (length - (2 * trimMargin)).ToString
+                        ElseIf width - (2 * trimMargin) < tempMaxLength And width - (2 * trimMargin) < tempMinWidth Then
                             cabPartTemp.partIsTooBig = True
-                            cabPartTemp.partNameFull = " Maß: " & tempMaxLength & " Min.: " & (width - (2 * patifix)).ToString
+                            cabPartTemp.partNameFull = " Maß: " & tempMaxLength & " Min.: " & (width - (2 * trimMargin)).ToString
                         End If
                     Else
                         ' A non-rotatable panel compares length to raw length and width to raw
                         ' width. Only the first dimension that fails is reported.
-                        If c(0).panelRawLength - (2 * patifix) < tempSawLength And c(0).panelRawLength > 0 Then
+                        If c(0).panelRawLength - (2 * trimMargin) < tempSawLength And c(0).panelRawLength > 0 Then
                             cabPartTemp.partIsTooBig = True
-                            cabPartTemp.partNameFull = " Maß: " & tempSawLength & " Max.: " & (c(0).panelRawLength - (2 * patifix)).ToString
-                        ElseIf c(0).panelRawWidth - (2 * patifix) < tempSawWidth And c(0).panelRawWidth > 0 Then
+                            cabPartTemp.partNameFull = " Maß: " & tempSawLength & " Max.: " & (c(0).panelRawLength - (2 * trimMargin)).ToString
+                        ElseIf c(0).panelRawWidth - (2 * trimMargin) < tempSawWidth And c(0).panelRawWidth > 0 Then
                             cabPartTemp.partIsTooBig = True
-                            cabPartTemp.partNameFull = " Maß: " & tempSawWidth & " Max.: " & (c(0).panelRawWidth - (2 * patifix)).ToString
+                            cabPartTemp.partNameFull = " Maß: " & tempSawWidth & " Max.: " & (c(0).panelRawWidth - (2 * trimMargin)).ToString
                         End If
                     End If
                 End If

@@ -169,14 +169,14 @@ Partial Public Class TelteDex2017
         Dim lengthConnAreaZ As Double = Math.Round(zStart2 - zStart1, 2)
         ' This margin is added beyond each end of the area.
         Dim leng As Integer = 10
-        Dim gasitEdge As Integer = 0
+        Dim wallEdgePosition As Integer = 0
 
         ' A missing wall origin counts as edge position 0; otherwise the edgePosition text is read
         ' with Val, so non-numeric text also gives 0.
         If cabParameterList(cabParameterActive).cabWallOrigin Is Nothing Then
-            gasitEdge = 0
+            wallEdgePosition = 0
         Else
-            gasitEdge = CInt(Val(cabParameterList(cabParameterActive).cabWallOrigin.edgePosition))
+            wallEdgePosition = CInt(Val(cabParameterList(cabParameterActive).cabWallOrigin.edgePosition))
         End If
 
         lineCubeXX.Clear()
@@ -312,9 +312,9 @@ Partial Public Class TelteDex2017
         ' Edge positions of 100 and above always go through rotateObjectInModel1. Below 100, wall
         ' alignment happens only when the cabinet has a nonzero position angle; otherwise the mesh
         ' stays where it was translated.
-        If cabParameterList(cabParameterActive).cabPosAngle <> 0 And gasitEdge < 100 Then
+        If cabParameterList(cabParameterActive).cabPosAngle <> 0 And wallEdgePosition < 100 Then
             rotateMeshToWall(meshCubeXX)
-        ElseIf gasitEdge >= 100 Then
+        ElseIf wallEdgePosition >= 100 Then
             rotateObjectInModel1(1, meshCubeXX)
         End If
 

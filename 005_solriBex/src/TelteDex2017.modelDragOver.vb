@@ -443,16 +443,16 @@ Partial Public Class TelteDex2017
                                 Vx1.X = globalVars.cabParameterList(globalVars.cabParameterActive).cabAreaList(part01.partIDprop).posXprop - dragFrom.X
                                 Vx1.Y = globalVars.cabParameterList(globalVars.cabParameterActive).cabAreaList(part01.partIDprop).posYprop + 5 - dragFrom.Y
                                 Vx1.Z = globalVars.cabParameterList(globalVars.cabParameterActive).cabAreaList(part01.partIDprop).posZprop - dragFrom.Z
-                                Dim mov1 As Double = 0
+                                Dim turnAngle As Double = 0
 
 
                                 If entCabinetNewRotate <> (3.0 * Math.PI / 2.0) _
                                    And globalVars.cabParameterList(part01.partCabParameterActive).cabAngleZprop = 270 Then
-                                    mov1 = Math.PI / 2.0
+                                    turnAngle = Math.PI / 2.0
                                     entCabinetNewRotate = (3.0 * Math.PI / 2.0)
                                 ElseIf entCabinetNewRotate <> (Math.PI / 2.0) _
                                    And globalVars.cabParameterList(part01.partCabParameterActive).cabAngleZprop = 90 Then
-                                    mov1 = -Math.PI / 2.0
+                                    turnAngle = -Math.PI / 2.0
                                     entCabinetNewRotate = Math.PI / 2.0
                                 End If
 
@@ -511,9 +511,9 @@ Partial Public Class TelteDex2017
                                     ' Rotate pivots on the world origin, not on the item. So a 270
                                     ' cabinet turn is followed by a shift of -roomDepth1 in Y, and
                                     ' a 90 turn by a shift of roomWidth in X.
-                                    If mov1 <> 0 Then
+                                    If turnAngle <> 0 Then
                                         'rotate or turn
-                                        entity.Rotate(mov1, New Point3D(0, 0, 0), New Point3D(0, 0, 1))
+                                        entity.Rotate(turnAngle, New Point3D(0, 0, 0), New Point3D(0, 0, 1))
                                         If entCabinetNewRotate = (3.0 * Math.PI / 2.0) Then
                                             entity.Translate(0, -cabDimensions.roomDepth1, 0)
                                         Else If entCabinetNewRotate = Math.PI / 2.0 Then
@@ -777,13 +777,13 @@ Partial Public Class TelteDex2017
                                         Vx1.X = globalVars.cabParameterList(globalVars.cabParameterActive).cabAreaList(part01.partIDprop).posXprop - dragFrom.X
                                         Vx1.Y = globalVars.cabParameterList(globalVars.cabParameterActive).cabAreaList(part01.partIDprop).posYprop + 5 - dragFrom.Y
                                         Vx1.Z = globalVars.cabParameterList(globalVars.cabParameterActive).cabAreaList(part01.partIDprop).posZprop - dragFrom.Z
-                                        Dim mov1 As Double = 0
+                                        Dim turnAngle As Double = 0
                                         'My NEW Drehung der MöbelElemente
                                         If Not entCabinetNewRotate = 3.0 * Math.PI / 2.0 And globalVars.cabParameterList(part01.partCabParameterActive).cabAngleZprop = 270 Then
-                                            mov1 = Math.PI / 2.0
+                                            turnAngle = Math.PI / 2.0
                                             entCabinetNewRotate = 3.0 * Math.PI / 2.0
                                         ElseIf Not entCabinetNewRotate = Math.PI / 2.0 And globalVars.cabParameterList(part01.partCabParameterActive).cabAngleZprop = 90 Then
-                                            mov1 = -Math.PI / 2.0
+                                            turnAngle = -Math.PI / 2.0
                                             entCabinetNewRotate = Math.PI / 2.0
                                         End If
 
@@ -793,9 +793,9 @@ Partial Public Class TelteDex2017
                                             entity.Scale(New Point3D(globalVars.cabParameterList(globalVars.cabParameterActive).cabAreaList(part01.partIDprop).posXprop, globalVars.cabParameterList(globalVars.cabParameterActive).cabAreaList(part01.partIDprop).posYprop + 5,
                                                     globalVars.cabParameterList(globalVars.cabParameterActive).cabAreaList(part01.partIDprop).posZprop),
                                                      CDbl(widthi1) / CDbl(entCabinetNewWidth), CDbl(depthi) / CDbl(entCabinetNewDepth), CDbl(heighti) / CDbl(entCabinetNewHeight))
-                                            If Not mov1 = 0 Then
+                                            If Not turnAngle = 0 Then
                                                 'rotate or turn
-                                                entity.Rotate(mov1, New Point3D(0, 0, 0), New Point3D(0, 0, 1))
+                                                entity.Rotate(turnAngle, New Point3D(0, 0, 0), New Point3D(0, 0, 1))
                                                 If entCabinetNewRotate = (3.0 * Math.PI / 2.0) Then
                                                     entity.Translate(0, -cabDimensions.roomDepth1, 0)
                                                 ElseIf entCabinetNewRotate = Math.PI / 2.0 Then

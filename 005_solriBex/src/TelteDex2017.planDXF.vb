@@ -311,9 +311,9 @@ Partial Public Class TelteDex2017
 
                     ' The DXF is written in the AutoCAD 2000 format.
                     write.Version = devDept.Eyeshot.Translators.WriteAutodesk.versionType.AutoCAD2000
-                    Dim wud As New WriteAutodesk(write, fileName)
+                    Dim dxfWriter As New WriteAutodesk(write, fileName)
 
-                    wud.DoWork()
+                    dxfWriter.DoWork()
                 End If
                 ' The header is changed after the file is written and before it is opened in the
                 ' viewer.
