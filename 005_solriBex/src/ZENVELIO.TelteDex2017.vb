@@ -67,7 +67,7 @@ Partial Public Class TelteDex2017
         cabPart.partListArray(120) = "0/0"
 
         ' Entry 0 is a fixed amount per part, charged once.
-        preisTeile = CDbl(Val(Replace(globalVars.cabPricingList(0).pricePrice, ",", ".")))
+        preisTeile = Val(Replace(globalVars.cabPricingList(0).pricePrice, ",", "."))
         cabPart.partListArray(76) = " (" & globalVars.cabPricingList(0).pricePrice & "x1)"
 
         ' Lists this short have no area price in entry 18, so only the perimeter is priced, at
@@ -75,23 +75,23 @@ Partial Public Class TelteDex2017
         ' binds looser than +, the amount is summed before the text is appended.
         If globalVars.cabPricingList.Count <= 18 Then
             'Basisfläche
-            cabPart.partListArray(86) = CDbl(Val(Replace(cabPart.partListArray(86), ",", "."))) +
-             2 * cabPart.partLength / 1000 * CDbl(Val(Replace(globalVars.cabPricingList(10).pricePrice, ",", "."))) +
-             2 * cabPart.partWidth / 1000 * CDbl(Val(Replace(globalVars.cabPricingList(10).pricePrice, ",", "."))) &
+            cabPart.partListArray(86) = Val(Replace(cabPart.partListArray(86), ",", ".")) +
+             2 * cabPart.partLength / 1000 * Val(Replace(globalVars.cabPricingList(10).pricePrice, ",", ".")) +
+             2 * cabPart.partWidth / 1000 * Val(Replace(globalVars.cabPricingList(10).pricePrice, ",", ".")) &
              " (" & globalVars.cabPricingList(10).pricePrice & "x" & (2 * cabPart.partLength / 1000 + 2 * cabPart.partWidth / 1000) & ")"
-            preisTeile = preisTeile + 2 * cabPart.partLength / 1000 * CDbl(Val(Replace(globalVars.cabPricingList(10).pricePrice, ",", "."))) +
-             2 * cabPart.partWidth / 1000 * CDbl(Val(Replace(globalVars.cabPricingList(10).pricePrice, ",", ".")))
+            preisTeile = preisTeile + 2 * cabPart.partLength / 1000 * Val(Replace(globalVars.cabPricingList(10).pricePrice, ",", ".")) +
+             2 * cabPart.partWidth / 1000 * Val(Replace(globalVars.cabPricingList(10).pricePrice, ",", "."))
         Else
             If cabMath.valFromString(globalVars.cabPricingList(18).pricePrice) > 0 Then
-                cabPart.partListArray(86) = CDbl(Val(Replace(cabPart.partListArray(86), ",", "."))) +
-                         2 * cabPart.partLength / 1000 * CDbl(Val(Replace(globalVars.cabPricingList(10).pricePrice, ",", "."))) +
-                         2 * cabPart.partWidth / 1000 * CDbl(Val(Replace(globalVars.cabPricingList(10).pricePrice, ",", "."))) &
+                cabPart.partListArray(86) = Val(Replace(cabPart.partListArray(86), ",", ".")) +
+                         2 * cabPart.partLength / 1000 * Val(Replace(globalVars.cabPricingList(10).pricePrice, ",", ".")) +
+                         2 * cabPart.partWidth / 1000 * Val(Replace(globalVars.cabPricingList(10).pricePrice, ",", ".")) &
                          " (" & globalVars.cabPricingList(10).pricePrice & "x" & (2 * cabPart.partLength / 1000 + 2 * cabPart.partWidth / 1000) & ")"
                 ' Parts with column 55 = "3" get the perimeter and area lines written to the list
                 ' but not added to the price.
                 If cabPart.partListArray(55) <> "3" Then
-                    preisTeile = preisTeile + 2 * cabPart.partLength / 1000 * CDbl(Val(Replace(globalVars.cabPricingList(10).pricePrice, ",", "."))) +
-                        2 * cabPart.partWidth / 1000 * CDbl(Val(Replace(globalVars.cabPricingList(10).pricePrice, ",", ".")))
+                    preisTeile = preisTeile + 2 * cabPart.partLength / 1000 * Val(Replace(globalVars.cabPricingList(10).pricePrice, ",", ".")) +
+                        2 * cabPart.partWidth / 1000 * Val(Replace(globalVars.cabPricingList(10).pricePrice, ",", "."))
                 End If
                 Dim einzelboden As Boolean = False
                 If cabPart.partPolygonBottom IsNot Nothing Then
@@ -105,42 +105,42 @@ Partial Public Class TelteDex2017
 
                 ' Area in square metres times entry 18. Example: 800 x 400 mm is 0.32 m², at 40
                 ' that is 12.8.
-                cabPart.partListArray(108) = CDbl(Val(Replace(cabPart.partListArray(108), ",", "."))) +
-                       cabPart.partWidth / 1000 * cabPart.partLength / 1000 * CDbl(Val(Replace(globalVars.cabPricingList(18).pricePrice, ",", "."))) &
+                cabPart.partListArray(108) = Val(Replace(cabPart.partListArray(108), ",", ".")) +
+                       cabPart.partWidth / 1000 * cabPart.partLength / 1000 * Val(Replace(globalVars.cabPricingList(18).pricePrice, ",", ".")) &
                        " (" & globalVars.cabPricingList(18).pricePrice & "x" & (cabPart.partWidth / 1000 * cabPart.partLength / 1000) & ")"
 
                 If cabPart.partListArray(55) <> "3" Then
                     preisTeile = preisTeile +
-                        cabPart.partWidth / 1000 * cabPart.partLength / 1000 * CDbl(Val(Replace(globalVars.cabPricingList(18).pricePrice, ",", ".")))
+                        cabPart.partWidth / 1000 * cabPart.partLength / 1000 * Val(Replace(globalVars.cabPricingList(18).pricePrice, ",", "."))
 
                 End If
                 ' Area 0 passes both the left and the right test, and the ElseIf charges entry 19
                 ' only once per part; entry 20 below works the same. The right end is the area
                 ' numbered cabParaNoVDprop + 1.
                 If einzelboden And cabPart.idParentAreaprop <= 1 And globalVars.cabParameterList(globalVars.cabParameterActive).cabEndLeftprop = 6 Then
-                    cabPart.partListArray(109) = CDbl(Val(Replace(cabPart.partListArray(109), ",", "."))) + CDbl(Val(Replace(globalVars.cabPricingList(19).pricePrice, ",", "."))) & " (" & globalVars.cabPricingList(19).pricePrice & "x" & (1) & ")"
-                    preisTeile = preisTeile + CDbl(Val(Replace(globalVars.cabPricingList(19).pricePrice, ",", ".")))
+                    cabPart.partListArray(109) = Val(Replace(cabPart.partListArray(109), ",", ".")) + Val(Replace(globalVars.cabPricingList(19).pricePrice, ",", ".")) & " (" & globalVars.cabPricingList(19).pricePrice & "x" & (1) & ")"
+                    preisTeile = preisTeile + Val(Replace(globalVars.cabPricingList(19).pricePrice, ",", "."))
                 ElseIf einzelboden And (cabPart.idParentAreaprop = 0 Or cabPart.idParentAreaprop = globalVars.cabParameterList(globalVars.cabParameterActive).cabParaNoVDprop + 1) And globalVars.cabParameterList(globalVars.cabParameterActive).cabEndRightprop = 6 Then
-                    cabPart.partListArray(109) = CDbl(Val(Replace(cabPart.partListArray(109), ",", "."))) + CDbl(Val(Replace(globalVars.cabPricingList(19).pricePrice, ",", "."))) & " (" & globalVars.cabPricingList(19).pricePrice & "x" & (1) & ")"
-                    preisTeile = preisTeile + CDbl(Val(Replace(globalVars.cabPricingList(19).pricePrice, ",", ".")))
+                    cabPart.partListArray(109) = Val(Replace(cabPart.partListArray(109), ",", ".")) + Val(Replace(globalVars.cabPricingList(19).pricePrice, ",", ".")) & " (" & globalVars.cabPricingList(19).pricePrice & "x" & (1) & ")"
+                    preisTeile = preisTeile + Val(Replace(globalVars.cabPricingList(19).pricePrice, ",", "."))
                 End If
                 If einzelboden And cabPart.idParentAreaprop <= 1 And globalVars.cabParameterList(globalVars.cabParameterActive).cabEndLeftprop = 5 Then
-                    cabPart.partListArray(110) = CDbl(Val(Replace(cabPart.partListArray(110), ",", "."))) + CDbl(Val(Replace(globalVars.cabPricingList(20).pricePrice, ",", "."))) & " (" & globalVars.cabPricingList(20).pricePrice & "x" & (1) & ")"
-                    preisTeile = preisTeile + CDbl(Val(Replace(globalVars.cabPricingList(20).pricePrice, ",", ".")))
+                    cabPart.partListArray(110) = Val(Replace(cabPart.partListArray(110), ",", ".")) + Val(Replace(globalVars.cabPricingList(20).pricePrice, ",", ".")) & " (" & globalVars.cabPricingList(20).pricePrice & "x" & (1) & ")"
+                    preisTeile = preisTeile + Val(Replace(globalVars.cabPricingList(20).pricePrice, ",", "."))
                 ElseIf einzelboden And (cabPart.idParentAreaprop = 0 Or cabPart.idParentAreaprop = globalVars.cabParameterList(globalVars.cabParameterActive).cabParaNoVDprop + 1) And globalVars.cabParameterList(globalVars.cabParameterActive).cabEndRightprop = 5 Then
-                    cabPart.partListArray(110) = CDbl(Val(Replace(cabPart.partListArray(110), ",", "."))) + CDbl(Val(Replace(globalVars.cabPricingList(20).pricePrice, ",", "."))) & " (" & globalVars.cabPricingList(20).pricePrice & "x" & (1) & ")"
-                    preisTeile = preisTeile + CDbl(Val(Replace(globalVars.cabPricingList(20).pricePrice, ",", ".")))
+                    cabPart.partListArray(110) = Val(Replace(cabPart.partListArray(110), ",", ".")) + Val(Replace(globalVars.cabPricingList(20).pricePrice, ",", ".")) & " (" & globalVars.cabPricingList(20).pricePrice & "x" & (1) & ")"
+                    preisTeile = preisTeile + Val(Replace(globalVars.cabPricingList(20).pricePrice, ",", "."))
                 End If
             Else
                 If cabMath.valFromString(globalVars.cabPricingList(18).pricePrice) <= 0 Then
 
                     'Basisfläche
-                    cabPart.partListArray(86) = CDbl(Val(Replace(cabPart.partListArray(86), ",", "."))) +
-                2 * cabPart.partLength / 1000 * CDbl(Val(Replace(globalVars.cabPricingList(10).pricePrice, ",", "."))) +
-                2 * cabPart.partWidth / 1000 * CDbl(Val(Replace(globalVars.cabPricingList(10).pricePrice, ",", "."))) &
+                    cabPart.partListArray(86) = Val(Replace(cabPart.partListArray(86), ",", ".")) +
+                2 * cabPart.partLength / 1000 * Val(Replace(globalVars.cabPricingList(10).pricePrice, ",", ".")) +
+                2 * cabPart.partWidth / 1000 * Val(Replace(globalVars.cabPricingList(10).pricePrice, ",", ".")) &
                 " (" & globalVars.cabPricingList(10).pricePrice & "x" & (2 * cabPart.partLength / 1000 + 2 * cabPart.partWidth / 1000) & ")"
-                    preisTeile = preisTeile + 2 * cabPart.partLength / 1000 * CDbl(Val(Replace(globalVars.cabPricingList(10).pricePrice, ",", "."))) +
-                2 * cabPart.partWidth / 1000 * CDbl(Val(Replace(globalVars.cabPricingList(10).pricePrice, ",", ".")))
+                    preisTeile = preisTeile + 2 * cabPart.partLength / 1000 * Val(Replace(globalVars.cabPricingList(10).pricePrice, ",", ".")) +
+                2 * cabPart.partWidth / 1000 * Val(Replace(globalVars.cabPricingList(10).pricePrice, ",", "."))
                 End If
             End If
 
@@ -239,10 +239,10 @@ Partial Public Class TelteDex2017
         End If
 
         ' Entry 6 is per edged side, entry 11 per metre of edge.
-        preisTeile = preisTeile + kante2 * CDbl(Val(Replace(globalVars.cabPricingList(6).pricePrice, ",", ".")))
-        cabPart.partListArray(82) = (kante2 * CDbl(Val(Replace(globalVars.cabPricingList(6).pricePrice, ",", ".")))) & " (" & globalVars.cabPricingList(6).pricePrice & "x" & kante2 & ")"
-        preisTeile = preisTeile + kante2L * CDbl(Val(Replace(globalVars.cabPricingList(11).pricePrice, ",", ".")))
-        cabPart.partListArray(87) = (kante2L * CDbl(Val(Replace(globalVars.cabPricingList(11).pricePrice, ",", ".")))) & " (" & globalVars.cabPricingList(11).pricePrice & "x" & (kante2L) & ")"
+        preisTeile = preisTeile + kante2 * Val(Replace(globalVars.cabPricingList(6).pricePrice, ",", "."))
+        cabPart.partListArray(82) = (kante2 * Val(Replace(globalVars.cabPricingList(6).pricePrice, ",", "."))) & " (" & globalVars.cabPricingList(6).pricePrice & "x" & kante2 & ")"
+        preisTeile = preisTeile + kante2L * Val(Replace(globalVars.cabPricingList(11).pricePrice, ",", "."))
+        cabPart.partListArray(87) = (kante2L * Val(Replace(globalVars.cabPricingList(11).pricePrice, ",", "."))) & " (" & globalVars.cabPricingList(11).pricePrice & "x" & (kante2L) & ")"
 
         'Aufpreise Bohrungen
         Dim anzDrillFront As Integer = 0
@@ -333,17 +333,17 @@ Partial Public Class TelteDex2017
             If Not (globalVars.startPelraTo And cabPart.partListArray(1) = cabConstants.nameRW And cabPart.partPolygonBottom.Count = 9) Then
                 If (cabPart.partPolygonBottom.Count > 5 Or cabPart.partNonRectangular = 1) And cabPart.edgeFrontprop <> "" Then
                     preisTeile = preisTeile + globalVars.cabPricingList(4).pricePrice
-                    cabPart.partListArray(80) = CDbl(Val(Replace(cabPart.partListArray(80), ",", "."))) + globalVars.cabPricingList(4).pricePrice & " (" & globalVars.cabPricingList(4).pricePrice & "x1)"
+                    cabPart.partListArray(80) = Val(Replace(cabPart.partListArray(80), ",", ".")) + globalVars.cabPricingList(4).pricePrice & " (" & globalVars.cabPricingList(4).pricePrice & "x1)"
                 ElseIf (cabPart.partPolygonBottom.Count > 5 Or cabPart.partNonRectangular = 1) And cabPart.edgeFrontprop = "" Then
                     preisTeile = preisTeile + globalVars.cabPricingList(5).pricePrice
-                    cabPart.partListArray(81) = CDbl(Val(Replace(cabPart.partListArray(81), ",", "."))) + globalVars.cabPricingList(5).pricePrice & " (" & globalVars.cabPricingList(5).pricePrice & "x1)"
+                    cabPart.partListArray(81) = Val(Replace(cabPart.partListArray(81), ",", ".")) + globalVars.cabPricingList(5).pricePrice & " (" & globalVars.cabPricingList(5).pricePrice & "x1)"
                 End If
             End If
         End If
 
         'Aufpreise Prozent1 (Werkstoffe)
         cabPart.partListArray(88) =
-            CDbl(Val(Replace(cabPart.partListArray(88), ",", "."))) +
+            Val(Replace(cabPart.partListArray(88), ",", ".")) +
             preisTeile * (0 / 100 + globalVars.cabPricingList(12).pricePrice / 100) &
             " (" & globalVars.cabPricingList(12).pricePrice & "x" & preisTeile & ")"
 
@@ -353,7 +353,7 @@ Partial Public Class TelteDex2017
         ' Column 88 above holds the entry 12 percentage of preisTeile taken before the mark-up was
         ' added. Example: 50 at 10 percent records 5 and makes preisTeile 55.
         cabPart.partListArray(89) =
-            CDbl(Val(Replace(cabPart.partListArray(89), ",", "."))) +
+            Val(Replace(cabPart.partListArray(89), ",", ".")) +
             preisHardware * (0 / 100 + globalVars.cabPricingList(13).pricePrice / 100) &
             " (" & globalVars.cabPricingList(13).pricePrice & "x" & preisHardware & ")"
 
@@ -388,7 +388,7 @@ Partial Public Class TelteDex2017
 
         'Preis Zubehör AufpreisFormat
         cabPart.partListArray(90) =
-            CDbl(Val(Replace(cabPart.partListArray(90), ",", "."))) +
+            Val(Replace(cabPart.partListArray(90), ",", ".")) +
             (preisTeile + preisHardware) * (0 / 100 + globalVars.cabPricingList(14).pricePrice / 100) &
             " (" & globalVars.cabPricingList(14).pricePrice & "x" & (preisTeile + preisHardware) & ")"
 
