@@ -753,7 +753,7 @@ Partial Public Class TelteDex2017
                              idEdgeR As Integer, partThickness As Double, panelLX As Double)
         If Not globalVars.openFront Then Exit Sub
         lastFrontIDEntity = Model1.Entities.Count - 1
-        Dim frontName As String = CStr(If(TypeOf pm.EntityData Is partDetails, CType(pm.EntityData, partDetails).partNameprop, ""))
+        Dim frontName As String = If(TypeOf pm.EntityData Is partDetails, CType(pm.EntityData, partDetails).partNameprop, "")
         Dim fullName As String = If(partName, "")
         lastDrawerVector = New Vector3D(0, 0, 0)
         lastDoorAngle = 0

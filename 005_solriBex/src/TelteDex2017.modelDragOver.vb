@@ -494,7 +494,7 @@ Partial Public Class TelteDex2017
                                         entity.Scale(New Point3D(globalVars.cabParameterList(globalVars.cabParameterActive).cabAreaList(part01.partIDprop).posXprop, _
                                                                  globalVars.cabParameterList(globalVars.cabParameterActive).cabAreaList(part01.partIDprop).posYprop + 5, _
                                                                  globalVars.cabParameterList(globalVars.cabParameterActive).cabAreaList(part01.partIDprop).posZprop),
-                                                     CDbl(depthi) / CDbl(entCabinetNewWidth), CDbl(widthi1) / CDbl(entCabinetNewDepth), CDbl(heighti) / CDbl(entCabinetNewHeight))
+                                                     depthi / entCabinetNewWidth, widthi1 / entCabinetNewDepth, heighti / entCabinetNewHeight)
 
                                         entity.Rotate(dragAngle, New Point3D(globalVars.cabParameterList(globalVars.cabParameterActive).cabAreaList(part01.partIDprop).posXprop, globalVars.cabParameterList(globalVars.cabParameterActive).cabAreaList(part01.partIDprop).posYprop, 0), New Point3D(globalVars.cabParameterList(globalVars.cabParameterActive).cabAreaList(part01.partIDprop).posXprop, globalVars.cabParameterList(globalVars.cabParameterActive).cabAreaList(part01.partIDprop).posYprop, 1))
                                         entity.Translate(globalVars.cabParameterList(globalVars.cabParameterActive).cabAreaList(part01.partIDprop).widthprop, 0, 0)
@@ -505,7 +505,7 @@ Partial Public Class TelteDex2017
                                         entity.Scale(New Point3D(globalVars.cabParameterList(globalVars.cabParameterActive).cabAreaList(part01.partIDprop).posXprop, _
                                                                 globalVars.cabParameterList(globalVars.cabParameterActive).cabAreaList(part01.partIDprop).posYprop + 5, _
                                                                 globalVars.cabParameterList(globalVars.cabParameterActive).cabAreaList(part01.partIDprop).posZprop),
-                                                    CDbl(widthi1) / CDbl(entCabinetNewWidth), CDbl(depthi) / CDbl(entCabinetNewDepth), CDbl(heighti) / CDbl(entCabinetNewHeight))
+                                                    widthi1 / entCabinetNewWidth, depthi / entCabinetNewDepth, heighti / entCabinetNewHeight)
                                     End If
 
                                     ' Rotate pivots on the world origin, not on the item. So a 270
@@ -569,7 +569,7 @@ Partial Public Class TelteDex2017
                                     entity.Scale(New Point3D(globalVars.cabParameterList(globalVars.cabParameterActive).cabAreaList(part01.partIDprop).posXprop, _
                                      globalVars.cabParameterList(globalVars.cabParameterActive).cabAreaList(part01.partIDprop).posYprop + 5, _
                                      globalVars.cabParameterList(globalVars.cabParameterActive).cabAreaList(part01.partIDprop).posZprop),
-                                     CDbl(width0) / CDbl(entCabinetNewWidth), CDbl(depth3) / CDbl(entCabinetNewDepth), CDbl(height0) / CDbl(entCabinetNewHeight))
+                                     width0 / entCabinetNewWidth, depth3 / entCabinetNewDepth, height0 / entCabinetNewHeight)
 
 
                                 Next(i7)
@@ -792,7 +792,7 @@ Partial Public Class TelteDex2017
                                             entity.Translate(Vx1.X, Vx1.Y, Vx1.Z)
                                             entity.Scale(New Point3D(globalVars.cabParameterList(globalVars.cabParameterActive).cabAreaList(part01.partIDprop).posXprop, globalVars.cabParameterList(globalVars.cabParameterActive).cabAreaList(part01.partIDprop).posYprop + 5,
                                                     globalVars.cabParameterList(globalVars.cabParameterActive).cabAreaList(part01.partIDprop).posZprop),
-                                                     CDbl(widthi1) / CDbl(entCabinetNewWidth), CDbl(depthi) / CDbl(entCabinetNewDepth), CDbl(heighti) / CDbl(entCabinetNewHeight))
+                                                     widthi1 / entCabinetNewWidth, depthi / entCabinetNewDepth, heighti / entCabinetNewHeight)
                                             If Not turnAngle = 0 Then
                                                 'rotate or turn
                                                 entity.Rotate(turnAngle, New Point3D(0, 0, 0), New Point3D(0, 0, 1))
@@ -867,7 +867,7 @@ Partial Public Class TelteDex2017
                                         ' The scale pivots on the active cabinet's position, not
                                         ' on the item.
                                         entity.Scale(New Point3D(globalVars.cabParameterList(globalVars.cabParameterActive).cabPosXprop, globalVars.cabParameterList(globalVars.cabParameterActive).cabPosYprop, globalVars.cabParameterList(globalVars.cabParameterActive).cabPosZprop),
-                                                     CDbl(widthi1) / CDbl(entCabinetNewWidth), CDbl(depth0) / CDbl(entCabinetNewDepth), CDbl(heighti) / CDbl(entCabinetNewHeight))
+                                                     widthi1 / entCabinetNewWidth, depth0 / entCabinetNewDepth, heighti / entCabinetNewHeight)
 
                                     Next
                                     entCabinetActive = globalVars.cabParameterActive
