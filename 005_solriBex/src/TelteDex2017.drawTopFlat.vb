@@ -24,25 +24,25 @@ Partial Public Class TelteDex2017
                             ByVal arrayDims() As Integer, ByVal arrayDimsH() As Integer)
 
         Dim oPartDetails As partDetails = Nothing
-        Dim ab As Boolean = True
+        Dim drawCondition As Boolean = True
         If Model1.Entities.Count > entC Then
             oPartDetails = findPartDetailsOfEntity(Model1.Entities.Item(entC))
             If oPartDetails Is Nothing Then
-                ab = False
+                drawCondition = False
             ElseIf oPartDetails.partNameprop = "" Then
-                ab = False
+                drawCondition = False
             ElseIf oPartDetails.partTextureName = "__EDGE__" Then
-                ab = False
+                drawCondition = False
             Else
                 Dim PartDetailsString() As String
                 PartDetailsString = Split(oPartDetails.partIDPartlistStr, "_")
                 ' Fewer than two "_" fields means the part can't be located, so nothing is drawn.
                 If PartDetailsString.Length < 2 Then
-                    ab = False
+                    drawCondition = False
                 End If
             End If
         Else
-            ab = False
+            drawCondition = False
         End If
 
         Dim newEntityCount As Integer = Model1.Entities.Count
@@ -59,7 +59,7 @@ Partial Public Class TelteDex2017
             Model1.LineTypes.Add(cabConstants.nameDashDash, a)
         End If
 
-        If ab = True Then
+        If drawCondition = True Then
             Dim PartDetailsString() As String
             PartDetailsString = Split(oPartDetails.partIDPartlistStr, "_")
 

@@ -525,7 +525,7 @@ Partial Public Class TelteDex2017
                                         ' it through getMatByName and take the Else branch below,
                                         ' which applies it.
                                         If getMatByName(Model1, UCase(materialname), True).Count = 0 Then
-                                            Dim snew As New Material
+                                            Dim partMaterial As New Material
                                             If materialnameUse.StartsWith(".\") Then
                                                 ' Names starting with ".\" are relative to
                                                 ' globalVars.texturePathName. Mid(..., 2) drops only
@@ -540,20 +540,20 @@ Partial Public Class TelteDex2017
                                                     ' colour arguments (100, 100, 100 and White), 1.0F
                                                     ' and density 0.0008. They differ only in name and
                                                     ' image.
-                                                    snew = New Material(materialname, Color.FromArgb(100, 100, 100), Color.White, 1.0F, CType(Bitmap.FromFile(filePath, True), Bitmap))
-                                                    snew.Density = 0.0008
-                                                    Call modelMaterialAdd(Model1, snew)
+                                                    partMaterial = New Material(materialname, Color.FromArgb(100, 100, 100), Color.White, 1.0F, CType(Bitmap.FromFile(filePath, True), Bitmap))
+                                                    partMaterial.Density = 0.0008
+                                                    Call modelMaterialAdd(Model1, partMaterial)
                                                 Else
                                                     If System.IO.File.Exists(texturPathWarning) Then
-                                                        snew = New Material(materialname, Color.FromArgb(100, 100, 100), Color.White, 1.0F, CType(Bitmap.FromFile(texturPathWarning, True), Bitmap))
-                                                        snew.Density = 0.0008
-                                                        Call modelMaterialAdd(Model1, snew)
+                                                        partMaterial = New Material(materialname, Color.FromArgb(100, 100, 100), Color.White, 1.0F, CType(Bitmap.FromFile(texturPathWarning, True), Bitmap))
+                                                        partMaterial.Density = 0.0008
+                                                        Call modelMaterialAdd(Model1, partMaterial)
                                                     End If
                                                 End If
                                             ElseIf System.IO.File.Exists(materialnameUse) Then
-                                                snew = New Material(materialname, Color.FromArgb(100, 100, 100), Color.White, 1.0F, CType(Bitmap.FromFile(materialnameUse, True), Bitmap))
-                                                snew.Density = 0.0008
-                                                Call modelMaterialAdd(Model1, snew)
+                                                partMaterial = New Material(materialname, Color.FromArgb(100, 100, 100), Color.White, 1.0F, CType(Bitmap.FromFile(materialnameUse, True), Bitmap))
+                                                partMaterial.Density = 0.0008
+                                                Call modelMaterialAdd(Model1, partMaterial)
                                             ElseIf materialnameUse.StartsWith("ARGB") Then
                                                 ' A setting such as "ARGB_255_200_180_120" is split
                                                 ' on "_" and needs at least five parts. Parts 1 to 4
@@ -570,9 +570,9 @@ Partial Public Class TelteDex2017
                                                     g.FillRectangle(sb, 0, 0, 64, 64)
                                                     sb.Dispose()
                                                     g.Dispose()
-                                                    snew = New Material(materialname, Color.FromArgb(100, 100, 100), Color.White, 1.0F, img)
-                                                    snew.Density = 0.0008
-                                                    Call modelMaterialAdd(Model1, snew)
+                                                    partMaterial = New Material(materialname, Color.FromArgb(100, 100, 100), Color.White, 1.0F, img)
+                                                    partMaterial.Density = 0.0008
+                                                    Call modelMaterialAdd(Model1, partMaterial)
                                                 End If
                                             Else
                                                 ' Anything else (no ".\" prefix, no existing file,
@@ -582,9 +582,9 @@ Partial Public Class TelteDex2017
                                                 ' it reports the warning image path in
                                                 ' panelTexture.
                                                 If System.IO.File.Exists(texturPathWarning) Then
-                                                    snew = New Material(globalVars.cabParameterList(globalVars.cabParameterActive).partType(partTyp).partTypeMaterialName, Color.FromArgb(100, 100, 100), Color.White, 1.0F, CType(Bitmap.FromFile(texturPathWarning, True), Bitmap))
-                                                    snew.Density = 0.0008
-                                                    Call modelMaterialAdd(Model1, snew)
+                                                    partMaterial = New Material(globalVars.cabParameterList(globalVars.cabParameterActive).partType(partTyp).partTypeMaterialName, Color.FromArgb(100, 100, 100), Color.White, 1.0F, CType(Bitmap.FromFile(texturPathWarning, True), Bitmap))
+                                                    partMaterial.Density = 0.0008
+                                                    Call modelMaterialAdd(Model1, partMaterial)
                                                     panelTexture = texturPathWarning
                                                     pmApplyMaterial(pm, partOrientation, panelNameUsed, panelLX, panelLY, panelLZ, panelTexture, panelAreaID, panelName, grainIsRotated)
                                                 End If
