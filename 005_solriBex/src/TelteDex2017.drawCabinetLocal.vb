@@ -471,9 +471,9 @@ Partial Public Class TelteDex2017
                 ' first so drawPanel3DMergeMesh reads that cabinet's parameters. The three lengths
                 ' are passed in both length slots.
                 If drawLast = True Then
-                    For Each pbh As cabParts In cabPartList
-                        cabParameterActive = pbh.partCabinetActive
-                        drawPanel3DMergeMesh(pbh.partPolygonBottom, pbh.partPolygonTop, pbh.partOrientation, pbh.lengthXprop, pbh.lengthYprop, pbh.lengthZprop, pbh.angleLeftprop, pbh.angleRightprop, pbh.angleFrontprop, pbh.angleBackprop, pbh.posXprop, pbh.posYprop, pbh.posZprop, pbh.lengthXprop, pbh.lengthYprop, pbh.lengthZprop, pbh.idPartprop, pbh.partName, pbh.partType, pbh.idParentAreaprop, pbh.rotateYprop, 0, 0, 0, 0, "")
+                    For Each collectedPart As cabParts In cabPartList
+                        cabParameterActive = collectedPart.partCabinetActive
+                        drawPanel3DMergeMesh(collectedPart.partPolygonBottom, collectedPart.partPolygonTop, collectedPart.partOrientation, collectedPart.lengthXprop, collectedPart.lengthYprop, collectedPart.lengthZprop, collectedPart.angleLeftprop, collectedPart.angleRightprop, collectedPart.angleFrontprop, collectedPart.angleBackprop, collectedPart.posXprop, collectedPart.posYprop, collectedPart.posZprop, collectedPart.lengthXprop, collectedPart.lengthYprop, collectedPart.lengthZprop, collectedPart.idPartprop, collectedPart.partName, collectedPart.partType, collectedPart.idParentAreaprop, collectedPart.rotateYprop, 0, 0, 0, 0, "")
                     Next
                 End If
 

@@ -780,13 +780,13 @@ Partial Public Class TelteDex2017
                         Dim labelPosY As Double
                         Dim labelPosZ As Double
 
-                        Dim lt2SB As String
+                        Dim hotspotPartlistID As String
                         Dim totalVerticesNumber As Integer = 0
                         If Model1.Entities.Count - 1 >= entityIndex Then
                             labelPosX = Model1.Entities.Item(entityIndex).BoxMin.X
                             labelPosY = Model1.Entities.Item(entityIndex).BoxMin.Y
                             labelPosZ = Model1.Entities.Item(entityIndex).BoxMin.Z
-                            lt2SB = partHotspot.partIDPartlistStr
+                            hotspotPartlistID = partHotspot.partIDPartlistStr
                             If Not vertices Is Nothing Then totalVerticesNumber = vertices.Length
                             If partHotspot.partNameprop = "hole" Or partHotspot.partNameprop = "Pick" Or vertices Is Nothing Or totalVerticesNumber = 58 Then
 
@@ -795,7 +795,7 @@ Partial Public Class TelteDex2017
                             End If
                             If labelIDEntity = -1 Then
 
-                                Dim lt2 As String = ", ID = " + lt2SB + vbNewLine _
+                                Dim lt2 As String = ", ID = " + hotspotPartlistID + vbNewLine _
                                     + CStr(Math.Round(CType(Model1.Entities.Item(entityIndex).BoxSize, devDept.Geometry.Point2D).X, 2)) + " x " + CStr(Math.Round(CType(Model1.Entities.Item(entityIndex).BoxSize, devDept.Geometry.Point2D).Y, 2)) + " x " + CStr(Math.Round(CType(Model1.Entities.Item(entityIndex).BoxSize, devDept.Geometry.Point3D).Z, 2)) + vbNewLine _
                                     + "Pos. X=" + CStr(Math.Round(labelPosX, 2)) + " Y=" + CStr(Math.Round(labelPosY, 2)) + " Z=" + CStr(Math.Round(labelPosZ, 2)) + vbNewLine _
                                     + "CAD-ID=" + entityIndex.ToString
@@ -803,7 +803,7 @@ Partial Public Class TelteDex2017
                                 ' 0-based index into cabPartList. For example, "2_15" gives part
                                 ' index 14. Without "_", first and last are the same piece. Text
                                 ' that is not numeric gives -1, and the material block is skipped.
-                                Dim strLTSplit() As String = Split(lt2SB, "_")
+                                Dim strLTSplit() As String = Split(hotspotPartlistID, "_")
                                 Dim labelIDCabBefore As Integer = Val(strLTSplit.First) - 1
                                 Dim labelIDPartBefore As Integer = Val(strLTSplit.Last) - 1
                                 If labelIDPartBefore >= 0 And labelIDPartBefore < globalVars.cabParameterList(partHotspot.partCabParameterActive).cabPartList.Count Then
@@ -921,7 +921,7 @@ Partial Public Class TelteDex2017
                                             ' bounding box, and the position is shown unrounded.
                                             If globalVars.cabParameterList(partHotspot.partCabParameterActive).cabPartList(labelIDPartBefore).idPartStr.Contains("_frontW") Then
 
-                                                lt2 = ", ID = " + lt2SB + vbNewLine _
+                                                lt2 = ", ID = " + hotspotPartlistID + vbNewLine _
                                                     + globalVars.cabParameterList(partHotspot.partCabParameterActive).cabPartList(labelIDPartBefore).partListArray(2) + " x " + globalVars.cabParameterList(partHotspot.partCabParameterActive).cabPartList(labelIDPartBefore).partListArray(3) + " x " + globalVars.cabParameterList(partHotspot.partCabParameterActive).cabPartList(labelIDPartBefore).partListArray(4) + vbNewLine +
                                                     "Pos. X=" + CStr(labelPosX) + " Y=" + CStr(labelPosY) + " Z=" + CStr(labelPosZ) + vbNewLine _
                                                     + "CAD-ID=" + entityIndex.ToString
