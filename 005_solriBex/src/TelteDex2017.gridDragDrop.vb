@@ -63,17 +63,17 @@ Partial Public Class TelteDex2017
                         Dim linkedCellValue = cell3.Value.ToString
 
                         ' Get the Materialset ID
-                        Dim cei = Split(DragVal, ";")
+                        Dim dragValFields = Split(DragVal, ";")
 
-                        Dim availableMatsets As List(Of Materialsets) = (From s In cabMaterialsetList Where s.materialID = cei(0)).ToList
+                        Dim availableMatsets As List(Of Materialsets) = (From s In cabMaterialsetList Where s.materialID = dragValFields(0)).ToList
 
                         '--------------------------------------
                         ' apply material changes only to active persitent variable
                         Dim onlyActive = False
-                        If cei.Length > 1 Then
+                        If dragValFields.Length > 1 Then
                             ' A tag wrapped in "$...$" switches to the branch that changes only
                             ' the active object, and only if the version check also passes.
-                            If cei(1).StartsWith("$") And cei(1).EndsWith("$") And checkVersionOK(202952) Then onlyActive = True
+                            If dragValFields(1).StartsWith("$") And dragValFields(1).EndsWith("$") And checkVersionOK(202952) Then onlyActive = True
 
                         End If
 
@@ -132,22 +132,22 @@ Partial Public Class TelteDex2017
                                 If idsInGrid.Count > DataGridView1.CurrentCell.RowIndex And isProVersion Then
 
                                     ' get a list of available parts matching the material parts
-                                    Dim availableParts As List(Of Panels) = (From s In cabPanelList Where s.PanelID = cei(0)).ToList
+                                    Dim availableParts As List(Of Panels) = (From s In cabPanelList Where s.PanelID = dragValFields(0)).ToList
 
                                     Dim portPart As Panels = Nothing
                                     ' portPart is set only for a panel-column drop with a $P tag
-                                    ' and a panel whose PanelID equals cei(0). When it stays
+                                    ' and a panel whose PanelID equals dragValFields(0). When it stays
                                     ' Nothing, the panel cases below change nothing.
-                                    If hti.ColumnIndex = idColPanel And cei(1).StartsWith("$P") And availableParts.Count > 0 Then portPart = availableParts(0)
+                                    If hti.ColumnIndex = idColPanel And dragValFields(1).StartsWith("$P") And availableParts.Count > 0 Then portPart = availableParts(0)
 
                                     ' get a list of available edges matching the material edges
-                                    Dim availableEdges As List(Of Edges) = (From s In cabEdgeList Where s.EdgeID = cei(0)).ToList
+                                    Dim availableEdges As List(Of Edges) = (From s In cabEdgeList Where s.EdgeID = dragValFields(0)).ToList
 
                                     Dim portEdge As Edges = Nothing
                                     ' portEdge is set the same way, for any of the four edge
                                     ' columns with a $K tag. When it stays Nothing, the edge cases
                                     ' below change nothing.
-                                    If (hti.ColumnIndex = idColEdgeFront Or hti.ColumnIndex = idColEdgeRight Or hti.ColumnIndex = idColEdgeBack Or hti.ColumnIndex = idColEdgeLeft) And cei(1).StartsWith("$K") And availableEdges.Count > 0 Then portEdge = availableEdges(0)
+                                    If (hti.ColumnIndex = idColEdgeFront Or hti.ColumnIndex = idColEdgeRight Or hti.ColumnIndex = idColEdgeBack Or hti.ColumnIndex = idColEdgeLeft) And dragValFields(1).StartsWith("$K") And availableEdges.Count > 0 Then portEdge = availableEdges(0)
 
                                     '------------------------
                                     For part2 = parStart To parEnd ' if user holds down CTRL key while dragging (drop on), all datasets are changed
@@ -177,37 +177,37 @@ Partial Public Class TelteDex2017
                                                         ' part type's group.
                                                         If Val(dgv(idColGroupID, hti.RowIndex).Value) = cpt.partTypeGroupID Then
 
-                                                            If hti.ColumnIndex = idColEdgeFront And cei(1).StartsWith("$K") And portEdge IsNot Nothing Then
+                                                            If hti.ColumnIndex = idColEdgeFront And dragValFields(1).StartsWith("$K") And portEdge IsNot Nothing Then
                                                                 cpt.partTypeEdgeFront = portEdge
-                                                            ElseIf hti.ColumnIndex = idColEdgeRight And cei(1).StartsWith("$K") And portEdge IsNot Nothing Then
+                                                            ElseIf hti.ColumnIndex = idColEdgeRight And dragValFields(1).StartsWith("$K") And portEdge IsNot Nothing Then
                                                                 cpt.partTypeEdgeRight = portEdge
-                                                            ElseIf hti.ColumnIndex = idColEdgeBack And cei(1).StartsWith("$K") And portEdge IsNot Nothing Then
+                                                            ElseIf hti.ColumnIndex = idColEdgeBack And dragValFields(1).StartsWith("$K") And portEdge IsNot Nothing Then
                                                                 cpt.partTypeEdgeBack = portEdge
-                                                            ElseIf hti.ColumnIndex = idColEdgeLeft And cei(1).StartsWith("$K") And portEdge IsNot Nothing Then
+                                                            ElseIf hti.ColumnIndex = idColEdgeLeft And dragValFields(1).StartsWith("$K") And portEdge IsNot Nothing Then
                                                                 cpt.partTypeEdgeLeft = portEdge
 
-                                                            ElseIf hti.ColumnIndex = idColPanel And cei(1).StartsWith("$P") And portPart IsNot Nothing Then
+                                                            ElseIf hti.ColumnIndex = idColPanel And dragValFields(1).StartsWith("$P") And portPart IsNot Nothing Then
 
                                                                 cpt.partTypePanel = portPart
 
-                                                            ElseIf hti.ColumnIndex = idColVeneerO And cei(1).StartsWith("$F") Then
+                                                            ElseIf hti.ColumnIndex = idColVeneerO And dragValFields(1).StartsWith("$F") Then
 
                                                                 ' Veneer and surface drops pass the raw tag and part
                                                                 ' type ID to changeVarsUI, so no portPart or
                                                                 ' portEdge lookup is needed.
-                                                                changeVarsUI.cabParameterList_partType_VeneerOutsideName(cpt.partTypeID, cei(1))
+                                                                changeVarsUI.cabParameterList_partType_VeneerOutsideName(cpt.partTypeID, dragValFields(1))
 
-                                                            ElseIf hti.ColumnIndex = idColVeneerI And cei(1).StartsWith("$F") Then
+                                                            ElseIf hti.ColumnIndex = idColVeneerI And dragValFields(1).StartsWith("$F") Then
 
-                                                                changeVarsUI.cabParameterList_partType_VeneerInsideName(cpt.partTypeID, cei(1))
+                                                                changeVarsUI.cabParameterList_partType_VeneerInsideName(cpt.partTypeID, dragValFields(1))
 
-                                                            ElseIf hti.ColumnIndex = idColSurfaceO And cei(1).StartsWith("$O") Then
+                                                            ElseIf hti.ColumnIndex = idColSurfaceO And dragValFields(1).StartsWith("$O") Then
 
-                                                                changeVarsUI.cabParameterList_partType_surfaceOutsideName(cpt.partTypeID, cei(1))
+                                                                changeVarsUI.cabParameterList_partType_surfaceOutsideName(cpt.partTypeID, dragValFields(1))
 
-                                                            ElseIf hti.ColumnIndex = idColSurfaceI And cei(1).StartsWith("$O") Then
+                                                            ElseIf hti.ColumnIndex = idColSurfaceI And dragValFields(1).StartsWith("$O") Then
 
-                                                                changeVarsUI.cabParameterList_partType_surfaceInsideName(cpt.partTypeID, cei(1))
+                                                                changeVarsUI.cabParameterList_partType_surfaceInsideName(cpt.partTypeID, dragValFields(1))
                                                             End If
                                                         End If
                                                     Next
@@ -233,7 +233,7 @@ Partial Public Class TelteDex2017
 
                                                         If Val(curCell.Value) = Val(curCell.Value) Then
 
-                                                            If (hti.ColumnIndex = idColEdgeFront Or hti.ColumnIndex = idColEdgeRight Or hti.ColumnIndex = idColEdgeBack Or hti.ColumnIndex = idColEdgeLeft) And cei(1).StartsWith("$K") Then
+                                                            If (hti.ColumnIndex = idColEdgeFront Or hti.ColumnIndex = idColEdgeRight Or hti.ColumnIndex = idColEdgeBack Or hti.ColumnIndex = idColEdgeLeft) And dragValFields(1).StartsWith("$K") Then
 
                                                                 ' replace the selected edges matching cell value with new edge dropped
                                                                 If cpt.partTypeEdgeFront.edgeName = curCell.Value And portEdge IsNot Nothing Then cpt.partTypeEdgeFront = portEdge
@@ -241,26 +241,26 @@ Partial Public Class TelteDex2017
                                                                 If cpt.partTypeEdgeBack.edgeName = curCell.Value And portEdge IsNot Nothing Then cpt.partTypeEdgeBack = portEdge
                                                                 If cpt.partTypeEdgeLeft.edgeName = curCell.Value And portEdge IsNot Nothing Then cpt.partTypeEdgeLeft = portEdge
 
-                                                            ElseIf hti.ColumnIndex = idColPanel And cei(1).StartsWith("$P") And portPart IsNot Nothing Then
+                                                            ElseIf hti.ColumnIndex = idColPanel And dragValFields(1).StartsWith("$P") And portPart IsNot Nothing Then
 
                                                                 ' replace the selected part in tables / Stuecklisten with new part dropped
                                                                 If cpt.partTypePanel.panelName = curCell.Value Then cpt.partTypePanel = portPart
 
-                                                            ElseIf hti.ColumnIndex = idColVeneerO And cei(1).StartsWith("$F") Then
+                                                            ElseIf hti.ColumnIndex = idColVeneerO And dragValFields(1).StartsWith("$F") Then
 
-                                                                changeVarsUI.cabParameterList_partType_VeneerOutsideName(cpt.partTypeID, cei(1))
+                                                                changeVarsUI.cabParameterList_partType_VeneerOutsideName(cpt.partTypeID, dragValFields(1))
 
-                                                            ElseIf hti.ColumnIndex = idColVeneerI And cei(1).StartsWith("$F") Then
+                                                            ElseIf hti.ColumnIndex = idColVeneerI And dragValFields(1).StartsWith("$F") Then
 
-                                                                changeVarsUI.cabParameterList_partType_VeneerInsideName(cpt.partTypeID, cei(1))
+                                                                changeVarsUI.cabParameterList_partType_VeneerInsideName(cpt.partTypeID, dragValFields(1))
 
-                                                            ElseIf hti.ColumnIndex = idColSurfaceO And cei(1).StartsWith("$O") Then
+                                                            ElseIf hti.ColumnIndex = idColSurfaceO And dragValFields(1).StartsWith("$O") Then
 
-                                                                changeVarsUI.cabParameterList_partType_surfaceOutsideName(cpt.partTypeID, cei(1))
+                                                                changeVarsUI.cabParameterList_partType_surfaceOutsideName(cpt.partTypeID, dragValFields(1))
 
-                                                            ElseIf hti.ColumnIndex = idColSurfaceI And cei(1).StartsWith("$O") Then
+                                                            ElseIf hti.ColumnIndex = idColSurfaceI And dragValFields(1).StartsWith("$O") Then
 
-                                                                changeVarsUI.cabParameterList_partType_surfaceInsideName(cpt.partTypeID, cei(1))
+                                                                changeVarsUI.cabParameterList_partType_surfaceInsideName(cpt.partTypeID, dragValFields(1))
                                                             End If
                                                         End If
 
@@ -286,34 +286,34 @@ Partial Public Class TelteDex2017
                                                     If ptx.Count >= 3 Then
                                                         '-------------------------------------
 
-                                                        If hti.ColumnIndex = idColEdgeFront And cei(1).StartsWith("$K") And portEdge IsNot Nothing Then
+                                                        If hti.ColumnIndex = idColEdgeFront And dragValFields(1).StartsWith("$K") And portEdge IsNot Nothing Then
                                                             cabParameterList(cabParameterActive).partType(CInt(Val(ptx(2)))).partTypeEdgeFront = portEdge
-                                                        ElseIf hti.ColumnIndex = idColEdgeRight And cei(1).StartsWith("$K") And portEdge IsNot Nothing Then
+                                                        ElseIf hti.ColumnIndex = idColEdgeRight And dragValFields(1).StartsWith("$K") And portEdge IsNot Nothing Then
                                                             cabParameterList(cabParameterActive).partType(CInt(Val(ptx(2)))).partTypeEdgeRight = portEdge
-                                                        ElseIf hti.ColumnIndex = idColEdgeBack And cei(1).StartsWith("$K") And portEdge IsNot Nothing Then
+                                                        ElseIf hti.ColumnIndex = idColEdgeBack And dragValFields(1).StartsWith("$K") And portEdge IsNot Nothing Then
                                                             cabParameterList(cabParameterActive).partType(CInt(Val(ptx(2)))).partTypeEdgeBack = portEdge
-                                                        ElseIf hti.ColumnIndex = idColEdgeLeft And cei(1).StartsWith("$K") And portEdge IsNot Nothing Then
+                                                        ElseIf hti.ColumnIndex = idColEdgeLeft And dragValFields(1).StartsWith("$K") And portEdge IsNot Nothing Then
                                                             cabParameterList(cabParameterActive).partType(CInt(Val(ptx(2)))).partTypeEdgeLeft = portEdge
 
-                                                        ElseIf hti.ColumnIndex = idColPanel And cei(1).StartsWith("$P") And portPart IsNot Nothing Then
+                                                        ElseIf hti.ColumnIndex = idColPanel And dragValFields(1).StartsWith("$P") And portPart IsNot Nothing Then
 
                                                             cabParameterList(cabParameterActive).partType(CInt(Val(ptx(2)))).partTypePanel = portPart
 
-                                                        ElseIf hti.ColumnIndex = idColVeneerO And cei(1).StartsWith("$F") Then
+                                                        ElseIf hti.ColumnIndex = idColVeneerO And dragValFields(1).StartsWith("$F") Then
 
-                                                            changeVarsUI.cabParameterList_partType_VeneerOutsideName(CInt(Val(ptx(2))), cei(1))
+                                                            changeVarsUI.cabParameterList_partType_VeneerOutsideName(CInt(Val(ptx(2))), dragValFields(1))
 
-                                                        ElseIf hti.ColumnIndex = idColVeneerI And cei(1).StartsWith("$F") Then
+                                                        ElseIf hti.ColumnIndex = idColVeneerI And dragValFields(1).StartsWith("$F") Then
 
-                                                            changeVarsUI.cabParameterList_partType_VeneerInsideName(CInt(Val(ptx(2))), cei(1))
+                                                            changeVarsUI.cabParameterList_partType_VeneerInsideName(CInt(Val(ptx(2))), dragValFields(1))
 
-                                                        ElseIf hti.ColumnIndex = idColSurfaceO And cei(1).StartsWith("$O") Then
+                                                        ElseIf hti.ColumnIndex = idColSurfaceO And dragValFields(1).StartsWith("$O") Then
 
-                                                            changeVarsUI.cabParameterList_partType_surfaceOutsideName(CInt(Val(ptx(2))), cei(1))
+                                                            changeVarsUI.cabParameterList_partType_surfaceOutsideName(CInt(Val(ptx(2))), dragValFields(1))
 
-                                                        ElseIf hti.ColumnIndex = idColSurfaceI And cei(1).StartsWith("$O") Then
+                                                        ElseIf hti.ColumnIndex = idColSurfaceI And dragValFields(1).StartsWith("$O") Then
 
-                                                            changeVarsUI.cabParameterList_partType_surfaceInsideName(CInt(Val(ptx(2))), cei(1))
+                                                            changeVarsUI.cabParameterList_partType_surfaceInsideName(CInt(Val(ptx(2))), dragValFields(1))
                                                         End If
                                                         '-------------------------------------
                                                     End If
@@ -374,7 +374,7 @@ Partial Public Class TelteDex2017
                                                             ' group receive the materialset.
                                                             If cabParameterList(part).partType(cabParameterList(partID).cabPartList(partType).partType).partTypeGroupID = cpt.partTypeGroupID Then
                                                                 cabParameterActive = part
-                                                                changeMatsetPartType(cei(1), cpt.partTypeID)
+                                                                changeMatsetPartType(dragValFields(1), cpt.partTypeID)
                                                             End If
                                                         End If
                                                     Next
@@ -485,7 +485,7 @@ Partial Public Class TelteDex2017
                                                         ' type index of the row's part in each set.
                                                         ' cabParameterActive is set to that set just before
                                                         ' the call.
-                                                        changeMatsetPartType(cei(1), cabParameterList(part2).cabPartList(partType).partType)
+                                                        changeMatsetPartType(dragValFields(1), cabParameterList(part2).cabPartList(partType).partType)
                                                     Next
 
                                                 End If
