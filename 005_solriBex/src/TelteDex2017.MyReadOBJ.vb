@@ -38,8 +38,7 @@ Friend Class MyReadOBJ
     End Sub
 
     Protected Overrides Sub WorkCompleted(ByVal viewportLayout As devDept.Eyeshot.Environment)
-        Dim myReader = Me
-        Dim ents = myReader.Entities
+        Dim ents = Me.Entities
         ' Entities can be Nothing, so the add is skipped.
         If ents IsNot Nothing Then
             TelteDex2017.Model1.Entities.AddRange(ents)
