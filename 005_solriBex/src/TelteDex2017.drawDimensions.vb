@@ -123,13 +123,13 @@ Partial Public Class TelteDex2017
         ' Y. Example: (100, 0) becomes (0, 100), then (0, 100 - roomDepth1). Angle 90 uses a 270°
         ' turn and a shift by roomWidth in X.
         If globalVars.cabParameterList.Count > 0 And rotateToWall = True Then
-            Dim instrEXTasString As String = ""
+            Dim wallEdgePosition As String = ""
             ' A missing cabWallOrigin leaves the string empty, and Val of it is 0, so the plain
             ' branch is taken unless cabPosAngle is non-zero.
-            If Not globalVars.cabParameterList(globalVars.cabParameterActive).cabWallOrigin Is Nothing Then instrEXTasString = globalVars.cabParameterList(globalVars.cabParameterActive).cabWallOrigin.edgePosition
+            If Not globalVars.cabParameterList(globalVars.cabParameterActive).cabWallOrigin Is Nothing Then wallEdgePosition = globalVars.cabParameterList(globalVars.cabParameterActive).cabWallOrigin.edgePosition
             ' Both branches apply the same fixed turns. This branch additionally calls
             ' rotateObjectInModel1 for angled cabinets or edge positions of 100 and above.
-            If globalVars.cabParameterList(globalVars.cabParameterActive).cabPosAngle <> 0 Or Val(instrEXTasString) >= 100 Then
+            If globalVars.cabParameterList(globalVars.cabParameterActive).cabPosAngle <> 0 Or Val(wallEdgePosition) >= 100 Then
                 If globalVars.cabParameterList(globalVars.cabParameterActive).cabAngleZprop = 270 Then
                     aLinDim.Rotate((PI / 180) * 90, New Vector3D(0, 0, 1))
                     aLinDim.Translate(New Vector3D(0, -roomDepth1, 0))
@@ -192,9 +192,9 @@ Partial Public Class TelteDex2017
         aLinDim.Rotate(rotAngleDeg / 180 * PI, rotAxis, posAxis)
         aLinDim.Translate(transVector)
         If globalVars.cabParameterList.Count > 0 And rotateToWall = True Then
-            Dim instrEXTasString As String = ""
-            If Not globalVars.cabParameterList(globalVars.cabParameterActive).cabWallOrigin Is Nothing Then instrEXTasString = globalVars.cabParameterList(globalVars.cabParameterActive).cabWallOrigin.edgePosition
-            If globalVars.cabParameterList(globalVars.cabParameterActive).cabPosAngle <> 0 Or Val(instrEXTasString) >= 100 Then
+            Dim wallEdgePosition As String = ""
+            If Not globalVars.cabParameterList(globalVars.cabParameterActive).cabWallOrigin Is Nothing Then wallEdgePosition = globalVars.cabParameterList(globalVars.cabParameterActive).cabWallOrigin.edgePosition
+            If globalVars.cabParameterList(globalVars.cabParameterActive).cabPosAngle <> 0 Or Val(wallEdgePosition) >= 100 Then
                 If globalVars.cabParameterList(globalVars.cabParameterActive).cabAngleZprop = 270 Then
                     aLinDim.Rotate((PI / 180) * 90, New Vector3D(0, 0, 1))
                     aLinDim.Translate(New Vector3D(0, -roomDepth1, 0))
@@ -265,20 +265,20 @@ Partial Public Class TelteDex2017
         End Try
         ' Holds the numeric edge position. Values of 100 and above select rotateObjectInModel1
         ' instead of rotateMeshToWall.
-        Dim instrEXTasString As Integer = 0
+        Dim wallEdgePosition As Integer = 0
         If globalVars.cabParameterList(globalVars.cabParameterActive).cabWallOrigin Is Nothing Then
-            instrEXTasString = 0
+            wallEdgePosition = 0
         Else
-            instrEXTasString = Val(globalVars.cabParameterList(globalVars.cabParameterActive).cabWallOrigin.edgePosition)
+            wallEdgePosition = Val(globalVars.cabParameterList(globalVars.cabParameterActive).cabWallOrigin.edgePosition)
         End If
-        If globalVars.cabParameterList(globalVars.cabParameterActive).cabPosAngle <> 0 And instrEXTasString < 100 Then
+        If globalVars.cabParameterList(globalVars.cabParameterActive).cabPosAngle <> 0 And wallEdgePosition < 100 Then
             rotateMeshToWall(aMesh)
-        ElseIf instrEXTasString >= 100 Then
+        ElseIf wallEdgePosition >= 100 Then
             rotateObjectInModel1(1, aMesh)
         End If
 
         'necessary for 3D creation of holes
-        If (globalVars.exportOBJreal = True Or globalVars.export3DwithoutTextures = True) And globalVars.cabParameterList(globalVars.cabParameterActive).cabPosAngle = 0 And instrEXTasString < 100 Then
+        If (globalVars.exportOBJreal = True Or globalVars.export3DwithoutTextures = True) And globalVars.cabParameterList(globalVars.cabParameterActive).cabPosAngle = 0 And wallEdgePosition < 100 Then
             Dim aBrep As Brep
 
             Dim topCircle As New CompositeCurve(New ICurve() {})
@@ -326,7 +326,7 @@ Partial Public Class TelteDex2017
             aBrep.EntityData = New partDetails(0, 0, "hole", Px1, Py1, Pz1, Px2, Py2, Pz2, 0, 0, idParentPart)
             Model1EntitiesAddMesh(aBrep, 0, Color.FromArgb(0, 255, 0), "hole")
 
-        ElseIf globalVars.export3DwithoutTextures = True And globalVars.cabParameterList(globalVars.cabParameterActive).cabPosAngle = 0 And instrEXTasString < 100 Then
+        ElseIf globalVars.export3DwithoutTextures = True And globalVars.cabParameterList(globalVars.cabParameterActive).cabPosAngle = 0 And wallEdgePosition < 100 Then
             Dim cylinder As Solid
             cylinder = aMesh.ConvertToSolid
             cylinder.EntityData = New partDetails(0, 0, "hole", Px1, Py1, Pz1, Px2, Py2, Pz2, 0, 0, idParentPart)

@@ -284,11 +284,11 @@ Partial Public Class TelteDex2017
             If panelName.StartsWith(cabConstants.nameSockel) And cabParameterList(cabParameterActive).cabPlinthMitre _
                 Then
 
-                Dim palinth1 As Double = angleF
+                Dim oldAngleF As Double = angleF
                 angleF = angleR
                 angleR = angleB
                 angleB = angleL
-                angleL = palinth1
+                angleL = oldAngleF
             End If
 
             ' At 90 or 270 only the right angle is kept, now measured with the Y offset as the
@@ -408,11 +408,11 @@ Partial Public Class TelteDex2017
             If panelName.StartsWith(cabConstants.nameSockel) And cabParameterList(cabParameterActive).cabPlinthMitre _
                 Then
 
-                Dim palinth1 As Double = angleF
+                Dim oldAngleF As Double = angleF
                 angleF = angleR
                 angleR = angleB
                 angleB = angleL
-                angleL = palinth1
+                angleL = oldAngleF
             End If
 
 
