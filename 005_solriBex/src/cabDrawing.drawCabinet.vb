@@ -174,12 +174,12 @@ Partial Module cabDrawing
             Next
         End If
         Dim cai As Integer = 0
-        Dim cactie As ck = Nothing
+        Dim areaFilters As ck = Nothing
         ' cai counts the areas in list order and is passed as the index when an area and its
         ' connectors are drawn.
         For Each caItem As connectionAreas In cabParameterList(cabParameterActive).cabConnectionAreas
-            cactie = New ck(cactie)
-            cactie.ca = caItem
+            areaFilters = New ck(areaFilters)
+            areaFilters.ca = caItem
             ' winkel receives the negated Y rotation of the rotated part of the pair in degrees.
             ' It is converted to radians only when the area is drawn.
             Dim winkel As Double = 0
@@ -188,66 +188,66 @@ Partial Module cabDrawing
             ' connectionAreaCabID2 when that is greater than -1, otherwise also from the active
             ' cabinet.
             Dim cabParaID = cabParameterActive
-            If cactie.ca.connectionAreaCabID2 > -1 Then
-                cabParaID = cactie.ca.connectionAreaCabID2
+            If areaFilters.ca.connectionAreaCabID2 > -1 Then
+                cabParaID = areaFilters.ca.connectionAreaCabID2
             End If
 
-            If cabParameterList(cabParameterActive).cabPartList(cactie.ca.connectionAreaPartID1).rotateYprop And cabParameterList(cabParameterActive).cabPartList(cactie.ca.connectionAreaPartID1).partType = 1 And cabParameterList(cabParaID).cabPartList(cactie.ca.connectionAreaPartID2).partOrientation = "XZ" Then
-                winkel = -cabParameterList(cabParameterActive).cabPartList(cactie.ca.connectionAreaPartID1).rotateYprop
-            ElseIf cabParameterList(cabParameterActive).cabPartList(cactie.ca.connectionAreaPartID1).rotateYprop And cabParameterList(cabParameterActive).cabPartList(cactie.ca.connectionAreaPartID1).partType = 1 And cabParameterList(cabParaID).cabPartList(cactie.ca.connectionAreaPartID2).partOrientation = "YZ" And (cabParameterList(cabParameterActive).cabAngleZprop = 270 Or cabParameterList(cabParameterActive).cabAngleZprop = 90) Then
-                winkel = -cabParameterList(cabParameterActive).cabPartList(cactie.ca.connectionAreaPartID1).rotateYprop
-            ElseIf cabParameterList(cabParaID).cabPartList(cactie.ca.connectionAreaPartID2).rotateYprop And cabParameterList(cabParaID).cabPartList(cactie.ca.connectionAreaPartID2).partType = 1 And cabParameterList(cabParameterActive).cabPartList(cactie.ca.connectionAreaPartID1).partType = 9 Then
-                winkel = -cabParameterList(cabParaID).cabPartList(cactie.ca.connectionAreaPartID2).rotateYprop
+            If cabParameterList(cabParameterActive).cabPartList(areaFilters.ca.connectionAreaPartID1).rotateYprop And cabParameterList(cabParameterActive).cabPartList(areaFilters.ca.connectionAreaPartID1).partType = 1 And cabParameterList(cabParaID).cabPartList(areaFilters.ca.connectionAreaPartID2).partOrientation = "XZ" Then
+                winkel = -cabParameterList(cabParameterActive).cabPartList(areaFilters.ca.connectionAreaPartID1).rotateYprop
+            ElseIf cabParameterList(cabParameterActive).cabPartList(areaFilters.ca.connectionAreaPartID1).rotateYprop And cabParameterList(cabParameterActive).cabPartList(areaFilters.ca.connectionAreaPartID1).partType = 1 And cabParameterList(cabParaID).cabPartList(areaFilters.ca.connectionAreaPartID2).partOrientation = "YZ" And (cabParameterList(cabParameterActive).cabAngleZprop = 270 Or cabParameterList(cabParameterActive).cabAngleZprop = 90) Then
+                winkel = -cabParameterList(cabParameterActive).cabPartList(areaFilters.ca.connectionAreaPartID1).rotateYprop
+            ElseIf cabParameterList(cabParaID).cabPartList(areaFilters.ca.connectionAreaPartID2).rotateYprop And cabParameterList(cabParaID).cabPartList(areaFilters.ca.connectionAreaPartID2).partType = 1 And cabParameterList(cabParameterActive).cabPartList(areaFilters.ca.connectionAreaPartID1).partType = 9 Then
+                winkel = -cabParameterList(cabParaID).cabPartList(areaFilters.ca.connectionAreaPartID2).rotateYprop
             End If
 
             ' The default is the cabinet's general connector. The ElseIf chain below overrides it
             ' by the part types of the pair, and only the first matching branch applies, so the
             ' order of the branches decides which connector wins.
             Dim connNa As String = cabParameterList(cabParameterActive).cabConnection
-            If (cabParameterList(cabParameterActive).cabPartList(cactie.ca.connectionAreaPartID1).partType = 8 Or
-                cabParameterList(cabParameterActive).cabPartList(cactie.ca.connectionAreaPartID1).partType = 29 Or
-                cabParameterList(cabParameterActive).cabPartList(cactie.ca.connectionAreaPartID1).partType = 30 Or
-                cabParameterList(cabParameterActive).cabPartList(cactie.ca.connectionAreaPartID1).partType = 7) And
+            If (cabParameterList(cabParameterActive).cabPartList(areaFilters.ca.connectionAreaPartID1).partType = 8 Or
+                cabParameterList(cabParameterActive).cabPartList(areaFilters.ca.connectionAreaPartID1).partType = 29 Or
+                cabParameterList(cabParameterActive).cabPartList(areaFilters.ca.connectionAreaPartID1).partType = 30 Or
+                cabParameterList(cabParameterActive).cabPartList(areaFilters.ca.connectionAreaPartID1).partType = 7) And
                     cabParameterList(cabParameterActive).cabConnectionVerticals <> "" Then
                 connNa = cabParameterList(cabParameterActive).cabConnectionVerticals
                 If cabParameterList(cabParameterActive).cabConnectionDS <> "" And
-                    cactie.ca.connectionAreaTiltY <> 0 And
-                    cabParameterList(cabParaID).cabPartList(cactie.ca.connectionAreaPartID2).partType = 1 Then
+                    areaFilters.ca.connectionAreaTiltY <> 0 And
+                    cabParameterList(cabParaID).cabPartList(areaFilters.ca.connectionAreaPartID2).partType = 1 Then
                     connNa = cabParameterList(cabParameterActive).cabConnectionDS
-                ElseIf cabParameterList(cabParaID).cabPartList(cactie.ca.connectionAreaPartID2).partType = 9 Or
-                    cabParameterList(cabParaID).cabPartList(cactie.ca.connectionAreaPartID2).partType = 51 Then
+                ElseIf cabParameterList(cabParaID).cabPartList(areaFilters.ca.connectionAreaPartID2).partType = 9 Or
+                    cabParameterList(cabParaID).cabPartList(areaFilters.ca.connectionAreaPartID2).partType = 51 Then
                     connNa = cabParameterList(cabParameterActive).cabConnectionBack
-                ElseIf cabParameterList(cabParaID).cabPartList(cactie.ca.connectionAreaPartID2).partType = 44 Then
+                ElseIf cabParameterList(cabParaID).cabPartList(areaFilters.ca.connectionAreaPartID2).partType = 44 Then
                     connNa = cabParameterList(cabParameterActive).cabConnectionBlind
-                ElseIf cabParameterList(cabParaID).cabPartList(cactie.ca.connectionAreaPartID2).partType = 10 And cabParameterList(cabParaID).cabPartList(cactie.ca.connectionAreaPartID2).partOrientation = "XY" Then
+                ElseIf cabParameterList(cabParaID).cabPartList(areaFilters.ca.connectionAreaPartID2).partType = 10 And cabParameterList(cabParaID).cabPartList(areaFilters.ca.connectionAreaPartID2).partOrientation = "XY" Then
                     connNa = cabParameterList(cabParameterActive).cabTrimConnection
                 End If
-            ElseIf (cabParameterList(cabParameterActive).cabPartList(cactie.ca.connectionAreaPartID1).partType = 8 Or
-                cabParameterList(cabParameterActive).cabPartList(cactie.ca.connectionAreaPartID1).partType = 29 Or
-                cabParameterList(cabParameterActive).cabPartList(cactie.ca.connectionAreaPartID1).partType = 30 Or
-                cabParameterList(cabParameterActive).cabPartList(cactie.ca.connectionAreaPartID1).partType = 7) And
-                    (cabParameterList(cabParaID).cabPartList(cactie.ca.connectionAreaPartID2).partType = 10 Or
-                    cabParameterList(cabParaID).cabPartList(cactie.ca.connectionAreaPartID2).partName = "Befestigung") And
-                    cabParameterList(cabParaID).cabPartList(cactie.ca.connectionAreaPartID2).partOrientation = "XY" Then
+            ElseIf (cabParameterList(cabParameterActive).cabPartList(areaFilters.ca.connectionAreaPartID1).partType = 8 Or
+                cabParameterList(cabParameterActive).cabPartList(areaFilters.ca.connectionAreaPartID1).partType = 29 Or
+                cabParameterList(cabParameterActive).cabPartList(areaFilters.ca.connectionAreaPartID1).partType = 30 Or
+                cabParameterList(cabParameterActive).cabPartList(areaFilters.ca.connectionAreaPartID1).partType = 7) And
+                    (cabParameterList(cabParaID).cabPartList(areaFilters.ca.connectionAreaPartID2).partType = 10 Or
+                    cabParameterList(cabParaID).cabPartList(areaFilters.ca.connectionAreaPartID2).partName = "Befestigung") And
+                    cabParameterList(cabParaID).cabPartList(areaFilters.ca.connectionAreaPartID2).partOrientation = "XY" Then
                 connNa = cabParameterList(cabParameterActive).cabTrimConnection
-            ElseIf cabParameterList(cabParameterActive).cabPartList(cactie.ca.connectionAreaPartID1).partType = 3 And
+            ElseIf cabParameterList(cabParameterActive).cabPartList(areaFilters.ca.connectionAreaPartID1).partType = 3 And
                     cabParameterList(cabParameterActive).cabConnectionHorizontals <> "" Then
                 connNa = cabParameterList(cabParameterActive).cabConnectionHorizontals
                 If cabParameterList(cabParameterActive).cabConnectionDS <> "" And
-                    cactie.ca.connectionAreaTiltY <> 0 And
-                    cabParameterList(cabParaID).cabPartList(cactie.ca.connectionAreaPartID2).partType = 1 Then
+                    areaFilters.ca.connectionAreaTiltY <> 0 And
+                    cabParameterList(cabParaID).cabPartList(areaFilters.ca.connectionAreaPartID2).partType = 1 Then
                     connNa = cabParameterList(cabParameterActive).cabConnectionDS
-                ElseIf cabParameterList(cabParaID).cabPartList(cactie.ca.connectionAreaPartID2).partType = 9 Then
+                ElseIf cabParameterList(cabParaID).cabPartList(areaFilters.ca.connectionAreaPartID2).partType = 9 Then
                     connNa = cabParameterList(cabParameterActive).cabConnectionBack
-                ElseIf cabParameterList(cabParaID).cabPartList(cactie.ca.connectionAreaPartID2).partType = 51 Then
+                ElseIf cabParameterList(cabParaID).cabPartList(areaFilters.ca.connectionAreaPartID2).partType = 51 Then
                     connNa = cabParameterList(cabParameterActive).cabConnectionBack
-                ElseIf cabParameterList(cabParaID).cabPartList(cactie.ca.connectionAreaPartID2).partType = 44 Then
+                ElseIf cabParameterList(cabParaID).cabPartList(areaFilters.ca.connectionAreaPartID2).partType = 44 Then
                     connNa = cabParameterList(cabParameterActive).cabConnectionBlind
                 End If
-            ElseIf cabParameterList(cabParameterActive).cabPartList(cactie.ca.connectionAreaPartID1).partType = 4 And
-                cabParameterList(cabParaID).cabPartList(cactie.ca.connectionAreaPartID2).partType = 4 Then
+            ElseIf cabParameterList(cabParameterActive).cabPartList(areaFilters.ca.connectionAreaPartID1).partType = 4 And
+                cabParameterList(cabParaID).cabPartList(areaFilters.ca.connectionAreaPartID2).partType = 4 Then
                 connNa = cabParameterList(cabParameterActive).cabConnectionHorizontals
-            ElseIf cabParameterList(cabParameterActive).cabPartList(cactie.ca.connectionAreaPartID1).partType = 1 And cabParameterList(cabParaID).cabPartList(cactie.ca.connectionAreaPartID2).partType = 5 And cabParameterList(cabParameterActive).cabPartList(cactie.ca.connectionAreaPartID1).rotateYprop <> 0 Then
+            ElseIf cabParameterList(cabParameterActive).cabPartList(areaFilters.ca.connectionAreaPartID1).partType = 1 And cabParameterList(cabParaID).cabPartList(areaFilters.ca.connectionAreaPartID2).partType = 5 And cabParameterList(cabParameterActive).cabPartList(areaFilters.ca.connectionAreaPartID1).rotateYprop <> 0 Then
                 ' The mitre connector is tested before the DS connector, so with both set and the
                 ' detail at 3, the mitre wins.
                 If cabParameterList(cabParameterActive).cabDetailTopLeftprop = 3 And cabParameterList(cabParameterActive).cabConnectionMitre <> "" Then
@@ -256,118 +256,118 @@ Partial Module cabDrawing
                     connNa = cabParameterList(cabParameterActive).cabConnectionDS
                 ElseIf cabParameterList(cabParameterActive).cabDetailTopLeftprop = 3 And cabParameterList(cabParameterActive).cabConnectionMitre <> "" Then
                     connNa = cabParameterList(cabParameterActive).cabConnectionMitre
-                ElseIf cabParameterList(cabParaID).cabPartList(cactie.ca.connectionAreaPartID2).partType = 9 Then
+                ElseIf cabParameterList(cabParaID).cabPartList(areaFilters.ca.connectionAreaPartID2).partType = 9 Then
                     connNa = cabParameterList(cabParameterActive).cabConnectionBack
-                ElseIf cabParameterList(cabParaID).cabPartList(cactie.ca.connectionAreaPartID2).partType = 44 Then
+                ElseIf cabParameterList(cabParaID).cabPartList(areaFilters.ca.connectionAreaPartID2).partType = 44 Then
                     connNa = cabParameterList(cabParameterActive).cabConnectionBlind
                 End If
-            ElseIf cabParameterList(cabParameterActive).cabPartList(cactie.ca.connectionAreaPartID1).partType = 1 And cabParameterList(cabParaID).cabPartList(cactie.ca.connectionAreaPartID2).partType = 6 And cabParameterList(cabParameterActive).cabPartList(cactie.ca.connectionAreaPartID1).rotateYprop <> 0 Then
+            ElseIf cabParameterList(cabParameterActive).cabPartList(areaFilters.ca.connectionAreaPartID1).partType = 1 And cabParameterList(cabParaID).cabPartList(areaFilters.ca.connectionAreaPartID2).partType = 6 And cabParameterList(cabParameterActive).cabPartList(areaFilters.ca.connectionAreaPartID1).rotateYprop <> 0 Then
                 If cabParameterList(cabParameterActive).cabDetailTopRightprop = 3 And cabParameterList(cabParameterActive).cabConnectionMitre <> "" Then
                     connNa = cabParameterList(cabParameterActive).cabConnectionMitre
                 ElseIf cabParameterList(cabParameterActive).cabConnectionDS <> "" Then
                     connNa = cabParameterList(cabParameterActive).cabConnectionDS
                 ElseIf cabParameterList(cabParameterActive).cabDetailTopRightprop = 3 And cabParameterList(cabParameterActive).cabConnectionMitre <> "" Then
                     connNa = cabParameterList(cabParameterActive).cabConnectionMitre
-                ElseIf cabParameterList(cabParaID).cabPartList(cactie.ca.connectionAreaPartID2).partType = 9 Then
+                ElseIf cabParameterList(cabParaID).cabPartList(areaFilters.ca.connectionAreaPartID2).partType = 9 Then
                     connNa = cabParameterList(cabParameterActive).cabConnectionBack
-                ElseIf cabParameterList(cabParaID).cabPartList(cactie.ca.connectionAreaPartID2).partType = 44 Then
+                ElseIf cabParameterList(cabParaID).cabPartList(areaFilters.ca.connectionAreaPartID2).partType = 44 Then
                     connNa = cabParameterList(cabParameterActive).cabConnectionBlind
                 End If
-            ElseIf cabParameterList(cabParameterActive).cabPartList(cactie.ca.connectionAreaPartID1).partType = 1 And (cabParameterList(cabParaID).cabPartList(cactie.ca.connectionAreaPartID2).partType = 8 Or
-                                                                                                            cabParameterList(cabParaID).cabPartList(cactie.ca.connectionAreaPartID2).partType = 29 Or
-                                                                                                            cabParameterList(cabParaID).cabPartList(cactie.ca.connectionAreaPartID2).partType = 30 Or
-                                                                                                            cabParameterList(cabParaID).cabPartList(cactie.ca.connectionAreaPartID2).partType = 7) And
-                    (cabParameterList(cabParameterActive).cabPartList(cactie.ca.connectionAreaPartID1).rotateYprop <> 0 Or
-                    Math.Abs(cactie.ca.connectionAreaTiltY) = 45) Then
+            ElseIf cabParameterList(cabParameterActive).cabPartList(areaFilters.ca.connectionAreaPartID1).partType = 1 And (cabParameterList(cabParaID).cabPartList(areaFilters.ca.connectionAreaPartID2).partType = 8 Or
+                                                                                                            cabParameterList(cabParaID).cabPartList(areaFilters.ca.connectionAreaPartID2).partType = 29 Or
+                                                                                                            cabParameterList(cabParaID).cabPartList(areaFilters.ca.connectionAreaPartID2).partType = 30 Or
+                                                                                                            cabParameterList(cabParaID).cabPartList(areaFilters.ca.connectionAreaPartID2).partType = 7) And
+                    (cabParameterList(cabParameterActive).cabPartList(areaFilters.ca.connectionAreaPartID1).rotateYprop <> 0 Or
+                    Math.Abs(areaFilters.ca.connectionAreaTiltY) = 45) Then
                 If cabParameterList(cabParameterActive).cabDetailTopRightprop = 3 And cabParameterList(cabParameterActive).cabConnectionMitre <> "" Then
                     connNa = cabParameterList(cabParameterActive).cabConnectionMitre
                 ElseIf cabParameterList(cabParameterActive).cabConnectionDS <> "" Then
                     connNa = cabParameterList(cabParameterActive).cabConnectionDS
                 ElseIf cabParameterList(cabParameterActive).cabDetailTopRightprop = 3 And cabParameterList(cabParameterActive).cabConnectionMitre <> "" Then
                     connNa = cabParameterList(cabParameterActive).cabConnectionMitre
-                ElseIf cabParameterList(cabParaID).cabPartList(cactie.ca.connectionAreaPartID2).partType = 9 Then
+                ElseIf cabParameterList(cabParaID).cabPartList(areaFilters.ca.connectionAreaPartID2).partType = 9 Then
                     connNa = cabParameterList(cabParameterActive).cabConnectionBack
-                ElseIf cabParameterList(cabParaID).cabPartList(cactie.ca.connectionAreaPartID2).partType = 44 Then
+                ElseIf cabParameterList(cabParaID).cabPartList(areaFilters.ca.connectionAreaPartID2).partType = 44 Then
                     connNa = cabParameterList(cabParameterActive).cabConnectionBlind
                 End If
-            ElseIf cabParameterList(cabParaID).cabPartList(cactie.ca.connectionAreaPartID2).partType = 1 And (cabParameterList(cabParameterActive).cabPartList(cactie.ca.connectionAreaPartID1).partType = 8 Or
-                                                                                                            cabParameterList(cabParameterActive).cabPartList(cactie.ca.connectionAreaPartID1).partType = 29 Or
-                                                                                                            cabParameterList(cabParameterActive).cabPartList(cactie.ca.connectionAreaPartID1).partType = 30 Or
-                                                                                                            cabParameterList(cabParameterActive).cabPartList(cactie.ca.connectionAreaPartID1).partType = 7 Or
-                                                                                                            cabParameterList(cabParameterActive).cabPartList(cactie.ca.connectionAreaPartID1).partType = 3) And
-                    cabParameterList(cabParaID).cabPartList(cactie.ca.connectionAreaPartID2).rotateYprop <> 0 Then
+            ElseIf cabParameterList(cabParaID).cabPartList(areaFilters.ca.connectionAreaPartID2).partType = 1 And (cabParameterList(cabParameterActive).cabPartList(areaFilters.ca.connectionAreaPartID1).partType = 8 Or
+                                                                                                            cabParameterList(cabParameterActive).cabPartList(areaFilters.ca.connectionAreaPartID1).partType = 29 Or
+                                                                                                            cabParameterList(cabParameterActive).cabPartList(areaFilters.ca.connectionAreaPartID1).partType = 30 Or
+                                                                                                            cabParameterList(cabParameterActive).cabPartList(areaFilters.ca.connectionAreaPartID1).partType = 7 Or
+                                                                                                            cabParameterList(cabParameterActive).cabPartList(areaFilters.ca.connectionAreaPartID1).partType = 3) And
+                    cabParameterList(cabParaID).cabPartList(areaFilters.ca.connectionAreaPartID2).rotateYprop <> 0 Then
                 If cabParameterList(cabParameterActive).cabDetailTopRightprop = 3 And cabParameterList(cabParameterActive).cabConnectionMitre <> "" Then
                     connNa = cabParameterList(cabParameterActive).cabConnectionMitre
                 ElseIf cabParameterList(cabParameterActive).cabConnectionDS <> "" Then
                     connNa = cabParameterList(cabParameterActive).cabConnectionDS
                 ElseIf cabParameterList(cabParameterActive).cabDetailTopRightprop = 3 And cabParameterList(cabParameterActive).cabConnectionMitre <> "" Then
                     connNa = cabParameterList(cabParameterActive).cabConnectionMitre
-                ElseIf cabParameterList(cabParaID).cabPartList(cactie.ca.connectionAreaPartID2).partType = 9 Then
+                ElseIf cabParameterList(cabParaID).cabPartList(areaFilters.ca.connectionAreaPartID2).partType = 9 Then
                     connNa = cabParameterList(cabParameterActive).cabConnectionBack
-                ElseIf cabParameterList(cabParaID).cabPartList(cactie.ca.connectionAreaPartID2).partType = 44 Then
+                ElseIf cabParameterList(cabParaID).cabPartList(areaFilters.ca.connectionAreaPartID2).partType = 44 Then
                     connNa = cabParameterList(cabParameterActive).cabConnectionBlind
                 End If
-            ElseIf cabParameterList(cabParameterActive).cabPartList(cactie.ca.connectionAreaPartID1).partType = 6 And cabParameterList(cabParaID).cabPartList(cactie.ca.connectionAreaPartID2).partType = 1 And cabParameterList(cabParaID).cabPartList(cactie.ca.connectionAreaPartID2).rotateYprop <> 0 Then
+            ElseIf cabParameterList(cabParameterActive).cabPartList(areaFilters.ca.connectionAreaPartID1).partType = 6 And cabParameterList(cabParaID).cabPartList(areaFilters.ca.connectionAreaPartID2).partType = 1 And cabParameterList(cabParaID).cabPartList(areaFilters.ca.connectionAreaPartID2).rotateYprop <> 0 Then
                 If cabParameterList(cabParameterActive).cabDetailTopRightprop = 3 And cabParameterList(cabParameterActive).cabConnectionMitre <> "" Then
                     connNa = cabParameterList(cabParameterActive).cabConnectionMitre
                 ElseIf cabParameterList(cabParameterActive).cabConnectionDS <> "" Then
                     connNa = cabParameterList(cabParameterActive).cabConnectionDS
                 ElseIf cabParameterList(cabParameterActive).cabDetailTopRightprop = 3 And cabParameterList(cabParameterActive).cabConnectionMitre <> "" Then
                     connNa = cabParameterList(cabParameterActive).cabConnectionMitre
-                ElseIf cabParameterList(cabParaID).cabPartList(cactie.ca.connectionAreaPartID2).partType = 9 Then
+                ElseIf cabParameterList(cabParaID).cabPartList(areaFilters.ca.connectionAreaPartID2).partType = 9 Then
                     connNa = cabParameterList(cabParameterActive).cabConnectionBack
-                ElseIf cabParameterList(cabParaID).cabPartList(cactie.ca.connectionAreaPartID2).partType = 44 Then
+                ElseIf cabParameterList(cabParaID).cabPartList(areaFilters.ca.connectionAreaPartID2).partType = 44 Then
                     connNa = cabParameterList(cabParameterActive).cabConnectionBlind
                 End If
-            ElseIf cabParameterList(cabParameterActive).cabPartList(cactie.ca.connectionAreaPartID1).partType = 5 And cabParameterList(cabParaID).cabPartList(cactie.ca.connectionAreaPartID2).partType = 1 And cabParameterList(cabParaID).cabPartList(cactie.ca.connectionAreaPartID2).rotateYprop <> 0 Then
+            ElseIf cabParameterList(cabParameterActive).cabPartList(areaFilters.ca.connectionAreaPartID1).partType = 5 And cabParameterList(cabParaID).cabPartList(areaFilters.ca.connectionAreaPartID2).partType = 1 And cabParameterList(cabParaID).cabPartList(areaFilters.ca.connectionAreaPartID2).rotateYprop <> 0 Then
                 If cabParameterList(cabParameterActive).cabDetailTopRightprop = 3 And cabParameterList(cabParameterActive).cabConnectionMitre <> "" Then
                     connNa = cabParameterList(cabParameterActive).cabConnectionMitre
                 ElseIf cabParameterList(cabParameterActive).cabConnectionDS <> "" Then
                     connNa = cabParameterList(cabParameterActive).cabConnectionDS
                 ElseIf cabParameterList(cabParameterActive).cabDetailTopRightprop = 3 And cabParameterList(cabParameterActive).cabConnectionMitre <> "" Then
                     connNa = cabParameterList(cabParameterActive).cabConnectionMitre
-                ElseIf cabParameterList(cabParaID).cabPartList(cactie.ca.connectionAreaPartID2).partType = 9 Then
+                ElseIf cabParameterList(cabParaID).cabPartList(areaFilters.ca.connectionAreaPartID2).partType = 9 Then
                     connNa = cabParameterList(cabParameterActive).cabConnectionBack
-                ElseIf cabParameterList(cabParaID).cabPartList(cactie.ca.connectionAreaPartID2).partType = 44 Then
+                ElseIf cabParameterList(cabParaID).cabPartList(areaFilters.ca.connectionAreaPartID2).partType = 44 Then
                     connNa = cabParameterList(cabParameterActive).cabConnectionBlind
                 End If
-            ElseIf cabParameterList(cabParameterActive).cabPartList(cactie.ca.connectionAreaPartID1).partType = 4 Then
+            ElseIf cabParameterList(cabParameterActive).cabPartList(areaFilters.ca.connectionAreaPartID1).partType = 4 Then
                 ' Each connection area on an adjustable shelf (type 4) adds one shelf support to
                 ' the price count. The shelf connector of the shelf's own area is preferred, then
                 ' that of its parent area.
                 connNa = cabParameterList(cabParameterActive).cabConnectionAdjShelves
                 priceDV(cabParameterActive).dv_bodentrg_stk_gerade.valueDV = priceDV(cabParameterActive).dv_bodentrg_stk_gerade.valueDV + 1
-                Dim caa As cabArea = cabParameterList(cabParameterActive).cabAreaList(cabParameterList(cabParameterActive).cabPartList(cactie.ca.connectionAreaPartID1).idParentAreaprop)
+                Dim caa As cabArea = cabParameterList(cabParameterActive).cabAreaList(cabParameterList(cabParameterActive).cabPartList(areaFilters.ca.connectionAreaPartID1).idParentAreaprop)
                 If caa.cabAreaParameters.areaShelfconn <> "" Then
                     connNa = caa.cabAreaParameters.areaShelfconn
                 ElseIf cabParameterList(cabParameterActive).cabAreaList(caa.idParentCAprop).cabAreaParameters.areaShelfconn <> "" Then
                     connNa = cabParameterList(cabParameterActive).cabAreaList(caa.idParentCAprop).cabAreaParameters.areaShelfconn
                 End If
-            ElseIf cabParameterList(cabParaID).cabPartList(cactie.ca.connectionAreaPartID2).partType = 44 Then
+            ElseIf cabParameterList(cabParaID).cabPartList(areaFilters.ca.connectionAreaPartID2).partType = 44 Then
                 connNa = cabParameterList(cabParameterActive).cabConnectionBlind
-            ElseIf cabParameterList(cabParameterActive).cabPartList(cactie.ca.connectionAreaPartID1).partType = 44 And cabParameterList(cabParameterActive).cabConnectionBlind <> "" Then
+            ElseIf cabParameterList(cabParameterActive).cabPartList(areaFilters.ca.connectionAreaPartID1).partType = 44 And cabParameterList(cabParameterActive).cabConnectionBlind <> "" Then
                 connNa = cabParameterList(cabParameterActive).cabConnectionBlind
-            ElseIf cabParameterList(cabParameterActive).cabPartList(cactie.ca.connectionAreaPartID1).partType = 9 And cabParameterList(cabParameterActive).cabConnectionBack <> "" Then
+            ElseIf cabParameterList(cabParameterActive).cabPartList(areaFilters.ca.connectionAreaPartID1).partType = 9 And cabParameterList(cabParameterActive).cabConnectionBack <> "" Then
                 connNa = cabParameterList(cabParameterActive).cabConnectionBack
-            ElseIf cabParameterList(cabParaID).cabPartList(cactie.ca.connectionAreaPartID2).partType = 9 Then
+            ElseIf cabParameterList(cabParaID).cabPartList(areaFilters.ca.connectionAreaPartID2).partType = 9 Then
                 connNa = cabParameterList(cabParameterActive).cabConnectionBack
-            ElseIf cabParameterList(cabParameterActive).cabPartList(cactie.ca.connectionAreaPartID1).partType = 51 Then
+            ElseIf cabParameterList(cabParameterActive).cabPartList(areaFilters.ca.connectionAreaPartID1).partType = 51 Then
                 connNa = cabParameterList(cabParameterActive).cabConnectionBack
-            ElseIf cabParameterList(cabParaID).cabPartList(cactie.ca.connectionAreaPartID2).partType = 51 Then
+            ElseIf cabParameterList(cabParaID).cabPartList(areaFilters.ca.connectionAreaPartID2).partType = 51 Then
                 connNa = cabParameterList(cabParameterActive).cabConnectionBack
-            ElseIf cabParameterList(cabParameterActive).cabPartList(cactie.ca.connectionAreaPartID1).partType = 11 And cabParameterList(cabParameterActive).cabConnectionPlinth <> "" Then
+            ElseIf cabParameterList(cabParameterActive).cabPartList(areaFilters.ca.connectionAreaPartID1).partType = 11 And cabParameterList(cabParameterActive).cabConnectionPlinth <> "" Then
                 connNa = cabParameterList(cabParameterActive).cabConnectionPlinth
-            ElseIf cabParameterList(cabParameterActive).cabPartList(cactie.ca.connectionAreaPartID1).partType = 28 And cabParameterList(cabParameterActive).cabConnectionRail <> "" Then
+            ElseIf cabParameterList(cabParameterActive).cabPartList(areaFilters.ca.connectionAreaPartID1).partType = 28 And cabParameterList(cabParameterActive).cabConnectionRail <> "" Then
                 connNa = cabParameterList(cabParameterActive).cabConnectionRail
-            ElseIf (cabParameterList(cabParameterActive).cabPartList(cactie.ca.connectionAreaPartID1).partType = 23 Or cabParameterList(cabParameterActive).cabPartList(cactie.ca.connectionAreaPartID1).partType = 20 Or cabParameterList(cabParameterActive).cabPartList(cactie.ca.connectionAreaPartID1).partType = 22 Or cabParameterList(cabParameterActive).cabPartList(cactie.ca.connectionAreaPartID1).partType = 21) And cabParameterList(cabParameterActive).cabConnectionDrawers <> "" Then
+            ElseIf (cabParameterList(cabParameterActive).cabPartList(areaFilters.ca.connectionAreaPartID1).partType = 23 Or cabParameterList(cabParameterActive).cabPartList(areaFilters.ca.connectionAreaPartID1).partType = 20 Or cabParameterList(cabParameterActive).cabPartList(areaFilters.ca.connectionAreaPartID1).partType = 22 Or cabParameterList(cabParameterActive).cabPartList(areaFilters.ca.connectionAreaPartID1).partType = 21) And cabParameterList(cabParameterActive).cabConnectionDrawers <> "" Then
                 connNa = cabParameterList(cabParameterActive).cabConnectionDrawers
-                If cabParameterList(cabParameterActive).cabPartList(cactie.ca.connectionAreaPartID2).partType = 26 Then
+                If cabParameterList(cabParameterActive).cabPartList(areaFilters.ca.connectionAreaPartID2).partType = 26 Then
                     connNa = cabParameterList(cabParameterActive).cabConnectionDrawerBottom
                 End If
-                If cabParameterList(cabParameterActive).cabPartList(cactie.ca.connectionAreaPartID1).partType = 10 Or cabParameterList(cabParameterActive).cabPartList(cactie.ca.connectionAreaPartID2).partType = 14 And cabParameterList(cabParameterActive).cabPartList(cactie.ca.connectionAreaPartID1).partType = 20 Then
+                If cabParameterList(cabParameterActive).cabPartList(areaFilters.ca.connectionAreaPartID1).partType = 10 Or cabParameterList(cabParameterActive).cabPartList(areaFilters.ca.connectionAreaPartID2).partType = 14 And cabParameterList(cabParameterActive).cabPartList(areaFilters.ca.connectionAreaPartID1).partType = 20 Then
                     connNa = ""
                 End If
-            ElseIf cabParameterList(cabParameterActive).cabPartList(cactie.ca.connectionAreaPartID1).partType = 26 Or cabParameterList(cabParameterActive).cabPartList(cactie.ca.connectionAreaPartID1).partType = 39 Then
+            ElseIf cabParameterList(cabParameterActive).cabPartList(areaFilters.ca.connectionAreaPartID1).partType = 26 Or cabParameterList(cabParameterActive).cabPartList(areaFilters.ca.connectionAreaPartID1).partType = 39 Then
                 ' A drawer-bottom connector of "komisch" means no connector for drawer-bottom
                 ' areas (types 26 and 39).
                 If cabParameterList(cabParameterActive).cabConnectionDrawerBottom = "komisch" Then
@@ -375,14 +375,14 @@ Partial Module cabDrawing
                 Else
                     connNa = cabParameterList(cabParameterActive).cabConnectionDrawerBottom
                 End If
-            ElseIf cabParameterList(cabParaID).cabPartList(cactie.ca.connectionAreaPartID2).partType = 26 Or cabParameterList(cabParaID).cabPartList(cactie.ca.connectionAreaPartID2).partType = 39 Then
+            ElseIf cabParameterList(cabParaID).cabPartList(areaFilters.ca.connectionAreaPartID2).partType = 26 Or cabParameterList(cabParaID).cabPartList(areaFilters.ca.connectionAreaPartID2).partType = 39 Then
                 If cabParameterList(cabParameterActive).cabConnectionDrawerBottom = "komisch" Then
                     connNa = ""
                 Else
                     connNa = cabParameterList(cabParameterActive).cabConnectionDrawerBottom
                 End If
-            ElseIf (cabParameterList(cabParameterActive).cabConnectionMitre <> "" Or cabParameterList(cabParameterActive).cabConnectionDS <> "") And cabParameterList(cabParameterActive).cabPartList(cactie.ca.connectionAreaPartID1).partType = 1 And cabParameterList(cabParaID).cabPartList(cactie.ca.connectionAreaPartID2).partType = 1 Then
-                If cabParameterList(cabParameterActive).cabPartList(cactie.ca.connectionAreaPartID1).rotateYprop = 0 And cabParameterList(cabParaID).cabPartList(cactie.ca.connectionAreaPartID2).rotateYprop = 0 Then
+            ElseIf (cabParameterList(cabParameterActive).cabConnectionMitre <> "" Or cabParameterList(cabParameterActive).cabConnectionDS <> "") And cabParameterList(cabParameterActive).cabPartList(areaFilters.ca.connectionAreaPartID1).partType = 1 And cabParameterList(cabParaID).cabPartList(areaFilters.ca.connectionAreaPartID2).partType = 1 Then
+                If cabParameterList(cabParameterActive).cabPartList(areaFilters.ca.connectionAreaPartID1).rotateYprop = 0 And cabParameterList(cabParaID).cabPartList(areaFilters.ca.connectionAreaPartID2).rotateYprop = 0 Then
                     connNa = connNa
                 ElseIf cabParameterList(cabParameterActive).cabConnectionMitre <> "" Then
                     connNa = cabParameterList(cabParameterActive).cabConnectionMitre
@@ -391,23 +391,23 @@ Partial Module cabDrawing
                 End If
                 ' Pairs of equal type 1, 2 or 3 with a Z rotation take the angular connector from
                 ' the CNC section of the INI file. This overrides the mitre/DS choice just made.
-                If cabParameterList(cabParameterActive).cabPartList(cactie.ca.connectionAreaPartID1).partType = 1 And cabParameterList(cabParaID).cabPartList(cactie.ca.connectionAreaPartID2).partType = 1 And cactie.ca.connectionAreaRotateZ <> 0 Then
+                If cabParameterList(cabParameterActive).cabPartList(areaFilters.ca.connectionAreaPartID1).partType = 1 And cabParameterList(cabParaID).cabPartList(areaFilters.ca.connectionAreaPartID2).partType = 1 And areaFilters.ca.connectionAreaRotateZ <> 0 Then
                     connNa = INI.Lesen("CNC", "AngularConnectionHorizontal", iniTelteDex)
-                ElseIf cabParameterList(cabParameterActive).cabPartList(cactie.ca.connectionAreaPartID1).partType = 2 And cabParameterList(cabParaID).cabPartList(cactie.ca.connectionAreaPartID2).partType = 2 And cactie.ca.connectionAreaRotateZ <> 0 Then
+                ElseIf cabParameterList(cabParameterActive).cabPartList(areaFilters.ca.connectionAreaPartID1).partType = 2 And cabParameterList(cabParaID).cabPartList(areaFilters.ca.connectionAreaPartID2).partType = 2 And areaFilters.ca.connectionAreaRotateZ <> 0 Then
                     connNa = INI.Lesen("CNC", "AngularConnectionHorizontal", iniTelteDex)
-                ElseIf cabParameterList(cabParameterActive).cabPartList(cactie.ca.connectionAreaPartID1).partType = 3 And cabParameterList(cabParaID).cabPartList(cactie.ca.connectionAreaPartID2).partType = 3 And cactie.ca.connectionAreaRotateZ <> 0 Then
+                ElseIf cabParameterList(cabParameterActive).cabPartList(areaFilters.ca.connectionAreaPartID1).partType = 3 And cabParameterList(cabParaID).cabPartList(areaFilters.ca.connectionAreaPartID2).partType = 3 And areaFilters.ca.connectionAreaRotateZ <> 0 Then
                     connNa = INI.Lesen("CNC", "AngularConnectionHorizontal", iniTelteDex)
                 End If
-            ElseIf cabParameterList(cabParameterActive).cabConnectionMitre <> "" And cabParameterList(cabParameterActive).cabPartList(cactie.ca.connectionAreaPartID1).partType = 1 And cabParameterList(cabParaID).cabPartList(cactie.ca.connectionAreaPartID2).partType = 5 And cabParameterList(cabParameterActive).cabDetailTopLeftprop = 3 Then
+            ElseIf cabParameterList(cabParameterActive).cabConnectionMitre <> "" And cabParameterList(cabParameterActive).cabPartList(areaFilters.ca.connectionAreaPartID1).partType = 1 And cabParameterList(cabParaID).cabPartList(areaFilters.ca.connectionAreaPartID2).partType = 5 And cabParameterList(cabParameterActive).cabDetailTopLeftprop = 3 Then
                 connNa = cabParameterList(cabParameterActive).cabConnectionMitre
-            ElseIf cabParameterList(cabParameterActive).cabConnectionMitre <> "" And cabParameterList(cabParameterActive).cabPartList(cactie.ca.connectionAreaPartID1).partType = 1 And cabParameterList(cabParaID).cabPartList(cactie.ca.connectionAreaPartID2).partType = 6 And cabParameterList(cabParameterActive).cabDetailTopRightprop = 3 Then
+            ElseIf cabParameterList(cabParameterActive).cabConnectionMitre <> "" And cabParameterList(cabParameterActive).cabPartList(areaFilters.ca.connectionAreaPartID1).partType = 1 And cabParameterList(cabParaID).cabPartList(areaFilters.ca.connectionAreaPartID2).partType = 6 And cabParameterList(cabParameterActive).cabDetailTopRightprop = 3 Then
                 connNa = cabParameterList(cabParameterActive).cabConnectionMitre
-            ElseIf cabParameterList(cabParameterActive).cabConnectionMitre <> "" And cabParameterList(cabParameterActive).cabPartList(cactie.ca.connectionAreaPartID1).partType = 2 And cabParameterList(cabParaID).cabPartList(cactie.ca.connectionAreaPartID2).partType = 5 And cabParameterList(cabParameterActive).cabDetailBottomLeftprop = 3 Then
+            ElseIf cabParameterList(cabParameterActive).cabConnectionMitre <> "" And cabParameterList(cabParameterActive).cabPartList(areaFilters.ca.connectionAreaPartID1).partType = 2 And cabParameterList(cabParaID).cabPartList(areaFilters.ca.connectionAreaPartID2).partType = 5 And cabParameterList(cabParameterActive).cabDetailBottomLeftprop = 3 Then
                 connNa = cabParameterList(cabParameterActive).cabConnectionMitre
-            ElseIf cabParameterList(cabParameterActive).cabConnectionMitre <> "" And cabParameterList(cabParameterActive).cabPartList(cactie.ca.connectionAreaPartID1).partType = 2 And cabParameterList(cabParaID).cabPartList(cactie.ca.connectionAreaPartID2).partType = 6 And cabParameterList(cabParameterActive).cabDetailBottomRightprop = 3 Then
+            ElseIf cabParameterList(cabParameterActive).cabConnectionMitre <> "" And cabParameterList(cabParameterActive).cabPartList(areaFilters.ca.connectionAreaPartID1).partType = 2 And cabParameterList(cabParaID).cabPartList(areaFilters.ca.connectionAreaPartID2).partType = 6 And cabParameterList(cabParameterActive).cabDetailBottomRightprop = 3 Then
                 connNa = cabParameterList(cabParameterActive).cabConnectionMitre
-            ElseIf cabParameterList(cabParameterActive).cabPartList(cactie.ca.connectionAreaPartID1).partType = 10 Or cabParameterList(cabParameterActive).cabPartList(cactie.ca.connectionAreaPartID1).partType = 45 Or cabParameterList(cabParameterActive).cabPartList(cactie.ca.connectionAreaPartID1).partType = 46 Then
-                If cabParameterList(cabParaID).cabPartList(cactie.ca.connectionAreaPartID2).partType = 1 Or cabParameterList(cabParaID).cabPartList(cactie.ca.connectionAreaPartID2).partType = 6 Or cabParameterList(cabParaID).cabPartList(cactie.ca.connectionAreaPartID2).partType = 5 Or cabParameterList(cabParaID).cabPartList(cactie.ca.connectionAreaPartID2).partType = 28 Then
+            ElseIf cabParameterList(cabParameterActive).cabPartList(areaFilters.ca.connectionAreaPartID1).partType = 10 Or cabParameterList(cabParameterActive).cabPartList(areaFilters.ca.connectionAreaPartID1).partType = 45 Or cabParameterList(cabParameterActive).cabPartList(areaFilters.ca.connectionAreaPartID1).partType = 46 Then
+                If cabParameterList(cabParaID).cabPartList(areaFilters.ca.connectionAreaPartID2).partType = 1 Or cabParameterList(cabParaID).cabPartList(areaFilters.ca.connectionAreaPartID2).partType = 6 Or cabParameterList(cabParaID).cabPartList(areaFilters.ca.connectionAreaPartID2).partType = 5 Or cabParameterList(cabParaID).cabPartList(areaFilters.ca.connectionAreaPartID2).partType = 28 Then
                     ' Trim parts against sides, tops or rails fall back to the plinth connector
                     ' when no trim connector is set.
                     If cabParameterList(cabParameterActive).cabConnectionTrim = "" Then
@@ -415,7 +415,7 @@ Partial Module cabDrawing
                     Else
                         connNa = cabParameterList(cabParameterActive).cabConnectionTrim
                     End If
-                ElseIf cabParameterList(cabParameterActive).cabAngleZprop = 0 And (cabParameterList(cabParameterActive).cabPartList(cactie.ca.connectionAreaPartID1).partOrientation = "XY" Or cabParameterList(cabParameterActive).cabPartList(cactie.ca.connectionAreaPartID1).partOrientation = "YZ") Then
+                ElseIf cabParameterList(cabParameterActive).cabAngleZprop = 0 And (cabParameterList(cabParameterActive).cabPartList(areaFilters.ca.connectionAreaPartID1).partOrientation = "XY" Or cabParameterList(cabParameterActive).cabPartList(areaFilters.ca.connectionAreaPartID1).partOrientation = "YZ") Then
                     If cabParameterList(cabParameterActive).cabConnectionTrim <> "" Then
                         ' A trim connector of "--" means no connector, while an empty trim
                         ' connector leaves connNa as it was.
@@ -425,7 +425,7 @@ Partial Module cabDrawing
                             connNa = cabParameterList(cabParameterActive).cabConnectionTrim
                         End If
                     End If
-                ElseIf cabParameterList(cabParameterActive).cabAngleZprop <> 0 And (cabParameterList(cabParameterActive).cabPartList(cactie.ca.connectionAreaPartID1).partOrientation = "XY" Or cabParameterList(cabParameterActive).cabPartList(cactie.ca.connectionAreaPartID1).partOrientation = "YZ") Then
+                ElseIf cabParameterList(cabParameterActive).cabAngleZprop <> 0 And (cabParameterList(cabParameterActive).cabPartList(areaFilters.ca.connectionAreaPartID1).partOrientation = "XY" Or cabParameterList(cabParameterActive).cabPartList(areaFilters.ca.connectionAreaPartID1).partOrientation = "YZ") Then
                     If cabParameterList(cabParameterActive).cabConnectionTrim <> "" Then
                         If cabParameterList(cabParameterActive).cabConnectionTrim = "--" Then
                             connNa = ""
@@ -433,7 +433,7 @@ Partial Module cabDrawing
                             connNa = cabParameterList(cabParameterActive).cabConnectionTrim
                         End If
                     End If
-                ElseIf cabParameterList(cabParameterActive).cabPartList(cactie.ca.connectionAreaPartID1).partOrientation = "XZ" And cabParameterList(cabParameterActive).cabPartList(cactie.ca.connectionAreaPartID2).partOrientation = "XZ" Then
+                ElseIf cabParameterList(cabParameterActive).cabPartList(areaFilters.ca.connectionAreaPartID1).partOrientation = "XZ" And cabParameterList(cabParameterActive).cabPartList(areaFilters.ca.connectionAreaPartID2).partOrientation = "XZ" Then
                     If cabParameterList(cabParameterActive).cabConnectionTrim <> "" Then
                         If cabParameterList(cabParameterActive).cabConnectionTrim = "--" Then
                             connNa = ""
@@ -442,17 +442,17 @@ Partial Module cabDrawing
                         End If
                     End If
                 End If
-            ElseIf cabParameterList(cabParameterActive).cabPartList(cactie.ca.connectionAreaPartID1).partType = 5 And cabParameterList(cabParaID).cabPartList(cactie.ca.connectionAreaPartID2).partType = 45 Then
+            ElseIf cabParameterList(cabParameterActive).cabPartList(areaFilters.ca.connectionAreaPartID1).partType = 5 And cabParameterList(cabParaID).cabPartList(areaFilters.ca.connectionAreaPartID2).partType = 45 Then
                 connNa = cabParameterList(cabParameterActive).cabConnectionTrim
-            ElseIf cabParameterList(cabParameterActive).cabPartList(cactie.ca.connectionAreaPartID1).partType = 6 And cabParameterList(cabParaID).cabPartList(cactie.ca.connectionAreaPartID2).partType = 46 Then
+            ElseIf cabParameterList(cabParameterActive).cabPartList(areaFilters.ca.connectionAreaPartID1).partType = 6 And cabParameterList(cabParaID).cabPartList(areaFilters.ca.connectionAreaPartID2).partType = 46 Then
                 connNa = cabParameterList(cabParameterActive).cabConnectionTrim
-            ElseIf cabParameterList(cabParameterActive).cabPartList(cactie.ca.connectionAreaPartID1).partType = 1 And (cabParameterList(cabParaID).cabPartList(cactie.ca.connectionAreaPartID2).partType = 10 Or cabParameterList(cabParaID).cabPartList(cactie.ca.connectionAreaPartID2).partType = 46 Or cabParameterList(cabParaID).cabPartList(cactie.ca.connectionAreaPartID2).partType = 45) Then
+            ElseIf cabParameterList(cabParameterActive).cabPartList(areaFilters.ca.connectionAreaPartID1).partType = 1 And (cabParameterList(cabParaID).cabPartList(areaFilters.ca.connectionAreaPartID2).partType = 10 Or cabParameterList(cabParaID).cabPartList(areaFilters.ca.connectionAreaPartID2).partType = 46 Or cabParameterList(cabParaID).cabPartList(areaFilters.ca.connectionAreaPartID2).partType = 45) Then
                 connNa = cabParameterList(cabParameterActive).cabConnectionTrim
-            ElseIf cabParameterList(cabParameterActive).cabPartList(cactie.ca.connectionAreaPartID1).partType = 1 And cabParameterList(cabParaID).cabPartList(cactie.ca.connectionAreaPartID2).partType = 1 And cactie.ca.connectionAreaRotateZ <> 0 Then
+            ElseIf cabParameterList(cabParameterActive).cabPartList(areaFilters.ca.connectionAreaPartID1).partType = 1 And cabParameterList(cabParaID).cabPartList(areaFilters.ca.connectionAreaPartID2).partType = 1 And areaFilters.ca.connectionAreaRotateZ <> 0 Then
                 connNa = INI.Lesen("CNC", "AngularConnectionHorizontal", iniTelteDex)
-            ElseIf cabParameterList(cabParameterActive).cabPartList(cactie.ca.connectionAreaPartID1).partType = 2 And cabParameterList(cabParaID).cabPartList(cactie.ca.connectionAreaPartID2).partType = 2 And cactie.ca.connectionAreaRotateZ <> 0 Then
+            ElseIf cabParameterList(cabParameterActive).cabPartList(areaFilters.ca.connectionAreaPartID1).partType = 2 And cabParameterList(cabParaID).cabPartList(areaFilters.ca.connectionAreaPartID2).partType = 2 And areaFilters.ca.connectionAreaRotateZ <> 0 Then
                 connNa = INI.Lesen("CNC", "AngularConnectionHorizontal", iniTelteDex)
-            ElseIf cabParameterList(cabParameterActive).cabPartList(cactie.ca.connectionAreaPartID1).partType = 3 And cabParameterList(cabParaID).cabPartList(cactie.ca.connectionAreaPartID2).partType = 3 And cactie.ca.connectionAreaRotateZ <> 0 Then
+            ElseIf cabParameterList(cabParameterActive).cabPartList(areaFilters.ca.connectionAreaPartID1).partType = 3 And cabParameterList(cabParaID).cabPartList(areaFilters.ca.connectionAreaPartID2).partType = 3 And areaFilters.ca.connectionAreaRotateZ <> 0 Then
                 connNa = INI.Lesen("CNC", "AngularConnectionHorizontal", iniTelteDex)
             End If
             'special connections
@@ -460,9 +460,9 @@ Partial Module cabDrawing
                 For Each cnc As cncConnectionsP2PFamily In cabCNCConnectionP2PFamilyList
                     If cabParameterList(cabParameterActive).cabConnectionP2P = cnc.connectionP2PName Then
                         For Each cp As cncConnectionsP2P In cnc.connectionP2PPatterns
-                            If cp.connectionP2P_P1 = cabParameterList(cabParameterActive).cabPartList(cactie.ca.connectionAreaPartID1).partType And cp.connectionP2P_P2 = cabParameterList(cabParameterActive).cabPartList(cactie.ca.connectionAreaPartID2).partType Then
+                            If cp.connectionP2P_P1 = cabParameterList(cabParameterActive).cabPartList(areaFilters.ca.connectionAreaPartID1).partType And cp.connectionP2P_P2 = cabParameterList(cabParameterActive).cabPartList(areaFilters.ca.connectionAreaPartID2).partType Then
                                 connNa = cp.connectionP2P_ConnectionName
-                            ElseIf cp.connectionP2P_P1 = cabParameterList(cabParameterActive).cabPartList(cactie.ca.connectionAreaPartID1).partType And cp.connectionP2P_P2 = 43 And cabParameterList(cabParameterActive).cabPartList(cactie.ca.connectionAreaPartID2).partType = 17 AndAlso checkVersionOK(202619) = True Then
+                            ElseIf cp.connectionP2P_P1 = cabParameterList(cabParameterActive).cabPartList(areaFilters.ca.connectionAreaPartID1).partType And cp.connectionP2P_P2 = 43 And cabParameterList(cabParameterActive).cabPartList(areaFilters.ca.connectionAreaPartID2).partType = 17 AndAlso checkVersionOK(202619) = True Then
                                 connNa = cp.connectionP2P_ConnectionName
                             End If
                         Next
@@ -472,12 +472,12 @@ Partial Module cabDrawing
             ' The parts backup can set a connector per end of part 1 in newConnectorsLeft/Right.
             ' "---" means no connector, and an empty or Nothing value keeps the connector chosen
             ' so far.
-            Dim cabEBL As List(Of cabPartsParameter) = cabPartsBackupList.Where(AddressOf cactie.caPparameterfi).ToList()
+            Dim cabEBL As List(Of cabPartsParameter) = cabPartsBackupList.Where(AddressOf areaFilters.caPparameterfi).ToList()
             Dim cabEBLblindChecked As Boolean = False
             ' The index is checked against the active list before part 2 is read from it. A blind
             ' partner (type 44) turns off the left-end override further down.
-            If cabParameterList(cabParameterActive).cabPartList.Count - 1 >= cactie.ca.connectionAreaPartID2 Then
-                If cabParameterList(cabParameterActive).cabPartList(cactie.ca.connectionAreaPartID2).partType = 44 Then cabEBLblindChecked = True
+            If cabParameterList(cabParameterActive).cabPartList.Count - 1 >= areaFilters.ca.connectionAreaPartID2 Then
+                If cabParameterList(cabParameterActive).cabPartList(areaFilters.ca.connectionAreaPartID2).partType = 44 Then cabEBLblindChecked = True
             End If
             If cabEBL.Count > 0 And cabEBLblindChecked = False Then
                 ' The rotation flag from the backup is passed on to drawConnectors even when no
@@ -486,34 +486,34 @@ Partial Module cabDrawing
 
                 ' For a back panel against a type 6 part in a cabinet turned 270, an area angle of
                 ' 360 is taken as 270.
-                If cabParameterList(cabParaID).cabPartList(cactie.ca.connectionAreaPartID2).partType = 9 And cabParameterList(cabParameterActive).cabPartList(cactie.ca.connectionAreaPartID1).partType = 6 And cabParameterList(cabParameterActive).cabAngleZprop = 270 Then
-                    If cactie.ca.connectionAreaAngle = 360 Then
-                        cactie.ca.connectionAreaAngle = 270
+                If cabParameterList(cabParaID).cabPartList(areaFilters.ca.connectionAreaPartID2).partType = 9 And cabParameterList(cabParameterActive).cabPartList(areaFilters.ca.connectionAreaPartID1).partType = 6 And cabParameterList(cabParameterActive).cabAngleZprop = 270 Then
+                    If areaFilters.ca.connectionAreaAngle = 360 Then
+                        areaFilters.ca.connectionAreaAngle = 270
                     End If
                 End If
             End If
             ' The left end matches within 0.1, and the right end below uses a fixed 0.01. With an
             ' inside-back connection in a rotated cabinet the left tolerance widens to
             ' cabDistanceBack + 20; for example, a distance of 16 gives 36.
-            Dim toleBelie As Double = 0.1
+            Dim leftEndTolerance As Double = 0.1
             If cabParameterList(cabParameterActive).cabConnectionInsideBack = True And cabParameterList(cabParameterActive).cabAngleZprop <> 0 Then
-                toleBelie = cabParameterList(cabParameterActive).cabDistanceBack + 20
+                leftEndTolerance = cabParameterList(cabParameterActive).cabDistanceBack + 20
             End If
             ' Which end of part 1 the area starts at decides between the left and right backup
             ' connector. Flat parts compare X, or Y when the cabinet is turned 270 or 90.
-            If cabParameterList(cabParameterActive).cabPartList(cactie.ca.connectionAreaPartID1).partOrientation = "XY" Or cabParameterList(cabParameterActive).cabPartList(cactie.ca.connectionAreaPartID1).partOrientation = "YX" Then
-                Dim xyEPSL As Double = Math.Abs(cabParameterList(cabParameterActive).cabPartList(cactie.ca.connectionAreaPartID1).posXprop - cactie.ca.connectionAreaPSX)
-                Dim xyEPSR As Double = Math.Abs(cabParameterList(cabParameterActive).cabPartList(cactie.ca.connectionAreaPartID1).posXprop + cabParameterList(cabParameterActive).cabPartList(cactie.ca.connectionAreaPartID1).lengthXprop - cactie.ca.connectionAreaPSX)
+            If cabParameterList(cabParameterActive).cabPartList(areaFilters.ca.connectionAreaPartID1).partOrientation = "XY" Or cabParameterList(cabParameterActive).cabPartList(areaFilters.ca.connectionAreaPartID1).partOrientation = "YX" Then
+                Dim xyEPSL As Double = Math.Abs(cabParameterList(cabParameterActive).cabPartList(areaFilters.ca.connectionAreaPartID1).posXprop - areaFilters.ca.connectionAreaPSX)
+                Dim xyEPSR As Double = Math.Abs(cabParameterList(cabParameterActive).cabPartList(areaFilters.ca.connectionAreaPartID1).posXprop + cabParameterList(cabParameterActive).cabPartList(areaFilters.ca.connectionAreaPartID1).lengthXprop - areaFilters.ca.connectionAreaPSX)
                 If cabParameterList(cabParameterActive).cabAngleZprop = 270 Then
-                    xyEPSL = Math.Abs(cabParameterList(cabParameterActive).cabPartList(cactie.ca.connectionAreaPartID1).posYprop - cactie.ca.connectionAreaPSY)
-                    xyEPSR = Math.Abs(cabParameterList(cabParameterActive).cabPartList(cactie.ca.connectionAreaPartID1).posYprop + cabParameterList(cabParameterActive).cabPartList(cactie.ca.connectionAreaPartID1).lengthYprop - cactie.ca.connectionAreaPSY)
+                    xyEPSL = Math.Abs(cabParameterList(cabParameterActive).cabPartList(areaFilters.ca.connectionAreaPartID1).posYprop - areaFilters.ca.connectionAreaPSY)
+                    xyEPSR = Math.Abs(cabParameterList(cabParameterActive).cabPartList(areaFilters.ca.connectionAreaPartID1).posYprop + cabParameterList(cabParameterActive).cabPartList(areaFilters.ca.connectionAreaPartID1).lengthYprop - areaFilters.ca.connectionAreaPSY)
                 ElseIf cabParameterList(cabParameterActive).cabAngleZprop = 90 Then
                     ' At 90 degrees the left and right ends swap compared with 270: the right end
                     ' is at posY and the left end at posY + lengthY.
-                    xyEPSR = Math.Abs(cabParameterList(cabParameterActive).cabPartList(cactie.ca.connectionAreaPartID1).posYprop - cactie.ca.connectionAreaPSY)
-                    xyEPSL = Math.Abs(cabParameterList(cabParameterActive).cabPartList(cactie.ca.connectionAreaPartID1).posYprop + cabParameterList(cabParameterActive).cabPartList(cactie.ca.connectionAreaPartID1).lengthYprop - cactie.ca.connectionAreaPSY)
+                    xyEPSR = Math.Abs(cabParameterList(cabParameterActive).cabPartList(areaFilters.ca.connectionAreaPartID1).posYprop - areaFilters.ca.connectionAreaPSY)
+                    xyEPSL = Math.Abs(cabParameterList(cabParameterActive).cabPartList(areaFilters.ca.connectionAreaPartID1).posYprop + cabParameterList(cabParameterActive).cabPartList(areaFilters.ca.connectionAreaPartID1).lengthYprop - areaFilters.ca.connectionAreaPSY)
                 End If
-                If cabEBL.Count > 0 And xyEPSL < toleBelie And cabParameterList(cabParaID).cabPartList(cactie.ca.connectionAreaPartID2).partType <> 9 And cabEBLblindChecked = False Then
+                If cabEBL.Count > 0 And xyEPSL < leftEndTolerance And cabParameterList(cabParaID).cabPartList(areaFilters.ca.connectionAreaPartID2).partType <> 9 And cabEBLblindChecked = False Then
                     If cabEBL(0).newConnectorsLeft IsNot Nothing And cabEBL(0).newConnectorsLeft <> "---" And cabEBL(0).newConnectorsLeft <> "" Then
                         connNa = cabEBL(0).newConnectorsLeft
                     ElseIf cabEBL(0).newConnectorsLeft = "---" Then
@@ -521,7 +521,7 @@ Partial Module cabDrawing
                     End If
                 End If
 
-                If cabEBL.Count > 0 And xyEPSR < 0.01 And cabParameterList(cabParaID).cabPartList(cactie.ca.connectionAreaPartID2).partType <> 9 Then
+                If cabEBL.Count > 0 And xyEPSR < 0.01 And cabParameterList(cabParaID).cabPartList(areaFilters.ca.connectionAreaPartID2).partType <> 9 Then
                     If cabEBL(0).newConnectorsRight IsNot Nothing And cabEBL(0).newConnectorsRight <> "---" And cabEBL(0).newConnectorsRight <> "" Then
                         connNa = cabEBL(0).newConnectorsRight
                     ElseIf cabEBL(0).newConnectorsRight = "---" Then
@@ -529,29 +529,29 @@ Partial Module cabDrawing
                     End If
                 End If
 
-            ElseIf cabParameterList(cabParameterActive).cabPartList(cactie.ca.connectionAreaPartID1).partOrientation = "ZY" Or cabParameterList(cabParameterActive).cabPartList(cactie.ca.connectionAreaPartID1).partOrientation = "YZ" Then
+            ElseIf cabParameterList(cabParameterActive).cabPartList(areaFilters.ca.connectionAreaPartID1).partOrientation = "ZY" Or cabParameterList(cabParameterActive).cabPartList(areaFilters.ca.connectionAreaPartID1).partOrientation = "YZ" Then
                 ' Vertical parts compare Z. The start is tested for exact equality, and the end at
                 ' 605 after rounding both sides to 2 decimals.
-                If cabEBL.Count > 0 And cabParameterList(cabParameterActive).cabPartList(cactie.ca.connectionAreaPartID1).posZprop = cactie.ca.connectionAreaPSZ And cabParameterList(cabParaID).cabPartList(cactie.ca.connectionAreaPartID2).partType <> 9 Then
+                If cabEBL.Count > 0 And cabParameterList(cabParameterActive).cabPartList(areaFilters.ca.connectionAreaPartID1).posZprop = areaFilters.ca.connectionAreaPSZ And cabParameterList(cabParaID).cabPartList(areaFilters.ca.connectionAreaPartID2).partType <> 9 Then
                     If cabEBL(0).newConnectorsLeft IsNot Nothing And cabEBL(0).newConnectorsLeft <> "---" And cabEBL(0).newConnectorsLeft <> "" Then
                         connNa = cabEBL(0).newConnectorsLeft
                     ElseIf cabEBL(0).newConnectorsLeft = "---" Then
                         connNa = ""
                     End If
                 End If
-                If cabEBL.Count > 0 And Math.Round(cabParameterList(cabParameterActive).cabPartList(cactie.ca.connectionAreaPartID1).posZprop + cabParameterList(cabParameterActive).cabPartList(cactie.ca.connectionAreaPartID1).lengthZprop, 2) = Math.Round(cactie.ca.connectionAreaPSZ, 2) Then
+                If cabEBL.Count > 0 And Math.Round(cabParameterList(cabParameterActive).cabPartList(areaFilters.ca.connectionAreaPartID1).posZprop + cabParameterList(cabParameterActive).cabPartList(areaFilters.ca.connectionAreaPartID1).lengthZprop, 2) = Math.Round(areaFilters.ca.connectionAreaPSZ, 2) Then
                     If cabEBL(0).newConnectorsRight IsNot Nothing And cabEBL(0).newConnectorsRight <> "---" And cabEBL(0).newConnectorsRight <> "" Then
                         connNa = cabEBL(0).newConnectorsRight
                     ElseIf cabEBL(0).newConnectorsRight = "---" Then
                         connNa = ""
                     End If
                 End If
-            ElseIf cabParameterList(cabParameterActive).cabPartList(cactie.ca.connectionAreaPartID1).partOrientation = "ZX" Or cabParameterList(cabParameterActive).cabPartList(cactie.ca.connectionAreaPartID1).partOrientation = "XZ" Then
+            ElseIf cabParameterList(cabParameterActive).cabPartList(areaFilters.ca.connectionAreaPartID1).partOrientation = "ZX" Or cabParameterList(cabParameterActive).cabPartList(areaFilters.ca.connectionAreaPartID1).partOrientation = "XZ" Then
                 If cabParameterList(cabParameterActive).cabAngleZprop = 0 Then
                     ' XZ parts in an unrotated cabinet: at the start X, an area angle of 180 takes
                     ' the right connector and 0 takes the left. Partners of type 14 are excluded.
-                    If cabEBL.Count > 0 And cabParameterList(cabParameterActive).cabPartList(cactie.ca.connectionAreaPartID1).posXprop = cactie.ca.connectionAreaPSX And cabParameterList(cabParaID).cabPartList(cactie.ca.connectionAreaPartID2).partType <> 14 And (cactie.ca.connectionAreaAngle = 0 Or cactie.ca.connectionAreaAngle = 180) Then
-                        If cactie.ca.connectionAreaAngle = 180 Then
+                    If cabEBL.Count > 0 And cabParameterList(cabParameterActive).cabPartList(areaFilters.ca.connectionAreaPartID1).posXprop = areaFilters.ca.connectionAreaPSX And cabParameterList(cabParaID).cabPartList(areaFilters.ca.connectionAreaPartID2).partType <> 14 And (areaFilters.ca.connectionAreaAngle = 0 Or areaFilters.ca.connectionAreaAngle = 180) Then
+                        If areaFilters.ca.connectionAreaAngle = 180 Then
                             If cabEBL(0).newConnectorsRight IsNot Nothing And cabEBL(0).newConnectorsRight <> "---" And cabEBL(0).newConnectorsRight <> "" Then
                                 connNa = cabEBL(0).newConnectorsRight
                             ElseIf cabEBL(0).newConnectorsRight = "---" Then
@@ -565,19 +565,19 @@ Partial Module cabDrawing
                             End If
                         End If
                     End If
-                    If cabEBL.Count > 0 And Math.Abs(cabParameterList(cabParameterActive).cabPartList(cactie.ca.connectionAreaPartID1).posXprop + cabParameterList(cabParameterActive).cabPartList(cactie.ca.connectionAreaPartID1).lengthXprop - cactie.ca.connectionAreaPSX) < 0.01 And cabParameterList(cabParaID).cabPartList(cactie.ca.connectionAreaPartID2).partType <> 14 And cactie.ca.connectionAreaAngle = 180 Then
+                    If cabEBL.Count > 0 And Math.Abs(cabParameterList(cabParameterActive).cabPartList(areaFilters.ca.connectionAreaPartID1).posXprop + cabParameterList(cabParameterActive).cabPartList(areaFilters.ca.connectionAreaPartID1).lengthXprop - areaFilters.ca.connectionAreaPSX) < 0.01 And cabParameterList(cabParaID).cabPartList(areaFilters.ca.connectionAreaPartID2).partType <> 14 And areaFilters.ca.connectionAreaAngle = 180 Then
                         If cabEBL(0).newConnectorsRight IsNot Nothing And cabEBL(0).newConnectorsRight <> "---" And cabEBL(0).newConnectorsRight <> "" Then
                             connNa = cabEBL(0).newConnectorsRight
                         ElseIf cabEBL(0).newConnectorsRight = "---" Then
                             connNa = ""
                         End If
-                    ElseIf cabEBL.Count > 0 And Math.Abs(cabParameterList(cabParameterActive).cabPartList(cactie.ca.connectionAreaPartID1).posXprop + cabParameterList(cabParameterActive).cabPartList(cactie.ca.connectionAreaPartID1).lengthXprop - cactie.ca.connectionAreaPSX) < 0.01 And cabParameterList(cabParameterActive).cabPartList(cactie.ca.connectionAreaPartID1).partType = 28 And cactie.ca.connectionAreaAngle = 270 Then
+                    ElseIf cabEBL.Count > 0 And Math.Abs(cabParameterList(cabParameterActive).cabPartList(areaFilters.ca.connectionAreaPartID1).posXprop + cabParameterList(cabParameterActive).cabPartList(areaFilters.ca.connectionAreaPartID1).lengthXprop - areaFilters.ca.connectionAreaPSX) < 0.01 And cabParameterList(cabParameterActive).cabPartList(areaFilters.ca.connectionAreaPartID1).partType = 28 And areaFilters.ca.connectionAreaAngle = 270 Then
                         If cabEBL(0).newConnectorsRight IsNot Nothing And cabEBL(0).newConnectorsRight <> "---" And cabEBL(0).newConnectorsRight <> "" Then
                             connNa = cabEBL(0).newConnectorsRight
                         ElseIf cabEBL(0).newConnectorsRight = "---" Then
                             connNa = ""
                         End If
-                    ElseIf cabEBL.Count > 0 And Math.Abs(cabParameterList(cabParameterActive).cabPartList(cactie.ca.connectionAreaPartID1).posXprop - cactie.ca.connectionAreaPSX) < 0.01 And cabParameterList(cabParameterActive).cabPartList(cactie.ca.connectionAreaPartID1).partType = 28 And cactie.ca.connectionAreaAngle = 90 Then
+                    ElseIf cabEBL.Count > 0 And Math.Abs(cabParameterList(cabParameterActive).cabPartList(areaFilters.ca.connectionAreaPartID1).posXprop - areaFilters.ca.connectionAreaPSX) < 0.01 And cabParameterList(cabParameterActive).cabPartList(areaFilters.ca.connectionAreaPartID1).partType = 28 And areaFilters.ca.connectionAreaAngle = 90 Then
                         If cabEBL(0).newConnectorsLeft IsNot Nothing And cabEBL(0).newConnectorsLeft <> "---" And cabEBL(0).newConnectorsLeft <> "" Then
                             connNa = cabEBL(0).newConnectorsLeft
                         ElseIf cabEBL(0).newConnectorsLeft = "---" Then
@@ -587,14 +587,14 @@ Partial Module cabDrawing
                 ElseIf cabParameterList(cabParameterActive).cabAngleZprop = 270 Then
                     ' At 270 degrees the start Y takes the left connector and the end Y the right
                     ' one. At 90 degrees, further down, this is reversed.
-                    If cabEBL.Count > 0 And cabParameterList(cabParameterActive).cabPartList(cactie.ca.connectionAreaPartID1).posYprop = cactie.ca.connectionAreaPSY And (cactie.ca.connectionAreaAngle = 0 Or cactie.ca.connectionAreaAngle = 180) Then
+                    If cabEBL.Count > 0 And cabParameterList(cabParameterActive).cabPartList(areaFilters.ca.connectionAreaPartID1).posYprop = areaFilters.ca.connectionAreaPSY And (areaFilters.ca.connectionAreaAngle = 0 Or areaFilters.ca.connectionAreaAngle = 180) Then
                         If cabEBL(0).newConnectorsLeft IsNot Nothing And cabEBL(0).newConnectorsLeft <> "---" And cabEBL(0).newConnectorsLeft <> "" Then
                             connNa = cabEBL(0).newConnectorsLeft
                         ElseIf cabEBL(0).newConnectorsLeft = "---" Then
                             connNa = ""
                         End If
                     End If
-                    If cabEBL.Count > 0 And Math.Abs(cabParameterList(cabParameterActive).cabPartList(cactie.ca.connectionAreaPartID1).posYprop + cabParameterList(cabParameterActive).cabPartList(cactie.ca.connectionAreaPartID1).lengthYprop - cactie.ca.connectionAreaPSY) < 0.01 And (cactie.ca.connectionAreaAngle = 0 Or cactie.ca.connectionAreaAngle = 180) Then
+                    If cabEBL.Count > 0 And Math.Abs(cabParameterList(cabParameterActive).cabPartList(areaFilters.ca.connectionAreaPartID1).posYprop + cabParameterList(cabParameterActive).cabPartList(areaFilters.ca.connectionAreaPartID1).lengthYprop - areaFilters.ca.connectionAreaPSY) < 0.01 And (areaFilters.ca.connectionAreaAngle = 0 Or areaFilters.ca.connectionAreaAngle = 180) Then
                         If cabEBL(0).newConnectorsRight IsNot Nothing And cabEBL(0).newConnectorsRight <> "---" And cabEBL(0).newConnectorsRight <> "" Then
                             connNa = cabEBL(0).newConnectorsRight
                         ElseIf cabEBL(0).newConnectorsRight = "---" Then
@@ -602,14 +602,14 @@ Partial Module cabDrawing
                         End If
                     End If
                 ElseIf cabParameterList(cabParameterActive).cabAngleZprop = 90 Then
-                    If cabEBL.Count > 0 And cabParameterList(cabParameterActive).cabPartList(cactie.ca.connectionAreaPartID1).posYprop = cactie.ca.connectionAreaPSY And (cactie.ca.connectionAreaAngle = 0 Or cactie.ca.connectionAreaAngle = 180) Then
+                    If cabEBL.Count > 0 And cabParameterList(cabParameterActive).cabPartList(areaFilters.ca.connectionAreaPartID1).posYprop = areaFilters.ca.connectionAreaPSY And (areaFilters.ca.connectionAreaAngle = 0 Or areaFilters.ca.connectionAreaAngle = 180) Then
                         If cabEBL(0).newConnectorsRight IsNot Nothing And cabEBL(0).newConnectorsRight <> "---" And cabEBL(0).newConnectorsRight <> "" Then
                             connNa = cabEBL(0).newConnectorsRight
                         ElseIf cabEBL(0).newConnectorsRight = "---" Then
                             connNa = ""
                         End If
                     End If
-                    If cabEBL.Count > 0 And Math.Abs(cabParameterList(cabParameterActive).cabPartList(cactie.ca.connectionAreaPartID1).posYprop + cabParameterList(cabParameterActive).cabPartList(cactie.ca.connectionAreaPartID1).lengthYprop - cactie.ca.connectionAreaPSY) < 0.01 And (cactie.ca.connectionAreaAngle = 0 Or cactie.ca.connectionAreaAngle = 180) Then
+                    If cabEBL.Count > 0 And Math.Abs(cabParameterList(cabParameterActive).cabPartList(areaFilters.ca.connectionAreaPartID1).posYprop + cabParameterList(cabParameterActive).cabPartList(areaFilters.ca.connectionAreaPartID1).lengthYprop - areaFilters.ca.connectionAreaPSY) < 0.01 And (areaFilters.ca.connectionAreaAngle = 0 Or areaFilters.ca.connectionAreaAngle = 180) Then
                         If cabEBL(0).newConnectorsLeft IsNot Nothing And cabEBL(0).newConnectorsLeft <> "---" And cabEBL(0).newConnectorsLeft <> "" Then
                             connNa = cabEBL(0).newConnectorsLeft
                         ElseIf cabEBL(0).newConnectorsLeft = "---" Then
@@ -628,30 +628,30 @@ Partial Module cabDrawing
             ' The area is drawn before the too-narrow check and the clearing rules below, so it
             ' stays visible even when no connector is placed. Tilt and winkel are converted from
             ' degrees to radians, and RotateZ is negated.
-            TelteDex2017.drawTCConnectionArea(cactie.ca.connectionAreaPSX, cactie.ca.connectionAreaPSY, cactie.ca.connectionAreaPSZ, cactie.ca.connectionAreaPEX, cactie.ca.connectionAreaPEY, cactie.ca.connectionAreaPEZ, -cactie.ca.connectionAreaRotateZ, 0, calcDegToRad(cactie.ca.connectionAreaTiltY), "connArea", cai, 0, cactie.ca.connectionAreaWidth, cactie.ca.connectionAreaLength, calcDegToRad(winkel))
+            TelteDex2017.drawTCConnectionArea(areaFilters.ca.connectionAreaPSX, areaFilters.ca.connectionAreaPSY, areaFilters.ca.connectionAreaPSZ, areaFilters.ca.connectionAreaPEX, areaFilters.ca.connectionAreaPEY, areaFilters.ca.connectionAreaPEZ, -areaFilters.ca.connectionAreaRotateZ, 0, calcDegToRad(areaFilters.ca.connectionAreaTiltY), "connArea", cai, 0, areaFilters.ca.connectionAreaWidth, areaFilters.ca.connectionAreaLength, calcDegToRad(winkel))
             If startPelraTo = True Then
                 ' For parts shorter than 115, another area on the same part in the same length
                 ' direction closer than 115 along the length axis clears the connector and marks
                 ' the part as too narrow. For example, areas at X 100 and 180 are 80 apart, so the
                 ' part is flagged. Areas at the same position (distance 0) do not count.
                 Dim maxDepth As Double = 115
-                If cabParameterList(cabParameterActive).cabPartList(cactie.ca.connectionAreaPartID1).partLength < maxDepth Then
+                If cabParameterList(cabParameterActive).cabPartList(areaFilters.ca.connectionAreaPartID1).partLength < maxDepth Then
                     Dim tooBig As Boolean = False
-                    Dim intAngle As Integer = cactie.ca.connectionAreaAngle
-                    Dim cecaList As List(Of connectionAreas) = cabParameterList(cabParameterActive).cabConnectionAreas.Where(AddressOf cactie.caaFi).ToList()
+                    Dim intAngle As Integer = areaFilters.ca.connectionAreaAngle
+                    Dim cecaList As List(Of connectionAreas) = cabParameterList(cabParameterActive).cabConnectionAreas.Where(AddressOf areaFilters.caaFi).ToList()
                     For Each ca3 As connectionAreas In cecaList
                         ' The length axis is whichever of lengthX, lengthY or lengthZ equals
                         ' partLength, tried in that order.
-                        If cabParameterList(cabParameterActive).cabPartList(cactie.ca.connectionAreaPartID1).partLength = cabParameterList(cabParameterActive).cabPartList(cactie.ca.connectionAreaPartID1).lengthXprop Then
-                            If cactie.ca.connectionAreaLengthDirection = ca3.connectionAreaLengthDirection And Math.Abs(cactie.ca.connectionAreaPSX - ca3.connectionAreaPSX) > 0 And Math.Abs(cactie.ca.connectionAreaPSX - ca3.connectionAreaPSX) < maxDepth Then
+                        If cabParameterList(cabParameterActive).cabPartList(areaFilters.ca.connectionAreaPartID1).partLength = cabParameterList(cabParameterActive).cabPartList(areaFilters.ca.connectionAreaPartID1).lengthXprop Then
+                            If areaFilters.ca.connectionAreaLengthDirection = ca3.connectionAreaLengthDirection And Math.Abs(areaFilters.ca.connectionAreaPSX - ca3.connectionAreaPSX) > 0 And Math.Abs(areaFilters.ca.connectionAreaPSX - ca3.connectionAreaPSX) < maxDepth Then
                                 tooBig = True
                             End If
-                        ElseIf cabParameterList(cabParameterActive).cabPartList(cactie.ca.connectionAreaPartID1).partLength = cabParameterList(cabParameterActive).cabPartList(cactie.ca.connectionAreaPartID1).lengthYprop Then
-                            If cactie.ca.connectionAreaLengthDirection = ca3.connectionAreaLengthDirection And Math.Abs(cactie.ca.connectionAreaPSY - ca3.connectionAreaPSY) > 0 And Math.Abs(cactie.ca.connectionAreaPSY - ca3.connectionAreaPSY) < maxDepth Then
+                        ElseIf cabParameterList(cabParameterActive).cabPartList(areaFilters.ca.connectionAreaPartID1).partLength = cabParameterList(cabParameterActive).cabPartList(areaFilters.ca.connectionAreaPartID1).lengthYprop Then
+                            If areaFilters.ca.connectionAreaLengthDirection = ca3.connectionAreaLengthDirection And Math.Abs(areaFilters.ca.connectionAreaPSY - ca3.connectionAreaPSY) > 0 And Math.Abs(areaFilters.ca.connectionAreaPSY - ca3.connectionAreaPSY) < maxDepth Then
                                 tooBig = True
                             End If
-                        ElseIf cabParameterList(cabParameterActive).cabPartList(cactie.ca.connectionAreaPartID1).partLength = cabParameterList(cabParameterActive).cabPartList(cactie.ca.connectionAreaPartID1).lengthZprop Then
-                            If cactie.ca.connectionAreaLengthDirection = ca3.connectionAreaLengthDirection And Math.Abs(cactie.ca.connectionAreaPSZ - ca3.connectionAreaPSZ) > 0 And Math.Abs(cactie.ca.connectionAreaPSZ - ca3.connectionAreaPSZ) < maxDepth Then
+                        ElseIf cabParameterList(cabParameterActive).cabPartList(areaFilters.ca.connectionAreaPartID1).partLength = cabParameterList(cabParameterActive).cabPartList(areaFilters.ca.connectionAreaPartID1).lengthZprop Then
+                            If areaFilters.ca.connectionAreaLengthDirection = ca3.connectionAreaLengthDirection And Math.Abs(areaFilters.ca.connectionAreaPSZ - ca3.connectionAreaPSZ) > 0 And Math.Abs(areaFilters.ca.connectionAreaPSZ - ca3.connectionAreaPSZ) < maxDepth Then
                                 tooBig = True
                             End If
                         End If
@@ -659,38 +659,38 @@ Partial Module cabDrawing
                     Next
                     If tooBig = True Then
                         connNa = ""
-                        cabParameterList(cabParameterActive).cabPartList(cactie.ca.connectionAreaPartID1).partIsTooBig = True
-                        cabParameterList(cabParameterActive).cabPartList(cactie.ca.connectionAreaPartID1).partNameFull = " Teil zu schmal"
+                        cabParameterList(cabParameterActive).cabPartList(areaFilters.ca.connectionAreaPartID1).partIsTooBig = True
+                        cabParameterList(cabParameterActive).cabPartList(areaFilters.ca.connectionAreaPartID1).partNameFull = " Teil zu schmal"
                     End If
                 End If
             End If
-            If cabParameterList(cabParameterActive).cabPartList.Count > cactie.ca.connectionAreaPartID2 And cabParameterList(cabParameterActive).cabPartList.Count > cactie.ca.connectionAreaPartID1 Then
+            If cabParameterList(cabParameterActive).cabPartList.Count > areaFilters.ca.connectionAreaPartID2 And cabParameterList(cabParameterActive).cabPartList.Count > areaFilters.ca.connectionAreaPartID1 Then
                 ' A back panel against a Y-rotated side part (type 1) gets no connector.
-                If cabParameterList(cabParameterActive).cabPartList(cactie.ca.connectionAreaPartID2).partType = 9 And cabParameterList(cabParameterActive).cabPartList(cactie.ca.connectionAreaPartID1).partType = 1 Then
-                    If cabParameterList(cabParameterActive).cabPartList(cactie.ca.connectionAreaPartID1).rotateYprop <> 0 Then
+                If cabParameterList(cabParameterActive).cabPartList(areaFilters.ca.connectionAreaPartID2).partType = 9 And cabParameterList(cabParameterActive).cabPartList(areaFilters.ca.connectionAreaPartID1).partType = 1 Then
+                    If cabParameterList(cabParameterActive).cabPartList(areaFilters.ca.connectionAreaPartID1).rotateYprop <> 0 Then
                         connNa = ""
                     End If
                 End If
             End If
-            If cabParameterList(cabParameterActive).cabPartList.Count > cactie.ca.connectionAreaPartID1 Then
+            If cabParameterList(cabParameterActive).cabPartList.Count > areaFilters.ca.connectionAreaPartID1 Then
                 ' With textureless export in a cabinet turned 270, a type 1 part whose first
                 ' bottom polygon point is lower in Z than the second gets no connector.
                 ' partPolygonBottom needs at least two points.
-                If export3DwithoutTextures = True And cabParameterList(cabParameterActive).cabAngleZprop = 270 And cabParameterList(cabParameterActive).cabPartList(cactie.ca.connectionAreaPartID1).partType = 1 And cabParameterList(cabParameterActive).cabPartList(cactie.ca.connectionAreaPartID1).partPolygonBottom(0).z < cabParameterList(cabParameterActive).cabPartList(cactie.ca.connectionAreaPartID1).partPolygonBottom(1).z Then
+                If export3DwithoutTextures = True And cabParameterList(cabParameterActive).cabAngleZprop = 270 And cabParameterList(cabParameterActive).cabPartList(areaFilters.ca.connectionAreaPartID1).partType = 1 And cabParameterList(cabParameterActive).cabPartList(areaFilters.ca.connectionAreaPartID1).partPolygonBottom(0).z < cabParameterList(cabParameterActive).cabPartList(areaFilters.ca.connectionAreaPartID1).partPolygonBottom(1).z Then
                     connNa = ""
                 End If
             End If
             ' In this mode any tilted area gets the mitre connector. This overrides every earlier
             ' result, including the cleared ones.
             If startPelraTo = True Then
-                If cactie.ca.connectionAreaTiltY <> 0 Then
+                If areaFilters.ca.connectionAreaTiltY <> 0 Then
                     connNa = cabParameterList(cabParameterActive).cabConnectionMitre
                 End If
             End If
             ' drawConnectors also runs with an empty name when the area has a depth greater than
             ' 0.
-            If connNa <> "" Or cactie.ca.connectionAreaDepth > 0 Then
-                Call drawConnectors(connNa, cactie.ca, winkel2, cai)
+            If connNa <> "" Or areaFilters.ca.connectionAreaDepth > 0 Then
+                Call drawConnectors(connNa, areaFilters.ca, winkel2, cai)
             End If
             cai = cai + 1
         Next
@@ -710,14 +710,14 @@ Partial Module cabDrawing
         'draw Einzelteile
         If cabParameterList(cabParameterActive).cabIndividualPartsList.Count > 0 Then
             Dim ypositionBottom As Double = 0
-            Dim subcactie As cj = Nothing
+            Dim singlePartFilters As cj = Nothing
             ' Each single-part record is split on ";". It needs at least 17 fields: name suffix,
             ' width, height, name, four veneer/surface names, four edge names, and the copy count
             ' in field 16.
             For Each s In cabParameterList(cabParameterActive).cabIndividualPartsList
-                ' subcactie carries this record's names for the filter delegates used in the
+                ' singlePartFilters carries this record's names for the filter delegates used in the
                 ' lookups below.
-                subcactie = New cj(subcactie)
+                singlePartFilters = New cj(singlePartFilters)
                 Dim einzelInfos() As String = Split(s, ";")
                 Dim strEinzelteil As String = strEinzelteilMarker & einzelInfos(0)
                 ' Val returns 0 for text that is not a number, so a bad width or height becomes 0
@@ -732,10 +732,10 @@ Partial Module cabDrawing
                 ' The name is the text before the first " - ". Appending " - " makes sure InStr
                 ' finds a match, so "Shelf - oak" gives "Shelf", "Shelf" stays "Shelf", and an
                 ' empty field gives "".
-                subcactie.einzelName = Trim(Mid(einzelInfos(3), 1, InStr(einzelInfos(3) & " - ", " - ") - 1))
+                singlePartFilters.einzelName = Trim(Mid(einzelInfos(3), 1, InStr(einzelInfos(3) & " - ", " - ") - 1))
                 If iniHHOSSwapDash = "1" Then
                     einzelInfos(3) = Replace(einzelInfos(3), "$_$", "_-_", 1, -1)
-                    subcactie.einzelName = Replace(subcactie.einzelName, "$_$", "_-_", 1, -1)
+                    singlePartFilters.einzelName = Replace(singlePartFilters.einzelName, "$_$", "_-_", 1, -1)
                 End If
                 ' These fields are cut at the first plain "-" and not at " - ". For example,
                 ' "V12-Oak" gives "V12", and an empty field gives "".
@@ -743,22 +743,22 @@ Partial Module cabDrawing
                 Dim einzelPVR As String = Trim(Mid(einzelInfos(5), 1, InStr(einzelInfos(5) & " - ", "-") - 1))
                 Dim einzelPLO As String = Trim(Mid(einzelInfos(6), 1, InStr(einzelInfos(6) & " - ", "-") - 1))
                 Dim einzelPLU As String = Trim(Mid(einzelInfos(7), 1, InStr(einzelInfos(7) & " - ", "-") - 1))
-                subcactie.einzelEdgeL = Trim(Mid(einzelInfos(8), 1, InStr(einzelInfos(8) & " - ", "-") - 1))
-                subcactie.einzelEdgeO = Trim(Mid(einzelInfos(9), 1, InStr(einzelInfos(9) & " - ", "-") - 1))
-                subcactie.einzelEdgeR = Trim(Mid(einzelInfos(10), 1, InStr(einzelInfos(10) & " - ", "-") - 1))
-                subcactie.einzelEdgeU = Trim(Mid(einzelInfos(11), 1, InStr(einzelInfos(11) & " - ", "-") - 1))
+                singlePartFilters.einzelEdgeL = Trim(Mid(einzelInfos(8), 1, InStr(einzelInfos(8) & " - ", "-") - 1))
+                singlePartFilters.einzelEdgeO = Trim(Mid(einzelInfos(9), 1, InStr(einzelInfos(9) & " - ", "-") - 1))
+                singlePartFilters.einzelEdgeR = Trim(Mid(einzelInfos(10), 1, InStr(einzelInfos(10) & " - ", "-") - 1))
+                singlePartFilters.einzelEdgeU = Trim(Mid(einzelInfos(11), 1, InStr(einzelInfos(11) & " - ", "-") - 1))
                 ' Field 16 is used as the number of copies drawn. 0 or non-numeric text draws
                 ' none.
                 Dim einzelThick As Double = Val(einzelInfos(16))
 
                 ' Only the first matching panel is used. Without a match the record is skipped
                 ' entirely and the next part is not moved along.
-                Dim einzelPanel As List(Of Panels) = cabPanelList.Where(AddressOf subcactie.paneLstfi).ToList()
+                Dim einzelPanel As List(Of Panels) = cabPanelList.Where(AddressOf singlePartFilters.paneLstfi).ToList()
 
-                Dim einzelEL As List(Of Edges) = cabEdgeList.Where(AddressOf subcactie.ediLstfi).ToList()
-                Dim einzelEO As List(Of Edges) = cabEdgeList.Where(AddressOf subcactie.ediOstfi).ToList()
-                Dim einzelER As List(Of Edges) = cabEdgeList.Where(AddressOf subcactie.ediRstfi).ToList()
-                Dim einzelEU As List(Of Edges) = cabEdgeList.Where(AddressOf subcactie.ediUstfi).ToList()
+                Dim einzelEL As List(Of Edges) = cabEdgeList.Where(AddressOf singlePartFilters.ediLstfi).ToList()
+                Dim einzelEO As List(Of Edges) = cabEdgeList.Where(AddressOf singlePartFilters.ediOstfi).ToList()
+                Dim einzelER As List(Of Edges) = cabEdgeList.Where(AddressOf singlePartFilters.ediRstfi).ToList()
+                Dim einzelEU As List(Of Edges) = cabEdgeList.Where(AddressOf singlePartFilters.ediUstfi).ToList()
                 If einzelPanel.Count > 0 Then
                     Dim einzelMaterialName As String
                     Dim einzelColor As Color
@@ -778,10 +778,10 @@ Partial Module cabDrawing
                     Else
                         einzelMaterialName2 = einzelMaterialName
                     End If
-                    Dim einzelPartTypeList As List(Of PartTypes) = cabParameterList(cabParameterActive).partType.Where(AddressOf subcactie.parType).ToList()
+                    Dim einzelPartTypeList As List(Of PartTypes) = cabParameterList(cabParameterActive).partType.Where(AddressOf singlePartFilters.parType).ToList()
                     Dim kpt As Integer
                     If einzelPartTypeList.Count = 0 Then
-                        cabParameterList(cabParameterActive).partType.Add(New PartTypes(1, subcactie.einzelName, einzelMaterialName, einzelPanel(0).panelThickness, 899))
+                        cabParameterList(cabParameterActive).partType.Add(New PartTypes(1, singlePartFilters.einzelName, einzelMaterialName, einzelPanel(0).panelThickness, 899))
                         kpt = cabParameterList(cabParameterActive).partType.Count - 1
                         cabParameterList(cabParameterActive).partType(kpt).partTypeID = kpt
                         ' Empty veneer or surface names replace the object with an empty one
@@ -823,7 +823,7 @@ Partial Module cabDrawing
                     ' Each copy is drawn 100 higher in the third position argument: copy 0 at 0,
                     ' copy 1 at 100.
                     For i1 As Integer = 0 To einzelThick - 1
-                        cabParameterList(cabParameterActive).partType(kpt).partTypePanel.panelName = subcactie.einzelName
+                        cabParameterList(cabParameterActive).partType(kpt).partTypePanel.panelName = singlePartFilters.einzelName
                         cabParameterList(cabParameterActive).partType(kpt).partTypePanel.panelRGB = einzelPanel(0).panelRGB
                         cabParameterList(cabParameterActive).partType(kpt).partTypePanel.panelTexture = einzelPanel(0).panelTexture
                         cabParameterList(cabParameterActive).partType(kpt).partTypeMaterialName = einzelMaterialName2
@@ -832,10 +832,10 @@ Partial Module cabDrawing
                         cabParameterList(cabParameterActive).partType(kpt).partTypeSurfaceInside.surfaceName = einzelPLO
                         cabParameterList(cabParameterActive).partType(kpt).partTypeSurfaceOutside.surfaceName = einzelPLU
                         ' Edge names map L to front, O to back, U to right and R to left.
-                        cabParameterList(cabParameterActive).partType(kpt).partTypeEdgeFront.edgeName = subcactie.einzelEdgeL
-                        cabParameterList(cabParameterActive).partType(kpt).partTypeEdgeBack.edgeName = subcactie.einzelEdgeO
-                        cabParameterList(cabParameterActive).partType(kpt).partTypeEdgeRight.edgeName = subcactie.einzelEdgeU
-                        cabParameterList(cabParameterActive).partType(kpt).partTypeEdgeLeft.edgeName = subcactie.einzelEdgeR
+                        cabParameterList(cabParameterActive).partType(kpt).partTypeEdgeFront.edgeName = singlePartFilters.einzelEdgeL
+                        cabParameterList(cabParameterActive).partType(kpt).partTypeEdgeBack.edgeName = singlePartFilters.einzelEdgeO
+                        cabParameterList(cabParameterActive).partType(kpt).partTypeEdgeRight.edgeName = singlePartFilters.einzelEdgeU
+                        cabParameterList(cabParameterActive).partType(kpt).partTypeEdgeLeft.edgeName = singlePartFilters.einzelEdgeR
                         ' When no catalogue edge matches, the thickness keeps its previous value
                         ' on this part type.
                         If einzelEL.Count > 0 Then
@@ -856,22 +856,22 @@ Partial Module cabDrawing
                         ' A texture is set only when a catalogue edge matched and the name is not
                         ' empty; otherwise it is cleared. Because part types are reused, a texture
                         ' from an earlier record would otherwise stay.
-                        If einzelEL.Count > 0 And subcactie.einzelEdgeL <> "" Then
+                        If einzelEL.Count > 0 And singlePartFilters.einzelEdgeL <> "" Then
                             cabParameterList(cabParameterActive).partType(kpt).partTypeEdgeFront.edgeTexture = einzelEL(0).edgeTexture
                         Else
                             cabParameterList(cabParameterActive).partType(kpt).partTypeEdgeFront.edgeTexture = ""
                         End If
-                        If einzelEO.Count > 0 And subcactie.einzelEdgeO <> "" Then
+                        If einzelEO.Count > 0 And singlePartFilters.einzelEdgeO <> "" Then
                             cabParameterList(cabParameterActive).partType(kpt).partTypeEdgeBack.edgeTexture = einzelEO(0).edgeTexture
                         Else
                             cabParameterList(cabParameterActive).partType(kpt).partTypeEdgeBack.edgeTexture = ""
                         End If
-                        If einzelEU.Count > 0 And subcactie.einzelEdgeU <> "" Then
+                        If einzelEU.Count > 0 And singlePartFilters.einzelEdgeU <> "" Then
                             cabParameterList(cabParameterActive).partType(kpt).partTypeEdgeRight.edgeTexture = einzelEU(0).edgeTexture
                         Else
                             cabParameterList(cabParameterActive).partType(kpt).partTypeEdgeRight.edgeTexture = ""
                         End If
-                        If einzelER.Count > 0 And subcactie.einzelEdgeR <> "" Then
+                        If einzelER.Count > 0 And singlePartFilters.einzelEdgeR <> "" Then
                             cabParameterList(cabParameterActive).partType(kpt).partTypeEdgeLeft.edgeTexture = einzelER(0).edgeTexture
                         Else
                             cabParameterList(cabParameterActive).partType(kpt).partTypeEdgeLeft.edgeTexture = ""
