@@ -271,12 +271,12 @@ Partial Module cabDrawing
 
                 ' Hem taken off each end of the raw board before comparing panel lengths, read
                 ' from the cutting section of the INI file.
-                Dim saummape = Val(INI.Lesen("Zuschnitt", "Saummass", Application.StartupPath + "\EvsaVel.ini"))
+                Dim saumMass = Val(INI.Lesen("Zuschnitt", "Saummass", Application.StartupPath + "\EvsaVel.ini"))
 
                 ' Val of an empty entry is 0, so a missing entry is replaced by 20. An entry that
                 ' is present but non-numeric still gives 0.
                 If INI.Lesen("Zuschnitt", "Saummass", Application.StartupPath + "\EvsaVel.ini") = "" Then
-                    saummape = 20
+                    saumMass = 20
                 End If
 
                 Dim paneltest = True
@@ -307,7 +307,7 @@ Partial Module cabDrawing
                              (paneltest And panelName = nameBlendeOben) Or panelName = nameBlendeUnten Or panelName = nameBlendeLinks Or panelName = nameBlendeRechts) Then
 
                     ' Boards with a raw length of 100 or less are never split.
-                    If panelLX > cabParameterList(cabParameterActive).partType(partTyp).partTypePanel.panelRawLength - saummape - saummape And
+                    If panelLX > cabParameterList(cabParameterActive).partType(partTyp).partTypePanel.panelRawLength - saumMass - saumMass And
                                     cabParameterList(cabParameterActive).partType(partTyp).partTypePanel.panelRawLength > 100 Then
 
                         ' n is how many extra pieces are needed so that no piece is longer than
@@ -315,7 +315,7 @@ Partial Module cabDrawing
                         ' 2800 and hem 20 the usable length is 2760; panelLX 6000 gives n =
                         ' Int(2.17) = 2 and dX = 2000. The outer check ensures n is at least 1,
                         ' and every piece is shorter than the usable length.
-                        Dim n As Integer = CInt(Int(panelLX / (cabParameterList(cabParameterActive).partType(partTyp).partTypePanel.panelRawLength - saummape - saummape)))
+                        Dim n As Integer = CInt(Int(panelLX / (cabParameterList(cabParameterActive).partType(partTyp).partTypePanel.panelRawLength - saumMass - saumMass)))
                         Dim dX = panelLX / (n + 1)
 
                         Dim dX0 As Double = panelLX - dX
@@ -434,12 +434,12 @@ Partial Module cabDrawing
                         Next
 
 
-                    ElseIf panelLZ > cabParameterList(cabParameterActive).partType(partTyp).partTypePanel.panelRawLength - saummape - saummape And
+                    ElseIf panelLZ > cabParameterList(cabParameterActive).partType(partTyp).partTypePanel.panelRawLength - saumMass - saumMass And
                 cabParameterList(cabParameterActive).partType(partTyp).partTypePanel.panelRawLength > 100 Then
 
                         ' This is the same split as above, made along the height. For example,
                         ' panelLZ 3000 with usable length 2760 gives n = 1 and dZ = 1500.
-                        Dim n As Integer = CInt(Int(panelLZ / (cabParameterList(cabParameterActive).partType(partTyp).partTypePanel.panelRawLength - saummape - saummape)))
+                        Dim n As Integer = CInt(Int(panelLZ / (cabParameterList(cabParameterActive).partType(partTyp).partTypePanel.panelRawLength - saumMass - saumMass)))
                         Dim dZ = panelLZ / (n + 1)
 
                         Dim dZ0 As Double = panelLZ - dZ
@@ -507,14 +507,14 @@ Partial Module cabDrawing
                     End If
 
                 ElseIf partOrientation = "XY" And paneltest And (panelName = nameBenchtop Or panelName = nameSockelplatte Or panelName = nameBlendeOben) Then
-                    If panelLX > cabParameterList(cabParameterActive).partType(partTyp).partTypePanel.panelRawLength - saummape - saummape And
+                    If panelLX > cabParameterList(cabParameterActive).partType(partTyp).partTypePanel.panelRawLength - saumMass - saumMass And
                                     cabParameterList(cabParameterActive).partType(partTyp).partTypePanel.panelRawLength > 100 Then
 
                         ' posX + panelLXo is the right end before splitting, used to find the
                         ' vertices to move.
                         Dim panelLXo = panelLX
 
-                        Dim n As Integer = CInt(Int(panelLX / (cabParameterList(cabParameterActive).partType(partTyp).partTypePanel.panelRawLength - saummape - saummape)))
+                        Dim n As Integer = CInt(Int(panelLX / (cabParameterList(cabParameterActive).partType(partTyp).partTypePanel.panelRawLength - saumMass - saumMass)))
                         Dim dX = panelLX / (n + 1)
 
                         Dim dX0 As Double = panelLXo - dX
@@ -621,12 +621,12 @@ Partial Module cabDrawing
                 ElseIf partOrientation = "YZ" And
             (panelName = nameSockel Or panelName = nameBlendeOben Or panelName = nameBlendeRechts Or panelName = nameBlendeLinks) Then
 
-                    If panelLZ > cabParameterList(cabParameterActive).partType(partTyp).partTypePanel.panelRawLength - saummape - saummape And
+                    If panelLZ > cabParameterList(cabParameterActive).partType(partTyp).partTypePanel.panelRawLength - saumMass - saumMass And
                                 cabParameterList(cabParameterActive).partType(partTyp).partTypePanel.panelRawLength > 100 Then
 
                         ' A side-on (YZ) plinth or trim is split along its height with the same
                         ' hem rule.
-                        Dim n As Integer = CInt(Int(panelLZ / (cabParameterList(cabParameterActive).partType(partTyp).partTypePanel.panelRawLength - saummape - saummape)))
+                        Dim n As Integer = CInt(Int(panelLZ / (cabParameterList(cabParameterActive).partType(partTyp).partTypePanel.panelRawLength - saumMass - saumMass)))
                         Dim dZ = panelLZ / (n + 1)
 
                         Dim dZ0 As Double = panelLZ - dZ
