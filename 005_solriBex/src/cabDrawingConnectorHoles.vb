@@ -62,7 +62,7 @@ Partial Module cabDrawing
                 Dim areaYStart = maxWert(part1YS, posY)
                 Dim areaYEnd = minWert(part1YE, posYE)
 
-                Dim abc = cabParameterList(cabParameterActive).cabConnectionAreas.Count
+                Dim areaCountBefore = cabParameterList(cabParameterActive).cabConnectionAreas.Count
 
                 Dim rotate90 As Boolean = False
                 ' In this pass only BodenOben against SeiteLinks sets rotate90.
@@ -75,10 +75,10 @@ Partial Module cabDrawing
                 ' The area lies flat on the panel's top face, so its start and end Z are both
                 ' part1ZE.
                 cabParameterList_cabConnectionAreas_Add(cabParameterActive, New connectionAreas(part1XS, areaYStart, part1ZE, part1XE, areaYEnd, part1ZE, partID1, cabParameterList(cabParameterActive).partType(cabParameterList(cabParameterActive).cabPartList(partID1).partType).partTypeThickness, cabParameterList(cabParameterActive).cabPartList(partID1).rotateYprop, idPart, cabParameterList(cabParameterActive).partType(cabParameterList(cabParameterActive).cabPartList(idPart).partType).partTypeThickness, cabParameterList(cabParameterActive).cabPartList(idPart).rotateYprop, 180, -cabParameterList(cabParameterActive).cabPartList(partID1).angleRightprop, rotate90, "XY", areaYEnd - areaYStart, part1XE - part1XS, 0, 0))
-                Dim xyz = cabParameterList(cabParameterActive).cabConnectionAreas.Count
+                Dim areaCountAfter = cabParameterList(cabParameterActive).cabConnectionAreas.Count
                 ' The add call can leave the list unchanged, so the count is compared first. Only
                 ' a newly appended area, which is then the last entry, is rotated to the wall.
-                If abc <> xyz Then
+                If areaCountBefore <> areaCountAfter Then
                     rotateConnectionAreaToWall(cabParameterList(cabParameterActive).cabConnectionAreas.Count - 1)
                 End If
             End If
@@ -124,7 +124,7 @@ Partial Module cabDrawing
 
                     Dim areaYStart = (maxWert(part1YS, posY))
                     Dim areaYEnd = (minWert(part1YE, posYE))
-                    Dim abc = cabParameterList(cabParameterActive).cabConnectionAreas.Count
+                    Dim areaCountBefore = cabParameterList(cabParameterActive).cabConnectionAreas.Count
 
                     ' In this pass rotate90 defaults to True; only BodenUnten against SeiteRechts
                     ' clears it.
@@ -147,9 +147,9 @@ Partial Module cabDrawing
 
                     End If
 
-                    Dim xyz = cabParameterList(cabParameterActive).cabConnectionAreas.Count
+                    Dim areaCountAfter = cabParameterList(cabParameterActive).cabConnectionAreas.Count
 
-                    If abc <> xyz Then
+                    If areaCountBefore <> areaCountAfter Then
                         rotateConnectionAreaToWall(cabParameterList(cabParameterActive).cabConnectionAreas.Count - 1)
                     End If
 
@@ -159,7 +159,7 @@ Partial Module cabDrawing
 
                     Dim areaYStart = (maxWert(part1YS, posY))
                     Dim areaYEnd = (minWert(part1YE, posYE))
-                    Dim abc = cabParameterList(cabParameterActive).cabConnectionAreas.Count
+                    Dim areaCountBefore = cabParameterList(cabParameterActive).cabConnectionAreas.Count
 
                     Dim rotate90 As Boolean = True
                     If cabPart1.partName = nameBodenUnten And panelNameUsed = nameSeiteRechts Then
@@ -180,8 +180,8 @@ Partial Module cabDrawing
 
                     End If
 
-                    Dim xyz = cabParameterList(cabParameterActive).cabConnectionAreas.Count
-                    If abc <> xyz Then
+                    Dim areaCountAfter = cabParameterList(cabParameterActive).cabConnectionAreas.Count
+                    If areaCountBefore <> areaCountAfter Then
                         rotateConnectionAreaToWall(cabParameterList(cabParameterActive).cabConnectionAreas.Count - 1)
                     End If
                 End If
@@ -238,11 +238,11 @@ Partial Module cabDrawing
                     Dim areaZStart = maxWert(part1ZS, posZ)
                     Dim areaZEnd = minWert(part1ZE, posZE)
 
-                    Dim abc = cabParameterList(cabParameterActive).cabConnectionAreas.Count
+                    Dim areaCountBefore = cabParameterList(cabParameterActive).cabConnectionAreas.Count
                     cabParameterList_cabConnectionAreas_Add(cabParameterActive, New connectionAreas(areaXStart, part1YE, areaZStart, areaXEnd, part1YE, areaZEnd, partID1, cabParameterList(cabParameterActive).partType(cabParameterList(cabParameterActive).cabPartList(partID1).partType).partTypeThickness, cabParameterList(cabParameterActive).cabPartList(partID1).rotateYprop, idPart, cabParameterList(cabParameterActive).partType(cabParameterList(cabParameterActive).cabPartList(idPart).partType).partTypeThickness, cabParameterList(cabParameterActive).cabPartList(idPart).rotateYprop, 180, -cabParameterList(cabParameterActive).cabPartList(partID1).angleRightprop, False, "XZ", areaXEnd - areaXStart, areaZEnd - areaZStart, 0, 0))
-                    Dim xyz = cabParameterList(cabParameterActive).cabConnectionAreas.Count
+                    Dim areaCountAfter = cabParameterList(cabParameterActive).cabConnectionAreas.Count
 
-                    If abc <> xyz Then
+                    If areaCountBefore <> areaCountAfter Then
                         rotateConnectionAreaToWall(cabParameterList(cabParameterActive).cabConnectionAreas.Count - 1)
                     End If
 
@@ -253,10 +253,10 @@ Partial Module cabDrawing
                     Dim areaYEnd = minWert(part1YE, posYE)
 
 
-                    Dim abc = cabParameterList(cabParameterActive).cabConnectionAreas.Count
+                    Dim areaCountBefore = cabParameterList(cabParameterActive).cabConnectionAreas.Count
                     cabParameterList_cabConnectionAreas_Add(cabParameterActive, New connectionAreas(part1XS, areaYStart, part1ZE, part1XE, areaYEnd, part1ZE, partID1, cabParameterList(cabParameterActive).partType(cabParameterList(cabParameterActive).cabPartList(partID1).partType).partTypeThickness, cabParameterList(cabParameterActive).cabPartList(partID1).rotateYprop, idPart, cabParameterList(cabParameterActive).partType(cabParameterList(cabParameterActive).cabPartList(idPart).partType).partTypeThickness, cabParameterList(cabParameterActive).cabPartList(idPart).rotateYprop, 180, -cabParameterList(cabParameterActive).cabPartList(partID1).angleRightprop, False, "XY", areaYEnd - areaYStart, part1XE - part1XS, 0, 0))
-                    Dim xyz = cabParameterList(cabParameterActive).cabConnectionAreas.Count
-                    If abc <> xyz Then
+                    Dim areaCountAfter = cabParameterList(cabParameterActive).cabConnectionAreas.Count
+                    If areaCountBefore <> areaCountAfter Then
                         rotateConnectionAreaToWall(cabParameterList(cabParameterActive).cabConnectionAreas.Count - 1)
                     End If
                 End If
@@ -297,16 +297,16 @@ Partial Module cabDrawing
                 Dim areaZStart = maxWert(part1ZS, posZ)
                 Dim areaZEnd = minWert(part1ZE, posZE)
 
-                Dim abc = cabParameterList(cabParameterActive).cabConnectionAreas.Count
+                Dim areaCountBefore = cabParameterList(cabParameterActive).cabConnectionAreas.Count
 
                 ' Here the neighbour is passed as the first part and this panel as the second, and
                 ' the angle is taken from the neighbour. The two sizes are ordered larger first,
                 ' so a Z overlap of 700 and a panel depth of 19 give 700, 19.
                 cabParameterList_cabConnectionAreas_Add(cabParameterActive, New connectionAreas(part1XS, part1YS, areaZStart, part1XE, part1YS, areaZEnd, idPart, cabParameterList(cabParameterActive).partType(cabParameterList(cabParameterActive).cabPartList(idPart).partType).partTypeThickness, cabParameterList(cabParameterActive).cabPartList(idPart).rotateYprop, partID1, cabParameterList(cabParameterActive).partType(cabParameterList(cabParameterActive).cabPartList(partID1).partType).partTypeThickness, cabParameterList(cabParameterActive).cabPartList(partID1).rotateYprop, 0, -cabParameterList(cabParameterActive).cabPartList(idPart).angleRightprop, False, "XY", maxWert(areaZEnd - areaZStart, part1XE - part1XS), minWert(areaZEnd - areaZStart, part1XE - part1XS), 0, 0))
 
-                Dim xyz = cabParameterList(cabParameterActive).cabConnectionAreas.Count
+                Dim areaCountAfter = cabParameterList(cabParameterActive).cabConnectionAreas.Count
 
-                If abc <> xyz Then
+                If areaCountBefore <> areaCountAfter Then
                     rotateConnectionAreaToWall(cabParameterList(cabParameterActive).cabConnectionAreas.Count - 1)
                 End If
 
