@@ -381,7 +381,7 @@ Partial Module cabDrawing
                 ' label.
                 If cabParameterList(cabParameterActive).cabAngleZprop <> 0 And polygonListTop.Count > 3 Then
 
-                    If polygonListTop(0).y = polygonListTop(1).y And polygonListTop(1).y = polygonListTop(2).y Then 'Bug 1997
+                    If polygonListTop(0).y = polygonListTop(1).y And polygonListTop(1).y = polygonListTop(2).y Then
                         polygonListTop(1).edgePosition = polygonListTop(0).edgePosition
                         polygonListBottom(1).edgePosition = polygonListBottom(0).edgePosition
                     End If
