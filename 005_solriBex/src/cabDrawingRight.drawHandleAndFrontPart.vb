@@ -200,16 +200,16 @@ Partial Module cabDrawingRight
             ' the far edge. Otherwise they sit inside the near edge. Each drilling is paired with
             ' one bumper hardware entry.
             If (cabParameterList(cabParameterActive).cabAreaList(cabAreaidCAprop).cabAreaParameters.fronts(0).typeID = 1 Or cabParameterList(cabParameterActive).cabAreaList(cabAreaidCAprop).cabAreaParameters.fronts(0).typeID = 3) And cabAreaidCAprop = 0 Then
-                cabDrawing.addHWtoPartList(cabConstants.calcAnschlagpufferText, CStr(cabConstants.calcAnschlagpufferPrice), "", 0, "", False)
+                cabDrawing.addHWtoPartList(cabConstants.calcAnschlagpufferText, cabConstants.calcAnschlagpufferPrice, "", 0, "", False)
                 ' Drilled pufferDepth back from the rear face at posXSFront plus front thickness.
                 ' The two holes sit pufferDistY above the bottom and below the top.
                 changeVarsUI.cabParameterList_cabPartList_partDrillings_Add(cabParameterActive, frontPartIndex, New cabParts.Drilling(posXSFront + cabParameterList(cabParameterActive).partType(partType).partTypeThickness, pufferYMax - pufferDist, pufferZMin + pufferDistY, posXSFront + cabParameterList(cabParameterActive).partType(partType).partTypeThickness - pufferDepth, pufferYMax - pufferDist, pufferZMin + pufferDistY, pufferDia, pufferDepth, "Hole", 0, 0, 1, 0, 0, 0, 1000))
-                cabDrawing.addHWtoPartList(cabConstants.calcAnschlagpufferText, CStr(cabConstants.calcAnschlagpufferPrice), "", 0, "", False)
+                cabDrawing.addHWtoPartList(cabConstants.calcAnschlagpufferText, cabConstants.calcAnschlagpufferPrice, "", 0, "", False)
                 changeVarsUI.cabParameterList_cabPartList_partDrillings_Add(cabParameterActive, frontPartIndex, New cabParts.Drilling(posXSFront + cabParameterList(cabParameterActive).partType(partType).partTypeThickness, pufferYMax - pufferDist, pufferZMax - pufferDistY, posXSFront + cabParameterList(cabParameterActive).partType(partType).partTypeThickness - pufferDepth, pufferYMax - pufferDist, pufferZMax - pufferDistY, pufferDia, pufferDepth, "Hole", 0, 0, 1, 0, 0, 0, 1000))
             Else
-                cabDrawing.addHWtoPartList(cabConstants.calcAnschlagpufferText, CStr(cabConstants.calcAnschlagpufferPrice), "", 0, "", False)
+                cabDrawing.addHWtoPartList(cabConstants.calcAnschlagpufferText, cabConstants.calcAnschlagpufferPrice, "", 0, "", False)
                 changeVarsUI.cabParameterList_cabPartList_partDrillings_Add(cabParameterActive, frontPartIndex, New cabParts.Drilling(posXSFront + cabParameterList(cabParameterActive).partType(partType).partTypeThickness, pufferYMin + pufferDist, pufferZMin + pufferDistY, posXSFront + cabParameterList(cabParameterActive).partType(partType).partTypeThickness - pufferDepth, pufferYMin + pufferDist, pufferZMin + pufferDistY, pufferDia, pufferDepth, "Hole", 0, 0, 1, 0, 0, 0, 1000))
-                cabDrawing.addHWtoPartList(cabConstants.calcAnschlagpufferText, CStr(cabConstants.calcAnschlagpufferPrice), "", 0, "", False)
+                cabDrawing.addHWtoPartList(cabConstants.calcAnschlagpufferText, cabConstants.calcAnschlagpufferPrice, "", 0, "", False)
                 changeVarsUI.cabParameterList_cabPartList_partDrillings_Add(cabParameterActive, frontPartIndex, New cabParts.Drilling(posXSFront + cabParameterList(cabParameterActive).partType(partType).partTypeThickness, pufferYMin + pufferDist, pufferZMax - pufferDistY, posXSFront + cabParameterList(cabParameterActive).partType(partType).partTypeThickness - pufferDepth, pufferYMin + pufferDist, pufferZMax - pufferDistY, pufferDia, pufferDepth, "Hole", 0, 0, 1, 0, 0, 0, 1000))
             End If
         End If
