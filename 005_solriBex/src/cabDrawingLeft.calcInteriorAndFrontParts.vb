@@ -347,10 +347,6 @@ Partial Module cabDrawingLeft
         ' 177.5, 177.5 and 355.
         heightRatioCounterMM = (heightMinusGapsRaw - heightFixCounter) / heightRatioCounter
         For i = 0 To frontsRatio.Count - 1
-            If i <> 0 Then
-                Dim tempDebug0 As Int32 = i
-                Dim tempDebug1 As Int32 = frontsRatio.Count - 1
-            End If
             frontID = cabArea.cabAreaParameters.areaIDString & "_f" & i + 1
             If frontsRatio(i).typeID = 90 Then
                 ' Together with the step after drawing, a type 90 front starts one gap lower and

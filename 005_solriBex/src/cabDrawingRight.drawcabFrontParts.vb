@@ -162,8 +162,6 @@ Partial Module cabDrawingRight
             lengthFront = posY2 - posY1
         End If
 
-        Dim tempvar As Integer = globalVars.cabParameterList(globalVars.cabParameterActive).cabAreaList(cabAreaIn.idCAprop).cabAreaParameters.cabIDLevel1
-
         ' An angled left end (type 1) applies only to the first two areas or to children of area
         ' 1. The front is drawn as a straight panel plus an angled panel.
         If globalVars.cabParameterList(globalVars.cabParameterActive).cabEndLeftLeftprop = 1 And (cabAreaIn.idCAprop < 2 Or globalVars.cabParameterList(globalVars.cabParameterActive).cabAreaList(cabAreaIn.idCAprop).idParentCAprop = 1) Then
