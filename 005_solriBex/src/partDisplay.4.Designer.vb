@@ -1,4 +1,0 @@
-Partial Class partDisplay
-    Inherits System.Windows.Forms.Form
-
-End Class
