@@ -2,64 +2,64 @@ Imports devDept.Eyeshot.Entities
 Imports devDept.Geometry
 Partial Module boxDrawing
     Public Sub drawPanelsLeftRight(usePosX As Double, usePosY As Double, usePosZ As Double, thicknessFrame As Double, useLY As Double, useLZ As Double, cabAreaIn As cabArea, namePart As String)
-        Dim nAP() As String = Split(cabParameterList(cabParameterActive).partType(7).partTypePanel.panelName, "-")
+        Dim lengthRawMat() As String = Split(cabParameterList(cabParameterActive).partType(7).partTypePanel.panelName, "-")
         Dim rawLength As Double = 0
         Dim minLenght As Double = 250
         If cabParameterList(cabParameterActive).partType(7).partTypePanel.panelRawLength > 0 And cabParameterList(cabParameterActive).partType(7).partTypePanel.panelRawWidth > 0 Then
             rawLength = cabParameterList(cabParameterActive).partType(7).partTypePanel.panelRawLength
         Else
-            If nAP.Length > 2 Then
-                rawLength = Val(nAP(2))
+            If lengthRawMat.Length > 2 Then
+                rawLength = Val(lengthRawMat(2))
             Else
                 rawLength = Val(INI.Lesen("Material", "RawLength", iniTelteDex))
             End If
         End If
 
         'Sonderloesung--------------------------------------
-        Dim supppList = (From sp In cabPanelList Where sp.panelName = cabParameterList(cabParameterActive).partType(7).partTypePanel.panelName Select sp).ToList
+        Dim panelList = (From sp In cabPanelList Where sp.panelName = cabParameterList(cabParameterActive).partType(7).partTypePanel.panelName Select sp).ToList
 
         ' A matching cabPanelList entry overrides every other raw length source.
-        If supppList.Count > 0 Then
-            rawLength = supppList(0).panelRawLength
+        If panelList.Count > 0 Then
+            rawLength = panelList(0).panelRawLength
         End If
         'Sonderloesung--------------------------------------
 
         If rawLength - saumMass > useLY Then
             drawPart(usePosX, usePosY, usePosZ, cabParameterList(cabParameterActive).partType(7).partTypeThicknessGes, useLY, useLZ, cabAreaIn.idCAprop, namePart, "YZ", cabAreaIn.idCAprop, "f0", 0, 0, 0, 0, 0, 0)
         Else
-            Dim searft As Integer = 2
+            Dim connectorWidth As Integer = 2
             Dim rest As Double = useLY Mod (rawLength - saumMass)
-            Dim aussch As Integer = Int(useLY / (rawLength - saumMass))
-            Dim ssave As Double = rawLength - saumMass
+            Dim numberPanels As Integer = Int(useLY / (rawLength - saumMass))
+            Dim useLengthM As Double = rawLength - saumMass
             ' Each joint leaves a 2-unit gap, so the remainder is what is left after the full
-            ' boards and their gaps. For example, useLY 3000 with 1200 usable gives aussch 2 and
-            ' sest 3000 - 2*1202 = 596.
-            Dim sest As Double = useLY - (aussch * (searft + rawLength - saumMass))
-            Dim swork As Double = rawLength - saumMass
+            ' boards and their gaps. For example, useLY 3000 with 1200 usable gives numberPanels 2 and
+            ' useLengthR 3000 - 2*1202 = 596.
+            Dim useLengthR As Double = useLY - (numberPanels * (connectorWidth + rawLength - saumMass))
+            Dim useLengthS As Double = rawLength - saumMass
             ' On the inner-left side the remainder piece comes first and full boards follow,
-            ' because swork is reset to ssave after each piece.
-            Dim sfehl As Double = 0
+            ' because useLengthS is reset to useLengthM after each piece.
+            Dim lengthShortfall As Double = 0
             If namePart.StartsWith(cabConstants.nameSeiteInnenLinks) Then
                 ' A remainder below minLenght is made up from the board after it.
-                If sest < minLenght Then
-                    sfehl = minLenght - sest
-                    sest = minLenght
+                If useLengthR < minLenght Then
+                    lengthShortfall = minLenght - useLengthR
+                    useLengthR = minLenght
                 End If
-                swork = sest
+                useLengthS = useLengthR
             End If
-            For j = 0 To aussch
-                If j = aussch Then
-                    swork = sest
-                ElseIf j = aussch - 1 Then
+            For j = 0 To numberPanels
+                If j = numberPanels Then
+                    useLengthS = useLengthR
+                ElseIf j = numberPanels - 1 Then
                     ' A remainder below minLenght, even zero or negative, is made up from the
-                    ' board before it. For example, sest 96 shortens that board by 154 to 1046,
+                    ' board before it. For example, useLengthR 96 shortens that board by 154 to 1046,
                     ' and the last piece becomes 250.
-                    If sest < minLenght Then
-                        swork = swork - (minLenght - sest)
-                        sest = minLenght
+                    If useLengthR < minLenght Then
+                        useLengthS = useLengthS - (minLenght - useLengthR)
+                        useLengthR = minLenght
                     End If
                 End If
-                If j < aussch Then
+                If j < numberPanels Then
                     Dim usePosYa As Double = ((useLY - distHProfil) Mod 100)
                     ' This rounds useLY - distHProfil down to a multiple of 100, such as 2530 - 20
                     ' giving distHProfil 30. distHProfil is module-level, so the change carries
@@ -67,18 +67,18 @@ Partial Module boxDrawing
                     distHProfil = distHProfil + usePosYa
                     ' The Y offset centres the profile on the 2-unit joint gap. One profile sits
                     ' outside the panel and one sits past its thickness.
-                    drawPart(usePosX - thicknessConnectorPalette, usePosY + swork + 1 - widthHProfil / 2, usePosZ + distHProfil / 2, thicknessConnectorPalette, widthHProfil, useLZ - distHProfil, cabAreaIn.idCAprop, cabConstants.nameHandle, "XZ", cabAreaIn.idCAprop, "f0", 0, 0, 0, 0, 0, 0)
-                    drawPart(usePosX + cabParameterList(cabParameterActive).partType(7).partTypeThicknessGes, usePosY + swork + 1 - widthHProfil / 2, usePosZ + distHProfil / 2, thicknessConnectorPalette, widthHProfil, useLZ - distHProfil, cabAreaIn.idCAprop, cabConstants.nameHerd, "XZ", cabAreaIn.idCAprop, "f0", 0, 0, 0, 0, 0, 0)
+                    drawPart(usePosX - thicknessConnectorPalette, usePosY + useLengthS + 1 - widthHProfil / 2, usePosZ + distHProfil / 2, thicknessConnectorPalette, widthHProfil, useLZ - distHProfil, cabAreaIn.idCAprop, cabConstants.nameHandle, "XZ", cabAreaIn.idCAprop, "f0", 0, 0, 0, 0, 0, 0)
+                    drawPart(usePosX + cabParameterList(cabParameterActive).partType(7).partTypeThicknessGes, usePosY + useLengthS + 1 - widthHProfil / 2, usePosZ + distHProfil / 2, thicknessConnectorPalette, widthHProfil, useLZ - distHProfil, cabAreaIn.idCAprop, cabConstants.nameHerd, "XZ", cabAreaIn.idCAprop, "f0", 0, 0, 0, 0, 0, 0)
                 End If
-                drawPart(usePosX, usePosY, usePosZ, cabParameterList(cabParameterActive).partType(7).partTypeThicknessGes, swork, useLZ, cabAreaIn.idCAprop, namePart, "YZ", cabAreaIn.idCAprop, "f0", 0, 0, 0, 0, 0, 0)
-                usePosY = usePosY + swork + 2
+                drawPart(usePosX, usePosY, usePosZ, cabParameterList(cabParameterActive).partType(7).partTypeThicknessGes, useLengthS, useLZ, cabAreaIn.idCAprop, namePart, "YZ", cabAreaIn.idCAprop, "f0", 0, 0, 0, 0, 0, 0)
+                usePosY = usePosY + useLengthS + 2
                 If namePart.StartsWith(cabConstants.nameSeiteInnenLinks) Then
                     ' This runs after the panel's drawPart, so the last cabPartList index is the
                     ' panel and not a connector.
                     cabParameterList_cabAreaList_idBackprop_Add(cabParameterActive, 0, cabParameterList(cabParameterActive).cabPartList.Count - 1)
-                    sest = ssave - sfehl
-                    swork = sest
-                    sfehl = 0
+                    useLengthR = useLengthM - lengthShortfall
+                    useLengthS = useLengthR
+                    lengthShortfall = 0
                 Else
                     cabParameterList_cabAreaList_idFrontprop_Add(cabParameterActive, 0, cabParameterList(cabParameterActive).cabPartList.Count - 1)
                 End If
