@@ -100,8 +100,8 @@ Partial Module boxDrawing
             ' automatically. A count of 0 for runners or side boards draws none of them.
             plxStep = globalVars.cabParameterList(globalVars.cabParameterActive).cabPlinthOffsetLeft
             pldStep = globalVars.cabParameterList(globalVars.cabParameterActive).cabPlinthOffsetFront
-            Dim plhhx As Integer
-            plhhx = globalVars.cabParameterList(globalVars.cabParameterActive).cabPlinthOffsetBack
+            Dim plBackStep As Integer
+            plBackStep = globalVars.cabParameterList(globalVars.cabParameterActive).cabPlinthOffsetBack
             Dim plPosX, plPosY, palX As Double
             ' The pitch puts the first side board at the front and the last flush with the back.
             ' With cabDepth 600, a board 40 deep and 3 boards, the pitch is 280, so the boards
@@ -111,7 +111,7 @@ Partial Module boxDrawing
             plPosX = (globalVars.cabWidth - paletteWidth) / Math.Max(plxStep - 1, 1)
             palX = (globalVars.cabWidth - rahmenTmp - rahmenTmp - paletteWidth) / (pldStep - 1)
             Dim palbackX As Double
-            palbackX = (globalVars.cabWidth - paletteWidth) / Math.Max(plhhx - 1, 1)
+            palbackX = (globalVars.cabWidth - paletteWidth) / Math.Max(plBackStep - 1, 1)
 
 
             For x1 As Double = 0 To plxStep - 1
@@ -145,12 +145,12 @@ Partial Module boxDrawing
             Next
 
             'back
-            If plhhx = 0 Then
+            If plBackStep = 0 Then
                 'just fit X
-                plhhx = Int(globalVars.cabWidth / paletteWidth)
+                plBackStep = Int(globalVars.cabWidth / paletteWidth)
                 palbackX = globalVars.cabWidth Mod paletteWidth
                 If palbackX = 0 Then palbackX = 100 'no czz ->afi
-                palbackX = paletteWidth + (palbackX / (plhhx - 1))
+                palbackX = paletteWidth + (palbackX / (plBackStep - 1))
             End If
             ' Type 1200 with no runners and no side boards stands the top layer on the floor,
             ' since nothing is drawn below it.
@@ -158,7 +158,7 @@ Partial Module boxDrawing
                 'modul from bottom to floor
                 palettezB = 0
             End If
-            For x1 As Double = 0 To plhhx - 1
+            For x1 As Double = 0 To plBackStep - 1
                 Call cabDrawing.drawPart((0 + (x1 * palbackX)), -useCabDepth, palettezB, paletteWidth, globalVars.cabDepth, palettez1, cabAreaIn.idCAprop, nameBox, "XY", cabAreaIn.idCAprop, "f0")
             Next
 
@@ -258,8 +258,8 @@ Partial Module boxDrawing
             Dim plxStep, pldStep As Integer
             plxStep = globalVars.cabParameterList(globalVars.cabParameterActive).cabPlinthOffsetLeft
             pldStep = globalVars.cabParameterList(globalVars.cabParameterActive).cabPlinthOffsetFront
-            Dim plhhx As Integer
-            plhhx = globalVars.cabParameterList(globalVars.cabParameterActive).cabPlinthOffsetBack
+            Dim plBackStep As Integer
+            plBackStep = globalVars.cabParameterList(globalVars.cabParameterActive).cabPlinthOffsetBack
             Dim plPosX, plPosY, palX As Double
             ' Width and depth swap roles here, so each pitch is taken over the other cabinet
             ' dimension.
@@ -267,7 +267,7 @@ Partial Module boxDrawing
             plPosX = (globalVars.cabDepth - paletteWidth) / Math.Max(plxStep - 1, 1)
             palX = (globalVars.cabDepth - rahmenTmp - rahmenTmp - paletteWidth) / (pldStep - 1)
             Dim palbackX As Double
-            palbackX = (globalVars.cabDepth - paletteWidth) / Math.Max(plhhx - 1, 1)
+            palbackX = (globalVars.cabDepth - paletteWidth) / Math.Max(plBackStep - 1, 1)
 
 
             For x1 As Double = 0 To plxStep - 1
@@ -298,19 +298,19 @@ Partial Module boxDrawing
             Next
 
             'back
-            If plhhx = 0 Then
+            If plBackStep = 0 Then
                 'just fit X
-                plhhx = Int(globalVars.cabDepth / paletteWidth)
+                plBackStep = Int(globalVars.cabDepth / paletteWidth)
                 palbackX = globalVars.cabDepth Mod paletteWidth
                 If palbackX = 0 Then palbackX = 100 'no czz ->afi
-                palbackX = paletteWidth + (palbackX / (plhhx - 1))
+                palbackX = paletteWidth + (palbackX / (plBackStep - 1))
             End If
             ' The rotated counterpart of type 1200 is 1202.
             If globalVars.cabParameterList(globalVars.cabParameterActive).cabPlinthType = 1202 And plxStep = 0 And pldStep = 0 Then
                 'modul from bottom to floor
                 palettezB = 0
             End If
-            For x1 As Double = 0 To plhhx - 1
+            For x1 As Double = 0 To plBackStep - 1
                 Call cabDrawing.drawPart(0, (-useCabDepth) + (x1 * palbackX), palettezB, globalVars.cabWidth, paletteWidth, palettez1, cabAreaIn.idCAprop, nameBox, "XY", cabAreaIn.idCAprop, "f0")
             Next
 
