@@ -18,8 +18,8 @@ Partial Public Module changeVarsUI
             globalVars.lastFileFileNametc3D = globalVars.lastFileFileName
         End If
 
-        Dim sss As New SaveFileDialog
-        sss.Filter = "tc3d Files (*.tc3d)|*.tc3d"
+        Dim saveDialog As New SaveFileDialog
+        saveDialog.Filter = "tc3d Files (*.tc3d)|*.tc3d"
         Dim SaveStr As String = ""
         Dim savePointsYN As Long = -1
         If saveStandard = 1 Then
@@ -122,13 +122,13 @@ Partial Public Module changeVarsUI
                 ' "C:\P\Muster.tc3d" with Anschrift "Muster" gives "C:\P\". The old Anschrift must
                 ' be used here, so the text box is read only afterwards.
                 globalVars.Arbeitsverzeichnis_Text = Replace(globalVars.lastFileFileNametc3D, globalVars.ProjektAnschrift_Text & ".tc3d", "")
-                sss.InitialDirectory = globalVars.Arbeitsverzeichnis_Text
+                saveDialog.InitialDirectory = globalVars.Arbeitsverzeichnis_Text
                 globalVars.ProjektAnschrift_Text = TelteDex2017.TextBoxX23.Text
                 AnschriftStr = globalVars.ProjektKunde_Text & "_" & globalVars.ProjektKommission_Text & "_" & globalVars.ProjektInfos_Text & ".tc3d"
-                sss.FileName = AnschriftStr
+                saveDialog.FileName = AnschriftStr
             Else
                 AnschriftStr = globalVars.ProjektKunde_Text & "_" & globalVars.ProjektKommission_Text & "_" & globalVars.ProjektInfos_Text & ".tc3d"
-                sss.FileName = AnschriftStr
+                saveDialog.FileName = AnschriftStr
             End If
             ' The date prefix is zero-padded, so month 3 and day 5 become "0305" after the year,
             ' followed by "_".
@@ -141,10 +141,10 @@ Partial Public Module changeVarsUI
             If Tag.Length = 1 Then
                 Tag = "0" & Tag
             End If
-            sss.FileName = Jahr & Monat & Tag & "_" & sss.FileName
+            saveDialog.FileName = Jahr & Monat & Tag & "_" & saveDialog.FileName
 
-            If sss.ShowDialog = Windows.Forms.DialogResult.OK Then
-                SaveStr = sss.FileName
+            If saveDialog.ShowDialog = Windows.Forms.DialogResult.OK Then
+                SaveStr = saveDialog.FileName
             End If
         ElseIf globalVars.startPelraTo Then
             Dim splitString() As String = Split(globalVars.Arbeitsverzeichnis_Text, "\")
@@ -165,9 +165,9 @@ Partial Public Module changeVarsUI
                     ' The dialog opens in the TCX subfolder unless ValmetraVerz already ends with
                     ' it.
                     If Not globalVars.ValmetraVerz.EndsWith("\TCX") Then
-                        sss.InitialDirectory = globalVars.ValmetraVerz & "\TCX"
+                        saveDialog.InitialDirectory = globalVars.ValmetraVerz & "\TCX"
                     Else
-                        sss.InitialDirectory = globalVars.ValmetraVerz
+                        saveDialog.InitialDirectory = globalVars.ValmetraVerz
                     End If
 
                     If Not nameProjectStr = TelteDex2017.TextBoxX23.Text Then
@@ -195,17 +195,17 @@ Partial Public Module changeVarsUI
 
                     ' The name offered is "<Anschrift without .tc3d>_<Infos>.tc3d", e.g.
                     ' "A1_Kueche.tc3d".
-                    sss.FileName = AnschriftStr
+                    saveDialog.FileName = AnschriftStr
                 Else
 
                     globalVars.Arbeitsverzeichnis_Text = Replace(globalVars.lastFileFileNametc3D, globalVars.ProjektAnschrift_Text & ".tc3d", "")
-                    sss.InitialDirectory = globalVars.Arbeitsverzeichnis_Text
+                    saveDialog.InitialDirectory = globalVars.Arbeitsverzeichnis_Text
                     globalVars.ProjektAnschrift_Text = TelteDex2017.TextBoxX23.Text
 
                     Dim AnschriftStr As String
                     AnschriftStr = globalVars.ProjektAnschrift_Text & ".tc3d"
                     AnschriftStr = Replace(globalVars.ProjektAnschrift_Text, ".tc3d", "") & "_" & globalVars.ProjektInfos_Text & ".tc3d"
-                    sss.FileName = AnschriftStr
+                    saveDialog.FileName = AnschriftStr
                 End If
 
 
@@ -213,11 +213,11 @@ Partial Public Module changeVarsUI
                 globalVars.ProjektAnschrift_Text = TelteDex2017.TextBoxX23.Text
                 Dim AnschriftStr As String
                 AnschriftStr = globalVars.ProjektAnschrift_Text & ".tc3d"
-                sss.FileName = AnschriftStr
+                saveDialog.FileName = AnschriftStr
             End If
 
-            If sss.ShowDialog = Windows.Forms.DialogResult.OK Then
-                SaveStr = sss.FileName
+            If saveDialog.ShowDialog = Windows.Forms.DialogResult.OK Then
+                SaveStr = saveDialog.FileName
             End If
         Else
 
@@ -227,22 +227,22 @@ Partial Public Module changeVarsUI
                 ' The check is case-insensitive. For the start file, the active cabinet name is
                 ' offered instead of "tcStart.tc3d".
                 If Not arrayList.Last.ToUpper = "TCSTART.TC3D" Then
-                    sss.FileName = arrayList.Last
+                    saveDialog.FileName = arrayList.Last
                 Else
-                    sss.FileName = globalVars.cabParameterList(globalVars.cabParameterActive).cabName
+                    saveDialog.FileName = globalVars.cabParameterList(globalVars.cabParameterActive).cabName
                 End If
 
                 ' The folder is the last path without its file name, with doubled backslashes
                 ' collapsed. A non-empty SavePath from the INI takes precedence.
-                sss.InitialDirectory = Replace(Replace(globalVars.lastFileFileNametc3D, arrayList.Last, ""), "\\", "\")
+                saveDialog.InitialDirectory = Replace(Replace(globalVars.lastFileFileNametc3D, arrayList.Last, ""), "\\", "\")
                 If Not INI.Lesen("Path", "SavePath", globalVars.iniTelteDex) = "" Then
-                    sss.InitialDirectory = INI.Lesen("Path", "SavePath", globalVars.iniTelteDex)
+                    saveDialog.InitialDirectory = INI.Lesen("Path", "SavePath", globalVars.iniTelteDex)
                 End If
             End If
 
 
-            If sss.ShowDialog = Windows.Forms.DialogResult.OK Then
-                SaveStr = sss.FileName
+            If saveDialog.ShowDialog = Windows.Forms.DialogResult.OK Then
+                SaveStr = saveDialog.FileName
             End If
             ' Only the points version records the export count; otherwise 0 is stored.
             savePointsYN = protectAPP.getNoOfExports
