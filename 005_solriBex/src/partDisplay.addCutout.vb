@@ -33,10 +33,10 @@ Partial Public Class partDisplay
             dy1 = solveEquation(replaceVarInString(TextBoxX10.Text, partCNC.idParentAreaprop, cabParameterActive, partCNC.idPartprop))
             dx2 = solveEquation(replaceVarInString(TextBoxX11.Text, partCNC.idParentAreaprop, cabParameterActive, partCNC.idPartprop))
             dy2 = solveEquation(replaceVarInString(TextBoxX12.Text, partCNC.idParentAreaprop, cabParameterActive, partCNC.idPartprop))
-            Dim addX123 As Double
-            Dim addY124 As Double
-            addX123 = solveEquation(replaceVarInString(TextBoxX11.Text, partCNC.idParentAreaprop, cabParameterActive, partCNC.idPartprop))
-            addY124 = solveEquation(replaceVarInString(TextBoxX12.Text, partCNC.idParentAreaprop, cabParameterActive, partCNC.idPartprop))
+            Dim xx2 As Double
+            Dim yy2 As Double
+            xx2 = solveEquation(replaceVarInString(TextBoxX11.Text, partCNC.idParentAreaprop, cabParameterActive, partCNC.idPartprop))
+            yy2 = solveEquation(replaceVarInString(TextBoxX12.Text, partCNC.idParentAreaprop, cabParameterActive, partCNC.idPartprop))
             Dim z1 As Double
             ' Depth is not a formula. Val reads only the leading number, so a "depth:radius" entry
             ' still gives the depth.
@@ -64,21 +64,21 @@ Partial Public Class partDisplay
             ' 250. Exactly 1 is read as a fraction, and 0 is left as it is.
             If xx1 < 0 Then
                 If ComboBoxEx1.Text = ComboBoxEx1.Items(1).ToString Then
-                    xx1 = psPartTop.BoxSize.X + xx1 - addX123
+                    xx1 = psPartTop.BoxSize.X + xx1 - xx2
                 Else
-                    xx1 = psPartTop.BoxSize.X + xx1 - addX123 / 2
+                    xx1 = psPartTop.BoxSize.X + xx1 - xx2 / 2
                 End If
             ElseIf xx1 <= 1 And xx1 > 0 Then
-                xx1 = psPartTop.BoxSize.X * xx1 - addX123 / 2
+                xx1 = psPartTop.BoxSize.X * xx1 - xx2 / 2
             End If
             ' Negative Y always subtracts the full height, whatever the shape.
             If yy1 < 0 Then
-                yy1 = psPartTop.BoxSize.Y + yy1 - addY124
+                yy1 = psPartTop.BoxSize.Y + yy1 - yy2
             ElseIf yy1 <= 1 And yy1 > 0 Then
-                yy1 = psPartTop.BoxSize.Y * yy1 - addY124 / 2
+                yy1 = psPartTop.BoxSize.Y * yy1 - yy2 / 2
             End If
-            addX123 = xx1 + addX123
-            addY124 = yy1 + addY124
+            xx2 = xx1 + xx2
+            yy2 = yy1 + yy2
 
             ' These selections change a cabinet value instead of cutting. The last list row
             ' starting with the selection is replaced, and the empty " / " fields keep the row at
@@ -139,22 +139,22 @@ Partial Public Class partDisplay
                     xx1 = psPartTop.BoxSize.X - xx1
                     yy1 = psPartTop.BoxSize.Y - yy1
                     If ComboBoxEx1.Text = ComboBoxEx1.Items(1).ToString Then
-                        Dim lenX As Double = addX123 - xx1
-                        Dim lenY As Double = addY124 - yy1
+                        Dim lenX As Double = xx2 - xx1
+                        Dim lenY As Double = yy2 - yy1
                         xx1 = psPartTop.BoxSize.X - xx1 - lenX
                         yy1 = psPartTop.BoxSize.Y - yy1 - lenY
                         xx1 = xx1 + lenX
                         yy1 = yy1 + lenY
                     ElseIf ComboBoxEx1.Text = ComboBoxEx1.Items(0).ToString Then
-                        Dim lenX As Double = addX123 - xx1
-                        Dim lenY As Double = addY124 - yy1
+                        Dim lenX As Double = xx2 - xx1
+                        Dim lenY As Double = yy2 - yy1
                         xx1 = psPartTop.BoxSize.X - xx1 - lenX
                         yy1 = psPartTop.BoxSize.Y - yy1 - lenY
                         xx1 = xx1 + lenX
                         yy1 = yy1 + lenY
                     ElseIf ComboBoxEx1.Items.Count >= 4 AndAlso ComboBoxEx1.Text = ComboBoxEx1.Items(3).ToString Then
-                        Dim lenX As Double = addX123 - xx1
-                        Dim lenY As Double = addY124 - yy1
+                        Dim lenX As Double = xx2 - xx1
+                        Dim lenY As Double = yy2 - yy1
                         xx1 = psPartTop.BoxSize.X - xx1 - lenX
                         yy1 = psPartTop.BoxSize.Y - yy1 - lenY
                         xx1 = xx1 + lenX
@@ -167,20 +167,20 @@ Partial Public Class partDisplay
             ' form a region.
             feature_curves.Clear()
             If ComboBoxEx1.Text = ComboBoxEx1.Items(1).ToString Then
-                feature_curves.Add(New Entities.Line(xx1, yy1, 0, addX123, yy1, 0))
-                feature_curves.Add(New Entities.Line(addX123, yy1, 0, addX123, addY124, 0))
-                feature_curves.Add(New Entities.Line(addX123, addY124, 0, xx1, addY124, 0))
-                feature_curves.Add(New Entities.Line(xx1, addY124, 0, xx1, yy1, 0))
+                feature_curves.Add(New Entities.Line(xx1, yy1, 0, xx2, yy1, 0))
+                feature_curves.Add(New Entities.Line(xx2, yy1, 0, xx2, yy2, 0))
+                feature_curves.Add(New Entities.Line(xx2, yy2, 0, xx1, yy2, 0))
+                feature_curves.Add(New Entities.Line(xx1, yy2, 0, xx1, yy1, 0))
             ElseIf ComboBoxEx1.Text = ComboBoxEx1.Items(0).ToString Then
                 feature_curves.Add(New Entities.Circle(xx1, yy1, 0, Val(TextBoxX11.Text)))
             ElseIf ComboBoxEx1.Items.Count >= 3 Then
                 If ComboBoxEx1.Text = ComboBoxEx1.Items(2).ToString Then
                     feature_curves.Add(New Entities.Circle(xx1, yy1, 0, Val(TextBoxX11.Text) / 2))
                 ElseIf ComboBoxEx1.Text = ComboBoxEx1.Items(3).ToString Then
-                    feature_curves.Add(New Entities.Line(xx1, yy1, 0, addX123, yy1, 0))
-                    feature_curves.Add(New Entities.Line(addX123, yy1, 0, addX123, addY124, 0))
-                    feature_curves.Add(New Entities.Line(addX123, addY124, 0, xx1, addY124, 0))
-                    feature_curves.Add(New Entities.Line(xx1, addY124, 0, xx1, yy1, 0))
+                    feature_curves.Add(New Entities.Line(xx1, yy1, 0, xx2, yy1, 0))
+                    feature_curves.Add(New Entities.Line(xx2, yy1, 0, xx2, yy2, 0))
+                    feature_curves.Add(New Entities.Line(xx2, yy2, 0, xx1, yy2, 0))
+                    feature_curves.Add(New Entities.Line(xx1, yy2, 0, xx1, yy1, 0))
                 End If
             End If
 
@@ -193,19 +193,19 @@ Partial Public Class partDisplay
             ' The top cut runs only for a positive depth. The outline is lifted to the top face,
             ' then extruded down by z1 with a tolerance of 0.1.
             If z1 > 0 And feature_curves.Count > 0 Then
-                Dim ccxxxx As New CompositeCurve(feature_curves)
-                ccxxxx.Translate(New Vector3D(0, 0, psPartTop.BoxSize.Z))
-                Dim solidRegion As New Entities.Region(ccxxxx)
+                Dim cutoutContour As New CompositeCurve(feature_curves)
+                cutoutContour.Translate(New Vector3D(0, 0, psPartTop.BoxSize.Z))
+                Dim solidRegion As New Entities.Region(cutoutContour)
                 ' Depth 1 means through the whole top thickness, for example 19 on a 19 panel.
                 If z1 = 1 Then
                     z1 = psPartTop.BoxSize.Z
                 End If
                 ' This shift mirrors the region across the panel's X centre. With width 600, xx1
-                ' 100 and addX123 200, the shift is 300, so the cut lands at 400..500.
+                ' 100 and xx2 200, the shift is 300, so the cut lands at 400..500.
                 If (partCNC.partName = nameDoorLeft Or partCNC.partName = nameDoorRight) And UCase(INI.Lesen("CNC", "FormatDoorFirst", iniTelteDex)) = "TRUE" Then
-                    solidRegion.Translate(New Vector3D(psPartTop.BoxSize.X - addX123 - xx1, 0, 0))
+                    solidRegion.Translate(New Vector3D(psPartTop.BoxSize.X - xx2 - xx1, 0, 0))
                 ElseIf checkVersionOK(202410) And checkPartIsFront(partCNC) And UCase(INI.Lesen("CNC", "FormatDoorFirst", iniTelteDex)) = "TRUE" Then
-                    solidRegion.Translate(New Vector3D(psPartTop.BoxSize.X - addX123 - xx1, 0, 0))
+                    solidRegion.Translate(New Vector3D(psPartTop.BoxSize.X - xx2 - xx1, 0, 0))
                 End If
                 psPartTop.ExtrudeRemove(solidRegion, New Vector3D(0, 0, -z1), 0.1, False)
                 ' Any error from adding the model is swallowed, so the viewport still redraws.
@@ -221,20 +221,20 @@ Partial Public Class partDisplay
             ' BoxMin.Y. As on the top, the circle takes the size field as radius, the drilling half of it.
             feature_curves.Clear()
             If ComboBoxEx1.Text = ComboBoxEx1.Items(1).ToString Then
-                feature_curves.Add(New Entities.Line(psPartBottom.BoxSize.X - xx1, psPartBottom.BoxMin.Y + yy1, 0, psPartBottom.BoxSize.X - addX123, psPartBottom.BoxMin.Y + yy1, 0))
-                feature_curves.Add(New Entities.Line(psPartBottom.BoxSize.X - addX123, psPartBottom.BoxMin.Y + yy1, 0, psPartBottom.BoxSize.X - addX123, psPartBottom.BoxMin.Y + addY124, 0))
-                feature_curves.Add(New Entities.Line(psPartBottom.BoxSize.X - addX123, psPartBottom.BoxMin.Y + addY124, 0, psPartBottom.BoxSize.X - xx1, psPartBottom.BoxMin.Y + addY124, 0))
-                feature_curves.Add(New Entities.Line(psPartBottom.BoxSize.X - xx1, psPartBottom.BoxMin.Y + addY124, 0, psPartBottom.BoxSize.X - xx1, psPartBottom.BoxMin.Y + yy1, 0))
+                feature_curves.Add(New Entities.Line(psPartBottom.BoxSize.X - xx1, psPartBottom.BoxMin.Y + yy1, 0, psPartBottom.BoxSize.X - xx2, psPartBottom.BoxMin.Y + yy1, 0))
+                feature_curves.Add(New Entities.Line(psPartBottom.BoxSize.X - xx2, psPartBottom.BoxMin.Y + yy1, 0, psPartBottom.BoxSize.X - xx2, psPartBottom.BoxMin.Y + yy2, 0))
+                feature_curves.Add(New Entities.Line(psPartBottom.BoxSize.X - xx2, psPartBottom.BoxMin.Y + yy2, 0, psPartBottom.BoxSize.X - xx1, psPartBottom.BoxMin.Y + yy2, 0))
+                feature_curves.Add(New Entities.Line(psPartBottom.BoxSize.X - xx1, psPartBottom.BoxMin.Y + yy2, 0, psPartBottom.BoxSize.X - xx1, psPartBottom.BoxMin.Y + yy1, 0))
             ElseIf ComboBoxEx1.Text = ComboBoxEx1.Items(0).ToString Then
                 feature_curves.Add(New Entities.Circle(psPartBottom.BoxSize.X - xx1, psPartBottom.BoxMin.Y + yy1, 0, Val(TextBoxX11.Text)))
             ElseIf ComboBoxEx1.Items.Count >= 3 Then
                 If ComboBoxEx1.Text = ComboBoxEx1.Items(2).ToString Then
                     feature_curves.Add(New Entities.Circle(psPartBottom.BoxSize.X - xx1, psPartBottom.BoxMin.Y + yy1, 0, Val(TextBoxX11.Text) / 2))
                 ElseIf ComboBoxEx1.Text = ComboBoxEx1.Items(3).ToString Then
-                    feature_curves.Add(New Entities.Line(psPartBottom.BoxSize.X - xx1, psPartBottom.BoxMin.Y + yy1, 0, psPartBottom.BoxSize.X - addX123, psPartBottom.BoxMin.Y + yy1, 0))
-                    feature_curves.Add(New Entities.Line(psPartBottom.BoxSize.X - addX123, psPartBottom.BoxMin.Y + yy1, 0, psPartBottom.BoxSize.X - addX123, psPartBottom.BoxMin.Y + addY124, 0))
-                    feature_curves.Add(New Entities.Line(psPartBottom.BoxSize.X - addX123, psPartBottom.BoxMin.Y + addY124, 0, psPartBottom.BoxSize.X - xx1, psPartBottom.BoxMin.Y + addY124, 0))
-                    feature_curves.Add(New Entities.Line(psPartBottom.BoxSize.X - xx1, psPartBottom.BoxMin.Y + addY124, 0, psPartBottom.BoxSize.X - xx1, psPartBottom.BoxMin.Y + yy1, 0))
+                    feature_curves.Add(New Entities.Line(psPartBottom.BoxSize.X - xx1, psPartBottom.BoxMin.Y + yy1, 0, psPartBottom.BoxSize.X - xx2, psPartBottom.BoxMin.Y + yy1, 0))
+                    feature_curves.Add(New Entities.Line(psPartBottom.BoxSize.X - xx2, psPartBottom.BoxMin.Y + yy1, 0, psPartBottom.BoxSize.X - xx2, psPartBottom.BoxMin.Y + yy2, 0))
+                    feature_curves.Add(New Entities.Line(psPartBottom.BoxSize.X - xx2, psPartBottom.BoxMin.Y + yy2, 0, psPartBottom.BoxSize.X - xx1, psPartBottom.BoxMin.Y + yy2, 0))
+                    feature_curves.Add(New Entities.Line(psPartBottom.BoxSize.X - xx1, psPartBottom.BoxMin.Y + yy2, 0, psPartBottom.BoxSize.X - xx1, psPartBottom.BoxMin.Y + yy1, 0))
                 End If
             End If
 
@@ -243,9 +243,9 @@ Partial Public Class partDisplay
             ' negative, or when a door is in FormatDoorFirst TRUE mode with depth above 1. An
             ' outline is required in every case.
             If (z1 > psPartBottom.BoxSize.Z Or z1 = 1 Or z1 < 0 Or (partCNC.partName = nameDoorLeft Or partCNC.partName = nameDoorRight) And UCase(INI.Lesen("CNC", "FormatDoorFirst", iniTelteDex)) = "TRUE" And Val(TextBoxX25.Text) > 1) And feature_curves.Count > 0 Then
-                Dim ccxxxx As New CompositeCurve(feature_curves)
-                ccxxxx.Translate(New Vector3D(0, 0, psPartBottom.BoxSize.Z))
-                Dim solidRegion As New Entities.Region(ccxxxx)
+                Dim cutoutContour As New CompositeCurve(feature_curves)
+                cutoutContour.Translate(New Vector3D(0, 0, psPartBottom.BoxSize.Z))
+                Dim solidRegion As New Entities.Region(cutoutContour)
                 ' When the top cut ran, z1 was already replaced by the top thickness, so the
                 ' depth-1 rule here sees that value instead.
                 If z1 = 1 Then
@@ -254,7 +254,7 @@ Partial Public Class partDisplay
                 If (partCNC.partName = nameDoorLeft Or partCNC.partName = nameDoorRight) And UCase(INI.Lesen("CNC", "FormatDoorFirst", iniTelteDex)) = "TRUE" Then
                     ' The shift goes the other way here because the bottom outline is already
                     ' mirrored in X.
-                    solidRegion.Translate(New Vector3D(-1 * (psPartTop.BoxSize.X - addX123 - xx1), 0, 0))
+                    solidRegion.Translate(New Vector3D(-1 * (psPartTop.BoxSize.X - xx2 - xx1), 0, 0))
                 End If
                 psPartBottom.ExtrudeRemove(solidRegion, New Vector3D(0, 0, z1), 0.1, False)
                 Try
@@ -264,14 +264,14 @@ Partial Public Class partDisplay
                 ViewportLayout1Detail.Invalidate()
                 ViewportLayout1Detail.Refresh()
             ElseIf checkVersionOK(202410) And ((z1 > psPartBottom.BoxSize.Z Or z1 = 1 Or z1 < 0 Or checkPartIsFront(partCNC) And UCase(INI.Lesen("CNC", "FormatDoorFirst", iniTelteDex)) = "TRUE" And Val(TextBoxX25.Text) > 1) And feature_curves.Count > 0) Then
-                Dim ccxxxx As New CompositeCurve(feature_curves)
-                ccxxxx.Translate(New Vector3D(0, 0, psPartBottom.BoxSize.Z))
-                Dim solidRegion As New Entities.Region(ccxxxx)
+                Dim cutoutContour As New CompositeCurve(feature_curves)
+                cutoutContour.Translate(New Vector3D(0, 0, psPartBottom.BoxSize.Z))
+                Dim solidRegion As New Entities.Region(cutoutContour)
                 If z1 = 1 Then
                     z1 = -psPartBottom.BoxSize.Z
                 End If
                 If checkPartIsFront(partCNC) And UCase(INI.Lesen("CNC", "FormatDoorFirst", iniTelteDex)) = "TRUE" Then
-                    solidRegion.Translate(New Vector3D(-1 * (psPartTop.BoxSize.X - addX123 - xx1), 0, 0))
+                    solidRegion.Translate(New Vector3D(-1 * (psPartTop.BoxSize.X - xx2 - xx1), 0, 0))
                 End If
                 psPartBottom.ExtrudeRemove(solidRegion, New Vector3D(0, 0, z1), 0.1, False)
                 Try
