@@ -107,28 +107,28 @@ Partial Public Class partDisplay
                 polygon.RemoveRange(polygon.Count - 1, 1)
                 polygonBis.RemoveRange(polygonBis.Count - 1, 1)
             End If
-            Dim iferik As Integer = 0
+            Dim pointOffset As Integer = 0
             ' The type of the end point decides the segment: 0 gives a line to it, 1 gives a
             ' three-point arc through it to the following point, and any other value adds nothing.
             ' After an arc the counter skips the middle point.
             For i = 0 To polygon.Count - 2 'check the edge lines
                 Dim dist1 As Double = 0
-                If polygon(i - iferik + 1).type = 0 Then
-                    thePoints.Add(New Line(polygon(i - iferik).x, polygon(i - iferik).y, polygon(i - iferik).z, polygon(i - iferik + 1).x, polygon(i - iferik + 1).y, polygon(i - iferik + 1).z))
-                ElseIf polygon(i - iferik + 1).type = 1 Then 'arc
-                    If i - iferik = polygon.Count - 2 Then
-                        thePoints.Add(New Arc(New Point3D(polygon(i - iferik).x, polygon(i - iferik).y, polygon(i - iferik).z),
-                                              New Point3D(polygon(i - iferik + 1).x, polygon(i - iferik + 1).y, polygon(i - iferik + 1).z),
+                If polygon(i - pointOffset + 1).type = 0 Then
+                    thePoints.Add(New Line(polygon(i - pointOffset).x, polygon(i - pointOffset).y, polygon(i - pointOffset).z, polygon(i - pointOffset + 1).x, polygon(i - pointOffset + 1).y, polygon(i - pointOffset + 1).z))
+                ElseIf polygon(i - pointOffset + 1).type = 1 Then 'arc
+                    If i - pointOffset = polygon.Count - 2 Then
+                        thePoints.Add(New Arc(New Point3D(polygon(i - pointOffset).x, polygon(i - pointOffset).y, polygon(i - pointOffset).z),
+                                              New Point3D(polygon(i - pointOffset + 1).x, polygon(i - pointOffset + 1).y, polygon(i - pointOffset + 1).z),
                                               New Point3D(polygon(0).x, polygon(0).y, polygon(0).z),
                                               False))
                     Else
-                        thePoints.Add(New Arc(New Point3D(polygon(i - iferik).x, polygon(i - iferik).y, polygon(i - iferik).z),
-                                              New Point3D(polygon(i - iferik + 1).x, polygon(i - iferik + 1).y, polygon(i - iferik + 1).z),
-                                              New Point3D(polygon(i - iferik + 2).x, polygon(i - iferik + 2).y, polygon(i - iferik + 2).z),
+                        thePoints.Add(New Arc(New Point3D(polygon(i - pointOffset).x, polygon(i - pointOffset).y, polygon(i - pointOffset).z),
+                                              New Point3D(polygon(i - pointOffset + 1).x, polygon(i - pointOffset + 1).y, polygon(i - pointOffset + 1).z),
+                                              New Point3D(polygon(i - pointOffset + 2).x, polygon(i - pointOffset + 2).y, polygon(i - pointOffset + 2).z),
                                               False))
                     End If
                     i = i + 1
-                    iferik = 0
+                    pointOffset = 0
                     polStudExist = True
                 End If
 
