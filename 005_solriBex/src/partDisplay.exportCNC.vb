@@ -163,7 +163,7 @@ Partial Public Class partDisplay
             Dim CNCONE As String = INI.Lesen("CNC", "ExportFileName", iniTelteDex)
 
             Dim CABcurrent As Integer
-            Dim PartCurill As Integer
+            Dim partIndexCurrent As Integer
             Dim fileExportAt() As String
             Dim fileExportAtLast As String
             Dim fileNameOrginial As String
@@ -186,10 +186,10 @@ Partial Public Class partDisplay
             ' partCabinetActive is zero-based, so CABcurrent is one-based. Entry 36 holds the part
             ' as "cabinet_part": with CABcurrent 3 and "3_12", removing "3_" leaves "12" and the
             ' zero-based index is 11. Val returns 0 for an empty entry, which gives -1.
-            PartCurill = Val(Replace(partCNC.partListArray(36), CABcurrent & "_", "")) - 1
+            partIndexCurrent = Val(Replace(partCNC.partListArray(36), CABcurrent & "_", "")) - 1
             ' The part is written before the export folder is checked, so a later abort still
             ' leaves that output.
-            cncWriteTopBottom(cabParameterList(CABcurrent - 1).cabPartList(PartCurill), Application.StartupPath, True, True, True)
+            cncWriteTopBottom(cabParameterList(CABcurrent - 1).cabPartList(partIndexCurrent), Application.StartupPath, True, True, True)
 
 
             ' If the export folder cannot be created, the export ends with a message.
@@ -411,7 +411,7 @@ Partial Public Class partDisplay
             Dim CNCONE As String = INI.Lesen("CNC", "ExportFileName", iniTelteDex)
 
             Dim CABcurrent As Integer
-            Dim PartCurill As Integer
+            Dim partIndexCurrent As Integer
             Dim fileExportAt() As String
             Dim fileExportAtLast As String
             Dim fileNameOrginial As String
@@ -431,8 +431,8 @@ Partial Public Class partDisplay
             tcCNC.partCNCUse = partCNC
             CABcurrent = partCNC.partCabinetActive + 1
             ' Same index rule as the top export: with CABcurrent 2 and "2_5", the part index is 4.
-            PartCurill = Val(Replace(partCNC.partListArray(36), CABcurrent & "_", "")) - 1
-            cncWriteTopBottom(cabParameterList(CABcurrent - 1).cabPartList(PartCurill), Application.StartupPath, True, True, True)
+            partIndexCurrent = Val(Replace(partCNC.partListArray(36), CABcurrent & "_", "")) - 1
+            cncWriteTopBottom(cabParameterList(CABcurrent - 1).cabPartList(partIndexCurrent), Application.StartupPath, True, True, True)
 
 
             If Not System.IO.Directory.Exists(tccncExportPath) Then
