@@ -48,13 +48,13 @@ Partial Public Module changeVarsUI
             ' A duplicate needs exact Double equality on name, X, Y, Z, depth and diameter, so a
             ' row differing only by rounding is added again. The position compared is the one
             ' passed in, before the saved offset further down is added.
-            If CType(globalVars.cabParameterList(globalVars.cabParameterActive).cabPartList(idPartIN).partDrillings, List(Of cabParts.Drilling)).Where(Function(opt) opt.drillPatternName = valVar.drillPatternName And opt.drillPosY = valVar.drillPosY And
+            If globalVars.cabParameterList(globalVars.cabParameterActive).cabPartList(idPartIN).partDrillings.Where(Function(opt) opt.drillPatternName = valVar.drillPatternName And opt.drillPosY = valVar.drillPosY And
                                                                                                                                                opt.drillPosZ = valVar.drillPosZ And
                                                                                                                                                opt.drillPosX = valVar.drillPosX And
                                                                                                                                                opt.drilldepth = valVar.drilldepth And
                                                                                                                                                opt.drillDiameter = valVar.drillDiameter).ToList.Count > 0 Then Return
 
-            Dim sameRows As List(Of cabParts.Drilling) = CType(globalVars.cabParameterList(globalVars.cabParameterActive).cabPartList(idPartIN).partDrillings, List(Of cabParts.Drilling)).Where(Function(opt) opt.drillPatternName = valVar.drillPatternName).ToList
+            Dim sameRows As List(Of cabParts.Drilling) = globalVars.cabParameterList(globalVars.cabParameterActive).cabPartList(idPartIN).partDrillings.Where(Function(opt) opt.drillPatternName = valVar.drillPatternName).ToList
             ' drillFaceAngle holds the 1-based ordinal of this row among the rows already on the
             ' part. With two rows present, the new one gets 3.
             valVar.drillFaceAngle = sameRows.Count + 1
@@ -134,7 +134,7 @@ Partial Public Module changeVarsUI
         ' Drillings on cabConstants.nameMittelSeite parts whose pattern name matches no entry
         ' in cabCNCPatternList get drillType 99. They are still added.
         If globalVars.cabParameterList(globalVars.cabParameterActive).cabPartList(idPartIN).partName = cabConstants.nameMittelSeite Then
-            If CType(globalVars.cabCNCPatternList, List(Of cncPatterns)).Where(Function(opt) opt.patternName = valVar.drillPatternName).ToList.Count = 0 Then
+            If globalVars.cabCNCPatternList.Where(Function(opt) opt.patternName = valVar.drillPatternName).ToList.Count = 0 Then
                 valVar.drillType = 99
 
             End If
@@ -292,7 +292,7 @@ Partial Public Module changeVarsUI
                 Exit Sub
             End If
 
-            If CType(globalVars.cabParameterList(cabParameterActiveIN).cabPartList(idPartIN).partDrillings, List(Of cabParts.Drilling)).Where(Function(opt) opt.drillPatternName = valVar.drillPatternName And opt.drillPosY = valVar.drillPosY And
+            If globalVars.cabParameterList(cabParameterActiveIN).cabPartList(idPartIN).partDrillings.Where(Function(opt) opt.drillPatternName = valVar.drillPatternName And opt.drillPosY = valVar.drillPosY And
                                                                                                                                                opt.drillPosZ = valVar.drillPosZ And
                                                                                                                                                opt.drillPosX = valVar.drillPosX And
                                                                                                                                                opt.drilldepth = valVar.drilldepth And
@@ -338,7 +338,7 @@ Partial Public Module changeVarsUI
         ' Same rule as for the active cabinet: unmatched patterns on cabConstants.nameMittelSeite
         ' parts get drillType 99.
         If globalVars.cabParameterList(cabParameterActiveIN).cabPartList(idPartIN).partName = cabConstants.nameMittelSeite Then
-            If CType(globalVars.cabCNCPatternList, List(Of cncPatterns)).Where(Function(opt) opt.patternName = valVar.drillPatternName).ToList.Count = 0 Then
+            If globalVars.cabCNCPatternList.Where(Function(opt) opt.patternName = valVar.drillPatternName).ToList.Count = 0 Then
                 valVar.drillType = 99
 
             End If
