@@ -83,7 +83,6 @@ Partial Public Class partDisplay
     End Sub
 
     Private Sub writeBetternestRohteil(ByVal usePartMaterialFile As String, ByVal usePartMaterialMat As String)
-        Dim bpo As String = usePartMaterialMat
         ' The count plus one is both the upper end of the scan and the new section index. With
         ' RohteileAnzahl 0, Rohteil0 is checked, the sheet goes to Rohteil1 and the count becomes
         ' 1.
@@ -92,7 +91,7 @@ Partial Public Class partDisplay
         ' A sheet is written once per material. If any section from 0 up to the new index already
         ' holds this Werkstoff, nothing is written and the count stays unchanged.
         For i = 0 To RohteileAnzahlInt - 1
-            If INI.Lesen("Rohteil" & i, "Werkstoff", cncOutPath & "\TC.nst") = bpo Then Exit Sub
+            If INI.Lesen("Rohteil" & i, "Werkstoff", cncOutPath & "\TC.nst") = usePartMaterialMat Then Exit Sub
         Next
 
         ' The count is raised before the section is filled, so a failure below leaves the count
@@ -106,7 +105,7 @@ Partial Public Class partDisplay
         ' The first panel with this material supplies the sheet size. With no match the defaults
         ' 2800 x 2070 x 19 stay in place.
         Dim bpListPart As List(Of Panels) = (From part In cabPanelList
-                                             Where part.panelName = bpo
+                                             Where part.panelName = usePartMaterialMat
                                              Select part).ToList
 
         If bpListPart.Count > 0 Then
@@ -118,7 +117,7 @@ Partial Public Class partDisplay
         INI.Schreiben("Rohteil" & RohteileAnzahlInt, "Dateiname", usePartMaterialFile, cncOutPath & "\TC.nst")
         INI.Schreiben("Rohteil" & RohteileAnzahlInt, "PlattenAnzahl", "100", cncOutPath & "\TC.nst")
         INI.Schreiben("Rohteil" & RohteileAnzahlInt, "Lagerbez", "''", cncOutPath & "\TC.nst")
-        INI.Schreiben("Rohteil" & RohteileAnzahlInt, "Werkstoff", "'" & bpo & "'", cncOutPath & "\TC.nst")
+        INI.Schreiben("Rohteil" & RohteileAnzahlInt, "Werkstoff", "'" & usePartMaterialMat & "'", cncOutPath & "\TC.nst")
         ' Breite takes the raw length and Hoehe the raw width.
         INI.Schreiben("Rohteil" & RohteileAnzahlInt, "Breite", bpPlatteLaenge.ToString(), cncOutPath & "\TC.nst")
         INI.Schreiben("Rohteil" & RohteileAnzahlInt, "Hoehe", bpPlatteBreite.ToString(), cncOutPath & "\TC.nst")
