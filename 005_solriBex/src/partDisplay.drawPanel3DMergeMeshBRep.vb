@@ -305,7 +305,6 @@ Partial Public Class partDisplay
             Dim listPoints1 As List(Of Point3D)
             Dim listPoints2 As List(Of Point3D)
             Dim listPoints3 As List(Of Point3D)
-            Dim djk As Integer
             Dim searchPencilIDpart As String
             Dim searchPencil2IDpart As String
             Dim foundPencilID As Boolean
@@ -334,7 +333,6 @@ Partial Public Class partDisplay
             Dim pathYPos As Double
             Dim maxStickout As Double
             Dim counterValueCode As Double
-            Dim ddj As Integer
             Dim drillDepthCodeString As String
             Dim drillDiameterDepthTDC As vec3DTC
             Dim counterA As Integer
