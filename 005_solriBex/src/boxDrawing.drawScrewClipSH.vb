@@ -69,9 +69,9 @@ Partial Module boxDrawing
 
 
         Dim depSlit As Double = 11
-        Dim joytoothB As Double = 15
-        Dim joytoothb1 As Double = 9
-        Dim joytootht1 As Double = 10
+        Dim smallDepth As Double = 15
+        Dim bottomCut As Double = 9
+        Dim topCut As Double = 10
 
         'Draw Front
         myList.Add(New Line(0, 0, 0, len, 0, 0))
@@ -80,12 +80,12 @@ Partial Module boxDrawing
         ' must start where the previous one ended, or the Region cannot be built.
         myList.Add(New Line(len, 0, 0, len, 0, (width - 5) / 2))
         myList.Add(New Line(len, 0, (width - 5) / 2, len - 5, 0, (width - 5) / 2))
-        myList.Add(New Line(len - 5, 0, (width - 5) / 2, len - depSlit, 0, (width - 5) / 2 - joytootht1))
-        myList.Add(New Line(len - depSlit, 0, (width - 5) / 2 - joytootht1, len - joytoothB, 0, (width - 5) / 2 - joytoothb1))
-        myList.Add(New Line(len - joytoothB, 0, (width - 5) / 2 - joytoothb1, len - depSlit, 0, (width - 0) / 2 - 0))
-        myList.Add(New Line(len - depSlit, 0, (width - 0) / 2 - 0, len - joytoothB, 0, (width + 5) / 2 + joytoothb1))
-        myList.Add(New Line(len - joytoothB, 0, (width + 5) / 2 + joytoothb1, len - depSlit, 0, (width + 5) / 2 + joytootht1))
-        myList.Add(New Line(len - depSlit, 0, (width + 5) / 2 + joytootht1, len - 5, 0, (width + 5) / 2))
+        myList.Add(New Line(len - 5, 0, (width - 5) / 2, len - depSlit, 0, (width - 5) / 2 - topCut))
+        myList.Add(New Line(len - depSlit, 0, (width - 5) / 2 - topCut, len - smallDepth, 0, (width - 5) / 2 - bottomCut))
+        myList.Add(New Line(len - smallDepth, 0, (width - 5) / 2 - bottomCut, len - depSlit, 0, (width - 0) / 2 - 0))
+        myList.Add(New Line(len - depSlit, 0, (width - 0) / 2 - 0, len - smallDepth, 0, (width + 5) / 2 + bottomCut))
+        myList.Add(New Line(len - smallDepth, 0, (width + 5) / 2 + bottomCut, len - depSlit, 0, (width + 5) / 2 + topCut))
+        myList.Add(New Line(len - depSlit, 0, (width + 5) / 2 + topCut, len - 5, 0, (width + 5) / 2))
         myList.Add(New Line(len - 5, 0, (width + 5) / 2, len, 0, (width + 5) / 2))
         myList.Add(New Line(len, 0, (width + 5) / 2, len, 0, width))
         myList.Add(New Line(len, 0, width, 0, 0, width))
@@ -266,20 +266,20 @@ Partial Module boxDrawing
         End If
 
         Dim depSlit As Double = 11
-        Dim joytoothB As Double = 15
-        Dim joytoothb1 As Double = 9
-        Dim joytootht1 As Double = 10
+        Dim smallDepth As Double = 15
+        Dim bottomCut As Double = 9
+        Dim topCut As Double = 10
 
         'Draw Front
         myList.Add(New Line(0, 0, 0, len, 0, 0))
         myList.Add(New Line(len, 0, 0, len, 0, (width - 5) / 2))
         myList.Add(New Line(len, 0, (width - 5) / 2, len - 5, 0, (width - 5) / 2))
-        myList.Add(New Line(len - 5, 0, (width - 5) / 2, len - depSlit, 0, (width - 5) / 2 - joytootht1))
-        myList.Add(New Line(len - depSlit, 0, (width - 5) / 2 - joytootht1, len - joytoothB, 0, (width - 5) / 2 - joytoothb1))
-        myList.Add(New Line(len - joytoothB, 0, (width - 5) / 2 - joytoothb1, len - depSlit, 0, (width - 0) / 2 - 0))
-        myList.Add(New Line(len - depSlit, 0, (width - 0) / 2 - 0, len - joytoothB, 0, (width + 5) / 2 + joytoothb1))
-        myList.Add(New Line(len - joytoothB, 0, (width + 5) / 2 + joytoothb1, len - depSlit, 0, (width + 5) / 2 + joytootht1))
-        myList.Add(New Line(len - depSlit, 0, (width + 5) / 2 + joytootht1, len - 5, 0, (width + 5) / 2))
+        myList.Add(New Line(len - 5, 0, (width - 5) / 2, len - depSlit, 0, (width - 5) / 2 - topCut))
+        myList.Add(New Line(len - depSlit, 0, (width - 5) / 2 - topCut, len - smallDepth, 0, (width - 5) / 2 - bottomCut))
+        myList.Add(New Line(len - smallDepth, 0, (width - 5) / 2 - bottomCut, len - depSlit, 0, (width - 0) / 2 - 0))
+        myList.Add(New Line(len - depSlit, 0, (width - 0) / 2 - 0, len - smallDepth, 0, (width + 5) / 2 + bottomCut))
+        myList.Add(New Line(len - smallDepth, 0, (width + 5) / 2 + bottomCut, len - depSlit, 0, (width + 5) / 2 + topCut))
+        myList.Add(New Line(len - depSlit, 0, (width + 5) / 2 + topCut, len - 5, 0, (width + 5) / 2))
         myList.Add(New Line(len - 5, 0, (width + 5) / 2, len, 0, (width + 5) / 2))
         myList.Add(New Line(len, 0, (width + 5) / 2, len, 0, width))
         myList.Add(New Line(len, 0, width, 0, 0, width))
