@@ -48,8 +48,7 @@ Partial Public Module changeVarsUI
                                 ' "12,5" becomes 12.5. Val yields 0 for an empty or non-numeric
                                 ' value, and a tolerance of 0 makes every "< valGroove4" test
                                 ' below false, so no joining happens.
-                                Dim value2 As Double = Val(Replace(INI.Lesen("CNC", "JoinGrooveUpTo", iniTelteDex), ",", "."))
-                                valGroove4 = value2
+                                valGroove4 = Val(Replace(INI.Lesen("CNC", "JoinGrooveUpTo", iniTelteDex), ",", "."))
                                 If startPelraTo = True Then
                                     ' In startPelraTo mode the INI tolerance is ignored and grooves
                                     ' up to 99 apart are joined.

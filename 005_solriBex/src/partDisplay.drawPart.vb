@@ -429,8 +429,7 @@ Partial Public Class partDisplay
             End If
 
 
-            Dim HeaderNO As String = Lesen("CNC", "Export_Path", iniTelteDex)
-            tccncExportPath = HeaderNO
+            tccncExportPath = Lesen("CNC", "Export_Path", iniTelteDex)
 
             ' Flat output: with SortMaterial not "True" and NoSubDirectories "True", files go
             ' straight into Export_Path with no subfolder.
