@@ -174,11 +174,11 @@ Partial Module cabDrawing
             Next
         End If
         Dim cai As Integer = 0
-        Dim areaFilters As ck = Nothing
+        Dim areaFilters As ConnectionAreaFilter = Nothing
         ' cai counts the areas in list order and is passed as the index when an area and its
         ' connectors are drawn.
         For Each caItem As connectionAreas In cabParameterList(cabParameterActive).cabConnectionAreas
-            areaFilters = New ck(areaFilters)
+            areaFilters = New ConnectionAreaFilter(areaFilters)
             areaFilters.ca = caItem
             ' winkel receives the negated Y rotation of the rotated part of the pair in degrees.
             ' It is converted to radians only when the area is drawn.
@@ -472,7 +472,7 @@ Partial Module cabDrawing
             ' The parts backup can set a connector per end of part 1 in newConnectorsLeft/Right.
             ' "---" means no connector, and an empty or Nothing value keeps the connector chosen
             ' so far.
-            Dim cabEBL As List(Of cabPartsParameter) = cabPartsBackupList.Where(AddressOf areaFilters.caPparameterfi).ToList()
+            Dim cabEBL As List(Of cabPartsParameter) = cabPartsBackupList.Where(AddressOf areaFilters.matchesFirstPartSettings).ToList()
             Dim cabEBLblindChecked As Boolean = False
             ' The index is checked against the active list before part 2 is read from it. A blind
             ' partner (type 44) turns off the left-end override further down.
@@ -638,7 +638,7 @@ Partial Module cabDrawing
                 If cabParameterList(cabParameterActive).cabPartList(areaFilters.ca.connectionAreaPartID1).partLength < maxDepth Then
                     Dim tooBig As Boolean = False
                     Dim intAngle As Integer = areaFilters.ca.connectionAreaAngle
-                    Dim cecaList As List(Of connectionAreas) = cabParameterList(cabParameterActive).cabConnectionAreas.Where(AddressOf areaFilters.caaFi).ToList()
+                    Dim cecaList As List(Of connectionAreas) = cabParameterList(cabParameterActive).cabConnectionAreas.Where(AddressOf areaFilters.isOtherAreaOnFirstPart).ToList()
                     For Each ca3 As connectionAreas In cecaList
                         ' The length axis is whichever of lengthX, lengthY or lengthZ equals
                         ' partLength, tried in that order.
@@ -710,14 +710,14 @@ Partial Module cabDrawing
         'draw Einzelteile
         If cabParameterList(cabParameterActive).cabIndividualPartsList.Count > 0 Then
             Dim ypositionBottom As Double = 0
-            Dim singlePartFilters As cj = Nothing
+            Dim singlePartFilters As IndividualPartFilter = Nothing
             ' Each single-part record is split on ";". It needs at least 17 fields: name suffix,
             ' width, height, name, four veneer/surface names, four edge names, and the copy count
             ' in field 16.
             For Each s In cabParameterList(cabParameterActive).cabIndividualPartsList
                 ' singlePartFilters carries this record's names for the filter delegates used in the
                 ' lookups below.
-                singlePartFilters = New cj(singlePartFilters)
+                singlePartFilters = New IndividualPartFilter(singlePartFilters)
                 Dim einzelInfos() As String = Split(s, ";")
                 Dim strEinzelteil As String = strEinzelteilMarker & einzelInfos(0)
                 ' Val returns 0 for text that is not a number, so a bad width or height becomes 0
@@ -753,12 +753,12 @@ Partial Module cabDrawing
 
                 ' Only the first matching panel is used. Without a match the record is skipped
                 ' entirely and the next part is not moved along.
-                Dim einzelPanel As List(Of Panels) = cabPanelList.Where(AddressOf singlePartFilters.paneLstfi).ToList()
+                Dim einzelPanel As List(Of Panels) = cabPanelList.Where(AddressOf singlePartFilters.matchesPanel).ToList()
 
-                Dim einzelEL As List(Of Edges) = cabEdgeList.Where(AddressOf singlePartFilters.ediLstfi).ToList()
-                Dim einzelEO As List(Of Edges) = cabEdgeList.Where(AddressOf singlePartFilters.ediOstfi).ToList()
-                Dim einzelER As List(Of Edges) = cabEdgeList.Where(AddressOf singlePartFilters.ediRstfi).ToList()
-                Dim einzelEU As List(Of Edges) = cabEdgeList.Where(AddressOf singlePartFilters.ediUstfi).ToList()
+                Dim einzelEL As List(Of Edges) = cabEdgeList.Where(AddressOf singlePartFilters.matchesEdgeL).ToList()
+                Dim einzelEO As List(Of Edges) = cabEdgeList.Where(AddressOf singlePartFilters.matchesEdgeO).ToList()
+                Dim einzelER As List(Of Edges) = cabEdgeList.Where(AddressOf singlePartFilters.matchesEdgeR).ToList()
+                Dim einzelEU As List(Of Edges) = cabEdgeList.Where(AddressOf singlePartFilters.matchesEdgeU).ToList()
                 If einzelPanel.Count > 0 Then
                     Dim einzelMaterialName As String
                     Dim einzelColor As Color
@@ -778,7 +778,7 @@ Partial Module cabDrawing
                     Else
                         einzelMaterialName2 = einzelMaterialName
                     End If
-                    Dim einzelPartTypeList As List(Of PartTypes) = cabParameterList(cabParameterActive).partType.Where(AddressOf singlePartFilters.parType).ToList()
+                    Dim einzelPartTypeList As List(Of PartTypes) = cabParameterList(cabParameterActive).partType.Where(AddressOf singlePartFilters.matchesPartType).ToList()
                     Dim kpt As Integer
                     If einzelPartTypeList.Count = 0 Then
                         cabParameterList(cabParameterActive).partType.Add(New PartTypes(1, singlePartFilters.einzelName, einzelMaterialName, einzelPanel(0).panelThickness, 899))

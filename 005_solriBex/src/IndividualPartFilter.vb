@@ -2,7 +2,7 @@
 ''' Names of one single part (cabIndividualPartsList record) and the catalogue filters that find
 ''' its board, edges and part type (cabDrawing.drawEinzelteil).
 ''' </summary>
-Public Class cj
+Public Class IndividualPartFilter
     Public einzelName As String
     Public einzelEdgeL As String
     Public einzelEdgeO As String
@@ -10,7 +10,7 @@ Public Class cj
     Public einzelEdgeU As String
 
     ''' <summary>Starts with the names of the previous record (or empty ones).</summary>
-    Public Sub New(previous As cj)
+    Public Sub New(previous As IndividualPartFilter)
         If previous IsNot Nothing Then
             einzelName = previous.einzelName
             einzelEdgeL = previous.einzelEdgeL
@@ -20,22 +20,22 @@ Public Class cj
         End If
     End Sub
 
-    Public Function paneLstfi(p As Panels) As Boolean
+    Public Function matchesPanel(p As Panels) As Boolean
         Return p.panelName = einzelName
     End Function
-    Public Function ediLstfi(e As Edges) As Boolean
+    Public Function matchesEdgeL(e As Edges) As Boolean
         Return e.edgeName = einzelEdgeL
     End Function
-    Public Function ediOstfi(e As Edges) As Boolean
+    Public Function matchesEdgeO(e As Edges) As Boolean
         Return e.edgeName = einzelEdgeO
     End Function
-    Public Function ediRstfi(e As Edges) As Boolean
+    Public Function matchesEdgeR(e As Edges) As Boolean
         Return e.edgeName = einzelEdgeR
     End Function
-    Public Function ediUstfi(e As Edges) As Boolean
+    Public Function matchesEdgeU(e As Edges) As Boolean
         Return e.edgeName = einzelEdgeU
     End Function
-    Public Function parType(pt As PartTypes) As Boolean
+    Public Function matchesPartType(pt As PartTypes) As Boolean
         Return pt.partTypeName = einzelName
     End Function
 End Class
