@@ -403,7 +403,7 @@ Partial Public Class partDisplay
     ''' texture image comes from texturPath, and the RGB colour is used when there is none.
     ''' </summary>
     Private Sub drawTexture()
-        Dim selection As New ik
+        Dim selection As New PartMaterialChoice
         If PictureBox1.Image IsNot Nothing Then PictureBox1.Image.Dispose()
         If PictureBox2.Image IsNot Nothing Then PictureBox2.Image.Dispose()
         If PictureBox3.Image IsNot Nothing Then PictureBox3.Image.Dispose()
@@ -418,40 +418,40 @@ Partial Public Class partDisplay
 
         ' Each combo text is split on " - ", and the first part is the catalogue key, e.g. "A12 -
         ' White" gives {"A12", "White"}. A text without the separator gives a one-element array.
-        selection.bos = Split(ComboBoxEx2.Text, trennerDescription)
-        selection.bos(0).Trim()
-        selection.bot = Split(ComboBoxEx3.Text, trennerDescription)
-        selection.bot(0).Trim()
-        selection.bou = Split(ComboBoxEx4.Text, trennerDescription)
-        selection.bou(0).Trim()
+        selection.board = Split(ComboBoxEx2.Text, trennerDescription)
+        selection.board(0).Trim()
+        selection.veneerInside = Split(ComboBoxEx3.Text, trennerDescription)
+        selection.veneerInside(0).Trim()
+        selection.veneerOutside = Split(ComboBoxEx4.Text, trennerDescription)
+        selection.veneerOutside(0).Trim()
 
-        selection.bov = Split(ComboBoxEx6.Text, trennerDescription)
-        selection.bov(0).Trim()
-        selection.bow = Split(ComboBoxEx5.Text, trennerDescription)
-        selection.bow(0).Trim()
+        selection.surfaceInside = Split(ComboBoxEx6.Text, trennerDescription)
+        selection.surfaceInside(0).Trim()
+        selection.surfaceOutside = Split(ComboBoxEx5.Text, trennerDescription)
+        selection.surfaceOutside(0).Trim()
 
-        selection.box = Split(ComboBoxEx8.Text, trennerDescription)
-        selection.box(0).Trim(" "c)
-        selection.boy = Split(ComboBoxEx7.Text, trennerDescription)
-        selection.boy(0).Trim()
-        selection.boz = Split(ComboBoxEx9.Text, trennerDescription)
-        selection.boz(0).Trim()
-        selection.bpa = Split(ComboBoxEx10.Text, trennerDescription)
-        selection.bpa(0).Trim()
+        selection.edgeFront = Split(ComboBoxEx8.Text, trennerDescription)
+        selection.edgeFront(0).Trim(" "c)
+        selection.edgeBack = Split(ComboBoxEx7.Text, trennerDescription)
+        selection.edgeBack(0).Trim()
+        selection.edgeLeft = Split(ComboBoxEx9.Text, trennerDescription)
+        selection.edgeLeft(0).Trim()
+        selection.edgeRight = Split(ComboBoxEx10.Text, trennerDescription)
+        selection.edgeRight(0).Trim()
 
 
         ' Each catalogue list is filtered by a predicate on selection. Only the first match of
         ' each list is used below.
-        Dim Materials = cabPanelList.Where(AddressOf selection.bpb).ToList
-        Dim SurfacesInsideSelect = cabSurfaceList.Where(AddressOf selection.bpc).ToList
-        Dim SurfacesOutsideSelect = cabSurfaceList.Where(AddressOf selection.bpd).ToList
-        Dim VeneersInsideSelect = cabVeneerList.Where(AddressOf selection.bpe).ToList
-        Dim VeneersOutsideSelect = cabVeneerList.Where(AddressOf selection.bpf).ToList
+        Dim Materials = cabPanelList.Where(AddressOf selection.matchesBoard).ToList
+        Dim SurfacesInsideSelect = cabSurfaceList.Where(AddressOf selection.matchesSurfaceInside).ToList
+        Dim SurfacesOutsideSelect = cabSurfaceList.Where(AddressOf selection.matchesSurfaceOutside).ToList
+        Dim VeneersInsideSelect = cabVeneerList.Where(AddressOf selection.matchesVeneerInside).ToList
+        Dim VeneersOutsideSelect = cabVeneerList.Where(AddressOf selection.matchesVeneerOutside).ToList
 
-        Dim EdgesInsideSelect = cabEdgeList.Where(AddressOf selection.bpg).ToList
-        Dim EdgesTopSelect = cabEdgeList.Where(AddressOf selection.bph).ToList
-        Dim EdgesBackSelect = cabEdgeList.Where(AddressOf selection.bpi).ToList
-        Dim EdgesFrontSelect = cabEdgeList.Where(AddressOf selection.bpj).ToList
+        Dim EdgesInsideSelect = cabEdgeList.Where(AddressOf selection.matchesEdgeLeft).ToList
+        Dim EdgesTopSelect = cabEdgeList.Where(AddressOf selection.matchesEdgeRight).ToList
+        Dim EdgesBackSelect = cabEdgeList.Where(AddressOf selection.matchesEdgeBack).ToList
+        Dim EdgesFrontSelect = cabEdgeList.Where(AddressOf selection.matchesEdgeFront).ToList
         Dim isSurface As Boolean = True
         Dim isVeneer As Boolean = True
 

@@ -467,8 +467,8 @@ Partial Public Class partDisplay
     Private Sub writeBetternestMat(usePartMaterialFile As String, usePartMaterialMat As String)
 
 
-        Dim im As New im
-        im.bpm = usePartMaterialMat
+        Dim im As New NestingMaterialFilter
+        im.materialName = usePartMaterialMat
         ' Doubled backslashes in the path are collapsed. For example, "C:\\a\\b.mat" becomes
         ' "C:\a\b.mat".
         usePartMaterialFile = Replace(usePartMaterialFile, "\\", "\")
@@ -487,7 +487,7 @@ Partial Public Class partDisplay
         End If
 
         ' Only the first matching panel supplies size, thickness and grain.
-        Dim usePanelList As List(Of Panels) = cabPanelList.Where(AddressOf im.bpn).ToList
+        Dim usePanelList As List(Of Panels) = cabPanelList.Where(AddressOf im.matchesMaterial).ToList
 
         If usePanelList.Count > 0 Then
 
@@ -510,7 +510,7 @@ Partial Public Class partDisplay
         appendToFile(usePartMaterialFile, ";EXEVERSION=5.5.2.142[HOPS.exe]")
         appendToFile(usePartMaterialFile, ";MAKROTYP=0")
         appendToFile(usePartMaterialFile, ";BILD=")
-        appendToFile(usePartMaterialFile, ";INFO=" & im.bpm)
+        appendToFile(usePartMaterialFile, ";INFO=" & im.materialName)
         appendToFile(usePartMaterialFile, ";WZGV=")
         appendToFile(usePartMaterialFile, ";WZGVCONFIG=")
         appendToFile(usePartMaterialFile, ";MASCHINE=")
@@ -538,7 +538,7 @@ Partial Public Class partDisplay
         appendToFile(usePartMaterialFile, "   Richtung := 0;")
         appendToFile(usePartMaterialFile, "   Randabstand := " & saummass & ";")
         appendToFile(usePartMaterialFile, "   WendenUmAchse := 0;")
-        appendToFile(usePartMaterialFile, "   Material := '" & im.bpm & "';")
+        appendToFile(usePartMaterialFile, "   Material := '" & im.materialName & "';")
         appendToFile(usePartMaterialFile, "START")
         ' The finished part uses the DX, DY and DZ values declared in the VARS block above.
         appendToFile(usePartMaterialFile, "Fertigteil (DX,DY,DZ,0,0,0,0,0,'',0,0,0)")

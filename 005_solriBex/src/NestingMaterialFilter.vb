@@ -2,10 +2,10 @@
 ''' The board material of a nesting export (partDisplay.writeBetternestMat) and the filter that
 ''' finds it in the board catalogue.
 ''' </summary>
-Public Class im
-    Public bpm As String
+Public Class NestingMaterialFilter
+    Public materialName As String
 
-    Public Function bpn(p As Panels) As Boolean
-        Return p.panelName = bpm
+    Public Function matchesMaterial(p As Panels) As Boolean
+        Return p.panelName = materialName
     End Function
 End Class
