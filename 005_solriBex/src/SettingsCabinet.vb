@@ -1532,61 +1532,61 @@ Public Class SettingsCabinet
             ViewportLayout1.Entities.Add(msh, 0, Color.FromArgb(50, 255, 0, 0))
 
             ' **** Footnaehrungen links *******************************************************
-            Dim israel As Mesh
+            Dim hole As Mesh
             ' Each hole is a cylinder of radius 4 and length 13. The quarter turn about Y lays it
             ' along X, and placed at x = 6 it ends at x = 19, so it is drilled 13 deep from the
             ' inner face of the left side.
-            israel = Mesh.CreateCylinder(4, 13, 8)
-            israel.Rotate(System.Math.PI / 2, New Vector3D(0, 1, 0))
+            hole = Mesh.CreateCylinder(4, 13, 8)
+            hole.Rotate(System.Math.PI / 2, New Vector3D(0, 1, 0))
             ' The front row sits at y = 37, 19 plus 18 from the front edge, starting at z = 80.
-            israel.Translate(6, 19 + 18, 80)
-            israel.EntityData = New partDetails(0, 0, "lr", 0, 0, 0, 0, 0, 0, 0, 0)
-            ViewportLayout1.Entities.Add(israel, 0, Color.Aqua)
+            hole.Translate(6, 19 + 18, 80)
+            hole.EntityData = New partDetails(0, 0, "lr", 0, 0, 0, 0, 0, 0, 0, 0)
+            ViewportLayout1.Entities.Add(hole, 0, Color.Aqua)
 
-            israel = Mesh.CreateCylinder(4, 13, 8)
-            israel.Rotate(System.Math.PI / 2, New Vector3D(0, 1, 0))
+            hole = Mesh.CreateCylinder(4, 13, 8)
+            hole.Rotate(System.Math.PI / 2, New Vector3D(0, 1, 0))
             ' Holes follow each other at 32 spacing: z = 80, 112, 144, 176.
-            israel.Translate(6, 19 + 18, 80 + 32)
-            israel.EntityData = New partDetails(0, 0, "lr", 0, 0, 0, 0, 0, 0, 0, 0)
-            ViewportLayout1.Entities.Add(israel, 0, Color.Aqua)
+            hole.Translate(6, 19 + 18, 80 + 32)
+            hole.EntityData = New partDetails(0, 0, "lr", 0, 0, 0, 0, 0, 0, 0, 0)
+            ViewportLayout1.Entities.Add(hole, 0, Color.Aqua)
 
-            israel = Mesh.CreateCylinder(4, 13, 8)
-            israel.Rotate(System.Math.PI / 2, New Vector3D(0, 1, 0))
-            israel.Translate(6, 19 + 18, 80 + 32 + 32)
-            israel.EntityData = New partDetails(0, 0, "lr", 0, 0, 0, 0, 0, 0, 0, 0)
-            ViewportLayout1.Entities.Add(israel, 0, Color.Aqua)
+            hole = Mesh.CreateCylinder(4, 13, 8)
+            hole.Rotate(System.Math.PI / 2, New Vector3D(0, 1, 0))
+            hole.Translate(6, 19 + 18, 80 + 32 + 32)
+            hole.EntityData = New partDetails(0, 0, "lr", 0, 0, 0, 0, 0, 0, 0, 0)
+            ViewportLayout1.Entities.Add(hole, 0, Color.Aqua)
 
-            israel = Mesh.CreateCylinder(4, 13, 8)
-            israel.Rotate(System.Math.PI / 2, New Vector3D(0, 1, 0))
-            israel.Translate(6, 19 + 18, 80 + 32 + 32 + 32)
-            israel.EntityData = New partDetails(0, 0, "lr", 0, 0, 0, 0, 0, 0, 0, 0)
-            ViewportLayout1.Entities.Add(israel, 0, Color.Aqua)
+            hole = Mesh.CreateCylinder(4, 13, 8)
+            hole.Rotate(System.Math.PI / 2, New Vector3D(0, 1, 0))
+            hole.Translate(6, 19 + 18, 80 + 32 + 32 + 32)
+            hole.EntityData = New partDetails(0, 0, "lr", 0, 0, 0, 0, 0, 0, 0, 0)
+            ViewportLayout1.Entities.Add(hole, 0, Color.Aqua)
 
             ' **** Footnaehrungen rechts links  *******************************************************
-            israel = Mesh.CreateCylinder(4, 13, 8)
-            israel.Rotate(System.Math.PI / 2, New Vector3D(0, 1, 0))
+            hole = Mesh.CreateCylinder(4, 13, 8)
+            hole.Rotate(System.Math.PI / 2, New Vector3D(0, 1, 0))
             ' The back row matches the front row at y = 450, 50 from the back edge.
-            israel.Translate(6, 500 - 50, 80)
-            israel.EntityData = New partDetails(0, 0, "lr", 0, 0, 0, 0, 0, 0, 0, 0)
-            ViewportLayout1.Entities.Add(israel, 0, Color.Aqua)
+            hole.Translate(6, 500 - 50, 80)
+            hole.EntityData = New partDetails(0, 0, "lr", 0, 0, 0, 0, 0, 0, 0, 0)
+            ViewportLayout1.Entities.Add(hole, 0, Color.Aqua)
 
-            israel = Mesh.CreateCylinder(4, 13, 8)
-            israel.Rotate(System.Math.PI / 2, New Vector3D(0, 1, 0))
-            israel.Translate(6, 500 - 50, 80 + 32)
-            israel.EntityData = New partDetails(0, 0, "lr", 0, 0, 0, 0, 0, 0, 0, 0)
-            ViewportLayout1.Entities.Add(israel, 0, Color.Aqua)
+            hole = Mesh.CreateCylinder(4, 13, 8)
+            hole.Rotate(System.Math.PI / 2, New Vector3D(0, 1, 0))
+            hole.Translate(6, 500 - 50, 80 + 32)
+            hole.EntityData = New partDetails(0, 0, "lr", 0, 0, 0, 0, 0, 0, 0, 0)
+            ViewportLayout1.Entities.Add(hole, 0, Color.Aqua)
 
-            israel = Mesh.CreateCylinder(4, 13, 8)
-            israel.Rotate(System.Math.PI / 2, New Vector3D(0, 1, 0))
-            israel.Translate(6, 500 - 50, 80 + 32 + 32)
-            israel.EntityData = New partDetails(0, 0, "lr", 0, 0, 0, 0, 0, 0, 0, 0)
-            ViewportLayout1.Entities.Add(israel, 0, Color.Aqua)
+            hole = Mesh.CreateCylinder(4, 13, 8)
+            hole.Rotate(System.Math.PI / 2, New Vector3D(0, 1, 0))
+            hole.Translate(6, 500 - 50, 80 + 32 + 32)
+            hole.EntityData = New partDetails(0, 0, "lr", 0, 0, 0, 0, 0, 0, 0, 0)
+            ViewportLayout1.Entities.Add(hole, 0, Color.Aqua)
 
-            israel = Mesh.CreateCylinder(4, 13, 8)
-            israel.Rotate(System.Math.PI / 2, New Vector3D(0, 1, 0))
-            israel.Translate(6, 500 - 50, 80 + 32 + 32 + 32)
-            israel.EntityData = New partDetails(0, 0, "lr", 0, 0, 0, 0, 0, 0, 0, 0)
-            ViewportLayout1.Entities.Add(israel, 0, Color.Aqua)
+            hole = Mesh.CreateCylinder(4, 13, 8)
+            hole.Rotate(System.Math.PI / 2, New Vector3D(0, 1, 0))
+            hole.Translate(6, 500 - 50, 80 + 32 + 32 + 32)
+            hole.EntityData = New partDetails(0, 0, "lr", 0, 0, 0, 0, 0, 0, 0, 0)
+            ViewportLayout1.Entities.Add(hole, 0, Color.Aqua)
 
             '**********************************************************************************************************************************************
             ' Pfeile tiefekoordinaten zentriert  ********** 
