@@ -138,7 +138,6 @@ Partial Public Class SlidingDoorDetails
         ViewportLayout1.Entities.Clear()
 
         drawHingeDetails()
-        Dim tty As Integer = ViewportLayout1.Entities.Count
     End Sub
 
     Public Sub takeTextFromTextBox(ByVal valFromText As Double)
