@@ -42,11 +42,10 @@ Partial Public Module PelraTo
                 Dim ober As String = ""
                 Dim typ As String = ""
 
-                Dim bdn As String = ""
+                Dim boden As String = ""
 
-                Dim sfl As String = ""
-                Dim spg As String = ""
-                Dim ladems As String = ""
+                Dim siphon As String = ""
+                Dim oeffnung As String = ""
                 Dim griff As String = ""
 
                 Dim objAnz As Integer = objektNummern.Count
@@ -71,7 +70,7 @@ Partial Public Module PelraTo
 
                             If tmpObj.matTyp = "Boden" Then
 
-                                bdn = tmpObj.matPreis
+                                boden = tmpObj.matPreis
                                 matBildPfad = objektBildPfad & tmpObj.matText & ".jpg"
                                 If Not tmpObj.matText.Contains("9mm") And Not tmpObj.matText.Contains("9 mm") Then
                                 Else
@@ -103,7 +102,7 @@ Partial Public Module PelraTo
 
                             ElseIf tmpObj.matTyp = "Siphonausschnitt" Then
 
-                                spg = tmpObj.matPreis
+                                siphon = tmpObj.matPreis
 
                             ElseIf tmpObj.matTyp = "Typ" Then
 
@@ -111,7 +110,7 @@ Partial Public Module PelraTo
 
                             ElseIf tmpObj.matTyp = "Öffnung / Schließung" Then
 
-                                ladems = tmpObj.matPreis
+                                oeffnung = tmpObj.matPreis
 
                             Else
 
@@ -135,13 +134,13 @@ Partial Public Module PelraTo
                 equStr = Replace(equStr, "$Holzart$", holzArt)
                 equStr = Replace(equStr, "$Oberfläche$", ober)
                 equStr = Replace(equStr, "$Typ$", typ)
-                equStr = Replace(equStr, "$Boden$", bdn)
+                equStr = Replace(equStr, "$Boden$", boden)
                 equStr = Replace(equStr, "$Grifffräsung$", griff)
-                equStr = Replace(equStr, "$Siphonausschnitt$", spg)
+                equStr = Replace(equStr, "$Siphonausschnitt$", siphon)
                 ' The value of type "Öffnung / Schließung" fills the placeholder $Öffnung$, so
                 ' formulas must use that shorter name.
-                equStr = Replace(equStr, "$Öffnung$", ladems)
-                equStr = Replace(equStr, "$Boden$", bdn)
+                equStr = Replace(equStr, "$Öffnung$", oeffnung)
+                equStr = Replace(equStr, "$Boden$", boden)
 
                 ' jetzt equ auswerten
                 tmpPreis = cabMath.solveEquation(equStr)
