@@ -137,7 +137,7 @@ PauseAbbrechen:
 
         Dim inputlines As IO.StreamReader
         Dim line, lineAr(), linePartAr(), importText As String
-        Dim numb0 As Integer
+        Dim lineIndex As Integer
         Dim tempAreaWidth, seitenCabinetWidth, seitenCabinetHeight, seitenCabinetDepth, DurchgangTiefe As Double
         Dim anglez As Double
 
@@ -254,18 +254,18 @@ PauseAbbrechen:
                 End If
 
                 If lineAr.Length > 2 Then
-                    numb0 = 0
+                    lineIndex = 0
 
                     'Fächer abarbeiten:
                     For Each line In lineAr
 
-                        ' The numb0 < lineAr.Length - 1 check keeps numb0 + 1 inside the array. A
+                        ' The lineIndex < lineAr.Length - 1 check keeps lineIndex + 1 inside the array. A
                         ' "]" followed by a chunk containing "Boards:" starts a sub-area.
-                        If line = "]" And numb0 < lineAr.Length - 1 Then
+                        If line = "]" And lineIndex < lineAr.Length - 1 Then
 
-                            If lineAr(numb0 + 1).Contains("Boards:") = True Then
+                            If lineAr(lineIndex + 1).Contains("Boards:") = True Then
 
-                                linePartAr = Split(lineAr(numb0 + 1), ",")
+                                linePartAr = Split(lineAr(lineIndex + 1), ",")
                                 ' Sub-area sizes start from the main cabinet's values, so fields
                                 ' missing from a sub-area inherit them.
                                 Dim seitenCabinetWidthZwischen As Double = seitenCabinetWidth
@@ -280,25 +280,25 @@ PauseAbbrechen:
                                     ' starts at 14.
                                     If linePartAr(0).StartsWith("CabinetWidth:") = True Then
                                         seitenCabinetWidthZwischen = cabMath.valFromString(Mid(linePartAr(0), 14))
-                                        lineAr(numb0 + 1) = Replace(lineAr(numb0 + 1), linePartAr(0) + ",", "")
+                                        lineAr(lineIndex + 1) = Replace(lineAr(lineIndex + 1), linePartAr(0) + ",", "")
                                     End If
 
                                     If linePartAr(1).StartsWith("CabinetHeight:") = True Then
                                         seitenCabinetHeightZwischen = cabMath.valFromString(Mid(linePartAr(1), 15))
-                                        lineAr(numb0 + 1) = Replace(lineAr(numb0 + 1), linePartAr(1) + ",", "")
+                                        lineAr(lineIndex + 1) = Replace(lineAr(lineIndex + 1), linePartAr(1) + ",", "")
                                     End If
 
                                     If linePartAr(2).StartsWith("CabinetDepth:") = True Then
                                         seitenCabinetDepthZwischen = cabMath.valFromString(Mid(linePartAr(2), 14))
-                                        lineAr(numb0 + 1) = Replace(lineAr(numb0 + 1), linePartAr(2) + ",", "")
+                                        lineAr(lineIndex + 1) = Replace(lineAr(lineIndex + 1), linePartAr(2) + ",", "")
                                     End If
 
                                     If linePartAr(3).StartsWith("BackSideThickness:") = True Then
                                         DurchgangTiefeZwischen = cabMath.valFromString(Mid(linePartAr(3), 19))
-                                        lineAr(numb0 + 1) = Replace(lineAr(numb0 + 1), linePartAr(3) + ",", "")
+                                        lineAr(lineIndex + 1) = Replace(lineAr(lineIndex + 1), linePartAr(3) + ",", "")
                                     End If
 
-                                    lineAr(numb0 + 1) = Replace(lineAr(numb0 + 1), "Boards:", "") + ",MaterialRWThickness:" + CStr(DurchgangTiefeZwischen)
+                                    lineAr(lineIndex + 1) = Replace(lineAr(lineIndex + 1), "Boards:", "") + ",MaterialRWThickness:" + CStr(DurchgangTiefeZwischen)
                                 End If
 
                                 anglez = 0
@@ -326,21 +326,21 @@ PauseAbbrechen:
                                 If linePartAr.Length > 9 Then
                                     If linePartAr(4).StartsWith("X:") = True Then
                                         globalVars.cabParameterList.Item(globalVars.cabParameterActive).cabPosRotText = CStr(cabMath.valFromString(Mid(linePartAr(4), 3)))
-                                        lineAr(numb0 + 1) = Replace(lineAr(numb0 + 1), linePartAr(4) + ",", "")
+                                        lineAr(lineIndex + 1) = Replace(lineAr(lineIndex + 1), linePartAr(4) + ",", "")
                                     End If
                                     If linePartAr(5).StartsWith("Y:") = True Then
                                         globalVars.cabParameterList.Item(globalVars.cabParameterActive).cabPosRotText = globalVars.cabParameterList.Item(globalVars.cabParameterActive).cabPosRotText + "/" + CStr(cabMath.valFromString(Mid(linePartAr(5), 3)))
-                                        lineAr(numb0 + 1) = Replace(lineAr(numb0 + 1), linePartAr(5) + ",", "")
+                                        lineAr(lineIndex + 1) = Replace(lineAr(lineIndex + 1), linePartAr(5) + ",", "")
                                     End If
                                     If linePartAr(6).StartsWith("Z:") = True Then
                                         globalVars.cabParameterList.Item(globalVars.cabParameterActive).cabPosRotText = globalVars.cabParameterList.Item(globalVars.cabParameterActive).cabPosRotText + "/" + CStr(cabMath.valFromString(Mid(linePartAr(6), 3)))
-                                        lineAr(numb0 + 1) = Replace(lineAr(numb0 + 1), linePartAr(6) + ",", "")
+                                        lineAr(lineIndex + 1) = Replace(lineAr(lineIndex + 1), linePartAr(6) + ",", "")
                                     End If
                                 End If
 
                                 If globalVars.cabParameterList.Item(globalVars.cabParameterActive).cabAlsaVia24String Is Nothing = False Then globalVars.cabParameterList.Item(globalVars.cabParameterActive).cabAlsaVia24String.Clear()
 
-                                lineAr(numb0 + 1) = Replace(lineAr(numb0 + 1), "Boards:", "")
+                                lineAr(lineIndex + 1) = Replace(lineAr(lineIndex + 1), "Boards:", "")
 
                                 globalVars.cabParameterList.Item(globalVars.cabParameterActive).cabAngleZprop = anglez
 
@@ -355,7 +355,7 @@ PauseAbbrechen:
                                 End If
                                 globalVars.cabParameterList.Item(globalVars.cabParameterActive).cabDetailTopRightprop = 24
 
-                            End If 'lineAr(numb0 + 1).Contains("Boards:") = True Then
+                            End If 'lineAr(lineIndex + 1).Contains("Boards:") = True Then
 
                         ElseIf line.Length > 10 Then
 
@@ -370,10 +370,10 @@ PauseAbbrechen:
                             globalVars.cabParameterList.Item(globalVars.cabParameterActive).cabAlsaVia24String.Add(line)
                         End If
 
-                        ' numb0 stands in for the For Each index, so it must advance for every
-                        ' element, skipped ones included. Edits to lineAr(numb0 + 1) take effect
+                        ' lineIndex stands in for the For Each index, so it must advance for every
+                        ' element, skipped ones included. Edits to lineAr(lineIndex + 1) take effect
                         ' because the next pass reads that element.
-                        numb0 += 1
+                        lineIndex += 1
                     Next
 
                 End If 'lineAr.Length > 2 Then

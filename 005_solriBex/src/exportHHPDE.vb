@@ -525,9 +525,9 @@ Module exportHHPDE
 
                     ' Unlike the HHPDE import, a matching panel is updated here. Its description
                     ' and rotation stay unchanged.
-                    Dim liPa As List(Of Panels) = cabPanelList.Where(Function(a) a.panelName = nRoh1).ToList
+                    Dim matchingPanels As List(Of Panels) = cabPanelList.Where(Function(a) a.panelName = nRoh1).ToList
 
-                    If liPa.Count = 0 Then
+                    If matchingPanels.Count = 0 Then
                         cabPanelList.Add(New Panels)
 
                         cabPanelList.Last.panelName = nRoh1
@@ -538,10 +538,10 @@ Module exportHHPDE
                         cabPanelList.Last.panelPriceSQM = valFromString(nOX1)
                         cabPanelList.Last.panelRotateable = 0
                     Else
-                        liPa.Last.panelThickness = valFromString(nDec1)
-                        liPa.Last.panelRawLength = valFromString(nL1)
-                        liPa.Last.panelRawWidth = valFromString(nW1)
-                        liPa.Last.panelPriceSQM = valFromString(nOX1)
+                        matchingPanels.Last.panelThickness = valFromString(nDec1)
+                        matchingPanels.Last.panelRawLength = valFromString(nL1)
+                        matchingPanels.Last.panelRawWidth = valFromString(nW1)
+                        matchingPanels.Last.panelPriceSQM = valFromString(nOX1)
                     End If
                 End If
 

@@ -129,45 +129,45 @@ Module hops
     ''' 700. Y and Z are kept, so the path direction reverses.
     ''' </summary>
     Sub writeContour(ByVal w As StreamWriter, fromBelow As Integer)
-        Dim ptmy As Double
+        Dim pointX As Double
         ' neu aufgebaut wegen drehung gegen uhrzeigersinn... bei bodenseits geht es im Uhrzeigersinn
         For i As Integer = 0 To partDisplay.partCNC.partPolygonBottom.Count - 1
-            ptmy = partDisplay.partCNC.partPolygonBottom(i).x
+            pointX = partDisplay.partCNC.partPolygonBottom(i).x
             'drehung gegen uhrzeigersinn bei Ansicht hinter Maschine
-            If fromBelow = 1 Then ptmy = partDisplay.partCNC.lengthXprop - ptmy
+            If fromBelow = 1 Then pointX = partDisplay.partCNC.lengthXprop - pointX
 
             ' Needs at least two polygon points, because index 1 is read. If point 1 is a straight
             ' point (type 0), point 0 is written as the KB3dg start, and the contour is closed
             ' after the loop.
             If i = 0 And partDisplay.partCNC.partPolygonBottom(1).type = 0 Then
-                ptmy = partDisplay.partCNC.partPolygonBottom(i).x
+                pointX = partDisplay.partCNC.partPolygonBottom(i).x
                 'drehung gegen uhrzeigersinn bei Ansicht hinter Maschine
-                If fromBelow = 1 Then ptmy = partDisplay.partCNC.lengthXprop - ptmy
+                If fromBelow = 1 Then pointX = partDisplay.partCNC.lengthXprop - pointX
 
-                w.WriteLine("CALL KB3dg ( VAL X:=" & Replace(ptmy.ToString, ",", ".") & ",Y:=" & Replace(partDisplay.partCNC.partPolygonBottom(i).y.ToString, ",", ".") & ",Z:=" & Replace(partDisplay.partCNC.partPolygonBottom(i).z.ToString, ",", ".") & ")")
+                w.WriteLine("CALL KB3dg ( VAL X:=" & Replace(pointX.ToString, ",", ".") & ",Y:=" & Replace(partDisplay.partCNC.partPolygonBottom(i).y.ToString, ",", ".") & ",Z:=" & Replace(partDisplay.partCNC.partPolygonBottom(i).z.ToString, ",", ".") & ")")
             Else
                 ' A type 1 point is not written itself. It marks an arc, so the next point is
                 ' written as KG03 and the loop index skips past it. A type 1 point therefore must
                 ' not be the last one.
                 If partDisplay.partCNC.partPolygonBottom(i).type = 1 Then
                     i = i + 1
-                    ptmy = partDisplay.partCNC.partPolygonBottom(i).x
+                    pointX = partDisplay.partCNC.partPolygonBottom(i).x
                     'drehung Uhrzeigersinn bei Ansicht innen an Maschine
-                    If fromBelow = 1 Then ptmy = partDisplay.partCNC.lengthXprop - partDisplay.partCNC.partPolygonBottom(i).x
+                    If fromBelow = 1 Then pointX = partDisplay.partCNC.lengthXprop - partDisplay.partCNC.partPolygonBottom(i).x
                     ' drehung da gegen uhrzeigersinn...
-                    w.WriteLine("KG03 (''," & Replace(ptmy.ToString, ",", ".") & "," & Replace(partDisplay.partCNC.partPolygonBottom(i).y.ToString, ",", ".") & "," & Replace(partDisplay.partCNC.partPolygonBottom(i).z.ToString, ",", ".") & ",'')")
+                    w.WriteLine("KG03 (''," & Replace(pointX.ToString, ",", ".") & "," & Replace(partDisplay.partCNC.partPolygonBottom(i).y.ToString, ",", ".") & "," & Replace(partDisplay.partCNC.partPolygonBottom(i).z.ToString, ",", ".") & ",'')")
                 Else
-                    w.WriteLine("KG01 (''," & Replace(ptmy.ToString, ",", ".") & "," & Replace(partDisplay.partCNC.partPolygonBottom(i).y.ToString, ",", ".") & "," & Replace(partDisplay.partCNC.partPolygonBottom(i).z.ToString, ",", ".") & ",'')")
+                    w.WriteLine("KG01 (''," & Replace(pointX.ToString, ",", ".") & "," & Replace(partDisplay.partCNC.partPolygonBottom(i).y.ToString, ",", ".") & "," & Replace(partDisplay.partCNC.partPolygonBottom(i).z.ToString, ",", ".") & ",'')")
                 End If
             End If
         Next
         ' Returns to point 0 with a straight move, closing the contour that began at the KB3dg
         ' start.
         If partDisplay.partCNC.partPolygonBottom(1).type = 0 Then
-            ptmy = partDisplay.partCNC.partPolygonBottom(0).x
+            pointX = partDisplay.partCNC.partPolygonBottom(0).x
             'drehung gegen uhrzeigersinn bei Ansicht hinter Maschine
-            If fromBelow = 1 Then ptmy = partDisplay.partCNC.lengthXprop - ptmy
-            w.WriteLine("KG01 (''," & Replace(ptmy.ToString, ",", ".") & "," & Replace(partDisplay.partCNC.partPolygonBottom(0).y.ToString, ",", ".") & "," & Replace(partDisplay.partCNC.partPolygonBottom(0).z.ToString, ",", ".") & ",'')")
+            If fromBelow = 1 Then pointX = partDisplay.partCNC.lengthXprop - pointX
+            w.WriteLine("KG01 (''," & Replace(pointX.ToString, ",", ".") & "," & Replace(partDisplay.partCNC.partPolygonBottom(0).y.ToString, ",", ".") & "," & Replace(partDisplay.partCNC.partPolygonBottom(0).z.ToString, ",", ".") & ",'')")
         End If
 
     End Sub
