@@ -1,8 +1,8 @@
 Imports System
 Module exportPelvaTor
     ''' <summary>
-    ''' This writer is shared by nt and drawTRShape. drawTRShape may only run while nt has the file
-    ''' open.
+    ''' This writer is shared by renderScene and drawTRShape. drawTRShape may only run while
+    ''' renderScene has the file open.
     ''' </summary>
     Private fso As System.IO.FileStream
     Private wo As System.IO.StreamWriter
@@ -14,7 +14,7 @@ Module exportPelvaTor
     ''' Writes the whole scene (camera, five lights, then every cabinet's parts) to OGL.xml and
     ''' starts PelvaTor.exe on it.
     ''' </summary>
-    Public Sub nt()
+    Public Sub renderScene()
 
 
         Dim LightID As Integer = 1

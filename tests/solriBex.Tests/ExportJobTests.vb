@@ -205,7 +205,7 @@ Public Class ExportJobTests
         StartWithDrawnCabinet()
         Dim scene As String = Path.Combine(Application.StartupPath, "PelvaTor", "OGL.xml")
 
-        exportPelvaTor.nt()
+        exportPelvaTor.renderScene()
 
         Dim xml As String = File.ReadAllText(scene)
         Assert.StartsWith("<Session>", xml)

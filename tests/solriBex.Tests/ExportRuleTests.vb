@@ -48,7 +48,7 @@ Public Class ExportRuleTests
 
         exportOSD.exportAllCabParts(Path.Combine(dir, "osd.stk"))
         exportARDIS.exportAllCabParts(Path.Combine(dir, "ardis.stk"))
-        exportPelvaTor.nt()
+        exportPelvaTor.renderScene()
         Dim scene As String = Path.Combine(Application.StartupPath, "PelvaTor", "OGL.xml")
         ExportJobTests.SawAndEndedProcess("PelvaTor.exe", "-o", scene)
 
