@@ -106,7 +106,7 @@ Partial Public Class FreePattern
                 ' Centre of the front face: X and Z halfway across the box, Y at BoxMin.Y.
                 ' Example: box min (0, 0, 0) and size (500, 19, 700) give (250, 0, 350), and the
                 ' back arrow below gets (250, 19, 350).
-                cylezArrows.Translate(CType(entTemp, Entity).BoxMin.X + CType(entTemp, Entity).BoxSize.X / 2, CType(entTemp, Entity).BoxMin.Y, CType(entTemp, Entity).BoxMin.Z + CType(entTemp, Entity).BoxSize.Z / 2)
+                cylezArrows.Translate(entTemp.BoxMin.X + entTemp.BoxSize.X / 2, entTemp.BoxMin.Y, entTemp.BoxMin.Z + entTemp.BoxSize.Z / 2)
                 ' The tag is "arrow" plus the part name plus a face suffix (F, B, BO, TO, LE, RI),
                 ' so each arrow records its part name and face.
                 cylezArrows.EntityData = New partDetails(0, 0, "arrow" & partDetailsBlock.partNameprop & "F", 0, 0, 0, 0, 0, 0, 0, 0)
@@ -118,7 +118,7 @@ Partial Public Class FreePattern
                 'pfeil hinten
                 cylezArrows = Mesh.CreateArrow(10, 50, 15, 20, 8)
                 cylezArrows.Rotate(Math.PI / 2, New Vector3D(0, 0, 1))
-                cylezArrows.Translate(CType(entTemp, Entity).BoxMin.X + CType(entTemp, Entity).BoxSize.X / 2, CType(entTemp, Entity).BoxMin.Y + CType(entTemp, Entity).BoxSize.Y, CType(entTemp, Entity).BoxMin.Z + CType(entTemp, Entity).BoxSize.Z / 2)
+                cylezArrows.Translate(entTemp.BoxMin.X + entTemp.BoxSize.X / 2, entTemp.BoxMin.Y + entTemp.BoxSize.Y, entTemp.BoxMin.Z + entTemp.BoxSize.Z / 2)
                 cylezArrows.EntityData = New partDetails(0, 0, "arrow" & partDetailsBlock.partNameprop & "B", 0, 0, 0, 0, 0, 0, 0, 0)
                 ViewportLayout1.Entities.Add(cylezArrows, 0, Color.FromArgb(255, 0, 255, 0))
                 listArrows.Add(ViewportLayout1.Entities.Count - 1)
@@ -128,20 +128,20 @@ Partial Public Class FreePattern
                     ' Bottom and top arrows appear only when these vertices lie exactly at Z = 0
                     ' or at Z = 1000. The comparison is exact floating-point equality, so a
                     ' coordinate off by any rounding amount draws no arrow.
-                    If CType(entTemp, Entity).Vertices(0).Z = 0 And CType(entTemp, Entity).Vertices(1).Z = 0 Then
+                    If entTemp.Vertices(0).Z = 0 And entTemp.Vertices(1).Z = 0 Then
                         'pfeil bottom
                         cylezArrows = Mesh.CreateArrow(10, 50, 15, 20, 8)
                         cylezArrows.Rotate(Math.PI / 2, New Vector3D(0, 1, 0))
-                        cylezArrows.Translate(CType(entTemp, Entity).BoxMin.X + CType(entTemp, Entity).BoxSize.X / 2, CType(entTemp, Entity).BoxMin.Y + CType(entTemp, Entity).BoxSize.Y / 2, CType(entTemp, Entity).BoxMin.Z)
+                        cylezArrows.Translate(entTemp.BoxMin.X + entTemp.BoxSize.X / 2, entTemp.BoxMin.Y + entTemp.BoxSize.Y / 2, entTemp.BoxMin.Z)
                         cylezArrows.EntityData = New partDetails(0, 0, "arrow" & partDetailsBlock.partNameprop & "BO", 0, 0, 0, 0, 0, 0, 0, 0)
                         ViewportLayout1.Entities.Add(cylezArrows, 0, Color.FromArgb(255, 0, 255, 0))
                         listArrows.Add(ViewportLayout1.Entities.Count - 1)
                     End If
-                    If CType(entTemp, Entity).Vertices(4).Z = 1000 And CType(entTemp, Entity).Vertices(5).Z = 1000 Then
+                    If entTemp.Vertices(4).Z = 1000 And entTemp.Vertices(5).Z = 1000 Then
                         'pfeil top
                         cylezArrows = Mesh.CreateArrow(10, 50, 15, 20, 8)
                         cylezArrows.Rotate(-Math.PI / 2, New Vector3D(0, 1, 0))
-                        cylezArrows.Translate(CType(entTemp, Entity).BoxMin.X + CType(entTemp, Entity).BoxSize.X / 2, CType(entTemp, Entity).BoxMin.Y + CType(entTemp, Entity).BoxSize.Y / 2, CType(entTemp, Entity).BoxMin.Z + CType(entTemp, Entity).BoxSize.Z)
+                        cylezArrows.Translate(entTemp.BoxMin.X + entTemp.BoxSize.X / 2, entTemp.BoxMin.Y + entTemp.BoxSize.Y / 2, entTemp.BoxMin.Z + entTemp.BoxSize.Z)
                         cylezArrows.EntityData = New partDetails(0, 0, "arrow" & partDetailsBlock.partNameprop & "TO", 0, 0, 0, 0, 0, 0, 0, 0)
                         ViewportLayout1.Entities.Add(cylezArrows, 0, Color.FromArgb(255, 0, 255, 0))
                         listArrows.Add(ViewportLayout1.Entities.Count - 1)
@@ -150,16 +150,16 @@ Partial Public Class FreePattern
                     ' For "bottom" and "top" parts, the left arrow needs vertices 3 and 4 at
                     ' exactly X = 0, and the right arrow needs vertices 2 and 5 at exactly X =
                     ' 500.
-                    If CType(entTemp, Entity).Vertices(3).X = 0 And CType(entTemp, Entity).Vertices(4).X = 0 Then
+                    If entTemp.Vertices(3).X = 0 And entTemp.Vertices(4).X = 0 Then
                         'pfeil links
                         cylezArrows = Mesh.CreateArrow(10, 50, 15, 20, 8)
                         cylezArrows.Rotate(Math.PI, New Vector3D(0, 0, 1))
-                        cylezArrows.Translate(CType(entTemp, Entity).BoxMin.X, CType(entTemp, Entity).BoxMin.Y + CType(entTemp, Entity).BoxSize.Y / 2, CType(entTemp, Entity).BoxMin.Z + CType(entTemp, Entity).BoxSize.Z / 2)
+                        cylezArrows.Translate(entTemp.BoxMin.X, entTemp.BoxMin.Y + entTemp.BoxSize.Y / 2, entTemp.BoxMin.Z + entTemp.BoxSize.Z / 2)
                         cylezArrows.EntityData = New partDetails(0, 0, "arrow" & partDetailsBlock.partNameprop & "LE", 0, 0, 0, 0, 0, 0, 0, 0)
                         ViewportLayout1.Entities.Add(cylezArrows, 0, Color.FromArgb(255, 0, 255, 0))
                         listArrows.Add(ViewportLayout1.Entities.Count - 1)
                     End If
-                    If CType(entTemp, Entity).Vertices(2).X = 500 And CType(entTemp, Entity).Vertices(5).X = 500 Then
+                    If entTemp.Vertices(2).X = 500 And entTemp.Vertices(5).X = 500 Then
                         'pfeil rechts
                         cylezArrows = Mesh.CreateArrow(10, 50, 15, 20, 8)
                         ' A zero-angle turn leaves this arrow as created, while the left arrow got
@@ -167,7 +167,7 @@ Partial Public Class FreePattern
                         cylezArrows.Rotate(0, New Vector3D(0, 0, 1))
                         ' The right arrow sits on BoxMax.X and the left one on BoxMin.X, both
                         ' centred in Y and Z.
-                        cylezArrows.Translate(CType(entTemp, Entity).BoxMax.X, CType(entTemp, Entity).BoxMin.Y + CType(entTemp, Entity).BoxSize.Y / 2, CType(entTemp, Entity).BoxMin.Z + CType(entTemp, Entity).BoxSize.Z / 2)
+                        cylezArrows.Translate(entTemp.BoxMax.X, entTemp.BoxMin.Y + entTemp.BoxSize.Y / 2, entTemp.BoxMin.Z + entTemp.BoxSize.Z / 2)
                         cylezArrows.EntityData = New partDetails(0, 0, "arrow" & partDetailsBlock.partNameprop & "RI", 0, 0, 0, 0, 0, 0, 0, 0)
                         ViewportLayout1.Entities.Add(cylezArrows, 0, Color.FromArgb(255, 0, 255, 0))
                         listArrows.Add(ViewportLayout1.Entities.Count - 1)
