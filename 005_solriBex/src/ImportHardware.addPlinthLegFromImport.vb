@@ -22,20 +22,20 @@ Partial Public Class ImportHardware
             If DataGridView1.Item(xCountField * 7 + 7, dataC).Value = "" Or xCountField = 20 Then Exit For
             For yCountField As Integer = 0 To 6
                 ' Cells with "+" or "-" are evaluated as expressions, so "32+16" is stored as 48.
-                If (CStr(DataGridView1.Item(xCountField * 7 + 5 + yCountField, dataC).Value.ToString).Contains("+") Or CStr(DataGridView1.Item(xCountField * 7 + 5 + yCountField, dataC).Value.ToString).Contains("-")) Then
+                If (DataGridView1.Item(xCountField * 7 + 5 + yCountField, dataC).Value.ToString.Contains("+") Or DataGridView1.Item(xCountField * 7 + 5 + yCountField, dataC).Value.ToString.Contains("-")) Then
                     Dim interL As String
                     Dim xInt As String
-                    Dim calculationString As String = CStr(DataGridView1.Item(xCountField * 7 + 5 + yCountField, dataC).Value.ToString)
+                    Dim calculationString As String = DataGridView1.Item(xCountField * 7 + 5 + yCountField, dataC).Value.ToString
                     Try
                         Dim dt As New DataTable()
                         interL = dt.Compute(calculationString, Nothing).ToString
-                        xInt = CStr(cabMath.valFromString(interL.ToString))
+                        xInt = CStr(cabMath.valFromString(interL))
                         matArray(xCountField, yCountField) = xInt
                     Catch ex As Exception
                         ' A cell that Compute cannot parse, such as a direction code like "z+",
                         ' lands here and keeps its raw text.
-                        interL = CStr(DataGridView1.Item(xCountField * 7 + 5 + yCountField, dataC).Value.ToString)
-                        matArray(xCountField, yCountField) = interL.ToString
+                        interL = DataGridView1.Item(xCountField * 7 + 5 + yCountField, dataC).Value.ToString
+                        matArray(xCountField, yCountField) = interL
                     End Try
                 Else
                     matArray(xCountField, yCountField) = CStr(DataGridView1.Item(xCountField * 7 + 5 + yCountField, dataC).Value)
