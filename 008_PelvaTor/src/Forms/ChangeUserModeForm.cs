@@ -9,9 +9,10 @@ namespace PelvaTor.Forms
     /// </summary>
     public class ChangeUserModeForm : Form
     {
-        protected const string KeySupport = "SUPPORTKEY";
-        protected const string KeyAdmin = "ADMIN_KEY_";
-        protected const string KeyNormal = "NORMAL_KEY";
+        // SHA-256 of each key as upper-case hex; the typed text is hashed and compared with these.
+        protected const string KeySupport = "35A526115B616BB5C9C97F11031C1A68758B237DE8241905713689530D3E4A33";
+        protected const string KeyAdmin = "5627881049AFA9BD954B4A59F72810B23863B2D86D36C2F33F84917E231065F1";
+        protected const string KeyNormal = "E63DD1C04A04331681159F012111B3E1E92EBB338E6FEDB4BF24F5D429A5FC24";
         protected int FalseEntryMax = 10;
 
         /// <summary>
@@ -53,21 +54,22 @@ namespace PelvaTor.Forms
         /// </summary>
         private void textBoxKey_TextChanged(object sender, EventArgs e)
         {
-            if (textBoxKey.Text.Length == 10 && textBoxKey.Text.Equals(KeySupport))
+            string keyHash = BitConverter.ToString(System.Security.Cryptography.SHA256.Create().ComputeHash(System.Text.Encoding.UTF8.GetBytes(textBoxKey.Text))).Replace("-", "");
+            if (textBoxKey.Text.Length == 10 && keyHash.Equals(KeySupport))
             {
                 labelInfo.Text = MultiLang.ml.ml_string(393, "Valid support mode key found.");
                 labelInfo.BackColor = System.Drawing.Color.LightGreen;
                 buttonActivate.Enabled = true;
                 _appSettings.UserMode = "Support";
             }
-            else if (textBoxKey.Text.Length >= 10 && textBoxKey.Text.Equals(KeyAdmin))
+            else if (textBoxKey.Text.Length >= 10 && keyHash.Equals(KeyAdmin))
             {
                 labelInfo.Text = MultiLang.ml.ml_string(394, "Valid admin mode key found.");
                 labelInfo.BackColor = System.Drawing.Color.LightGreen;
                 buttonActivate.Enabled = true;
                 _appSettings.UserMode = "Admin";
             }
-            else if (textBoxKey.Text.Length >= 10 && textBoxKey.Text.Equals(KeyNormal))
+            else if (textBoxKey.Text.Length >= 10 && keyHash.Equals(KeyNormal))
             {
                 labelInfo.Text = MultiLang.ml.ml_string(395, "Valid normal mode key found.");
                 labelInfo.BackColor = System.Drawing.Color.LightGreen;
