@@ -593,7 +593,7 @@ namespace PelvaTor
         /// Returns dynamic so that callers can pass the result straight to Convert, CultureInfo or
         /// ColorTranslator, with the conversion resolved at run time.
         /// </summary>
-        private dynamic GetValueByKey(string key)
+        public dynamic GetValueByKey(string key)
         {
             string value = string.Empty;
 

@@ -260,7 +260,8 @@ namespace PelvaTor
 
                     using (SmtpClient smtpClient = new SmtpClient())
                     {
-                        smtpClient.Credentials = new System.Net.NetworkCredential("bugtracking@render-support.example", "<SMTP_PASSWORD>");
+                        // The password is the "SmtpPassword" entry of config.json, which ships without it.
+                        smtpClient.Credentials = new System.Net.NetworkCredential("bugtracking@render-support.example", Convert.ToString(AppSettings.GetValueByKey("SmtpPassword")));
                         smtpClient.Host = "smtp.render-support.example";
                         // Send blocks the UI thread until the SMTP exchange finishes or fails.
                         smtpClient.Send(mailMessage);
