@@ -394,11 +394,12 @@ Public Class SettingsRoH
             globalVars.cabParameterList(globalVars.cabParameterActive).cabRowOfHolesEqualDist = False
         End If
 
-        ' Entries 11 and 12 are written whenever the list has reached that size.
-        If listSettings.Count > 11 Then
+        ' Entries 11 and 12 are written only when the grid shows their rows; their placeholders
+        ' have none.
+        If DataGridView1.Rows.Count > 11 Then
             globalVars.cabParameterList(globalVars.cabParameterActive).cabRowOfHolesInBackWidth = Val(listSettings(11).valSetting)
         End If
-        If listSettings.Count > 12 Then
+        If DataGridView1.Rows.Count > 12 Then
 
             ' As for row 10, only 1 sets the flag and every other number clears it.
             If (Val(listSettings(12).valSetting) = 1) Then

@@ -97,6 +97,32 @@ Public Class SettingsDialogTests
         Assert.Equal("250", CStr(Row(back, cabConstants.SettingsFrontText_HeightConst).Cells(1).Value))
     End Sub
 
+    <Fact>
+    Public Sub RowOfHolesSaveKeepsTheSettingsItDoesNotShow()
+        If TestRun.RunInOwnProcess(Me) Then Return
+        TestRun.StartBehindLicenceCheck()
+        DrawCabinetWithFront()
+        ' A licence older than version 202316 shows neither the in-back width nor the stay-in-distance row.
+        globalVars.valSVVersion = 202030
+        globalVars.cabParameterList(0).cabRowOfHolesInBackWidth = 37
+        globalVars.cabParameterList(0).cabRowOfHolesStayInDist = True
+        Dim roh As SettingsRoH = Open(Global.solriBex.My.MyProject.Forms.SettingsRoH, "")
+        Assert.Equal(11, roh.DataGridView1.Rows.Count)
+        roh.ButtonX1.PerformClick()
+
+        Assert.Equal(37.0, globalVars.cabParameterList(0).cabRowOfHolesInBackWidth)
+        Assert.True(globalVars.cabParameterList(0).cabRowOfHolesStayInDist)
+        ' From version 202316 on the rows are shown, and what is typed there is saved.
+        globalVars.valSVVersion = 202316
+        roh = Open(Global.solriBex.My.MyProject.Forms.SettingsRoH, "")
+        Assert.Equal(13, roh.DataGridView1.Rows.Count)
+        roh.DataGridView1.Item(1, 11).Value = "12"
+        roh.DataGridView1.Item(1, 12).Value = "0"
+        roh.ButtonX1.PerformClick()
+        Assert.Equal(12.0, globalVars.cabParameterList(0).cabRowOfHolesInBackWidth)
+        Assert.False(globalVars.cabParameterList(0).cabRowOfHolesStayInDist)
+    End Sub
+
     ''' <summary>Types text into the value cell of a row as the keyboard does (WM_CHAR to the grid's editing box).</summary>
     Private Shared Function Type(dialog As SettingsFront, name As String, text As String) As String
         dialog.DataGridView1.CurrentCell = Row(dialog, name).Cells(1)
