@@ -47,7 +47,7 @@ Partial Module cabDrawingMiddle
         If lidOnlayName IsNot Nothing Then
             If lidOnlayName.Contains("_(") And checkVersionOK(202212) Then
                 lidOnlayName = Mid(lidOnlayName, 1, InStr(lidOnlayName, "_(") - 1)
-                listLid1 = globalVars.cabCNCLidList.Where(Function(x) x.lidName = lidOnlayName).ToList
+                listLid1 = globalVars.cabCNCLidList.Where(Function(x) x.lidName.StartsWith(lidOnlayName + "_(")).ToList
 
 
                 For Each tmp In listLid1

@@ -269,6 +269,26 @@ Public Class DrawingRuleTests
     End Sub
 
     <Fact>
+    Public Sub ALidNamedWithAHeightRangeDrillsTheLidWhoseRangeHoldsTheFront()
+        If TestRun.RunInOwnProcess(Me) Then Return
+        TestRun.StartBehindLicenceCheck()
+        ' Two lids "Lift_(h1/h2)", each with one hole into the lid front; the cabinet names the
+        ' lower one, as a licence of version 2022 reads it.
+        globalVars.valSVVersion = 202212
+        For Each name In {"Lift_(0/500)", "Lift_(500/1000)"}
+            Dim lid As New cncLid(name) With {.lidDescription = "0", .lidPrice = "0"}
+            lid.patternHoles.Add(New cncHoles(50, 0, 0, 10, 5, New vec3DTC(0, 1, 0), 0, 0, 1) With {.holePosZEval = "=10.5"})
+            globalVars.cabCNCLidList.Add(lid)
+        Next
+        Dim cab As cabParameter = Draw("600", "0", "0", False)
+        cab.cabHingeOnlayNameLid = "Lift_(0/500)"
+        AddFront(cab, "1", New cabAreaParameter.front(30))
+        ' The lid front is 606 high (108 to 714), so the lid over 500 and up to 1000 drills it.
+        Dim front As cabParts = Assert.Single(globalVars.cabParameterList(0).cabPartList, Function(p) p.partName = "frontLIDo\1_f1")
+        Assert.Equal({"Lift_(500/1000)_0"}, front.partDrillings.Select(Function(d) d.drillPatternName).Where(Function(n) n.StartsWith("Lift")))
+    End Sub
+
+    <Fact>
     Public Sub TheBottomRailOfAFramedDoorIsNamedLikeTheOtherRails()
         If TestRun.RunInOwnProcess(Me) Then Return
         TestRun.StartBehindLicenceCheck()
