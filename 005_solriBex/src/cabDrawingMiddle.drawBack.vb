@@ -1187,7 +1187,7 @@ Partial Module cabDrawingMiddle
 
             Dim endOfMiddle As Integer = globalVars.cabParameterList(globalVars.cabParameterActive).cabPartList.Count
 
-            If globalVars.cabParameterList(globalVars.cabParameterActive).cabPartList.Count > 0 Then
+            If endOfMiddle > startOfMiddle Then
                 tempRWBottomLeft = rwBottomLeft
                 tempRWBottomRight = rwBottomRight
                 tempRWTopLeft = rwTopLeft
@@ -1195,10 +1195,10 @@ Partial Module cabDrawingMiddle
 
 
                 ' drawPart appends to cabPartList, so the back just drawn is the last part. It is
-                ' the one before last when a single visible back was appended after it. Corner
-                ' strings and grooves are written to the part at index_rw.
+                ' the first part from startOfMiddle on when visible backs were appended after it.
+                ' Corner strings and grooves are written to the part at index_rw.
                 Dim index_rw As Integer = globalVars.cabParameterList(globalVars.cabParameterActive).cabPartList.Count - 1
-                If globalVars.cabParameterList(globalVars.cabParameterActive).cabPartList(index_rw).partName = cabConstants.nameSichtRückwand Then index_rw = index_rw - 1
+                If globalVars.cabParameterList(globalVars.cabParameterActive).cabPartList(index_rw).partName = cabConstants.nameSichtRückwand Then index_rw = startOfMiddle
                 ' When the two parts ending at index_rw are both nameRW, the corners are split
                 ' between them: bottom-left and top-left go to index_rw, and bottom-right and
                 ' top-right go to index_rw − 1. Under startPelraTo all four always go to index_rw.

@@ -112,6 +112,31 @@ Public Class DrawingTests
     End Sub
 
     <Fact>
+    Public Sub TheBackKeepsItsCornerContoursWhenThreeVisibleStripsFollowIt()
+        If TestRun.RunInOwnProcess(Me) Then Return
+        TestRun.StartBehindLicenceCheck()
+        ' Corner contours cut with a saw of 100 into a grooved back (detail 1), and three visible
+        ' back strips 100 high after it.
+        IO.File.AppendAllText(IO.Path.Combine(Windows.Forms.Application.StartupPath, "TelteDex20XX.ini"), "[CNC]" & vbCrLf & "DiameterSaw=100" & vbCrLf)
+        globalVars.iniCornerContourBack = "True"
+        globalVars.cabParameterList.Clear()
+        globalVars.cabParameterActive = 0
+        cabDrawing.addCabinetParameters("600", "720", "560", "0", "0", False, 1)
+        Dim cab As cabParameter = globalVars.cabParameterList(0)
+        cab.visibleBackPanel = True
+        cab.visibleBackOverlapTop = 100
+        cab.visibleBackOverlapBottom = 3
+        MainForm.Model1.Entities.Clear()
+        MainForm.drawCabinetLocal(0)
+        cab = globalVars.cabParameterList(0)
+        Dim back As cabParts = Assert.Single(cab.cabPartList, Function(p) p.partName = cabConstants.nameRW)
+        Dim strips As List(Of cabParts) = cab.cabPartList.Where(Function(p) p.partName = cabConstants.nameSichtRückwand).ToList()
+        Assert.Equal(3, strips.Count)
+        Assert.Equal(1, back.partNonRectangular)
+        Assert.All(strips, Sub(p) Assert.Equal(0, p.partNonRectangular))
+    End Sub
+
+    <Fact>
     Public Sub OneTopSpansTwoAreasSetBackAlike()
         If TestRun.RunInOwnProcess(Me) Then Return
         TestRun.StartBehindLicenceCheck()
