@@ -240,7 +240,7 @@ Partial Module allImports
                         cabVeneerList.Last.veneerPriceSQM = Val(Replace(arrLineInSplitted(intPricePerQMField), ",", "."))
                         cabVeneerList.Last.veneerDensity = Val(Replace(arrLineInSplitted(intDensityField), ",", "."))
                         cabVeneerList.Last.veneerTexture = arrLineInSplitted(intTextureField)
-                        cabPanelList.Last.panelRotateable = Val(arrLineInSplitted(intIsRotateableField))
+                        cabVeneerList.Last.veneerRotateable = Val(arrLineInSplitted(intIsRotateableField))
                     ElseIf arrLineInSplitted(0) = "3" Then
                         iCounter += 1
                         cabSurfaceList.RemoveAll(Function(searchSurface) searchSurface.surfaceName = arrLineInSplitted(intNameField))

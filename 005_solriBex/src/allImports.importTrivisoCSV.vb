@@ -188,7 +188,7 @@ Module allImports
                     cabVeneerList.Last.veneerDensity = Val(Replace(cabSplits(iDensity), ",", "."))
                     cabVeneerList.Last.veneerTexture = cabSplits(iTexture)
 
-                    cabPanelList.Last.panelRotateable = Val(cabSplits(iRotate))
+                    cabVeneerList.Last.veneerRotateable = Val(cabSplits(iRotate))
 
                 ElseIf cabSplits(iType) = "3" Then
                     lineCounter += 1

@@ -151,7 +151,7 @@ Partial Module allImports
                     cabVeneerList.Last.veneerPriceSQM = Val(Replace(aryF(preisQMPosition), ",", "."))
                     cabVeneerList.Last.veneerDensity = Val(Replace(aryF(10), ",", "."))
                     cabVeneerList.Last.veneerTexture = textureR
-                    cabPanelList.Last.panelRotateable = Val(aryF(rotPosition))
+                    cabVeneerList.Last.veneerRotateable = Val(aryF(rotPosition))
                     weiterC = 1
                     '_____________________________________
                 ElseIf aryF(typPosition) = "O" Then 'Oberflaeche

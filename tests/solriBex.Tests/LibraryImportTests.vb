@@ -100,6 +100,72 @@ Public Class LibraryImportTests
         Assert.Contains("Old 16", File.ReadAllText(Path.Combine(folder, "tcMaterial_bak.tcMAT")))
     End Sub
 
+    ''' <summary>
+    ''' Answers the open-file window with file, and each message box with its "No" button, or its only
+    ''' one.
+    ''' </summary>
+    Private Shared Sub AnswerFileAndMessages(file As String)
+        Dim flags As BindingFlags = BindingFlags.Instance Or BindingFlags.NonPublic
+        Dim t As New Timer With {.Interval = 100}
+        AddHandler t.Tick,
+            Sub()
+                For Each f As Form In Application.OpenForms.Cast(Of Form).ToList()
+                    If Not f.Visible Then Continue For
+                    Dim press As Button = Nothing
+                    If f.GetType().Name = "DialogForm" Then
+                        Dim dialog As Object = f.GetType().GetField("owner", flags).GetValue(f)
+                        CType(GetType(FileDialog).GetField("fileNameComboBox", flags).GetValue(dialog), ComboBox).Text = file
+                        press = CType(GetType(FileDialog).GetField("openSaveButton", flags).GetValue(dialog), Button)
+                    ElseIf f.GetType().Name = "MessageBoxForm" Then
+                        Dim buttons As Button() = CType(f.GetType().GetField("buttons", flags).GetValue(f), Button()).Where(Function(b) b IsNot Nothing).ToArray()
+                        press = If(buttons.FirstOrDefault(Function(b) b.Text.Contains("No")), buttons.First())
+                    End If
+                    If press IsNot Nothing Then f.BeginInvoke(New Action(AddressOf press.PerformClick))
+                Next
+            End Sub
+        t.Start()
+    End Sub
+
+    ''' <summary>A CSV row of count empty fields with the values at the places given.</summary>
+    Private Shared Function CsvRow(count As Integer, at As Integer(), ParamArray values As String()) As String
+        Dim fields As String() = Enumerable.Repeat("", count).ToArray()
+        For i As Integer = 0 To at.Length - 1
+            fields(at(i)) = values(i)
+        Next
+        Return String.Join(";", fields)
+    End Function
+
+    <Fact>
+    Public Sub VeneerRowsOfTheMaterialCsvImportsKeepTheirOwnRotateFlag()
+        If TestRun.RunInOwnProcess(Me) Then Return
+        Dim folder As String = Start()
+        changeVarsUI.saveMaterial()
+        Dim csv As String = Path.Combine(folder, "Artikel.csv")
+        AnswerFileAndMessages(csv)
+        ' Each import's file, row length, places of type, name and rotate flag, and its words for a
+        ' veneer, a panel and "rotatable".
+        Dim importers As (Run As Action, File As String, Count As Integer, At As Integer(), Veneer As String, Panel As String, Turns As String)() = {
+            (New Action(AddressOf allImports.importValmetraCSV), Path.Combine(Application.StartupPath, "Valmetra", "Objekte.csv"), 31, {9, 8, 30}, "F", "P", "1"),
+            (New Action(AddressOf allImports.importCSV), csv, 13, {0, 2, 7}, "2", "4", "1"),
+            (New Action(AddressOf allImports.importTrivisoCSV), csv, 40, {27, 5, 16}, "(04)", "(01)", "TRUE")}
+        For Each importer In importers
+            ' A header, a rotatable veneer while no panel is listed, a panel that may not turn, and
+            ' a second rotatable veneer.
+            Directory.CreateDirectory(Path.GetDirectoryName(importer.File))
+            File.WriteAllLines(importer.File, {"header",
+                CsvRow(importer.Count, importer.At, importer.Veneer, "Veneer A", importer.Turns),
+                CsvRow(importer.Count, importer.At, importer.Panel, "Oak 19", "0"),
+                CsvRow(importer.Count, importer.At, importer.Veneer, "Veneer B", importer.Turns)})
+            globalVars.cabPanelList.Clear()
+            globalVars.cabVeneerList.Clear()
+
+            importer.Run()
+
+            Assert.Equal({1, 1}, globalVars.cabVeneerList.Select(Function(v) v.veneerRotateable))
+            Assert.Equal(0, globalVars.cabPanelList.Single().panelRotateable)
+        Next
+    End Sub
+
     <Fact>
     Public Sub ASecondHardwareImportTakesItsOwnKind()
         If TestRun.RunInOwnProcess(Me) Then Return
