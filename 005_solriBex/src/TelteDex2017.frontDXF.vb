@@ -106,7 +106,7 @@ Partial Public Class TelteDex2017
                 End If
                 Dim cabLast = cabParameterList(i1).cabLastPartID
                 ' Caps the last index to the entity list.
-                If Model1.Entities.Count < cabLast Then
+                If Model1.Entities.Count <= cabLast Then
                     cabLast = Model1.Entities.Count - 1
                 End If
                 ' For a hidden cabinet this makes the loop below run zero times.
