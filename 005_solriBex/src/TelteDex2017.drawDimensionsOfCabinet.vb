@@ -341,7 +341,7 @@ Partial Public Class TelteDex2017
                             Dim extension As Double = globalVars.cabParameterList(cabParameterListID).cabAreaList(cornerEndAreaID).posYprop + globalVars.cabParameterList(cabParameterListID).cabAreaList(cornerEndAreaID).depthprop
                             drawLinearDim(Plane.YX, posx + 0, posY + globalVars.cabParameterList(cabParameterListID).cabAreaList(0).posYprop + globalVars.cabDepth, posZ + 0, posx + 0, posY + extension, posZ + 0, posx + 350, posY + extension / 2, posZ + 0, textHeight, True, "cabEndLeftAngleprop")
 
-                            If globalVars.cabParameterList(cabParameterListID).cabEndRightAngleprop <> 0 And globalVars.cabParameterList(cabParameterListID).cabEndRightAngleprop <> 90 Then
+                            If globalVars.cabParameterList(cabParameterListID).cabEndLeftAngleprop <> 0 And globalVars.cabParameterList(cabParameterListID).cabEndLeftAngleprop <> 90 Then
                                 Model1.Entities(Model1.Entities.Count() - 1).Rotate(rotation, Vector3D.AxisZ)
                             End If
 

@@ -137,6 +137,31 @@ Public Class DrawingTests
     End Sub
 
     <Fact>
+    Public Sub LeftCornerCabinetDimensionTurnsWithTheLeftEnd()
+        If TestRun.RunInOwnProcess(Me) Then Return
+        TestRun.StartBehindLicenceCheck()
+        globalVars.cabParameterList.Clear()
+        globalVars.cabParameterActive = 0
+        cabDrawing.addCabinetParameters("1200", "2000", "560", "1", "2", False, 0)
+        Dim cab As cabParameter = globalVars.cabParameterList(0)
+        ' L-form on the left only, 900 long with a corner cabinet, its end at 135 degrees; the right
+        ' end stays straight (angle 0).
+        cab.cabEndLeftprop = 5
+        cab.cabEndLeftNoVerticalsprop = 1
+        cab.cabEndLeftLengthprop = 900
+        cab.cabEndLeftLengthCornerCabinet = 900
+        cab.cabEndLeftAngleprop = 135
+        MainForm.Model1.Entities.Clear()
+        MainForm.drawCabinetLocal(0)
+        ' The corner cabinet's dimension is turned with the left end, as the end's length dimension is.
+        Dim length As devDept.Eyeshot.Entities.LinearDim = MainForm.Model1.Entities(CInt(cab.dimEndLeftLength))
+        Dim corner As devDept.Eyeshot.Entities.LinearDim = MainForm.Model1.Entities(CInt(cab.dimEndLeftLengthCornerCabinet))
+        Assert.Equal("cabEndLeftAngleprop", CType(corner.EntityData, partDetails).partNameprop)
+        Dim turn As Double = devDept.Geometry.Vector3D.Cross(length.Plane.AxisX, corner.Plane.AxisX).Length
+        Assert.True(turn < 0.000001, "the corner dimension lies at sin " & turn & " to the length dimension")
+    End Sub
+
+    <Fact>
     Public Sub OneTopSpansTwoAreasSetBackAlike()
         If TestRun.RunInOwnProcess(Me) Then Return
         TestRun.StartBehindLicenceCheck()
