@@ -63,8 +63,8 @@ Partial Public Module changeVarsUI
         End If
 
         ' This is the thickness difference between the two parts. Part 1 is read from
-        ' cabParameterActive and part 2 from cab2ID.
-        Dim areaThickness As Double = Math.Abs(cabParameterList(cab2ID).cabPartList(valVar.connectionAreaPartID2).partThickness - cabParameterList(cabParameterActive).cabPartList(valVar.connectionAreaPartID1).partThickness)
+        ' cabParameterActiveIN and part 2 from cab2ID.
+        Dim areaThickness As Double = Math.Abs(cabParameterList(cab2ID).cabPartList(valVar.connectionAreaPartID2).partThickness - cabParameterList(cabParameterActiveIN).cabPartList(valVar.connectionAreaPartID1).partThickness)
         'RW-PU  
         If Math.Abs(cabAreaLast.connectionAreaPEX - cabAreaLast.connectionAreaPSX - cabAreaLast.connectionAreaWidth) < 0.01 And cabAreaLast.connectionAreaLengthDirection <> "X" Then
             ' X or Y is refused as width only when the length is exactly that axis. A length of
@@ -78,13 +78,13 @@ Partial Public Module changeVarsUI
             cabAreaLast.connectionAreaWidthDirection = "Z"
         ElseIf Math.Abs(Math.Round(cabAreaLast.connectionAreaPEZ, 1) - Math.Round(cabAreaLast.connectionAreaPSZ, 1) - cabAreaLast.connectionAreaWidth) < 0.01 Then
             cabAreaLast.connectionAreaWidthDirection = "Z"
-        ElseIf Math.Abs(cabParameterList(cabParameterActive).cabPartList(cabAreaLast.connectionAreaPartID1).partThickness / Math.Cos(calcDegToRad(cabParameterList(cabParameterActive).cabPartList(cabAreaLast.connectionAreaPartID1).angleRightprop)) - cabAreaLast.connectionAreaWidth) < 0.01 Then
+        ElseIf Math.Abs(cabParameterList(cabParameterActiveIN).cabPartList(cabAreaLast.connectionAreaPartID1).partThickness / Math.Cos(calcDegToRad(cabParameterList(cabParameterActiveIN).cabPartList(cabAreaLast.connectionAreaPartID1).angleRightprop)) - cabAreaLast.connectionAreaWidth) < 0.01 Then
             cabAreaLast.connectionAreaWidthDirection = "X"
             ' Falls back to Z when there is no X span, or when X is already the length axis.
             If cabAreaLast.connectionAreaPEX - cabAreaLast.connectionAreaPSX = 0 Or cabAreaLast.connectionAreaLengthDirection = "X" Then
                 cabAreaLast.connectionAreaWidthDirection = "Z"
             End If
-        ElseIf cabAreaLast.connectionAreaPEX - cabAreaLast.connectionAreaPSX = 0 And cabParameterList(cabParameterActive).cabPartList(cabAreaLast.connectionAreaPartID1).angleRightprop <> 0 And cabParameterList(cabParameterActive).cabPartList(cabAreaLast.connectionAreaPartID1).partType = 1 Then
+        ElseIf cabAreaLast.connectionAreaPEX - cabAreaLast.connectionAreaPSX = 0 And cabParameterList(cabParameterActiveIN).cabPartList(cabAreaLast.connectionAreaPartID1).angleRightprop <> 0 And cabParameterList(cabParameterActiveIN).cabPartList(cabAreaLast.connectionAreaPartID1).partType = 1 Then
             'URW PU
             cabAreaLast.connectionAreaWidthDirection = "Z"
         Else
@@ -97,55 +97,55 @@ Partial Public Module changeVarsUI
         ' slot of each pair is written, and the other keeps its earlier value. "Y-" is handled the
         ' same as "Y".
         If cabAreaLast.connectionAreaLengthDirection.StartsWith("Y") And cabAreaLast.connectionAreaWidthDirection.StartsWith("X") Then
-            If Math.Abs(cabParameterList(cabParameterActive).cabPartList(valVar.connectionAreaPartID1).posZprop - cabAreaLast.connectionAreaPSZ) < 0.01 Then
-                cabParameterList(cabParameterActive).cabPartList(valVar.connectionAreaPartID1).partListArray(62) = cabParameterList(cabParameterActive).cabPartList(valVar.connectionAreaPartID1).posYprop - cabParameterList(cab2ID).cabPartList(valVar.connectionAreaPartID2).posYprop
+            If Math.Abs(cabParameterList(cabParameterActiveIN).cabPartList(valVar.connectionAreaPartID1).posZprop - cabAreaLast.connectionAreaPSZ) < 0.01 Then
+                cabParameterList(cabParameterActiveIN).cabPartList(valVar.connectionAreaPartID1).partListArray(62) = cabParameterList(cabParameterActiveIN).cabPartList(valVar.connectionAreaPartID1).posYprop - cabParameterList(cab2ID).cabPartList(valVar.connectionAreaPartID2).posYprop
             Else
-                cabParameterList(cabParameterActive).cabPartList(valVar.connectionAreaPartID1).partListArray(63) = cabParameterList(cabParameterActive).cabPartList(valVar.connectionAreaPartID1).posYprop - cabParameterList(cab2ID).cabPartList(valVar.connectionAreaPartID2).posYprop
+                cabParameterList(cabParameterActiveIN).cabPartList(valVar.connectionAreaPartID1).partListArray(63) = cabParameterList(cabParameterActiveIN).cabPartList(valVar.connectionAreaPartID1).posYprop - cabParameterList(cab2ID).cabPartList(valVar.connectionAreaPartID2).posYprop
             End If
 
-            If Math.Abs(cabParameterList(cabParameterActive).cabPartList(valVar.connectionAreaPartID1).posZprop - cabAreaLast.connectionAreaPSZ) < 0.01 Then
-                cabParameterList(cabParameterActive).cabPartList(valVar.connectionAreaPartID1).partListArray(64) = cabParameterList(cabParameterActive).cabPartList(valVar.connectionAreaPartID1).posYprop + cabParameterList(cabParameterActive).cabPartList(valVar.connectionAreaPartID1).lengthYprop - (cabParameterList(cab2ID).cabPartList(valVar.connectionAreaPartID2).posYprop + cabParameterList(cab2ID).cabPartList(valVar.connectionAreaPartID2).lengthYprop)
+            If Math.Abs(cabParameterList(cabParameterActiveIN).cabPartList(valVar.connectionAreaPartID1).posZprop - cabAreaLast.connectionAreaPSZ) < 0.01 Then
+                cabParameterList(cabParameterActiveIN).cabPartList(valVar.connectionAreaPartID1).partListArray(64) = cabParameterList(cabParameterActiveIN).cabPartList(valVar.connectionAreaPartID1).posYprop + cabParameterList(cabParameterActiveIN).cabPartList(valVar.connectionAreaPartID1).lengthYprop - (cabParameterList(cab2ID).cabPartList(valVar.connectionAreaPartID2).posYprop + cabParameterList(cab2ID).cabPartList(valVar.connectionAreaPartID2).lengthYprop)
             Else
-                cabParameterList(cabParameterActive).cabPartList(valVar.connectionAreaPartID1).partListArray(65) = cabParameterList(cabParameterActive).cabPartList(valVar.connectionAreaPartID1).posYprop + cabParameterList(cabParameterActive).cabPartList(valVar.connectionAreaPartID1).lengthYprop - (cabParameterList(cab2ID).cabPartList(valVar.connectionAreaPartID2).posYprop + cabParameterList(cab2ID).cabPartList(valVar.connectionAreaPartID2).lengthYprop)
+                cabParameterList(cabParameterActiveIN).cabPartList(valVar.connectionAreaPartID1).partListArray(65) = cabParameterList(cabParameterActiveIN).cabPartList(valVar.connectionAreaPartID1).posYprop + cabParameterList(cabParameterActiveIN).cabPartList(valVar.connectionAreaPartID1).lengthYprop - (cabParameterList(cab2ID).cabPartList(valVar.connectionAreaPartID2).posYprop + cabParameterList(cab2ID).cabPartList(valVar.connectionAreaPartID2).lengthYprop)
             End If
         ElseIf cabAreaLast.connectionAreaLengthDirection.StartsWith("Y") And cabAreaLast.connectionAreaWidthDirection.StartsWith("Z") Then
-            If Math.Abs(cabParameterList(cabParameterActive).cabPartList(valVar.connectionAreaPartID1).posXprop - cabAreaLast.connectionAreaPSX) < 0.01 Then
-                cabParameterList(cabParameterActive).cabPartList(valVar.connectionAreaPartID1).partListArray(62) = cabParameterList(cabParameterActive).cabPartList(valVar.connectionAreaPartID1).posYprop - cabParameterList(cab2ID).cabPartList(valVar.connectionAreaPartID2).posYprop
+            If Math.Abs(cabParameterList(cabParameterActiveIN).cabPartList(valVar.connectionAreaPartID1).posXprop - cabAreaLast.connectionAreaPSX) < 0.01 Then
+                cabParameterList(cabParameterActiveIN).cabPartList(valVar.connectionAreaPartID1).partListArray(62) = cabParameterList(cabParameterActiveIN).cabPartList(valVar.connectionAreaPartID1).posYprop - cabParameterList(cab2ID).cabPartList(valVar.connectionAreaPartID2).posYprop
             Else
-                cabParameterList(cabParameterActive).cabPartList(valVar.connectionAreaPartID1).partListArray(63) = cabParameterList(cabParameterActive).cabPartList(valVar.connectionAreaPartID1).posYprop - cabParameterList(cab2ID).cabPartList(valVar.connectionAreaPartID2).posYprop
+                cabParameterList(cabParameterActiveIN).cabPartList(valVar.connectionAreaPartID1).partListArray(63) = cabParameterList(cabParameterActiveIN).cabPartList(valVar.connectionAreaPartID1).posYprop - cabParameterList(cab2ID).cabPartList(valVar.connectionAreaPartID2).posYprop
             End If
 
-            If Math.Abs(cabParameterList(cabParameterActive).cabPartList(valVar.connectionAreaPartID1).posXprop - cabAreaLast.connectionAreaPSX) < 0.01 Then
-                cabParameterList(cabParameterActive).cabPartList(valVar.connectionAreaPartID1).partListArray(64) = cabParameterList(cabParameterActive).cabPartList(valVar.connectionAreaPartID1).posYprop + cabParameterList(cabParameterActive).cabPartList(valVar.connectionAreaPartID1).lengthYprop - (cabParameterList(cab2ID).cabPartList(valVar.connectionAreaPartID2).posYprop + cabParameterList(cab2ID).cabPartList(valVar.connectionAreaPartID2).lengthYprop)
+            If Math.Abs(cabParameterList(cabParameterActiveIN).cabPartList(valVar.connectionAreaPartID1).posXprop - cabAreaLast.connectionAreaPSX) < 0.01 Then
+                cabParameterList(cabParameterActiveIN).cabPartList(valVar.connectionAreaPartID1).partListArray(64) = cabParameterList(cabParameterActiveIN).cabPartList(valVar.connectionAreaPartID1).posYprop + cabParameterList(cabParameterActiveIN).cabPartList(valVar.connectionAreaPartID1).lengthYprop - (cabParameterList(cab2ID).cabPartList(valVar.connectionAreaPartID2).posYprop + cabParameterList(cab2ID).cabPartList(valVar.connectionAreaPartID2).lengthYprop)
             Else
-                cabParameterList(cabParameterActive).cabPartList(valVar.connectionAreaPartID1).partListArray(65) = cabParameterList(cabParameterActive).cabPartList(valVar.connectionAreaPartID1).posYprop + cabParameterList(cabParameterActive).cabPartList(valVar.connectionAreaPartID1).lengthYprop - (cabParameterList(cab2ID).cabPartList(valVar.connectionAreaPartID2).posYprop + cabParameterList(cab2ID).cabPartList(valVar.connectionAreaPartID2).lengthYprop)
+                cabParameterList(cabParameterActiveIN).cabPartList(valVar.connectionAreaPartID1).partListArray(65) = cabParameterList(cabParameterActiveIN).cabPartList(valVar.connectionAreaPartID1).posYprop + cabParameterList(cabParameterActiveIN).cabPartList(valVar.connectionAreaPartID1).lengthYprop - (cabParameterList(cab2ID).cabPartList(valVar.connectionAreaPartID2).posYprop + cabParameterList(cab2ID).cabPartList(valVar.connectionAreaPartID2).lengthYprop)
             End If
         ElseIf cabAreaLast.connectionAreaLengthDirection = "X" And cabAreaLast.connectionAreaWidthDirection.StartsWith("Z") Then
-            If Math.Abs(cabParameterList(cabParameterActive).cabPartList(valVar.connectionAreaPartID1).posZprop - cabAreaLast.connectionAreaPSZ) < 0.01 Then
-                cabParameterList(cabParameterActive).cabPartList(valVar.connectionAreaPartID1).partListArray(62) = cabParameterList(cabParameterActive).cabPartList(valVar.connectionAreaPartID1).posXprop - cabParameterList(cab2ID).cabPartList(valVar.connectionAreaPartID2).posXprop
+            If Math.Abs(cabParameterList(cabParameterActiveIN).cabPartList(valVar.connectionAreaPartID1).posZprop - cabAreaLast.connectionAreaPSZ) < 0.01 Then
+                cabParameterList(cabParameterActiveIN).cabPartList(valVar.connectionAreaPartID1).partListArray(62) = cabParameterList(cabParameterActiveIN).cabPartList(valVar.connectionAreaPartID1).posXprop - cabParameterList(cab2ID).cabPartList(valVar.connectionAreaPartID2).posXprop
             Else
-                cabParameterList(cabParameterActive).cabPartList(valVar.connectionAreaPartID1).partListArray(63) = cabParameterList(cabParameterActive).cabPartList(valVar.connectionAreaPartID1).posXprop - cabParameterList(cab2ID).cabPartList(valVar.connectionAreaPartID2).posXprop
+                cabParameterList(cabParameterActiveIN).cabPartList(valVar.connectionAreaPartID1).partListArray(63) = cabParameterList(cabParameterActiveIN).cabPartList(valVar.connectionAreaPartID1).posXprop - cabParameterList(cab2ID).cabPartList(valVar.connectionAreaPartID2).posXprop
             End If
 
-            If Math.Abs(cabParameterList(cabParameterActive).cabPartList(valVar.connectionAreaPartID1).posZprop - cabAreaLast.connectionAreaPSZ) < 0.01 Then
-                cabParameterList(cabParameterActive).cabPartList(valVar.connectionAreaPartID1).partListArray(64) = cabParameterList(cabParameterActive).cabPartList(valVar.connectionAreaPartID1).posXprop + cabParameterList(cabParameterActive).cabPartList(valVar.connectionAreaPartID1).lengthXprop - (cabParameterList(cab2ID).cabPartList(valVar.connectionAreaPartID2).posXprop + cabParameterList(cab2ID).cabPartList(valVar.connectionAreaPartID2).lengthXprop)
+            If Math.Abs(cabParameterList(cabParameterActiveIN).cabPartList(valVar.connectionAreaPartID1).posZprop - cabAreaLast.connectionAreaPSZ) < 0.01 Then
+                cabParameterList(cabParameterActiveIN).cabPartList(valVar.connectionAreaPartID1).partListArray(64) = cabParameterList(cabParameterActiveIN).cabPartList(valVar.connectionAreaPartID1).posXprop + cabParameterList(cabParameterActiveIN).cabPartList(valVar.connectionAreaPartID1).lengthXprop - (cabParameterList(cab2ID).cabPartList(valVar.connectionAreaPartID2).posXprop + cabParameterList(cab2ID).cabPartList(valVar.connectionAreaPartID2).lengthXprop)
             Else
-                cabParameterList(cabParameterActive).cabPartList(valVar.connectionAreaPartID1).partListArray(65) = cabParameterList(cabParameterActive).cabPartList(valVar.connectionAreaPartID1).posXprop + cabParameterList(cabParameterActive).cabPartList(valVar.connectionAreaPartID1).lengthXprop - (cabParameterList(cab2ID).cabPartList(valVar.connectionAreaPartID2).posXprop + cabParameterList(cab2ID).cabPartList(valVar.connectionAreaPartID2).lengthXprop)
+                cabParameterList(cabParameterActiveIN).cabPartList(valVar.connectionAreaPartID1).partListArray(65) = cabParameterList(cabParameterActiveIN).cabPartList(valVar.connectionAreaPartID1).posXprop + cabParameterList(cabParameterActiveIN).cabPartList(valVar.connectionAreaPartID1).lengthXprop - (cabParameterList(cab2ID).cabPartList(valVar.connectionAreaPartID2).posXprop + cabParameterList(cab2ID).cabPartList(valVar.connectionAreaPartID2).lengthXprop)
             End If
         ElseIf cabAreaLast.connectionAreaLengthDirection = "X-" And cabAreaLast.connectionAreaWidthDirection.StartsWith("Z") Then
             'turn!!!!!!!!
-            If Math.Abs(cabParameterList(cabParameterActive).cabPartList(valVar.connectionAreaPartID1).posZprop - cabAreaLast.connectionAreaPSZ) < 0.01 Then
+            If Math.Abs(cabParameterList(cabParameterActiveIN).cabPartList(valVar.connectionAreaPartID1).posZprop - cabAreaLast.connectionAreaPSZ) < 0.01 Then
                 ' With the length running in reverse X, the start-position difference goes into
                 ' slots 64/65 and the end-position difference into 62/63. That is the opposite of
                 ' the "X" branch.
-                cabParameterList(cabParameterActive).cabPartList(valVar.connectionAreaPartID1).partListArray(64) = cabParameterList(cabParameterActive).cabPartList(valVar.connectionAreaPartID1).posXprop - cabParameterList(cab2ID).cabPartList(valVar.connectionAreaPartID2).posXprop
+                cabParameterList(cabParameterActiveIN).cabPartList(valVar.connectionAreaPartID1).partListArray(64) = cabParameterList(cabParameterActiveIN).cabPartList(valVar.connectionAreaPartID1).posXprop - cabParameterList(cab2ID).cabPartList(valVar.connectionAreaPartID2).posXprop
             Else
-                cabParameterList(cabParameterActive).cabPartList(valVar.connectionAreaPartID1).partListArray(65) = cabParameterList(cabParameterActive).cabPartList(valVar.connectionAreaPartID1).posXprop - cabParameterList(cab2ID).cabPartList(valVar.connectionAreaPartID2).posXprop
+                cabParameterList(cabParameterActiveIN).cabPartList(valVar.connectionAreaPartID1).partListArray(65) = cabParameterList(cabParameterActiveIN).cabPartList(valVar.connectionAreaPartID1).posXprop - cabParameterList(cab2ID).cabPartList(valVar.connectionAreaPartID2).posXprop
             End If
-            If Math.Abs(cabParameterList(cabParameterActive).cabPartList(valVar.connectionAreaPartID1).posZprop - cabAreaLast.connectionAreaPSZ) < 0.01 Then
-                cabParameterList(cabParameterActive).cabPartList(valVar.connectionAreaPartID1).partListArray(62) = cabParameterList(cabParameterActive).cabPartList(valVar.connectionAreaPartID1).posXprop + cabParameterList(cabParameterActive).cabPartList(valVar.connectionAreaPartID1).lengthXprop - (cabParameterList(cab2ID).cabPartList(valVar.connectionAreaPartID2).posXprop + cabParameterList(cab2ID).cabPartList(valVar.connectionAreaPartID2).lengthXprop)
+            If Math.Abs(cabParameterList(cabParameterActiveIN).cabPartList(valVar.connectionAreaPartID1).posZprop - cabAreaLast.connectionAreaPSZ) < 0.01 Then
+                cabParameterList(cabParameterActiveIN).cabPartList(valVar.connectionAreaPartID1).partListArray(62) = cabParameterList(cabParameterActiveIN).cabPartList(valVar.connectionAreaPartID1).posXprop + cabParameterList(cabParameterActiveIN).cabPartList(valVar.connectionAreaPartID1).lengthXprop - (cabParameterList(cab2ID).cabPartList(valVar.connectionAreaPartID2).posXprop + cabParameterList(cab2ID).cabPartList(valVar.connectionAreaPartID2).lengthXprop)
             Else
-                cabParameterList(cabParameterActive).cabPartList(valVar.connectionAreaPartID1).partListArray(63) = cabParameterList(cabParameterActive).cabPartList(valVar.connectionAreaPartID1).posXprop + cabParameterList(cabParameterActive).cabPartList(valVar.connectionAreaPartID1).lengthXprop - (cabParameterList(cab2ID).cabPartList(valVar.connectionAreaPartID2).posXprop + cabParameterList(cab2ID).cabPartList(valVar.connectionAreaPartID2).lengthXprop)
+                cabParameterList(cabParameterActiveIN).cabPartList(valVar.connectionAreaPartID1).partListArray(63) = cabParameterList(cabParameterActiveIN).cabPartList(valVar.connectionAreaPartID1).posXprop + cabParameterList(cabParameterActiveIN).cabPartList(valVar.connectionAreaPartID1).lengthXprop - (cabParameterList(cab2ID).cabPartList(valVar.connectionAreaPartID2).posXprop + cabParameterList(cab2ID).cabPartList(valVar.connectionAreaPartID2).lengthXprop)
             End If
         End If
 
@@ -155,7 +155,7 @@ Partial Public Module changeVarsUI
         ' tests never see the shifted value.
         If Math.Abs(cabParameterList(cab2ID).cabPartList(valVar.connectionAreaPartID2).angleLeftprop) = 45 And Math.Abs(cabParameterList(cab2ID).cabPartList(valVar.connectionAreaPartID2).angleRightprop) = 45 _
      And Math.Abs(cabParameterList(cab2ID).cabPartList(valVar.connectionAreaPartID2).angleFrontprop) = 45 _
-     And cabParameterList(cabParameterActive).cabPartList(valVar.connectionAreaPartID1).partName <> nameRW Then
+     And cabParameterList(cabParameterActiveIN).cabPartList(valVar.connectionAreaPartID1).partName <> nameRW Then
             '=> Gehrung wenn kein spacer
 
             cabParameterList(cabParameterActiveIN).cabConnectionAreas(cabParameterList(cabParameterActiveIN).cabConnectionAreas.Count - 1).connectionAreaPSY = cabParameterList(cabParameterActiveIN).cabConnectionAreas(cabParameterList(cabParameterActiveIN).cabConnectionAreas.Count - 1).connectionAreaPSY + cabParameterList(cab2ID).cabPartList(valVar.connectionAreaPartID2).partThickness

@@ -38,6 +38,32 @@ Public Class DrawingTests
         Assert.True(Draw("1200", "2000", "560", "1", "2", 6, 6) > 0, "diagonal")
     End Sub
 
+    <Fact>
+    Public Sub ConnectionAreaToAnotherCabinetReadsItsFirstPartFromTheCabinetItIsFor()
+        If TestRun.RunInOwnProcess(Me) Then Return
+        TestRun.StartBehindLicenceCheck()
+        ' A plain cabinet 1 and a divided cabinet 2, drawn; cabinet 1 is the active one.
+        globalVars.cabParameterList.Clear()
+        cabDrawing.addCabinetParameters("800", "720", "560", "0", "0", False, 0)
+        cabDrawing.addCabinetParameters("1200", "2000", "400", "2", "3", False, 0)
+        MainForm.Model1.Entities.Clear()
+        MainForm.drawCabinetLocal(0)
+        globalVars.cabParameterActive = 0
+        Dim cab2 As cabParameter = globalVars.cabParameterList(1)
+        ' An area 100 long in Y and 10 wide in X between cabinet 2's last part, an index cabinet 1
+        ' has not, and cabinet 1's first part.
+        Dim id1 As Integer = cab2.cabPartList.Count - 1
+        Assert.True(id1 >= globalVars.cabParameterList(0).cabPartList.Count)
+        Dim part1 As cabParts = cab2.cabPartList(id1)
+        Dim part2 As cabParts = globalVars.cabParameterList(0).cabPartList(0)
+        Dim area As New connectionAreas(0, 0, part1.posZprop, 10, 100, part1.posZprop, id1, 19, 0, 0, 19, 0, 0, 0, False, "XY", 100, 10, 0, 0)
+
+        changeVarsUI.cabParameterList_cabConnectionAreas_AddCab2ID(1, area, 0)
+
+        Assert.Equal("X", cab2.cabConnectionAreas.Last().connectionAreaWidthDirection)
+        Assert.Equal(part1.posYprop - part2.posYprop, CDbl(part1.partListArray(62)), 3)
+    End Sub
+
 
     <Fact>
     Public Sub PalletsWithOneRowOfBoardsLieAtPlainPositions()
