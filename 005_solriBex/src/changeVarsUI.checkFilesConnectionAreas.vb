@@ -128,14 +128,14 @@ Partial Public Module changeVarsUI
                 singChkFileTrim = Trim(readChkFileStream.ReadLine)
                 singChkFile = pathName & singChkFileTrim
                 ' Models without a stored reference log are skipped.
-                If System.IO.File.Exists(Replace(singChkFile, ".tc3d", ".tcLOG")) Then
+                If System.IO.File.Exists(Replace(singChkFile, ".tc3d", ".tcLOG", Compare:=CompareMethod.Text)) Then
                     loadTC3D(singChkFile)
                     ' Point hardware and material at the copies saved with the model, so the check
                     ' uses the same catalogue data as the reference.
                     globalVars.hardwarePathName = Application.StartupPath & "\checkFiles"
                     globalVars.materialPathName = Application.StartupPath & "\checkFiles"
-                    globalVars.hardwareFileName = Replace(singChkFileTrim, ".tc3d", ".tcHW")
-                    globalVars.materialFileName = Replace(singChkFileTrim, ".tc3d", ".tcMAT")
+                    globalVars.hardwareFileName = Replace(singChkFileTrim, ".tc3d", ".tcHW", Compare:=CompareMethod.Text)
+                    globalVars.materialFileName = Replace(singChkFileTrim, ".tc3d", ".tcMAT", Compare:=CompareMethod.Text)
                     loadHardware()
                     loadMaterial()
                     ' A copyMat of 0 means nothing is copied or registered. Because the .tcLOG
@@ -143,8 +143,8 @@ Partial Public Module changeVarsUI
                     writeCheckFile(singChkFile, 0)
                     Dim lineNr As Integer = 1
                     Dim singCompareLine As String
-                    Dim readStoredfileStream As New System.IO.StreamReader(Replace(singChkFile, ".tc3d", ".tcLOG"), System.Text.Encoding.Default)
-                    Dim readCompareFileStream As New System.IO.StreamReader(Replace(singChkFile, ".tc3d", ".tcCheck"), System.Text.Encoding.Default)
+                    Dim readStoredfileStream As New System.IO.StreamReader(Replace(singChkFile, ".tc3d", ".tcLOG", Compare:=CompareMethod.Text), System.Text.Encoding.Default)
+                    Dim readCompareFileStream As New System.IO.StreamReader(Replace(singChkFile, ".tc3d", ".tcCheck", Compare:=CompareMethod.Text), System.Text.Encoding.Default)
                     checkDiffString = singChkFile
                     ' The lines are trimmed before comparing, so leading and trailing whitespace
                     ' never counts as a difference.

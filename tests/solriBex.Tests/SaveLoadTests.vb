@@ -57,6 +57,36 @@ Public Class SaveLoadTests
     End Sub
 
     <Fact>
+    Public Sub CheckFilesComparesAModelNamedTc3DWithItsReferenceLog()
+        If TestRun.RunInOwnProcess(Me) Then Return
+        TestRun.StartBehindLicenceCheck()
+        changeVarsUI.saveMaterial()
+        globalVars.cabParameterList.Clear()
+        cabDrawing.addCabinetParameters("800", "720", "560", "0", "0", False, 0)
+        MainForm.Model1.Entities.Clear()
+        MainForm.drawCabinetLocal(0)
+        ' Saved into the checkFiles folder as model.tc3D, it gets its reference log, hardware and
+        ' material copies and its line in the list checkFiles.tc3d.
+        Dim dir As String = ExportJobTests.EmptyFolder("checkFiles")
+        globalVars.lastFileFileNametc3D = Application.StartupPath & "\checkFiles\model.tc3D"
+        changeVarsUI.saveTC3D(-1, 2)
+        ' The reference log has one line more than the model gives.
+        Dim log As String = IO.Path.Combine(dir, "model.tcLOG")
+        Dim lines As Integer = IO.File.ReadAllLines(log).Length
+        IO.File.AppendAllText(log, "one line more" & vbCrLf)
+        ExportJobTests.AnswerDialogsWith("")
+
+        ' The differences found are listed in checkFiles_tcDIFF.txt, which is then opened.
+        Try
+            changeVarsUI.checkFiles()
+        Catch ex As System.ComponentModel.Win32Exception
+            ' No program here opens the list.
+        End Try
+
+        Assert.EndsWith("model.tc3D;" & (lines + 1), IO.File.ReadAllText(IO.Path.Combine(dir, "checkFiles_tcDIFF.txt")).Trim())
+    End Sub
+
+    <Fact>
     Public Sub AutoSaveKeepsAProjectWhoseExtensionIsTypedInUpperCase()
         If TestRun.RunInOwnProcess(Me) Then Return
         TestRun.StartBehindLicenceCheck()
