@@ -188,6 +188,23 @@ Public Class DrawingTests
     End Sub
 
     <Fact>
+    Public Sub ALeftVisiblePanelEndsAtTheBackAngle()
+        If TestRun.RunInOwnProcess(Me) Then Return
+        TestRun.StartBehindLicenceCheck()
+        Draw("600", "720", "560", "0", "0", 0, 0)
+        Dim cab As cabParameter = globalVars.cabParameterList(0)
+        ' A left visible panel (type 3), its front angle 50 and its back angle 30 wide.
+        cab.cabTrimLeftType = 3
+        cab.cabEndLeftAngleDistWidthprop = 50
+        cab.cabEndLeftAngleDistWidthBackprop = 30
+        cab.cabPartList.Clear()
+        cabDrawingMiddle.drawTrimMiddle(New List(Of vec3DTC), "", 0, 0, 0, 0, 0, 0, cab.cabAreaList(0))
+        Dim panel As cabParts = Assert.Single(cab.cabPartList, Function(p) p.partName = cabConstants.nameSichtseiteLinks)
+        ' From 50 behind the front to 30 before the back: 480 long, not 510.
+        Assert.Equal({-510.0, 480.0}, {panel.posYprop, panel.lengthYprop})
+    End Sub
+
+    <Fact>
     Public Sub OneTopSpansTwoAreasSetBackAlike()
         If TestRun.RunInOwnProcess(Me) Then Return
         TestRun.StartBehindLicenceCheck()
