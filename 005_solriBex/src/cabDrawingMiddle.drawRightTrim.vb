@@ -278,7 +278,7 @@ Partial Module cabDrawingMiddle
             widthTrim = cabParameterList(cabParameterActive).cabTrimRightHeight
             cabDrawing.drawPart(cabParameterList(cabParameterActive).cabPosXprop + cabWidth - widthTrim, cabParameterList(cabParameterActive).cabPosYprop - diffYPos - cabParameterList(cabParameterActive).cabTrimRightOffsetFront - cabParameterList(cabParameterActive).partType(PartTypeIndex.rightTrim).partTypeThickness, cabParameterList(cabParameterActive).cabPosZprop + useOffsetBottom, widthTrim, cabParameterList(cabParameterActive).partType(PartTypeIndex.rightTrim).partTypeThickness, cabParameterList(cabParameterActive).cabParaHeightprop - useOffsetBottom + addLength, 0, nameBlendeRechts, "XZ", 0, "f00")
             If connectTrim Then
-                posYTrim = cabParameterList(cabParameterActive).cabPosYprop - diffYPos - cabParameterList(cabParameterActive).cabTrimLeftOffsetFront - cabParameterList(cabParameterActive).partType(45).partTypeThickness - cabParameterList(cabParameterActive).cabTrimConnectionPanelWidth
+                posYTrim = cabParameterList(cabParameterActive).cabPosYprop - diffYPos - cabParameterList(cabParameterActive).cabTrimRightOffsetFront - cabParameterList(cabParameterActive).partType(PartTypeIndex.rightTrim).partTypeThickness - cabParameterList(cabParameterActive).cabTrimConnectionPanelWidth
                 posYPanel = posYTrim + cabParameterList(cabParameterActive).cabTrimConnectionPanelWidth
                 ' This reuses the notch position and length worked out above. If the right
                 ' connection branch did not set them, they keep their initial values.

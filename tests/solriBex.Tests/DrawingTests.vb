@@ -205,6 +205,32 @@ Public Class DrawingTests
     End Sub
 
     <Fact>
+    Public Sub TheRightBackTrimsConnectionPanelStandsInFrontOfIt()
+        If TestRun.RunInOwnProcess(Me) Then Return
+        TestRun.StartBehindLicenceCheck()
+        ' Connection panels come with version 202147, as a licence of version 2022 has it.
+        globalVars.valSVVersion = 202200
+        Draw("600", "720", "560", "0", "0", 0, 0)
+        Dim cab As cabParameter = globalVars.cabParameterList(0)
+        ' A right trim 50 wide and 16 thick, 10 from the front and again at the back, joined to
+        ' the cabinet by connection panels 30 wide; the left trim keeps offset 20 and 19 thick.
+        cab.cabTrimRightType = 2
+        cab.cabTrimRightHeight = 50
+        cab.cabTrimRightOffsetFront = 10
+        cab.partType(46).partTypeThickness = 16
+        cab.cabTrimRightPanelBack = True
+        cab.cabTrimConnectionPanel = True
+        cab.cabTrimConnectionPanelWidth = 30
+        MainForm.drawCabinetLocal(0)
+        cab = globalVars.cabParameterList(0)
+        ' The back trim and its connection panel are drawn last. The trim spans y -26 to -10, so
+        ' the panel spans -56 to -26 in front of it, not -69 to -39 by the left trim's measures.
+        Dim backTrim As cabParts = cab.cabPartList(cab.cabPartList.Count - 2)
+        Dim panel As cabParts = cab.cabPartList.Last()
+        Assert.Equal({-26.0, 16.0, -56.0, 30.0}, {backTrim.posYprop, backTrim.lengthYprop, panel.posYprop, panel.lengthYprop})
+    End Sub
+
+    <Fact>
     Public Sub OneTopSpansTwoAreasSetBackAlike()
         If TestRun.RunInOwnProcess(Me) Then Return
         TestRun.StartBehindLicenceCheck()
