@@ -161,7 +161,7 @@ Partial Module cabDrawingMiddle
                     areaWidth = (areaXEnd - areaX - cntSum - areaWidthNr1) / (cntSumSub)
                 End If
                 If cabParameterList(cabParameterActive).cabAreaList(idCAParentc).idSubAreaprop >= 10 Then areaID = areaID & cabParameterList(cabParameterActive).cabAreaList(idCAParentc).idSubAreaprop.ToString
-                Dim cabAreaParameterCollection = From pC In cabAreaParameterBackupList Where pC.areaIDString = areaID & "_area"
+                Dim cabAreaParameterCollection = From pC In cabAreaParameterBackupList Where pC.areaIDString = areaID
                 Dim cabAreaParameterList As List(Of cabAreaParameter)
                 cabAreaParameterList = cabAreaParameterCollection.ToList
                 If cabAreaParameterList.Count <> 0 Then
@@ -307,7 +307,7 @@ Partial Module cabDrawingMiddle
                 End If
                 cntSum = cntSum + sectionHeights.Last
             End If
-            Dim cabAreaParameterCollection = From pC In cabAreaParameterBackupList Where pC.areaIDString = areaID & "_area"
+            Dim cabAreaParameterCollection = From pC In cabAreaParameterBackupList Where pC.areaIDString = areaID
             Dim cabAreaParameterList As List(Of cabAreaParameter)
             cabAreaParameterList = cabAreaParameterCollection.ToList
             ' Compartment weights: no parameters or height 0 counts 1, and values up to 10 are
@@ -349,7 +349,7 @@ Partial Module cabDrawingMiddle
             ' Example: 720 high, two shelves of 19, one compartment fixed at 200, the other two
             ' weight 1: (720 - 38 - 200) / 2 = 241.
             areaHeight = (areaHeightLevel - areaZ - cntSum - areaHeightSub) / cntInt
-            Dim cabAreaParameterCollection = From pC In cabAreaParameterBackupList Where pC.areaIDString = areaID & "_area"
+            Dim cabAreaParameterCollection = From pC In cabAreaParameterBackupList Where pC.areaIDString = areaID
             Dim cabAreaParameterList As List(Of cabAreaParameter)
             cabAreaParameterList = cabAreaParameterCollection.ToList
             If cabAreaParameterList.Count <> 0 Then

@@ -122,6 +122,29 @@ Public Class DrawingRuleTests
         Assert.All(dividers, Sub(p) Assert.Equal(181.333, p.lengthZprop, 3))
     End Sub
 
+    <Fact>
+    Public Sub AColumnAndACompartmentKeepTheSizeSavedForThem()
+        If TestRun.RunInOwnProcess(Me) Then Return
+        TestRun.StartBehindLicenceCheck()
+        ' Two shelves make three rows; the bottom row gets a divider, its left column 200 wide.
+        Draw("800", "0", "0", False)
+        SetArea("1", 17, "2")
+        SetArea("1_1", 16, "1")
+        SetArea("1_1_1", 5, "200")
+        Dim cab As cabParameter = globalVars.cabParameterList(0)
+        Dim columns As IEnumerable(Of cabArea) = {"1_1_1", "1_1_2"}.Select(Function(id) cab.cabAreaList.First(Function(a) a.cabAreaParameters.areaIDString = id))
+        ' The other column takes the rest, 762 - 19 - 200, beside the divider at 219; not both 543 wide.
+        Assert.Equal({19.0, 200.0, 238.0, 543.0}, columns.SelectMany(Function(a) {a.posXprop, Math.Round(a.widthprop, 3)}))
+        Assert.Equal(219.0, Assert.Single(Parts(cab, cabConstants.nameMittelSeite)).posXprop, 3)
+
+        ' Three compartments on fixed shelves, the bottom one 200 high: the other two share the
+        ' rest, (582 - 38 - 200) / 2 = 172, not a third each.
+        Draw("600", "0", "0", False)
+        SetArea("1", 18, "2")
+        SetArea("1_1i", 9, "200")
+        Assert.Equal({319.0, 510.0}, Parts(globalVars.cabParameterList(0), cabConstants.nameFachBoden).Select(Function(p) Math.Round(p.posZprop, 3)))
+    End Sub
+
     ''' <summary>A left click on the middle of the front of the details window's pick box (in front of the parts), as the mouse sends it.</summary>
     Private Shared Sub ClickPickBox(view As devDept.Eyeshot.ViewportLayout, name As String)
         Dim box As devDept.Eyeshot.Entities.Entity = Preview(view, name).First()
