@@ -282,7 +282,7 @@ Partial Module cabDrawingMiddle
                 posYPanel = posYTrim + cabParameterList(cabParameterActive).cabTrimConnectionPanelWidth
                 ' This reuses the notch position and length worked out above. If the right
                 ' connection branch did not set them, they keep their initial values.
-                cabDrawing.drawPart(cabParameterList(cabParameterActive).cabPosXprop + cabWidth - widthTrim, posYTrim, posZNotchRight, cabParameterList(cabParameterActive).partType(PartTypeIndex.Panel18Right).partTypeThickness, cabParameterList(cabParameterActive).cabTrimConnectionPanelWidth, panelNotchRightlength, 0, nameBlendeLinks, "YZ", 0, "f0")
+                cabDrawing.drawPart(cabParameterList(cabParameterActive).cabPosXprop + cabWidth - widthTrim, posYTrim, posZNotchRight, cabParameterList(cabParameterActive).partType(PartTypeIndex.rightTrim).partTypeThickness, cabParameterList(cabParameterActive).cabTrimConnectionPanelWidth, panelNotchRightlength, 0, nameBlendeRechts, "YZ", 0, "f0")
                 ' The back trim and the notch panel just drawn are assumed to be the last two
                 ' parts in the list.
                 idTrimFront = cabParameterList(cabParameterActive).cabPartList.Count - 2

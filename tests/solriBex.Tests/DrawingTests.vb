@@ -228,6 +228,8 @@ Public Class DrawingTests
         Dim backTrim As cabParts = cab.cabPartList(cab.cabPartList.Count - 2)
         Dim panel As cabParts = cab.cabPartList.Last()
         Assert.Equal({-26.0, 16.0, -56.0, 30.0}, {backTrim.posYprop, backTrim.lengthYprop, panel.posYprop, panel.lengthYprop})
+        ' It is a right trim panel, as thick as the trim, like the front one.
+        Assert.Equal({cabConstants.nameBlendeRechts, "16"}, {panel.partName, panel.lengthXprop.ToString()})
     End Sub
 
     <Fact>
