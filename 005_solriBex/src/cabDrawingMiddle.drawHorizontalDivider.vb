@@ -189,7 +189,7 @@ Partial Module cabDrawingMiddle
                     ' topBehindBack looks at the next area's backDelete. The shortening is skipped
                     ' once cabOffsetHHorizontalDividerP is already at or below minus the back
                     ' offset.
-                    If Not .lastInRowprop And globalVars.cabParameterList(globalVars.cabParameterActive).cabAreaList(.idCAprop + 1).cabAreaParameters.backDelete And cabOffsetHHorizontalDividerP > -HDCabOffsetBackHorizontal Then
+                    If Not .lastInRowprop AndAlso globalVars.cabParameterList(globalVars.cabParameterActive).cabAreaList(.idCAprop + 1).cabAreaParameters.backDelete And cabOffsetHHorizontalDividerP > -HDCabOffsetBackHorizontal Then
                         cabOffsetHHorizontalDividerP -= HDCabOffsetBackHorizontal
                     End If
                 End If

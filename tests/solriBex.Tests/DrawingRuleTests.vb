@@ -93,6 +93,18 @@ Public Class DrawingRuleTests
         Assert.Single(Parts(cab, cabConstants.nameSeiteLinks))
     End Sub
 
+    <Fact>
+    Public Sub DividerOnTheLastAreaWithTheTopBehindTheBackLooksAtNoAreaAfterIt()
+        If TestRun.RunInOwnProcess(Me) Then Return
+        TestRun.StartBehindLicenceCheck()
+        ' Horizontals first: the top row 1_3 is last in its row and in the area list.
+        Dim cab As cabParameter = Draw("800", "0", "2", True)
+        cab.topBehindBack = True
+        Dim count As Integer = cab.cabPartList.Count
+        cabDrawingMiddle.drawcabHorizontalDividerMiddle(cab.cabAreaList.Last())
+        Assert.Equal(count + 1, cab.cabPartList.Count)
+    End Sub
+
     ''' <summary>Types a value into one row of SettingsArea for the area the tree names and presses OK.</summary>
     Private Shared Sub SetArea(idString As String, row As Integer, value As String)
         MainForm.TreeView1.SelectedNode = MainForm.TreeView1.Nodes.Find(idString, True)(0)
