@@ -180,7 +180,7 @@ Partial Module cabDrawingLeft
         End If
 
         'new algorithm: get drawer depth
-        Dim cncDrawersList1 As List(Of cncDrawers) = globalVars.cabCNCDrawersList.Where(Function(drawer) (drawer.drawerMake = 2 OrElse drawer.drawerMake = 4 AndAlso (drawer.drawerType = 9 OrElse drawer.drawerType = 0)) AndAlso drawer.drawerMinHeight <= drawerHeight).ToList()
+        Dim cncDrawersList1 As List(Of cncDrawers) = globalVars.cabCNCDrawersList.Where(Function(drawer) (drawer.drawerMake = 2 OrElse drawer.drawerMake = 1 AndAlso (drawer.drawerType = 9 OrElse drawer.drawerType = 0)) AndAlso drawer.drawerMinHeight <= drawerHeight).ToList()
 
         Dim minDrawerDepth As Double = 0
         For Each item1 In cncDrawersList1
@@ -189,12 +189,12 @@ Partial Module cabDrawingLeft
             End If
         Next
         'new algorithm: get drawer depth
-        Dim cncDrawersList2 As List(Of cncDrawers) = cncDrawersList1.Where(Function(drawer) drawer.drawerMinDepth <= drawerWidth AndAlso drawer.drawerLengthBottomSystemDrawer >= drawerWidth).ToList()
+        Dim cncDrawersList2 As List(Of cncDrawers) = cncDrawersList1.Where(Function(drawer) drawer.drawerMinDepth <= drawerWidth AndAlso drawer.drawerLengthBottomSystemDrawer <= drawerWidth).ToList()
 
-        ' List 2 keeps models whose depth range covers drawerWidth: DrawerMinInnerDepth <=
-        ' drawerWidth <= drawerLengthBottomSystemDrawer. The candidates hold only drawerMake 2, or
-        ' drawerMake 4 with SystemDrawerType 9 or 0, whose drawerHeightMin fits. If nothing fits,
-        ' nothing is drawn and no message is given.
+        ' List 2 keeps models that fit drawerWidth: drawerMinDepth and
+        ' drawerLengthBottomSystemDrawer are both at most drawerWidth. The candidates hold wooden
+        ' (drawerMake 1, SystemDrawerType 9 or 0) and system (drawerMake 2) models whose
+        ' drawerMinHeight fits. If nothing fits, nothing is drawn and no message is given.
         If cncDrawersList2.Count > 0 Then
 
             Dim cncDrawersList3 As List(Of cncDrawers) = cncDrawersList2.Where(Function(drawer) drawer.drawerMinHeight <= drawerHeight).ToList()

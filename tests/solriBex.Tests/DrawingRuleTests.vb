@@ -285,6 +285,29 @@ Public Class DrawingRuleTests
     End Sub
 
     <Fact>
+    Public Sub SideSectionDrawersTakeWoodenAndSystemModelsThatFitTheDepth()
+        If TestRun.RunInOwnProcess(Me) Then Return
+        TestRun.StartBehindLicenceCheck()
+        ' A model 400 long, from 400 deep and 100 high, once wooden (make 1), once a system drawer
+        ' (make 2), for the side sections' drawer 300 high in a 600 cabinet's area (x 19 to 581).
+        For Each make In {1, 2}
+            globalVars.cabCNCDrawersList.Clear()
+            globalVars.cabCNCDrawersList.Add(New cncDrawers("Box 400") With {.drawerMake = make, .drawerMinDepth = 400, .drawerMinHeight = 100, .drawerLengthWoodenDrawer = 400, .drawerLengthBottomSystemDrawer = If(make = 2, 400, 0)})
+            Dim cab As cabParameter = Draw("600", "0", "0", False)
+            ' With a back, as the drawer's holes look for one.
+            cab.cabDetailBack = 1
+            AddFront(cab, "1", New cabAreaParameter.front(5))
+            cab = globalVars.cabParameterList(0)
+            Dim count As Integer = cab.cabPartList.Count
+            cabDrawingLeft.drawDrawerLeft(cab.cabAreaList(0), 300, 119, 1, "0", 0)
+            ' The box runs 400 back from the area's front edge.
+            Dim sides As List(Of cabParts) = cab.cabPartList.Skip(count).Where(Function(p) p.lengthXprop = 400).ToList()
+            Assert.True(sides.Count >= 2, "make " & make & ": " & sides.Count)
+            Assert.All(sides, Sub(p) Assert.Equal(181.0, p.posXprop, 3))
+        Next
+    End Sub
+
+    <Fact>
     Public Sub ALidHoleAt10Point5AboveTheFrontTopIsDrilledThere()
         If TestRun.RunInOwnProcess(Me) Then Return
         TestRun.StartBehindLicenceCheck()
