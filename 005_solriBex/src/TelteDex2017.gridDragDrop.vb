@@ -24,12 +24,14 @@ Partial Public Class TelteDex2017
                             New Point(e.X, e.Y))
                         Dim hti As DataGridView.HitTestInfo =
                             DataGridView1.HitTest(pt.X, pt.Y)
-                        ' If the drop misses a cell, CurrentCell is left unchanged, and the rest
-                        ' of the handler works on the previously selected cell.
+                        ' A drop that misses every cell, such as one below the last row, changes
+                        ' nothing.
                         If hti.Type = DataGridViewHitTestType.Cell Then
                             Dim cell As DataGridViewCell =
                                 dgv(hti.ColumnIndex, hti.RowIndex)
                             DataGridView1.CurrentCell = cell
+                        Else
+                            Exit Sub
                         End If
 
                         '-------------------------------------------------------------------

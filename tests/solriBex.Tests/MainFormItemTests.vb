@@ -207,6 +207,28 @@ Public Class MainFormItemTests
         Assert.NotEmpty(details.ViewportLayout1.Entities)
     End Sub
 
+    ''' <summary>Material dropped on the part list below its last row, on no cell, is ignored.</summary>
+    <Fact>
+    Public Sub MaterialDroppedBelowThePartListRowsIsIgnored()
+        If TestRun.RunInOwnProcess(Me) Then Return
+        MainForm.Panel3.Width = 0
+        StartWithDrawnCabinet()
+        Click(MainForm.ButtonX2)
+        ' A licence of version 2022: the drop onto the part list is open to it.
+        globalVars.valSVVersion = 202200
+        MainForm.DragStr = "Mat"
+        MainForm.DragVal = "Oak 19;$P1$"
+        Dim grid As DataGridView = MainForm.DataGridView1
+        ' The grid as large as the opened panel shows it, with room below its rows.
+        grid.Size = New Drawing.Size(1000, 600)
+        Dim below As New Drawing.Point(5, grid.GetRowDisplayRectangle(grid.Rows.Count - 1, False).Bottom + 20)
+        Assert.Equal(DataGridViewHitTestType.None, grid.HitTest(below.X, below.Y).Type)
+
+        ' The drop as the grid raises it, at the screen point; it must end without an error.
+        Dim screen As Drawing.Point = grid.PointToScreen(below)
+        GetType(TelteDex2017).GetMethod("DataGridView1_DragDrop", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(MainForm, {grid, New DragEventArgs(Nothing, 0, screen.X, screen.Y, DragDropEffects.Copy, DragDropEffects.Copy)})
+    End Sub
+
     <Fact>
     Public Sub PartListButtonOpensThePanelAndTheExportListsTheDrawnBoards()
         If TestRun.RunInOwnProcess(Me) Then Return
