@@ -358,9 +358,9 @@ Partial Public Class TelteDex2017
         ' A square or taller model prints portrait. Width 0 gives Infinity (portrait); both 0 give
         ' NaN and landscape.
         If Model1.Height / Model1.Width >= 1 Then
-            PrintDocument1.PrinterSettings.DefaultPageSettings.Landscape = False
+            PrintDocument1.DefaultPageSettings.Landscape = False
         Else
-            PrintDocument1.PrinterSettings.DefaultPageSettings.Landscape = True
+            PrintDocument1.DefaultPageSettings.Landscape = True
         End If
 
         ' Two separate jobs are sent: the first starts with mRow = -1, the second with mRow = 0

@@ -244,6 +244,30 @@ Public Class PartDisplayTests
         Return jobs
     End Function
 
+    ''' <summary>The model's page is turned to the shape of the 3D view: a view wider than tall prints landscape.</summary>
+    <Fact>
+    Public Sub PrintTurnsTheModelsPageToTheShapeOfTheView()
+        If TestRun.RunInOwnProcess(Me) Then Return
+        Assert.True(PrinterSettings.InstalledPrinters.Count > 0, "no printer: CUPS with the cups-pdf printer must run (see .ci/run)")
+        TestRun.StartBehindLicenceCheck()
+        AnswerDialogs()
+        DrawTwoCabinets()
+        Assert.True(MainForm.Model1.Width > MainForm.Model1.Height)
+        Dim folder As String = PdfFolder()
+        Dim before As New HashSet(Of String)(If(Directory.Exists(folder), Directory.GetFiles(folder, "*.pdf"), {}))
+
+        Click(MainForm, "Button10_Click")
+
+        Dim jobs As List(Of String) = NewPdfJobs(folder, before, 2)
+        Assert.Equal(2, jobs.Count)
+        ' "Page size:      842 x 595 pts (A4)": width before height.
+        Dim size As String() = Poppler("pdfinfo", """" & jobs(0) & """").Split({vbLf}, StringSplitOptions.None).First(Function(l) l.StartsWith("Page size:")).Substring(10).Trim().Split(" "c)
+        Assert.True(Val(size(0)) > Val(size(2)), String.Join(" ", size))
+        For Each f As String In jobs
+            File.Delete(f)
+        Next
+    End Sub
+
     <Fact>
     Public Sub PrintSendsTheModelAndThePartListPageByPage()
         If TestRun.RunInOwnProcess(Me) Then Return
