@@ -211,6 +211,8 @@ Public Class MainFormItemTests
     <Fact>
     Public Sub MaterialDroppedBelowThePartListRowsIsIgnored()
         If TestRun.RunInOwnProcess(Me) Then Return
+        ' The INI first, as the main form asks for a colour scheme without one.
+        TestRun.StartBehindLicenceCheck()
         MainForm.Panel3.Width = 0
         StartWithDrawnCabinet()
         Click(MainForm.ButtonX2)
@@ -233,6 +235,8 @@ Public Class MainFormItemTests
     Public Sub PartListButtonOpensThePanelAndTheExportListsTheDrawnBoards()
         If TestRun.RunInOwnProcess(Me) Then Return
         ' OnLoad closes the part-list panel; a drawing then leaves the grid empty.
+        ' The INI first, as the main form asks for a colour scheme without one.
+        TestRun.StartBehindLicenceCheck()
         MainForm.Panel3.Width = 0
         StartWithDrawnCabinet()
         Assert.Equal(0, MainForm.DataGridView1.Rows.Cast(Of DataGridViewRow).Count(Function(r) Not r.IsNewRow))
