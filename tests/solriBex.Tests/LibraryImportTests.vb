@@ -100,32 +100,6 @@ Public Class LibraryImportTests
         Assert.Contains("Old 16", File.ReadAllText(Path.Combine(folder, "tcMaterial_bak.tcMAT")))
     End Sub
 
-    ''' <summary>
-    ''' Answers the open-file window with file, and each message box with its "No" button, or its only
-    ''' one.
-    ''' </summary>
-    Private Shared Sub AnswerFileAndMessages(file As String)
-        Dim flags As BindingFlags = BindingFlags.Instance Or BindingFlags.NonPublic
-        Dim t As New Timer With {.Interval = 100}
-        AddHandler t.Tick,
-            Sub()
-                For Each f As Form In Application.OpenForms.Cast(Of Form).ToList()
-                    If Not f.Visible Then Continue For
-                    Dim press As Button = Nothing
-                    If f.GetType().Name = "DialogForm" Then
-                        Dim dialog As Object = f.GetType().GetField("owner", flags).GetValue(f)
-                        CType(GetType(FileDialog).GetField("fileNameComboBox", flags).GetValue(dialog), ComboBox).Text = file
-                        press = CType(GetType(FileDialog).GetField("openSaveButton", flags).GetValue(dialog), Button)
-                    ElseIf f.GetType().Name = "MessageBoxForm" Then
-                        Dim buttons As Button() = CType(f.GetType().GetField("buttons", flags).GetValue(f), Button()).Where(Function(b) b IsNot Nothing).ToArray()
-                        press = If(buttons.FirstOrDefault(Function(b) b.Text.Contains("No")), buttons.First())
-                    End If
-                    If press IsNot Nothing Then f.BeginInvoke(New Action(AddressOf press.PerformClick))
-                Next
-            End Sub
-        t.Start()
-    End Sub
-
     ''' <summary>A CSV row of count empty fields with the values at the places given.</summary>
     Private Shared Function CsvRow(count As Integer, at As Integer(), ParamArray values As String()) As String
         Dim fields As String() = Enumerable.Repeat("", count).ToArray()
@@ -141,7 +115,7 @@ Public Class LibraryImportTests
         Dim folder As String = Start()
         changeVarsUI.saveMaterial()
         Dim csv As String = Path.Combine(folder, "Artikel.csv")
-        AnswerFileAndMessages(csv)
+        ExportJobTests.AnswerDialogsWith(csv)
         ' Each import's file, row length, places of type, name and rotate flag, and its words for a
         ' veneer, a panel and "rotatable".
         Dim importers As (Run As Action, File As String, Count As Integer, At As Integer(), Veneer As String, Panel As String, Turns As String)() = {
