@@ -12,8 +12,8 @@ Partial Public Module PelraTo
     ''' <summary>
     ''' Picks drawer-runner parts for one drawer. Each nonzero ID in refBottomIDs is looked up in
     ''' dataWizzardMatRefList. Its child rows decide how many of each part to add. The first set
-    ''' that passes its size condition gets one header row in the active cabinet's part list, and
-    ''' later sets in the same call only add parts and holes.
+    ''' with material data gets one header row in the active cabinet's part list, marked too big
+    ''' when it fails its size condition, and later sets in the same call only add parts and holes.
     ''' </summary>
     Private Sub findMHL(refBottomIDs() As Integer, cabAreaInID As String, useDrawer As cncDrawers, drawerWidth As Double, drawerLength As Double, drawerHeight As Double)
         Dim bgrFound As Boolean = False
@@ -151,7 +151,7 @@ Partial Public Module PelraTo
                                     ' the selected IDs and the sizes as length/width/height. For
                                     ' example, selected IDs 5 and 7 with length 500, width 450 and
                                     ' height 120 give ",5,7,/500/450/120".
-                                    If bgrFound = False And valPassed = True Then
+                                    If bgrFound = False Then
                                         If valPassed = False Then
                                             addHWtoPartList(mhlName & Replace(usedBGRIDs2, ";", ",") & "/" & drawerLength & "/" & drawerWidth & "/" & drawerHeight, lastMHLPreis, useDrawer.drawerDescription, 0, "", False)
                                             ' addHWtoPartList appends, so Count - 1 is the row
