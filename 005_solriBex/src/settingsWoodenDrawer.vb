@@ -480,9 +480,10 @@ Public Class SettingsWoodenDrawer
     End Sub
     ''' <summary>
     ''' Rebuilds the whole preview for the current row from scratch. It first draws the drawer body
-    ''' chosen by the type in grid row 0, then adds the highlight and markers for the current row's
-    ''' setting. Everything is cleared first, so markers from the previous row never linger. It is
-    ''' called from CellEnter and from the key filter after a one-key change.
+    ''' chosen by the type in grid row 0 (the stored type when that row is hidden), then adds the
+    ''' highlight and markers for the current row's setting. Everything is cleared first, so
+    ''' markers from the previous row never linger. It is called from CellEnter and from the key
+    ''' filter after a one-key change.
     ''' </summary>
     Public Sub drawCabinet()
         ' There is no current cell while the grid is empty or not yet focused. The rest of the
@@ -512,15 +513,17 @@ Public Class SettingsWoodenDrawer
         ViewportLayout1.ActiveViewport.Labels.Clear()
 
 
-        ' Grid row 0 is read for the type. Through Val, "2" and "2.0" give the same body. A value
-        ' outside 0 to 4 adds no body, and the highlight indices below then fall back to 0.
-        If Val(DataGridView1.Item(1, 0).Value) = 0 Then
+        ' Grid row 0 is read for the type, or the stored type when startPelraToCustomer hides the
+        ' type row. Through Val, "2" and "2.0" give the same body. A value outside 0 to 4 adds no
+        ' body, and the highlight indices below then fall back to 0.
+        Dim drawerType As Double = Val(If(listSettings(0).nameSetting = "", listSettings(0).valSetting, DataGridView1.Item(1, 0).Value))
+        If drawerType = 0 Then
             ' Type 0 draws a single solid 500 × 500 × 200 block that stands for the whole drawer.
             box = devDept.Eyeshot.Entities.Mesh.CreateBox(500, 500, 200)
             box.Translate(0, 0, 0)
             box.EntityData = New partDetails(0, 0, "sl", 0, 0, 0, 0, 0, 0, 0, 0)
             Me.ViewportLayout1.Entities.Add(box, 0, System.Drawing.Color.Aqua)
-        ElseIf Val(DataGridView1.Item(1, 0).Value) = 1 Then
+        ElseIf drawerType = 1 Then
             ' Type 1 has two 19-thick side boards, sl and sr, running the full 500 depth. Between
             ' them sit the ms board at y = 0 and the top board at y = 481, each 462 long (19 + 462
             ' + 19 = 500). An 8-thick bottom of 482 × 482 is set 9 into each board and 12 above
@@ -549,7 +552,7 @@ Public Class SettingsWoodenDrawer
             ' The same bottom mesh is added a second time, so this type ends with six entities.
             ' The highlight indices below then resolve to 5, 4 and 3.
             Me.ViewportLayout1.Entities.Add(box, 0, System.Drawing.Color.Aqua)
-        ElseIf Val(DataGridView1.Item(1, 0).Value) = 2 Then
+        ElseIf drawerType = 2 Then
             ' Type 2 keeps the full-length sides. The ms and top boards are 180 high and raised
             ' 19. The bottom runs the full 500 depth (482 × 500 from y = 0).
             box = devDept.Eyeshot.Entities.Mesh.CreateBox(19, 500, 200)
@@ -573,7 +576,7 @@ Public Class SettingsWoodenDrawer
             box.EntityData = New partDetails(0, 0, "bottom", 0, 0, 0, 0, 0, 0, 0, 0)
             Me.ViewportLayout1.Entities.Add(box, 0, System.Drawing.Color.Aqua)
 
-        ElseIf Val(DataGridView1.Item(1, 0).Value) = 3 Then
+        ElseIf drawerType = 3 Then
             ' Type 3 shortens the sides to 481 starting at y = 19. The ms board, 500 wide at y =
             ' 0, covers the side ends, while the top board stays 462 long between the sides.
             box = devDept.Eyeshot.Entities.Mesh.CreateBox(19, 481, 200)
@@ -597,7 +600,7 @@ Public Class SettingsWoodenDrawer
             box.EntityData = New partDetails(0, 0, "bottom", 0, 0, 0, 0, 0, 0, 0, 0)
             Me.ViewportLayout1.Entities.Add(box, 0, System.Drawing.Color.Aqua)
 
-        ElseIf Val(DataGridView1.Item(1, 0).Value) = 4 Then
+        ElseIf drawerType = 4 Then
             ' Type 4 starts all four boards as full 500 boxes and pulls four vertices of each in
             ' to 19 or 481. The inner faces become 462 long while the outer faces stay 500, which
             ' forms mitred corners. The vertex numbers used depend on the vertex order that

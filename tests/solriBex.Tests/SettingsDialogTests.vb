@@ -76,6 +76,28 @@ Public Class SettingsDialogTests
     End Sub
 
     <Fact>
+    Public Sub InteriorDrawerSettingsWithoutTheTypeRowDrawTheCabinetsDrawerType()
+        If TestRun.RunInOwnProcess(Me) Then Return
+        TestRun.StartBehindLicenceCheck()
+        Dim cab As cabParameter = DrawCabinetWithFront()
+        ' A customer's grid hides the type row: its first row is the bottom distance, 12.
+        globalVars.startPelraToCustomer = True
+        cab.cabWoodenDrawerTypeInterior = 2
+        cab.cabDrawerDistBottomInterior = 12
+        Dim errors As New List(Of String)
+        AddHandler Application.ThreadException, Sub(s, e) errors.Add(e.Exception.Message)
+        Dim drawer As SettingsWoodenDrawer = Global.solriBex.My.MyProject.Forms.settingsWoodenDrawer
+        drawer.drawerTypeInterior = True
+        Open(drawer, "x_2_0")
+        Assert.Empty(errors)
+        Assert.Equal(cabConstants.SettingsDrawerDistBottomConst, CStr(drawer.DataGridView1.Item(0, 0).Value))
+        ' Type 2's five boards and the arrow, the bottom red.
+        Assert.Equal(6, drawer.ViewportLayout1.Entities.Count)
+        Dim bottom = drawer.ViewportLayout1.Entities.Single(Function(en) TryCast(en.EntityData, partDetails)?.partNameprop = "bottom")
+        Assert.Equal(Drawing.Color.Red.ToArgb(), bottom.Color.ToArgb())
+    End Sub
+
+    <Fact>
     Public Sub BackSettingsSaveIntoTheNextDrawing()
         If TestRun.RunInOwnProcess(Me) Then Return
         TestRun.StartBehindLicenceCheck()
