@@ -219,7 +219,7 @@ Partial Module allImports
             autoLine = Trim(textFileReader.ReadLine)
             autoColumns = Split(autoLine, ";")
             Dim readlineCount As Integer = 0
-            While Not textFileReader.EndOfStream
+            While Not (autoLine = "" And textFileReader.EndOfStream)
                 If autoColumns(0).Length > 1 Then
                     If valFromString(autoColumns(6)) > 0 Then
                         If InStr(checkString, ";" + autoColumns(0) + ";") = 0 Then
@@ -243,7 +243,7 @@ Partial Module allImports
                         autoLine = Trim(textFileReader.ReadLine)
                         autoColumns = Split(autoLine, ";")
                         readlineCount = readlineCount + 1
-                        While Not (textFileReader.EndOfStream = True Or autoColumns(0).Length > 1)
+                        While Not ((autoLine = "" And textFileReader.EndOfStream) Or autoColumns(0).Length > 1)
                             '--------------------------------------------------------
                             If autoColumns(0) = "1" Or autoColumns(0) = "2" Then
                                 cabCNCHingesList.Last.hingeHoles.Add(New cncHoles)

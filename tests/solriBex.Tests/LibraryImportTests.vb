@@ -315,6 +315,24 @@ Public Class LibraryImportTests
     End Sub
 
     <Fact>
+    Public Sub HingeCsvImportKeepsTheLastLine()
+        If TestRun.RunInOwnProcess(Me) Then Return
+        Dim folder As String = Start()
+        ' Existing hinges deleted (Yes) on each import.
+        AnswerMessages("Yes")
+        ' A hinge whose last hole is the file's last line; then a second hinge on the last line.
+        Dim csv As String = Path.Combine(folder, "hinges.csv")
+        Dim clip As String = "Clip;Clip 110;0;Mittelseite;0;0;110"
+        File.WriteAllLines(csv, {clip, "1;0;22;0;35;13", "2;9;45;0;8;11"})
+        allImports.importHingesHettich(csv)
+        Assert.Equal({0.0, 9.0}, globalVars.cabCNCHingesList.Single().hingeHoles.Select(Function(h) h.holePosX))
+
+        File.WriteAllLines(csv, {clip, "1;0;22;0;35;13", "Clip;Clip 95;0;Mittelseite;0;0;95"})
+        allImports.importHingesHettich(csv)
+        Assert.Equal({"Clip 110", "Clip 95"}, globalVars.cabCNCHingesList.Select(Function(h) h.hingeName))
+    End Sub
+
+    <Fact>
     Public Sub ADwgImportedInTheDrawerWindowStaysInItsView()
         If TestRun.RunInOwnProcess(Me) Then Return
         Dim folder As String = Start()
