@@ -113,7 +113,7 @@ Partial Module allImports
                     ' would give 19; replacing the comma first gives 19.5.
                     cabPanelList.Last.panelThickness = Val(Replace(aryF(dickPosition), ",", "."))
                     cabPanelList.Last.panelPriceSQM = Val(Replace(aryF(preisQMPosition), ",", "."))
-                    cabPanelList.Last.panelDensity = Val(Replace(aryF(10), ",", "."))
+                    cabPanelList.Last.panelDensity = Val(Replace(aryF(dichtePosition), ",", "."))
                     cabPanelList.Last.panelTexture = textureR
                     cabPanelList.Last.panelRotateable = Val(aryF(rotPosition))
                     cabPanelList.Last.panelRawLength = Val(Replace(aryF(11), ",", "."))
@@ -134,7 +134,7 @@ Partial Module allImports
                     ' 9.5.
                     cabPanelList.Last.panelPriceSQM = Val(Replace(aryF(preisQMPosition), ",", ".")) * (Val(Replace(aryF(dickPosition), ",", ".")) / 1000)
                     cabPanelList.Last.panelPriceM3 = Val(Replace(aryF(preisQMPosition), ",", "."))
-                    cabPanelList.Last.panelDensity = Val(Replace(aryF(10), ",", "."))
+                    cabPanelList.Last.panelDensity = Val(Replace(aryF(dichtePosition), ",", "."))
                     cabPanelList.Last.panelTexture = textureR
                     cabPanelList.Last.panelRotateable = Val(aryF(rotPosition))
                     cabPanelList.Last.panelRawLength = Val(Replace(aryF(11), ",", "."))
@@ -149,7 +149,7 @@ Partial Module allImports
                     cabVeneerList.Last.veneerDescription = aryF(descPosition)
                     cabVeneerList.Last.veneerThickness = Val(Replace(aryF(dickPosition), ",", "."))
                     cabVeneerList.Last.veneerPriceSQM = Val(Replace(aryF(preisQMPosition), ",", "."))
-                    cabVeneerList.Last.veneerDensity = Val(Replace(aryF(10), ",", "."))
+                    cabVeneerList.Last.veneerDensity = Val(Replace(aryF(dichtePosition), ",", "."))
                     cabVeneerList.Last.veneerTexture = textureR
                     cabVeneerList.Last.veneerRotateable = Val(aryF(rotPosition))
                     weiterC = 1

@@ -83,9 +83,9 @@ Public Class LibraryImportTests
         globalVars.cabPanelList.Add(New Panels("Old 16", 16, "", 7))
         changeVarsUI.saveMaterial()
         ' The material program's export: a panel row of 31 fields (type at 9, name 8, description
-        ' 12, thickness 29, price 26, rotatable 30).
+        ' 12, density 21, thickness 29, price 26, rotatable 30).
         Dim fields As String() = Enumerable.Repeat("", 31).ToArray()
-        fields(9) = "P" : fields(8) = "Oak 19" : fields(12) = "Oak" : fields(29) = "19" : fields(26) = "42,5" : fields(30) = "1"
+        fields(9) = "P" : fields(8) = "Oak 19" : fields(12) = "Oak" : fields(21) = "650" : fields(29) = "19" : fields(26) = "42,5" : fields(30) = "1"
         Dim valmetra As String = Path.Combine(Application.StartupPath, "Valmetra")
         Directory.CreateDirectory(valmetra)
         File.WriteAllText(Path.Combine(valmetra, "Objekte.csv"), String.Join(";", fields) & vbCrLf)
@@ -96,7 +96,8 @@ Public Class LibraryImportTests
         ' The library holds the imported panel; the backup beside it holds the library as it was.
         globalVars.cabPanelList.Clear()
         changeVarsUI.loadMaterial()
-        Assert.Equal(42.5, globalVars.cabPanelList.Single(Function(p) p.panelName = "Oak 19").panelPriceSQM)
+        Dim oak As Panels = globalVars.cabPanelList.Single(Function(p) p.panelName = "Oak 19")
+        Assert.Equal({42.5, 650.0}, {oak.panelPriceSQM, oak.panelDensity})
         Assert.Contains("Old 16", File.ReadAllText(Path.Combine(folder, "tcMaterial_bak.tcMAT")))
     End Sub
 
