@@ -410,6 +410,13 @@ namespace PelvaTor
 
 		private void ChangeCabinetPosition()
 		{
+			// A box left empty or holding no number moves nothing; the cabinet moves again once
+			// that box holds a number, whose handler calls this with all three values.
+			if (!FloatInputIsValid(this.textBoxCabinetPosX.Text) || !FloatInputIsValid(this.textBoxCabinetPosY.Text) || !FloatInputIsValid(this.textBoxCabinetPosZ.Text))
+			{
+				return;
+			}
+
 			foreach (var sceneElement in SceneControlExtension.SceneControl.Scene.SceneContainer.Traverse())
 			{
 				var boundingContainer = sceneElement as BoundingContainer;

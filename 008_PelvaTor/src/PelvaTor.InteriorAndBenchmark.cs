@@ -283,6 +283,11 @@ namespace PelvaTor
 
         private void ChangeInteriorPosition()
         {
+            // As for a cabinet: a box left empty or holding no number moves nothing until it
+            // holds a number again.
+            if (!FloatInputIsValid(textBoxInteriorPositionX.Text) || !FloatInputIsValid(textBoxInteriorPositionY.Text) || !FloatInputIsValid(textBoxInteriorPositionZ.Text))
+                return;
+
             foreach (var element in _objRootContainer.Children)
             {
                 var container = element as ObjContainer;

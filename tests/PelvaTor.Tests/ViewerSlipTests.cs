@@ -213,6 +213,36 @@ namespace PelvaTor.Tests
         }
 
         [Fact]
+        public void APositionBoxLeftEmptyMovesNothingUntilItHoldsANumberAgain()
+        {
+            if (PelvaTorRun.RunInOwnProcess(this)) return;
+            // The top goes to cabinet 1.
+            var form = Open(out var folder, xml => xml.Replace("Name=\"Deckel4\" Tag=\"\" ID=\"1\" CabinetID=\"0\"", "Name=\"Deckel4\" Tag=\"\" ID=\"1\" CabinetID=\"1\""));
+            try
+            {
+                Field<ComboBoxItem>(form, "comboBoxCabinets").SelectedItem = "Cabinet1";
+                PelvaTorRun.Pump();
+                Field<TextBoxItem>(form, "textBoxCabinetPosX").Text = "";
+                Field<TextBoxItem>(form, "textBoxCabinetPosY").Text = "50";
+                Field<TextBoxItem>(form, "textBoxCabinetPosX").Text = "100";
+                var cabinet = form.SceneControlExtension.SceneControl.Scene.SceneContainer.Traverse<CoreExtension.CoreExtension.BoundingContainer>().Single(c => c.Name == "Cabinet1");
+                Assert.Equal(new[] { 1f, 0.5f, 0f }, new[] { cabinet.Offset.X, cabinet.Offset.Y, cabinet.Offset.Z });
+
+                // The same in an interior's position boxes.
+                AnswerFileDialog(Path.Combine(folder, "hocker.obj"));
+                PelvaTorRun.Call(form, "buttonAddInterior_Click", null, EventArgs.Empty);
+                Field<ComboBoxItem>(form, "comboBoxSelectInterior").SelectedIndex = 0;
+                PelvaTorRun.Pump();
+                Field<TextBoxItem>(form, "textBoxInteriorPositionX").Text = "";
+                Field<TextBoxItem>(form, "textBoxInteriorPositionY").Text = "50";
+                Field<TextBoxItem>(form, "textBoxInteriorPositionX").Text = "100";
+                var stool = form.SceneControlExtension.SceneControl.Scene.SceneContainer.Traverse<ObjContainer>().Single();
+                Assert.Equal(new[] { 1f, 0.5f }, new[] { stool.Offset.X, stool.Offset.Y });
+            }
+            finally { form.Dispose(); }
+        }
+
+        [Fact]
         public void ChoosingAnElementKeepsItsTextureAndTheRotationSliderTurnsIt()
         {
             if (PelvaTorRun.RunInOwnProcess(this)) return;
