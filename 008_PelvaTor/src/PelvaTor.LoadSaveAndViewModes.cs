@@ -46,10 +46,12 @@ namespace PelvaTor
                 // load source emage from path
                 using (var fs = new FileStream(imagePath, FileMode.Open, FileAccess.Read))
                 {
-                    // Image.FromStream normally expects its stream to stay open for the image's
-                    // lifetime; here the stream is closed right after loading, and the code relies
-                    // on this image still being drawable and saveable afterwards.
-                    var original = System.Drawing.Image.FromStream(fs);
+                    // Image.FromStream expects its stream to stay open for the image's lifetime,
+                    // so the image is copied into a bitmap of its own before the stream is closed;
+                    // the copy is drawn on and saved.
+                    var source = System.Drawing.Image.FromStream(fs);
+                    var original = new Bitmap(source);
+                    source.Dispose();
                     fs.Close();
 
                     // load company logo
