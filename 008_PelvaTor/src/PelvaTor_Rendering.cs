@@ -463,8 +463,12 @@ namespace PelvaTor
                            textBoxFilename.Text + "_Stereo3D." + AppSettings.RayTracingImageFormat;
         // The combined image is always saved as PNG data, even when the configured extension is
         // something else.
-        Anaglyph.CreateAnaglyphBitmap(bitmapLeft, bitmapRight, _anaglyphType).Save(combinedFile,
-          ImageFormat.Png);
+        var anaglyph = Anaglyph.CreateAnaglyphBitmap(bitmapLeft, bitmapRight, _anaglyphType);
+        // The eye images are released at once, so the next run can overwrite the temporary files.
+        bitmapLeft.Dispose();
+        bitmapRight.Dispose();
+        anaglyph.Save(combinedFile, ImageFormat.Png);
+        anaglyph.Dispose();
 
         _combiningLeftAndRightImages = false;
       } finally {
@@ -533,23 +537,27 @@ namespace PelvaTor
         // example 500 gives 0.05.
         var fisheyeImageViewLeft = FishEye.Apply(bitmap,
           (float)Convert.ToDouble(textBoxOutputStereoscopicDisortion.Text) / 10000);
+        bitmap.Dispose();
         var fisheyeImageFilenameLeft = AppSettings.RayTracingImageFolder +
                                        textBoxFilename.Text + "_L_Fisheye." + AppSettings.RayTracingImageFormat;
 
         // A null result ends the job without writing that eye's fisheye file or the merged image.
         if (fisheyeImageViewLeft == null) { return; }
         fisheyeImageViewLeft.Save(fisheyeImageFilenameLeft, AppSettings.RayTracingImageFormat);
+        fisheyeImageViewLeft.Dispose();
 
         var bitmap2 = new Bitmap(tmpFileR);
 
         //Create fisheye image for other view
         var fisheyeImageViewRight = FishEye.Apply(bitmap2,
           (float)Convert.ToDouble(textBoxOutputStereoscopicDisortion.Text) / 10000);
+        bitmap2.Dispose();
         var fisheyeImageFilenameRight = AppSettings.RayTracingImageFolder +
                                         textBoxFilename.Text + "_R_Fisheye." + AppSettings.RayTracingImageFormat;
 
         if (fisheyeImageViewRight == null) { return; }
         fisheyeImageViewRight.Save(fisheyeImageFilenameRight, AppSettings.RayTracingImageFormat);
+        fisheyeImageViewRight.Dispose();
 
         //merge both fisheye images
         var mergedBitmap = Combine(new[] {
@@ -562,6 +570,7 @@ namespace PelvaTor
         var mergedImage = AppSettings.RayTracingImageFolder +
                           textBoxFilename.Text + "." + AppSettings.RayTracingImageFormat;
         mergedBitmap.Save(mergedImage, ImageFormat.Png);
+        mergedBitmap.Dispose();
 
         _combiningLeftAndRightImages = false;
       } finally {
