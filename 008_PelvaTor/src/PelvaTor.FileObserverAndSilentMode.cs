@@ -663,6 +663,9 @@ namespace PelvaTor
 
         private void backgroundWorkerSilentUI_RunWorkerCompleted(object sender, RunWorkerCompletedEventArgs e)
         {
+            // A failed render leaves the rendered-image flag unset; its error goes to error.log.
+            if (e.Error != null)
+                _logger.Error(e.Error, "Silent mode rendering failed");
             Application.Exit();
         }
         #endregion

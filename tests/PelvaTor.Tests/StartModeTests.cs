@@ -43,6 +43,30 @@ namespace PelvaTor.Tests
         }
 
         [Fact]
+        public void ASilentRenderOfASceneThatCannotBeReadLogsTheErrorAndSetsNoFlag()
+        {
+            var folder = PelvaTorRun.NewSceneFolder();
+            PelvaTorRun.SetRegistry("TexturPfad", folder);
+            PelvaTorRun.SetRegistry("PelvaTorImageIsRendered", "0");
+            // A Session without a Kamera is refused by the reader.
+            File.WriteAllText(Path.Combine(folder, "OGL.xml"), "<Session/>");
+            try
+            {
+                using (var p = PelvaTorRun.Start(folder, "-s", Path.Combine(folder, "OGL.xml"), Path.Combine(folder, "render"), "64", "48", "1", "0"))
+                    Assert.True(p.WaitForExit(120000), "silent mode did not end");
+
+                Assert.Contains("Silent mode rendering failed", PelvaTorRun.ReadShared(Path.Combine(folder, "error.log")));
+                Assert.False(File.Exists(Path.Combine(folder, "render.Bmp")));
+                Assert.Equal("0", PelvaTorRun.GetRegistry("PelvaTorImageIsRendered"));
+            }
+            finally
+            {
+                PelvaTorRun.RestoreConfig();
+                PelvaTorRun.DeleteFolder(folder);
+            }
+        }
+
+        [Fact]
         public void ABadStartShowsTheCrashReportAndKeepsItOpen()
         {
             var folder = PelvaTorRun.NewSceneFolder();
