@@ -218,9 +218,8 @@ Partial Public Class TelteDex2017
 
                 End If
             Next
-            ' Drops the first count entities, the source solids, and keeps what was appended after
-            ' them.
-            Model1.Entities.RemoveRange(0, count)
+            ' Drops the source solids, indices 0 to count, and keeps what was appended after them.
+            Model1.Entities.RemoveRange(0, count + 1)
             Model1.Entities.Regen()
 
             Dim _fileName As String = fileName

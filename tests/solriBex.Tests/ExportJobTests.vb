@@ -286,6 +286,26 @@ Public Class ExportJobTests
         Assert.Contains(vbLf & "LINE", File.ReadAllText(plan).Replace(vbCrLf, vbLf))
     End Sub
 
+    ''' <summary>The flat front DXF (INI 2DFlat=2) holds the flat outlines only, no solid of the scene.</summary>
+    <Fact>
+    Public Sub FlatFrontDxfHoldsNoSolidOfTheScene()
+        If TestRun.RunInOwnProcess(Me) Then Return
+        TestRun.StartBehindLicenceCheck()
+        INI.Schreiben("DXF", "2DFlat", "2", globalVars.iniTelteDex)
+        StartWithDrawnCabinet()
+        ' A licence of that version draws boards longer than their raw board split; each type has a board.
+        globalVars.valSVVersion = 202619
+        For Each type As PartTypes In globalVars.cabParameterList(0).partType.Where(Function(t) t.partTypePanel Is Nothing)
+            type.partTypePanel = New Panels() With {.panelName = "19-Box-2800-2070", .panelRawLength = 2800, .panelRawWidth = 2070}
+        Next
+
+        Click("ButtonItem228_Click")
+
+        Dim text As String = File.ReadAllText(Path.Combine(Application.StartupPath, "front.dxf")).Replace(vbCrLf, vbLf)
+        Assert.Contains(vbLf & "LINE", text)
+        Assert.DoesNotContain(vbLf & "3DFACE", text)
+    End Sub
+
     <Fact>
     Public Sub OutsideCadGetsALoftedSolidPerBoard()
         If TestRun.RunInOwnProcess(Me) Then Return
