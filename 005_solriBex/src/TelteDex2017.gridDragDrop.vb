@@ -15,8 +15,8 @@ Partial Public Class TelteDex2017
             With Me
                 If checkVersionOK(202140) Then
                     ' Drops at or above the column header height are ignored. Only drops on data
-                    ' rows assign material.
-                    If e.Y > DataGridView1.ColumnHeadersHeight Then
+                    ' rows assign material. e.X and e.Y are screen coordinates.
+                    If DataGridView1.PointToClient(New Point(e.X, e.Y)).Y > DataGridView1.ColumnHeadersHeight Then
                         Dim dgv As DataGridView = CType(sender, DataGridView)
 
                         ' Select the cell.

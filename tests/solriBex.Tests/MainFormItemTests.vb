@@ -231,6 +231,29 @@ Public Class MainFormItemTests
         GetType(TelteDex2017).GetMethod("DataGridView1_DragDrop", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(MainForm, {grid, New DragEventArgs(Nothing, 0, screen.X, screen.Y, DragDropEffects.Copy, DragDropEffects.Copy)})
     End Sub
 
+    ''' <summary>Material dropped on a row of the part list is taken there, wherever the grid lies on the screen.</summary>
+    <Fact>
+    Public Sub MaterialDroppedOnARowNearTheScreenTopIsTaken()
+        If TestRun.RunInOwnProcess(Me) Then Return
+        TestRun.StartBehindLicenceCheck()
+        MainForm.Panel3.Width = 0
+        StartWithDrawnCabinet()
+        Click(MainForm.ButtonX2)
+        globalVars.valSVVersion = 202200
+        MainForm.DragStr = "Mat"
+        MainForm.DragVal = "Oak 19;$P1$"
+        Dim grid As DataGridView = MainForm.DataGridView1
+        grid.Size = New Drawing.Size(1000, 600)
+        Dim cell As Drawing.Rectangle = grid.GetCellDisplayRectangle(1, 2, False)
+        Dim onRow As New Drawing.Point(cell.X + 5, cell.Y + 5)
+        ' The grid moved up until that point of the third row lies 5 pixels below the screen's top edge.
+        grid.Top -= grid.PointToScreen(onRow).Y - 5
+
+        Dim screen As Drawing.Point = grid.PointToScreen(onRow)
+        GetType(TelteDex2017).GetMethod("DataGridView1_DragDrop", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(MainForm, {grid, New DragEventArgs(Nothing, 0, screen.X, screen.Y, DragDropEffects.Copy, DragDropEffects.Copy)})
+        Assert.Equal(2, grid.CurrentCell.RowIndex)
+    End Sub
+
     <Fact>
     Public Sub PartListButtonOpensThePanelAndTheExportListsTheDrawnBoards()
         If TestRun.RunInOwnProcess(Me) Then Return
