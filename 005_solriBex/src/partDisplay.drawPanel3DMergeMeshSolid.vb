@@ -85,6 +85,7 @@ Partial Public Class partDisplay
                     ' A wall polygon of one point or fewer is replaced by four points: (0,
                     ' -roomDepth1), the origin, (roomWidth, 0) and (roomWidth, -roomDepth2).
                     If cntCabWallPoly <= 1 Then
+                        If globalVars.cabWallPolygon Is Nothing Then globalVars.cabWallPolygon = New List(Of vec3DTC)
                         globalVars.cabWallPolygon.Clear()
                         globalVars.cabWallPolygon.Add(New vec3DTC(0, -cabDimensions.roomDepth1, 0))
                         globalVars.cabWallPolygon.Add(New vec3DTC(0, 0, 0))

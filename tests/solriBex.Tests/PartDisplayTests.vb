@@ -346,4 +346,20 @@ Public Class PartDisplayTests
         File.Delete(Path.Combine(Application.StartupPath, "part_0.emf"))
     End Sub
 
+    ''' <summary>A wall drawn in the part window while no wall outline is set takes the room's outline.</summary>
+    <Fact>
+    Public Sub WallWithoutAnOutlineIsDrawnAlongTheRoom()
+        If TestRun.RunInOwnProcess(Me) Then Return
+        TestRun.StartBehindLicenceCheck()
+        DrawTwoCabinets()
+        Dim wall As cabParts = Board(1, cabConstants.nameZwischenBoden)
+        wall.idPartStr = "1_part_" & cabConstants.nameWall
+        globalVars.cabWallPolygon = Nothing
+
+        PartWindow.drawPanel3DMergeMeshSolid(wall, False)
+
+        Assert.Equal({0.0, 0.0, cabDimensions.roomWidth, cabDimensions.roomWidth}, globalVars.cabWallPolygon.Select(Function(p) p.x))
+        Assert.NotEmpty(PartWindow.ViewportLayout1Detail.Entities)
+    End Sub
+
 End Class
