@@ -342,13 +342,13 @@ Partial Public Class TelteDex2017
                         Model1.Entities.Add(compositeCurve, part1, col)
                     End If
 
-                    ' Hides the source entity. It is removed anyway with the first count entities
-                    ' below.
+                    ' Hides the source entity. It is removed anyway with the source entities,
+                    ' indices 0 to count, below.
                     Model1.Entities(i).Visible = False
                 End If
 
             Next
-            Model1.Entities.RemoveRange(0, count)
+            Model1.Entities.RemoveRange(0, count + 1)
             Model1.Entities.Regen()
 
             Dim _fileName As String = fileName
