@@ -222,6 +222,7 @@ Module exportHOMAG_PM
         Dim mprFlag As Boolean = False
         Dim fileCNC1 As String = ""
         Dim fileCNC2 As String = ""
+        Dim fileCNC3 As String = ""
         Dim countCNC As Integer = 0
         Dim cncExt As String = "MPR"
 
@@ -253,10 +254,10 @@ Module exportHOMAG_PM
         End If
 
         If cabParameterList(cabID).cabPartList(partID).partListArray(34) IsNot Nothing And cabParameterList(cabID).cabPartList(partID).partListArray(34) <> "" Then
-            Dim fileCNC3 As String = Split(cabParameterList(cabID).cabPartList(partID).partListArray(34), "\").Last
+            fileCNC3 = Split(cabParameterList(cabID).cabPartList(partID).partListArray(34), "\").Last
 
             If INI.Lesen("HOMAG", "UseFullPath", iniTelteDex) = "1" Then
-                fileCNC1 = cabParameterList(cabID).cabPartList(partID).partListArray(34)
+                fileCNC3 = cabParameterList(cabID).cabPartList(partID).partListArray(34)
             End If
 
             countCNC = countCNC + 1
@@ -287,6 +288,8 @@ Module exportHOMAG_PM
         wo.WriteLine("<param name=" & TZ.Chars(0) & "CncProgramName1" & TZ.Chars(0) & " value=" & TZ.Chars(0) & fileCNC1 & TZ.Chars(0) & " />")
 
         wo.WriteLine("<param name=" & TZ.Chars(0) & "CncProgramName2" & TZ.Chars(0) & " value=" & TZ.Chars(0) & fileCNC2 & TZ.Chars(0) & " />")
+
+        wo.WriteLine("<param name=" & TZ.Chars(0) & "CncProgramName3" & TZ.Chars(0) & " value=" & TZ.Chars(0) & fileCNC3 & TZ.Chars(0) & " />")
 
         ' cabID + 1 matches the OrderItemNumber written by writePosition, which ties the part to
         ' its cabinet item.

@@ -1,6 +1,7 @@
 Imports System.Data.Odbc
 Imports System.IO
 Imports System.Windows.Forms
+Imports System.Xml.Linq
 Imports Xunit
 Imports solriBex
 
@@ -153,6 +154,42 @@ Public Class ExportRuleTests
         Assert.Contains("RAW 620 560", File.ReadAllText(Path.Combine(dir, "side.txt")))
         Assert.Contains("RAW 621.5 560", File.ReadAllText(Path.Combine(dir, "CNCVARSUNTEN.txt")))
         Directory.Delete(dir, True)
+    End Sub
+
+    ''' <summary>The params of each part of the Production Manager list (.pmxml), by its barcode.</summary>
+    Private Shared Function HomagParts(file As String) As Dictionary(Of String, Dictionary(Of String, String))
+        Dim ns As XNamespace = "http://schemas.datacontract.org/2004/07/HomagGroup.ProductionManager.Core.Logic.Import"
+        Dim params = Function(e As XElement) e.Element(ns + "properties").Elements(ns + "param").ToDictionary(Function(p) p.@name, Function(p) p.@value)
+        Return XDocument.Load(file).Descendants(ns + "entity").Select(params).Where(Function(p) p("Typ") = "ProductionOrder").ToDictionary(Function(p) p("Barcode"))
+    End Function
+
+    <Fact>
+    Public Sub HomagListNamesTheThreeCncProgramsOfAPartWithTheirFullPath()
+        If TestRun.RunInOwnProcess(Me) Then Return
+        TestRun.StartBehindLicenceCheck()
+        ' Horizontal drillings go into a program of their own (slot 34); the list names full paths.
+        INI.Schreiben("CNC", "Format", "TRUE", globalVars.iniTelteDex)
+        INI.Schreiben("CNC", "HDrillInOwnFile", "True", globalVars.iniTelteDex)
+        INI.Schreiben("HOMAG", "UseFullPath", "1", globalVars.iniTelteDex)
+        ExportJobTests.StartWithDrawnCabinet()
+        ' The top board gets a hole into its end, halfway through its thickness.
+        Dim board As cabParts = globalVars.cabParameterList(0).cabPartList.First(Function(p) p.partName = cabConstants.nameBodenOben)
+        Dim corner As vec3DTC = board.partPolygonTop(0)
+        board.partDrillings.Add(New cabParts.Drilling(corner.x, corner.y + 100, corner.z - 9.5, corner.x + 30, corner.y + 100, corner.z - 9.5, 8, 30, "hole", 0))
+        Dim dir As String = ExportJobTests.EmptyFolder("homag")
+        Dim template As String = Path.Combine(dir, "test.tccnc")
+        File.WriteAllLines(template, {"CNC test layout", "Ext=txt", "</Para>", "<Header>", "PART $NAME$", "</Header>"})
+        INI.Schreiben("CNC", "Export", template, globalVars.iniTelteDex)
+        INI.Schreiben("CNC", "Export_Layout", template, globalVars.iniTelteDex)
+        INI.Schreiben("CNC", "Export_Path", dir, globalVars.iniTelteDex)
+
+        ExportJobTests.AnswerDialogsWith(Path.Combine(dir, "job.pmxml"))
+        ExportJobTests.Click("Button3_Click")
+
+        Dim part As Dictionary(Of String, String) = HomagParts(Path.Combine(dir, "job", "project.xml"))(globalVars.idTimerStr & "_" & board.partListArray(36))
+        Assert.Equal(board.partListArray(32), part("CncProgramName1"))
+        Assert.Equal(board.partListArray(33), part("CncProgramName2"))
+        Assert.Equal(board.partListArray(34), part("CncProgramName3"))
     End Sub
 
 End Class
