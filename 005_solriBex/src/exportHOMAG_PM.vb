@@ -1,6 +1,7 @@
 Imports System.IO
 Imports System
 Imports System.IO.Packaging
+Imports System.Security
 
 Module exportHOMAG_PM
     Dim fso As FileStream
@@ -108,9 +109,9 @@ Module exportHOMAG_PM
         wo.WriteLine("<orders>")
         wo.WriteLine("<order>")
         wo.WriteLine("<properties>")
-        wo.WriteLine("<param name=" & TZ.Chars(0) & "OrderName" & TZ.Chars(0) & " value=" & TZ.Chars(0) & projectName1 & TZ.Chars(0) & " />")
-        wo.WriteLine("<param name=" & TZ.Chars(0) & "CustomerName" & TZ.Chars(0) & " value=" & TZ.Chars(0) & projectName2 & TZ.Chars(0) & " />")
-        wo.WriteLine("<param name=" & TZ.Chars(0) & "CustomerNumber" & TZ.Chars(0) & " value=" & TZ.Chars(0) & projectName3 & TZ.Chars(0) & " />")
+        wo.WriteLine("<param name=" & TZ.Chars(0) & "OrderName" & TZ.Chars(0) & " value=" & TZ.Chars(0) & SecurityElement.Escape(projectName1) & TZ.Chars(0) & " />")
+        wo.WriteLine("<param name=" & TZ.Chars(0) & "CustomerName" & TZ.Chars(0) & " value=" & TZ.Chars(0) & SecurityElement.Escape(projectName2) & TZ.Chars(0) & " />")
+        wo.WriteLine("<param name=" & TZ.Chars(0) & "CustomerNumber" & TZ.Chars(0) & " value=" & TZ.Chars(0) & SecurityElement.Escape(projectName3) & TZ.Chars(0) & " />")
         wo.WriteLine("<param name=" & TZ.Chars(0) & "OrderDate" & TZ.Chars(0) & " value=" & TZ.Chars(0) & xmlStr1 & TZ.Chars(0) & " />")
         wo.WriteLine("<param name=" & TZ.Chars(0) & "DeliveryDate" & TZ.Chars(0) & " value=" & TZ.Chars(0) & xmlStr2 & TZ.Chars(0) & " />")
         wo.WriteLine("<param name=" & TZ.Chars(0) & "AddressField1" & TZ.Chars(0) & " value=" & TZ.Chars(0) & TZ.Chars(0) & " />")
@@ -172,7 +173,7 @@ Module exportHOMAG_PM
         wo.WriteLine("<param name=" & TZ.Chars(0) & "Barcode" & TZ.Chars(0) & " value=" & TZ.Chars(0) & TZ.Chars(0) & " />")
         wo.WriteLine("<param name=" & TZ.Chars(0) & "OrderItemNumber" & TZ.Chars(0) & " value=" & TZ.Chars(0) & cabID + 1 & TZ.Chars(0) & " />")
         wo.WriteLine("<param name=" & TZ.Chars(0) & "ArticleNumber" & TZ.Chars(0) & " value=" & TZ.Chars(0) & TZ.Chars(0) & " />")
-        wo.WriteLine("<param name=" & TZ.Chars(0) & "ArticleDescription" & TZ.Chars(0) & " value=" & TZ.Chars(0) & cabParameterList(cabID).cabName & TZ.Chars(0) & " />")
+        wo.WriteLine("<param name=" & TZ.Chars(0) & "ArticleDescription" & TZ.Chars(0) & " value=" & TZ.Chars(0) & SecurityElement.Escape(cabParameterList(cabID).cabName) & TZ.Chars(0) & " />")
         wo.WriteLine("<param name=" & TZ.Chars(0) & "ArticleGroup" & TZ.Chars(0) & " value=" & TZ.Chars(0) & TZ.Chars(0) & " />")
         wo.WriteLine("<param name=" & TZ.Chars(0) & "Quantity" & TZ.Chars(0) & " value=" & TZ.Chars(0) & cabParameterList(cabID).cabAmount & TZ.Chars(0) & " />")
         wo.WriteLine("<param name=" & TZ.Chars(0) & "QuantityUnit" & TZ.Chars(0) & " value=" & TZ.Chars(0) & "pcs" & TZ.Chars(0) & " />")
@@ -285,17 +286,17 @@ Module exportHOMAG_PM
         wo.WriteLine("<param name=" & TZ.Chars(0) & "Typ" & TZ.Chars(0) & " value=" & TZ.Chars(0) & "ProductionOrder" & TZ.Chars(0) & " />")
         wo.WriteLine("<param name=" & TZ.Chars(0) & "Barcode" & TZ.Chars(0) & " value=" & TZ.Chars(0) & idTimerStr & "_" & cabParameterList(cabID).cabPartList(partID).partListArray(36) & TZ.Chars(0) & " />")
 
-        wo.WriteLine("<param name=" & TZ.Chars(0) & "CncProgramName1" & TZ.Chars(0) & " value=" & TZ.Chars(0) & fileCNC1 & TZ.Chars(0) & " />")
+        wo.WriteLine("<param name=" & TZ.Chars(0) & "CncProgramName1" & TZ.Chars(0) & " value=" & TZ.Chars(0) & SecurityElement.Escape(fileCNC1) & TZ.Chars(0) & " />")
 
-        wo.WriteLine("<param name=" & TZ.Chars(0) & "CncProgramName2" & TZ.Chars(0) & " value=" & TZ.Chars(0) & fileCNC2 & TZ.Chars(0) & " />")
+        wo.WriteLine("<param name=" & TZ.Chars(0) & "CncProgramName2" & TZ.Chars(0) & " value=" & TZ.Chars(0) & SecurityElement.Escape(fileCNC2) & TZ.Chars(0) & " />")
 
-        wo.WriteLine("<param name=" & TZ.Chars(0) & "CncProgramName3" & TZ.Chars(0) & " value=" & TZ.Chars(0) & fileCNC3 & TZ.Chars(0) & " />")
+        wo.WriteLine("<param name=" & TZ.Chars(0) & "CncProgramName3" & TZ.Chars(0) & " value=" & TZ.Chars(0) & SecurityElement.Escape(fileCNC3) & TZ.Chars(0) & " />")
 
         ' cabID + 1 matches the OrderItemNumber written by writePosition, which ties the part to
         ' its cabinet item.
         wo.WriteLine("<param name=" & TZ.Chars(0) & "OrderItemNumber" & TZ.Chars(0) & " value=" & TZ.Chars(0) & cabID + 1 & TZ.Chars(0) & " />")
         wo.WriteLine("<param name=" & TZ.Chars(0) & "ArticleNumber" & TZ.Chars(0) & " value=" & TZ.Chars(0) & TZ.Chars(0) & " />")
-        wo.WriteLine("<param name=" & TZ.Chars(0) & "ArticleDescription" & TZ.Chars(0) & " value=" & TZ.Chars(0) & cabParameterList(cabID).cabPartList(partID).partListArray(1) & TZ.Chars(0) & " />")
+        wo.WriteLine("<param name=" & TZ.Chars(0) & "ArticleDescription" & TZ.Chars(0) & " value=" & TZ.Chars(0) & SecurityElement.Escape(cabParameterList(cabID).cabPartList(partID).partListArray(1)) & TZ.Chars(0) & " />")
         wo.WriteLine("<param name=" & TZ.Chars(0) & "ArticleGroup" & TZ.Chars(0) & " value=" & TZ.Chars(0) & TZ.Chars(0) & " />")
         ' The part quantity is the cabinet amount, not a count of that part.
         wo.WriteLine("<param name=" & TZ.Chars(0) & "Quantity" & TZ.Chars(0) & " value=" & TZ.Chars(0) & cabParameterList(cabID).cabAmount & TZ.Chars(0) & " />")
@@ -305,11 +306,11 @@ Module exportHOMAG_PM
         wo.WriteLine("<param name=" & TZ.Chars(0) & "Thickness" & TZ.Chars(0) & " value=" & TZ.Chars(0) & valFromStringAsString(cabParameterList(cabID).cabPartList(partID).partListArray(4), 1) & TZ.Chars(0) & " />")
 
         wo.WriteLine("<param name=" & TZ.Chars(0) & "Grain" & TZ.Chars(0) & " value=" & TZ.Chars(0) & cabParameterList(cabID).cabPartList(partID).partListArray(61) & TZ.Chars(0) & " />")
-        wo.WriteLine("<param name=" & TZ.Chars(0) & "Material" & TZ.Chars(0) & " value=" & TZ.Chars(0) & cabParameterList(cabID).cabPartList(partID).partListArray(5) & TZ.Chars(0) & " />")
-        wo.WriteLine("<param name=" & TZ.Chars(0) & "EdgeFront" & TZ.Chars(0) & " value=" & TZ.Chars(0) & cabParameterList(cabID).cabPartList(partID).partListArray(6) & TZ.Chars(0) & " />")
-        wo.WriteLine("<param name=" & TZ.Chars(0) & "EdgeRight" & TZ.Chars(0) & " value=" & TZ.Chars(0) & cabParameterList(cabID).cabPartList(partID).partListArray(9) & TZ.Chars(0) & " />")
-        wo.WriteLine("<param name=" & TZ.Chars(0) & "EdgeBack" & TZ.Chars(0) & " value=" & TZ.Chars(0) & cabParameterList(cabID).cabPartList(partID).partListArray(12) & TZ.Chars(0) & " />")
-        wo.WriteLine("<param name=" & TZ.Chars(0) & "EdgeLeft" & TZ.Chars(0) & " value=" & TZ.Chars(0) & cabParameterList(cabID).cabPartList(partID).partListArray(15) & TZ.Chars(0) & " />")
+        wo.WriteLine("<param name=" & TZ.Chars(0) & "Material" & TZ.Chars(0) & " value=" & TZ.Chars(0) & SecurityElement.Escape(cabParameterList(cabID).cabPartList(partID).partListArray(5)) & TZ.Chars(0) & " />")
+        wo.WriteLine("<param name=" & TZ.Chars(0) & "EdgeFront" & TZ.Chars(0) & " value=" & TZ.Chars(0) & SecurityElement.Escape(cabParameterList(cabID).cabPartList(partID).partListArray(6)) & TZ.Chars(0) & " />")
+        wo.WriteLine("<param name=" & TZ.Chars(0) & "EdgeRight" & TZ.Chars(0) & " value=" & TZ.Chars(0) & SecurityElement.Escape(cabParameterList(cabID).cabPartList(partID).partListArray(9)) & TZ.Chars(0) & " />")
+        wo.WriteLine("<param name=" & TZ.Chars(0) & "EdgeBack" & TZ.Chars(0) & " value=" & TZ.Chars(0) & SecurityElement.Escape(cabParameterList(cabID).cabPartList(partID).partListArray(12)) & TZ.Chars(0) & " />")
+        wo.WriteLine("<param name=" & TZ.Chars(0) & "EdgeLeft" & TZ.Chars(0) & " value=" & TZ.Chars(0) & SecurityElement.Escape(cabParameterList(cabID).cabPartList(partID).partListArray(15)) & TZ.Chars(0) & " />")
         ' Only the combined length of the four edge values is tested, not which side has an edge.
         ' Any total over 3 characters writes the full diagram for all four sides.
         If (cabParameterList(cabID).cabPartList(partID).partListArray(6) & cabParameterList(cabID).cabPartList(partID).partListArray(9) & cabParameterList(cabID).cabPartList(partID).partListArray(12) & cabParameterList(cabID).cabPartList(partID).partListArray(15)).Length > 3 Then

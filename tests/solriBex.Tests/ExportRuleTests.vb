@@ -192,4 +192,22 @@ Public Class ExportRuleTests
         Assert.Equal(board.partListArray(34), part("CncProgramName3"))
     End Sub
 
+    <Fact>
+    Public Sub HomagListKeepsMarkupCharactersOfNamesAsText()
+        If TestRun.RunInOwnProcess(Me) Then Return
+        TestRun.StartBehindLicenceCheck()
+        ExportJobTests.StartWithDrawnCabinet()
+        globalVars.nameProjectCustomerStr = "Schmidt & Sohn"
+        Dim side As cabParts = globalVars.cabParameterList(0).cabPartList.First(Function(p) p.partName = cabConstants.nameSeiteLinks)
+        side.partListArray(1) = "Seite <links> ""A"""
+        Dim dir As String = ExportJobTests.EmptyFolder("homagnames")
+
+        ExportJobTests.AnswerDialogsWith(Path.Combine(dir, "job.pmxml"))
+        ExportJobTests.Click("Button3_Click")
+
+        Dim values As List(Of String) = XDocument.Load(Path.Combine(dir, "job", "project.xml")).Descendants().Where(Function(e) e.Name.LocalName = "param").Select(Function(p) p.@value).ToList()
+        Assert.Contains("Schmidt & Sohn", values)
+        Assert.Contains("Seite <links> ""A""", values)
+    End Sub
+
 End Class
