@@ -229,7 +229,7 @@ Module exportHHPDE
         coatM_O = partCNC.partListArray(18)
         coatM_I = partCNC.partListArray(19)
 
-        sendSQLParams("Insert into parts (strNUMBER, strNCPROGRAM1, strNCPROGRAM2, strNCPROGRAM3, strNCGRAPHIC1, strNCGRAPHIC2, strNCGRAPHIC3, strMAT, nLENGTH, nWIDTH, nHEIGHT, nRAWLENGTH, nRAWWIDTH, strCOATINGMAT_OUTSIDE, strCOATINGMAT_INSIDE) Values (" & lastNum + 1 & ",?,?,?," & tGraph1 & "," & tGraph2 & "," & tGraph3 & ",?," & pLength & "," & pWidth & "," & pHeight & "," & pRawLength & "," & pRawWidth & ",?,?)", tProg1, tProg2, tProg3, strMat, coatM_O, coatM_I)
+        sendSQLParams("Insert into parts (strNUMBER, strNCPROGRAM1, strNCPROGRAM2, strNCPROGRAM3, strNCGRAPHIC1, strNCGRAPHIC2, strNCGRAPHIC3, strMAT, nLENGTH, nWIDTH, nHEIGHT, nRAWLENGTH, nRAWWIDTH, strCOATINGMAT_OUTSIDE, strCOATINGMAT_INSIDE) Values (" & lastNum + 1 & ",?,?,?," & tGraph1 & "," & tGraph2 & "," & tGraph3 & ",?,?,?,?,?,?,?,?)", tProg1, tProg2, tProg3, strMat, pLength, pWidth, pHeight, pRawLength, pRawWidth, coatM_O, coatM_I)
 
         closeHHPDE()
     End Sub

@@ -26,7 +26,7 @@ Public Class DataJobTests
 
     ''' <summary>Confirms each message window of the program (MsgForm) as it opens; its texts are kept.</summary>
     Private Shared Messages As New List(Of String)
-    Private Shared Sub ConfirmMessages()
+    Friend Shared Sub ConfirmMessages()
         Dim t As New Timer With {.Interval = 100}
         AddHandler t.Tick, Sub()
                                For Each f As Form In Application.OpenForms.Cast(Of Form).ToList()

@@ -21,6 +21,10 @@ Public Class ExportRuleTests
         ExportJobTests.StartWithDrawnCabinet()
         INI.Schreiben("HHPDE", "Connection", HHPDEConnection, globalVars.iniTelteDex)
         Dim side As cabParts = globalVars.cabParameterList(0).cabPartList.First(Function(p) p.partName = cabConstants.nameSeiteLinks)
+        ' A fractional raw width, on a system whose numbers have a decimal comma.
+        side.partListArray(47) = "560.5"
+        Threading.Thread.CurrentThread.CurrentCulture = New Globalization.CultureInfo("de-DE")
+        DataJobTests.ConfirmMessages()
         ' Job numbers of this run only: other rows of the database are left alone.
         Dim jobA As String = "A-" & Guid.NewGuid().ToString("N")
         Dim jobB As String = "B-" & Guid.NewGuid().ToString("N")
