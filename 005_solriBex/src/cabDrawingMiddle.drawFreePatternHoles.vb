@@ -1729,7 +1729,7 @@ nextHoleBack:
                             Dim result = cabMath.solveEquation(posZAddEval)
                             posZAdd = minz + Val(Replace(result.ToString, ",", "."))
                         ElseIf holes.holePosZ <= 1 And holes.holePosZ > 0 Then
-                            posZAdd = minx + (maxZteil - minZteil) * holes.holePosZ
+                            posZAdd = minz + (maxZteil - minZteil) * holes.holePosZ
                         End If
 
                         Dim rotdB As Integer = 270
@@ -1933,7 +1933,7 @@ nextHoleBack:
                             Dim result = cabMath.solveEquation(posZaddEval)
                             posZAdd = minz + Val(Replace(result.ToString, ",", "."))
                         ElseIf holes.holePosZ <= 1 And holes.holePosZ > 0 Then
-                            posZAdd = minx + (maxZteil - minZteil) * holes.holePosZ
+                            posZAdd = minz + (maxZteil - minZteil) * holes.holePosZ
                         End If
 
                         If holes.holeReferenceID = 12 Then
@@ -2235,7 +2235,7 @@ nextHoleBack:
                             Dim result = cabMath.solveEquation(posZAddEval)
                             posZAdd = minz + Val(Replace(result.ToString, ",", "."))
                         ElseIf holes.holePosZ <= 1 And holes.holePosZ > 0 Then
-                            posZAdd = minx + (maxZteil - minZteil) * holes.holePosZ
+                            posZAdd = minz + (maxZteil - minZteil) * holes.holePosZ
                         End If
 
                         ' Front holes from the rear-left family pass 90 for X and Y drilling, and
@@ -2390,7 +2390,7 @@ nextHoleBack:
                             Dim result = cabMath.solveEquation(posZaddEval)
                             posZAdd = minz + Val(Replace(result.ToString, ",", "."))
                         ElseIf holes.holePosZ <= 1 And holes.holePosZ > 0 Then
-                            posZAdd = minx + (maxZteil - minZteil) * holes.holePosZ
+                            posZAdd = minz + (maxZteil - minZteil) * holes.holePosZ
                         End If
 
                         If holes.holeReferenceID = 14 Then
@@ -2614,7 +2614,7 @@ nextHoleBack:
                             posZAdd = minz + Val(Replace(result.ToString, ",", "."))
                             posZAdd = cabAreaIN.posZprop + cabAreaIN.heightprop / 2 + Val(Replace(result.ToString, ",", "."))
                         ElseIf holes.holePosZ <= 1 And holes.holePosZ > 0 Then
-                            posZAdd = minx + (maxZteil - minZteil) * holes.holePosZ
+                            posZAdd = minz + (maxZteil - minZteil) * holes.holePosZ
                         End If
 
                         If holes.holeReferenceID = 15 Then
@@ -2697,7 +2697,7 @@ nextHoleBack:
                             posZAdd = minz + Val(Replace(result.ToString, ",", "."))
                             posZAdd = cabAreaIN.posZprop + cabAreaIN.heightprop / 2 + Val(Replace(result.ToString, ",", "."))
                         ElseIf holes.holePosZ <= 1 And holes.holePosZ > 0 Then
-                            posZAdd = minx + (maxZteil - minZteil) * holes.holePosZ
+                            posZAdd = minz + (maxZteil - minZteil) * holes.holePosZ
                         End If
 
                         If holes.holeReferenceID = 15 Then

@@ -285,6 +285,27 @@ Public Class DrawingRuleTests
     End Sub
 
     <Fact>
+    Public Sub PatternHolesAtAFractionOfTheHeightAreDrilledThatFarUpTheArea()
+        If TestRun.RunInOwnProcess(Me) Then Return
+        TestRun.StartBehindLicenceCheck()
+        ' A door on the area (x 19, z 119); a pattern with two holes of reference 3 at half the
+        ' height of their part: one into the door (part type 16), one into the right side (12).
+        Dim cab As cabParameter = Draw("600", "0", "0", False)
+        AddFront(cab, "1", New cabAreaParameter.front(1))
+        cab = globalVars.cabParameterList(0)
+        Dim pattern As New cncFreePattern("Half")
+        pattern.freePatternHoles.Add(New cncHoles(50, 0, 0.5, 10, 5, New vec3DTC(0, 1, 0), 0, 16, 3))
+        pattern.freePatternHoles.Add(New cncHoles(562, 37, 0.5, 10, 5, New vec3DTC(1, 0, 0), 0, 12, 3))
+        Dim area As cabArea = cab.cabAreaList(0)
+        cabDrawingMiddle.drawFreePatternHoles(area, pattern)
+        ' Each is drilled half its part's height above the area's bottom, not above its x.
+        For Each part In {cab.cabPartList.Single(Function(p) p.partName = "frontDOL\1_f1"), Assert.Single(Parts(cab, cabConstants.nameSeiteRechts))}
+            Dim hole As cabParts.Drilling = Assert.Single(part.partDrillings, Function(d) d.drillPatternName.StartsWith("Half"))
+            Assert.Equal(area.posZprop + part.lengthZprop / 2, hole.drillPosZ, 3)
+        Next
+    End Sub
+
+    <Fact>
     Public Sub SideSectionDrawersTakeWoodenAndSystemModelsThatFitTheDepth()
         If TestRun.RunInOwnProcess(Me) Then Return
         TestRun.StartBehindLicenceCheck()
