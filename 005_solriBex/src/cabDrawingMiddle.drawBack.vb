@@ -781,7 +781,7 @@ Partial Module cabDrawingMiddle
                         For Each idTopAr As Integer In globalVars.cabParameterList(globalVars.cabParameterActive).cabAreaList(cabAreaIn.idParentCAprop).idTopprop
                             cabAreaIn.idTopprop.Add(idTopAr)
                         Next
-                        draw_backcontour_topleft = True
+                        draw_backcontour_topleft = toolDiameter > 0 And draw_backleft
                     End If
                 End If
 

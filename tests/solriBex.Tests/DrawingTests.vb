@@ -163,6 +163,25 @@ Public Class DrawingTests
     End Sub
 
     <Fact>
+    Public Sub ABackUnderItsParentsTopGetsNoCornerContoursWhileTheyAreOff()
+        If TestRun.RunInOwnProcess(Me) Then Return
+        TestRun.StartBehindLicenceCheck()
+        ' A grooved back (detail 1) with corner contours off, as by default; one divider.
+        globalVars.cabParameterList.Clear()
+        globalVars.cabParameterActive = 0
+        cabDrawing.addCabinetParameters("800", "720", "560", "1", "0", False, 1)
+        MainForm.drawCabinetLocal(0)
+        Dim cab As cabParameter = globalVars.cabParameterList(0)
+        ' The left column without top parts of its own takes the cabinet's top for its back.
+        Dim area As cabArea = cab.cabAreaList.First(Function(a) a.cabAreaParameters.areaIDString = "1_1")
+        area.idTopprop.Clear()
+        cabDrawingMiddle.drawcabBackMiddle(area)
+        Dim back As cabParts = cab.cabPartList.Last()
+        Assert.Equal(cabConstants.nameRW, back.partName)
+        Assert.Equal({"", "0"}, {CStr(back.partListArray(cabConstants.partArrayListIDrwList1B)), back.partNonRectangular.ToString()})
+    End Sub
+
+    <Fact>
     Public Sub LeftCornerCabinetDimensionTurnsWithTheLeftEnd()
         If TestRun.RunInOwnProcess(Me) Then Return
         TestRun.StartBehindLicenceCheck()
