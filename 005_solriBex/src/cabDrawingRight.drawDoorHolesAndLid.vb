@@ -159,9 +159,10 @@ Partial Module cabDrawingRight
                         ' branch for cabinet angle 0 uses this shift.
                         If cabAreaIn.cabAreaParameters.Fronttype = 2 Then slideright = slideright + globalVars.cabParameterList(globalVars.cabParameterActive).cabPartList(idFrontprop).partThickness
                         ' Holes of diameter 35 are always drilled in -y on this side, so they take
-                        ' the -y branch below.
+                        ' the -y branch below, as a copy: the hinge's own hole stays +y.
                         If cncObjects.holeDirection.y = 1 And cncObjects.holeDiameter = 35 Then
-                            cncObjects.holeDirection.y = -1
+                            cncObjects = CType(cncObjects.Clone(), cncHoles)
+                            cncObjects.holeDirection = New vec3DTC(cncObjects.holeDirection.x, -1, cncObjects.holeDirection.z)
                         End If
 
                         If cncObjects.holeDirection.y = 1 Then

@@ -329,6 +329,26 @@ Public Class DrawingRuleTests
     End Sub
 
     <Fact>
+    Public Sub ARightHingedDoorLeavesItsHingesCupHoleAsDefined()
+        If TestRun.RunInOwnProcess(Me) Then Return
+        TestRun.StartBehindLicenceCheck()
+        ' A hinge whose cup hole (diameter 35, 13 deep) is drilled in +y, on the right column of
+        ' the right section with two front parts, into the right side.
+        Dim cab As cabParameter = Draw("800", "1", "0", False)
+        Dim area As cabArea = cab.cabAreaList.First(Function(a) a.cabAreaParameters.areaIDString = "1_2")
+        Dim side As Integer = cab.cabPartList.FindIndex(Function(p) p.partName = cabConstants.nameSeiteRechts)
+        area.idFrontprop.Clear()
+        area.idFrontprop.AddRange({side, side})
+        Dim hinge As New cncHinges("Cup 35", "Cup", 1)
+        hinge.hingeHoles.Add(New cncHoles(22.5, 0, 0, 13, 35, New vec3DTC(0, 1, 0), 0, 0, 1))
+        ' A right-hinged door drills it in -y, as on that side; a left-hinged one after it still in +y.
+        cabDrawingRight.drawDoorHolesRight(area, hinge, 409.5, 781, 409.5, 781, -560, 300, 2, side)
+        cabDrawingRight.drawDoorHolesRight(area, hinge, 409.5, 781, 409.5, 781, -560, 400, 1, side)
+        Dim holes As List(Of cabParts.Drilling) = cab.cabPartList(side).partDrillings.Where(Function(d) d.drillPatternName = "Cup 35_0").ToList()
+        Assert.Equal({-13.0, 13.0}, holes.Select(Function(d) Math.Round(d.drillPosX1 - d.drillPosX, 3)))
+    End Sub
+
+    <Fact>
     Public Sub ALidHoleAt10Point5AboveTheFrontTopIsDrilledThere()
         If TestRun.RunInOwnProcess(Me) Then Return
         TestRun.StartBehindLicenceCheck()
