@@ -49,6 +49,10 @@ Partial Module tcCNC
             polBottom = tcCNC.partCNCUse.partPolygonNoEdgesBottom
             polTop = tcCNC.partCNCUse.partPolygonNoEdgesTop
         End If
+        ' Copies of the points (only x and y are read below), so the shifts, turns and reversals
+        ' leave the part's outlines as they are for its next file and for writeContour.
+        polBottom = polBottom.Select(Function(p) New vec3DTC(p.x, p.y, p.z)).ToList
+        polTop = polTop.Select(Function(p) New vec3DTC(p.x, p.y, p.z)).ToList
 
         ' An empty outline leaves the fields holding the values of the previous part.
         If polBottom.Count = 0 Then Exit Sub

@@ -214,4 +214,20 @@ Public Class ExportRuleTests
         Assert.Contains("Seite <links> ""A""", values)
     End Sub
 
+    <Fact>
+    Public Sub CncLimitsOfEachFileLeaveThePartsOutlinesAsTheyAre()
+        If TestRun.RunInOwnProcess(Me) Then Return
+        TestRun.StartBehindLicenceCheck()
+        ExportJobTests.StartWithDrawnCabinet()
+        Dim side As cabParts = globalVars.cabParameterList(0).cabPartList.First(Function(p) p.partName = cabConstants.nameSeiteLinks)
+        tcCNC.partCNCUse = cabMath.placePartOnXY(side)
+        Dim outlines As Func(Of String) = Function() String.Join(" ", tcCNC.partCNCUse.partPolygonNoEdgesBottom.Concat(tcCNC.partCNCUse.partPolygonNoEdgesTop).Select(Function(v) v.x & "/" & v.y))
+        Dim before As String = outlines()
+
+        ' The limits of the top file, then of the bottom file, as writeCNCFile asks for each file.
+        tcCNC.calcXandYTopBottom(0)
+        tcCNC.calcXandYTopBottom(1)
+        Assert.Equal(before, outlines())
+    End Sub
+
 End Class
