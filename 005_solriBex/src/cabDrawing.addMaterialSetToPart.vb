@@ -94,9 +94,9 @@ Partial Module cabDrawing
             setPanel = False
         End If
 
-        ' Earlier records of this part under the same parameter index. Only Item(0), the first
-        ' match in list order, is used as the source for kept values.
-        Dim tmpPartList As List(Of cabPartsParameter) = cabPartsBackupList.Where(Function(i) i.cabParameterActiveID = cabParameterActivePart And i.partIDStr = idPartStr).ToList   'ElseIf-Zweig: Einfügen eines Bauteils
+        ' Earlier records of this part under the same parameter index, newest first. Only Item(0),
+        ' the latest record, is used as the source for kept values.
+        Dim tmpPartList As List(Of cabPartsParameter) = cabPartsBackupList.Where(Function(i) i.cabParameterActiveID = cabParameterActivePart And i.partIDStr = idPartStr).Reverse().ToList   'ElseIf-Zweig: Einfügen eines Bauteils
 
         ' Both branches append a new entry rather than edit the earlier one. Every write below
         ' goes to cabPartsBackupList.Last, so nothing may be added to the list before this method

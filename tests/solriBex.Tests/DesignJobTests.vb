@@ -151,4 +151,21 @@ Public Class DesignJobTests
         Assert.Equal({5.0, 8.0, 10.0, 6.0}, pattern.freePatternHoles.SelectMany(Function(hole) {hole.holeDepth, hole.holeDiameter}))
     End Sub
 
+    <Fact>
+    Public Sub EachMaterialSetOnAPartKeepsTheEdgesTheSetsBeforeItChanged()
+        If TestRun.RunInOwnProcess(Me) Then Return
+        TestRun.StartBehindLicenceCheck()
+        Dim side As cabParts = DrawDividedCabinet().cabPartList.First(Function(p) p.partName = cabConstants.nameSeiteLinks)
+        Dim sets As Materialsets() = {"A", "B", "C"}.Select(Function(n) New Materialsets(n, New Panels With {.panelName = n}, New Veneers, New Veneers, New Surfaces, New Surfaces,
+            New Edges With {.edgeName = n & " front"}, New Edges With {.edgeName = n & " back"}, New Edges With {.edgeName = n & " left"}, New Edges With {.edgeName = n & " right"})).ToArray()
+        ' Set A on the whole part, then B on its back edge only, then C on its left edge only.
+        MainForm.ComboBoxEx2.Text = ""
+        cabDrawing.addMaterialSetToPart(side.idPartStr, sets(0), 0, "")
+        cabDrawing.addMaterialSetToPart(side.idPartStr, sets(1), 0, "edgeB")
+        cabDrawing.addMaterialSetToPart(side.idPartStr, sets(2), 0, "edgeL")
+
+        Dim last As cabPartsParameter = globalVars.cabPartsBackupList.Last
+        Assert.Equal({"A front", "B back", "C left", "A right"}, {last.partMaterialEdgeFront, last.partMaterialEdgeBack, last.partMaterialEdgeLeft, last.partMaterialEdgeRight}.Select(Function(e) e.edgeName))
+    End Sub
+
 End Class
