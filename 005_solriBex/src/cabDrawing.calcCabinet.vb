@@ -237,6 +237,7 @@ Partial Module cabDrawing
                 cabTDeleted = cabParameterList(cabParameterActive).partType(28).partTypeThickness
             End If
             If cabParameterGlobal(0).typeOfBottom = 2 Then
+                cabBDeleted = cabParameterList(cabParameterActive).partType(28).partTypeThickness
                 cabBottomZ = cabParameterList(cabParameterActive).partType(28).partTypeThickness + cabPlinthHeightGes
                 '--> Prüfung nach Aufmaseinstellung
                 If cabParameterList(cabParameterActive).cabDetailEdgeAutomatics = True And cabParameterList(cabParameterActive).cabPlinthType <> 1 _
@@ -265,13 +266,18 @@ Partial Module cabDrawing
                 cabParameterList(cabParameterActive).partType(1).partTypeThickness = 0
             End If
         End If
+        ' cabBottomZ was built on cabBDeleted, the bottom thickness so far; each branch puts the
+        ' thickness it sets in its place, as cabTDeleted does for the top.
         If startPelraTo = True And cabParameterList(cabParameterActive).bottomDeleted = True Then
             cabParameterList(cabParameterActive).partType(2).partTypeThickness = 0
+            cabBottomZ = cabBottomZ - cabBDeleted
         ElseIf startPelraTo = True And cabParameterList(cabParameterActive).bottomDeleted = False Then
             cabParameterList(cabParameterActive).partType(2).partTypeThickness = cabParameterList(cabParameterActive).partType(2).partTypeThicknessGes
+            cabBottomZ = cabBottomZ - cabBDeleted + cabParameterList(cabParameterActive).partType(2).partTypeThickness
             cabBDeleted = cabParameterList(cabParameterActive).partType(2).partTypeThickness
             If cabParameterGlobal.Count > 0 AndAlso cabParameterGlobal(0).typeOfBottom = 0 Then
                 cabParameterList(cabParameterActive).partType(2).partTypeThickness = 0
+                cabBottomZ = cabBottomZ - cabBDeleted
             End If
         End If
 

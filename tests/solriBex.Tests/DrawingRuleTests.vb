@@ -437,4 +437,22 @@ Public Class DrawingRuleTests
         Assert.Equal({2.0, 143.5, 155.5, 138.5, 304.0, 292.0}, pieces.SelectMany(Function(p) {p.posXprop, p.lengthXprop}))
     End Sub
 
+    <Fact>
+    Public Sub PartnerModeInteriorStandsOnThePlinthWithoutABottom()
+        If TestRun.RunInOwnProcess(Me) Then Return
+        TestRun.StartBehindLicenceCheck()
+        ' Partner mode, as the licence sets it; the bottom deleted, then the bottom restored.
+        globalVars.startPelraTo = True
+        Dim cab As cabParameter = Draw("600", "0", "0", False)
+        cab.bottomDeleted = True
+        MainForm.drawCabinetLocal(0)
+        ' Without the bottom the interior runs from the plinth (100) to the top's underside (701).
+        Dim area As cabArea = globalVars.cabParameterList(0).cabAreaList(0)
+        Assert.Equal({100.0, 601.0}, {Math.Round(area.posZprop, 3), Math.Round(area.heightprop, 3)})
+        globalVars.cabParameterList(0).bottomDeleted = False
+        MainForm.drawCabinetLocal(0)
+        area = globalVars.cabParameterList(0).cabAreaList(0)
+        Assert.Equal({119.0, 582.0}, {Math.Round(area.posZprop, 3), Math.Round(area.heightprop, 3)})
+    End Sub
+
 End Class
