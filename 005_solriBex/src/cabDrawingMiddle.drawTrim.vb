@@ -399,13 +399,13 @@ Partial Module cabDrawingMiddle
 
             Else
                 ' First and Last throw on an empty list, so a side trim here needs at least one
-                ' collected point. x is set from trim widths alone, with no cabPosXprop added.
-                ' With a single point, both lines set the same point.
+                ' collected point. x is set from cabPosXprop and the trim widths, as the path is
+                ' absolute. With a single point, both lines set the same point.
                 If globalVars.cabParameterList(globalVars.cabParameterActive).cabTrimLeftType <> 0 Then
-                    polygon.First.x = globalVars.cabParameterList(globalVars.cabParameterActive).cabTrimLeftHeight
+                    polygon.First.x = globalVars.cabParameterList(globalVars.cabParameterActive).cabPosXprop + globalVars.cabParameterList(globalVars.cabParameterActive).cabTrimLeftHeight
                 End If
                 If globalVars.cabParameterList(globalVars.cabParameterActive).cabTrimRightType <> 0 Then
-                    polygon.Last.x = globalVars.cabWidth - globalVars.cabParameterList(globalVars.cabParameterActive).cabTrimRightHeight
+                    polygon.Last.x = globalVars.cabParameterList(globalVars.cabParameterActive).cabPosXprop + globalVars.cabWidth - globalVars.cabParameterList(globalVars.cabParameterActive).cabTrimRightHeight
                 End If
             End If
 
