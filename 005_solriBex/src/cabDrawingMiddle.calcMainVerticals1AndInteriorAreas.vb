@@ -211,7 +211,7 @@ Partial Module cabDrawingMiddle
                         ' The rear area's depth is cabDepth minus the column depth and the
                         ' partType(9) thickness. Example: 600 - (400 + 8) = 192, placed at
                         ' cabPosYprop - 192.
-                        cabDrawing.cabAreaListAdd(globalVars.idCAc, idCAParentc, levelArea, 0, 1, sideVertBase, sideVertLast, posCA, -1 * (cabDepth - (areaDepth + cabParameterList(cabParameterActive).partType(9).partTypeThickness)) + cabParameterList(cabParameterActive).cabPosYprop, areaZ, areaWidth, cabDepth - (areaDepth + cabParameterList(cabParameterActive).partType(9).partTypeThickness), areaHeight, cntCol + 1, cabParameterList(cabParameterActive).cabAreaList(idCAParentc).idColumnprop, 10, idCAParentSub, idCASub, areaID)
+                        cabDrawing.cabAreaListAdd(globalVars.idCAc, idCAParentc, levelArea, 0, 1, sideVertBase, sideVertLast, posCA, -1 * (cabDepth - (areaDepth + cabParameterList(cabParameterActive).partType(9).partTypeThickness)) + cabParameterList(cabParameterActive).cabPosYprop, areaZ, areaWidth, cabDepth - (areaDepth + cabParameterList(cabParameterActive).partType(9).partTypeThickness), areaHeight, cabParameterList(cabParameterActive).cabAreaList(idCAParentc).idColumnprop, cntCol + 1, 10, idCAParentSub, idCASub, areaID)
                     End If
                 End If
                 ' From the second level on, the step past a middle side uses that side's own

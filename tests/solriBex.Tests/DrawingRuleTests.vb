@@ -105,6 +105,26 @@ Public Class DrawingRuleTests
         Assert.Equal(count + 1, cab.cabPartList.Count)
     End Sub
 
+    <Fact>
+    Public Sub ARearAreaBehindAColumnTakesTheColumnsIds()
+        If TestRun.RunInOwnProcess(Me) Then Return
+        TestRun.StartBehindLicenceCheck()
+        ' Horizontals first: two rows of two columns; the bottom row ends 200 before the back,
+        ' so its columns get a rear area behind them.
+        Dim cab As cabParameter = Draw("800", "1", "1", True)
+        Dim id As Integer = cab.cabAreaList.First(Function(a) a.cabAreaParameters.areaIDString = "1_1").idCAprop
+        changeVarsUI.cabParameterList_cabAreaList_cabAreaParameters_offsetBack(id, -200, id, id)
+        MainForm.drawCabinetLocal(0)
+        cab = globalVars.cabParameterList(0)
+        ' Each rear area, right after its column, has the column's column and row ids.
+        For Each name In {"1_1_1", "1_1_2"}
+            Dim column As cabArea = cab.cabAreaList.First(Function(a) a.cabAreaParameters.areaIDString = name)
+            Dim rear As cabArea = cab.cabAreaList(column.idCAprop + 1)
+            Assert.Equal({name & "10", "10"}, {rear.cabAreaParameters.areaIDString, rear.idSubAreaprop.ToString()})
+            Assert.Equal({column.idColumnprop, column.idRowprop}, {rear.idColumnprop, rear.idRowprop})
+        Next
+    End Sub
+
     ''' <summary>Types a value into one row of SettingsArea for the area the tree names and presses OK.</summary>
     Private Shared Sub SetArea(idString As String, row As Integer, value As String)
         MainForm.TreeView1.SelectedNode = MainForm.TreeView1.Nodes.Find(idString, True)(0)
