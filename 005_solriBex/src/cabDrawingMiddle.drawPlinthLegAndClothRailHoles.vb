@@ -327,7 +327,7 @@ Partial Module cabDrawingMiddle
         End If
         Dim panelName As String
         panelName = createClothRail.clothRailName
-        If Not startPelraTo AndAlso cabParameterList(cabParameterActive).partType(18).partTypePanel.panelPricePerUnit = 0 Then
+        If Not startPelraTo AndAlso cabParameterList(cabParameterActive).partType(18).partTypePanel.panelPricePerUnit = 0 AndAlso cabAreaIn.cabAreaParameters.interiors(0).typeID <> 3 Then
             addHWtoPartList(createClothRail.clothRailName, createClothRail.clothRailPrice, createClothRail.clothRailDescription, 0, "", False)
         End If
         ' Interior type 3 lists the rail by length: the area width minus the side gap at both

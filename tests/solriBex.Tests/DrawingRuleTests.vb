@@ -442,6 +442,22 @@ Public Class DrawingRuleTests
     End Sub
 
     <Fact>
+    Public Sub AClothesRailListsItsFittingOnce()
+        If TestRun.RunInOwnProcess(Me) Then Return
+        TestRun.StartBehindLicenceCheck()
+        ' A clothes rail (interior type 3) of the cabinet's fitting "Rail 1", no per-unit price.
+        globalVars.cabCNCClothRailList.Add(New cncClothRail("Rail 1") With {.clothRailPrice = "10", .clothRailDescription = "Rail"})
+        Dim cab As cabParameter = Draw("600", "0", "0", False)
+        cab.cabClothRailName = "Rail 1"
+        cab.partType(18).partTypePanel = New Panels()
+        changeVarsUI.cabParameterList_cabAreaList_cabAreaParameters_interiors(0, 3, 0, 0)
+        MainForm.drawCabinetLocal(0)
+        ' The rail by its length and the fitting, each once on the part list.
+        Dim hardware As List(Of cabParts) = globalVars.cabParameterList(0).cabPartList.Where(Function(p) p.partType = 990).ToList()
+        Assert.Equal({cabConstants.nameClothRail, "Rail 1"}, hardware.Select(Function(p) p.partName).OrderBy(Function(n) n <> cabConstants.nameClothRail))
+    End Sub
+
+    <Fact>
     Public Sub TheDoorBesideABlindPanelEndsAtTheFrontsEdge()
         If TestRun.RunInOwnProcess(Me) Then Return
         TestRun.StartBehindLicenceCheck()
