@@ -204,7 +204,7 @@ Partial Module cabDrawingMiddle
                         ' x is within 0.01 of the panel's right end; for posXprop 300 and
                         ' lengthXprop 600 that is x = 900.
                         Do Until nextPosX = -99999 Or Math.Abs(nextPosX - (globalVars.cabParameterList(globalVars.cabParameterActive).cabPartList(currentCabPartIDForDrawing).posXprop + globalVars.cabParameterList(globalVars.cabParameterActive).cabPartList(currentCabPartIDForDrawing).lengthXprop)) < 0.01
-                            polygon.Add(globalVars.cabParameterList(globalVars.cabParameterActive).cabPartList(currentCabPartIDForDrawing).partPolygonTop(punkt))
+                            polygon.Add(New vec3DTC(globalVars.cabParameterList(globalVars.cabParameterActive).cabPartList(currentCabPartIDForDrawing).partPolygonTop(punkt).x, globalVars.cabParameterList(globalVars.cabParameterActive).cabPartList(currentCabPartIDForDrawing).partPolygonTop(punkt).y, globalVars.cabParameterList(globalVars.cabParameterActive).cabPartList(currentCabPartIDForDrawing).partPolygonTop(punkt).z))
                             ' With an angled left end (type 5), points in front of -cabDepth are
                             ' pulled back onto it, so the trim does not follow the end past the
                             ' front plane.
@@ -268,7 +268,7 @@ Partial Module cabDrawingMiddle
                         ' The stop point is added once, then pushed outward by the right side
                         ' thickness, partType(6). The direction is opposite to the left shift: +x
                         ' at 0, +y at 270, -y at 90.
-                        polygon.Add(globalVars.cabParameterList(globalVars.cabParameterActive).cabPartList(currentCabPartIDForDrawing).partPolygonTop(punkt))
+                        polygon.Add(New vec3DTC(globalVars.cabParameterList(globalVars.cabParameterActive).cabPartList(currentCabPartIDForDrawing).partPolygonTop(punkt).x, globalVars.cabParameterList(globalVars.cabParameterActive).cabPartList(currentCabPartIDForDrawing).partPolygonTop(punkt).y, globalVars.cabParameterList(globalVars.cabParameterActive).cabPartList(currentCabPartIDForDrawing).partPolygonTop(punkt).z))
                         If globalVars.cabParameterList(globalVars.cabParameterActive).cabAngleZprop = 0 Then
                             If globalVars.cabParameterList(globalVars.cabParameterActive).cabDetailTopRightprop = 1 And Not globalVars.cabParameterList(globalVars.cabParameterActive).cabTrimTopType = 1 Then
                                 polygon.Last.x = polygon.Last.x + globalVars.cabParameterList(globalVars.cabParameterActive).partType(6).partTypeThickness
@@ -286,7 +286,7 @@ Partial Module cabDrawingMiddle
                         ' One more point follows only when there is no right trim and the top trim
                         ' is not type 2. Otherwise the path ends here with a -piHalbe right angle.
                         If globalVars.cabParameterList(globalVars.cabParameterActive).cabTrimRightType = 0 And Not globalVars.cabParameterList(globalVars.cabParameterActive).cabTrimTopType = 2 Then
-                            polygon.Add(globalVars.cabParameterList(globalVars.cabParameterActive).cabPartList(currentCabPartIDForDrawing).partPolygonTop(punkt))
+                            polygon.Add(New vec3DTC(globalVars.cabParameterList(globalVars.cabParameterActive).cabPartList(currentCabPartIDForDrawing).partPolygonTop(punkt).x, globalVars.cabParameterList(globalVars.cabParameterActive).cabPartList(currentCabPartIDForDrawing).partPolygonTop(punkt).y, globalVars.cabParameterList(globalVars.cabParameterActive).cabPartList(currentCabPartIDForDrawing).partPolygonTop(punkt).z))
                             If globalVars.cabParameterList(globalVars.cabParameterActive).cabAngleZprop = 0 Then
                                 If globalVars.cabParameterList(globalVars.cabParameterActive).cabDetailTopRightprop = 1 And Not globalVars.cabParameterList(globalVars.cabParameterActive).cabTrimTopType = 1 Then
                                     polygon.Last.x = polygon.Last.x + globalVars.cabParameterList(globalVars.cabParameterActive).partType(6).partTypeThickness

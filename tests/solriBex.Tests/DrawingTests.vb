@@ -224,22 +224,28 @@ Public Class DrawingTests
     End Sub
 
     <Fact>
-    Public Sub ATopTrimAlongTheTopWithOneSideTrimStaysOnTheCabinet()
+    Public Sub ATopTrimAlongTheTopStaysOnTheCabinetAndLeavesTheTopsOutline()
         If TestRun.RunInOwnProcess(Me) Then Return
         TestRun.StartBehindLicenceCheck()
         globalVars.cabParameterList.Clear()
         globalVars.cabParameterActive = 0
         cabDrawing.addCabinetParameters("600", "720", "560", "0", "0", False, 0)
         Dim cab As cabParameter = globalVars.cabParameterList(0)
-        ' A cabinet at x 1000 with a left trim 50 wide and a top trim 50 high along its top.
+        ' A cabinet at x 1000 with a left trim 50 wide and a top trim 50 high along its top, the
+        ' top over the left side.
         cab.cabPosXText = "1000"
+        cab.cabDetailTopLeftprop = 1
         cab.cabTrimLeftType = 2
         cab.cabTrimLeftHeight = 50
         cab.cabTrimTopType = 2
         cab.cabTrimTopHeight = 50
         MainForm.drawCabinetLocal(0)
         MainForm.Model1.Entities.Clear()
+        Dim outline As List(Of vec3DTC) = cab.cabPartList(cab.cabIDsTopPanel(0)).partPolygonTop
+        Dim before As String = String.Join(";", outline.Select(Function(p) p.x & "," & p.y))
         cabDrawingMiddle.drawTrimMiddle(New List(Of vec3DTC) From {New vec3DTC(0, 0, 0), New vec3DTC(19, 0, 50)}, "top", 0, 0, 0, 0, 0, 0, cab.cabAreaList(0))
+        ' The top's own outline stays as it was.
+        Assert.Equal(before, String.Join(";", outline.Select(Function(p) p.x & "," & p.y)))
         ' The top trim starts where the left trim ends, at 1050, not at 50 near the origin.
         Dim top As List(Of devDept.Eyeshot.Entities.Entity) = MainForm.Model1.Entities.Where(Function(e) CType(e.EntityData, partDetails).partNameprop = "top").ToList()
         Assert.NotEmpty(top)
