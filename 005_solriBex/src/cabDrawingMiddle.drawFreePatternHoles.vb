@@ -341,6 +341,7 @@ Partial Module cabDrawingMiddle
 
             ' aufgrund der drehung der Loecher muss das richtige Bohrloch angenommen werden.
             Dim x As Integer = CInt(holes.holeDirection.x)
+            Dim y As Double = holes.holeDirection.y
             Dim depth As Double = holes.holeDepth
             Dim TB As Integer = holes.holePartDrilled
 
@@ -1715,7 +1716,7 @@ nextHoleBack:
                         End If
 
                         ' In sub-areas the entry faces swap: -Y holes start at minYteil, +Y holes
-                        ' at maxYteil, and direction y is reversed.
+                        ' at maxYteil, and direction y is reversed for this front part.
                         If cabAreaIN.idSubAreaprop >= 10 Then
                             If holes.holeDirection.y = -1 Then posYAdd = minYteil
                             If holes.holeDirection.y = 1 Then posYAdd = maxYteil
@@ -1799,6 +1800,7 @@ nextHoleBack:
                                                                    rotdB))
                             End If
                         End If
+                        holes.holeDirection.y = y ' the next front part starts from the hole's own direction
                     Next
 
                     GoTo nextDrillingPoint
@@ -3180,11 +3182,11 @@ nextholetoplaenge3:
 ' branches.
 nextDrillingPoint:
 
-            ' Only direction x is put back, to the value read when this hole started. This undoes
-            ' the flips made above: the left-to-right mirror swap, the reference-2 remap from -X
-            ' to +X, and the mirrored right-side branch. It must stay the last statement of the
-            ' loop body. Every GoTo nextDrillingPoint lands just before it, so a hole that leaves
-            ' early is restored too.
+            ' Direction x is put back here (y after each front part), to the value read when this
+            ' hole started. This undoes the flips made above: the left-to-right mirror swap, the
+            ' reference-2 remap from -X to +X, and the mirrored right-side branch. It must stay the
+            ' last statement of the loop body. Every GoTo nextDrillingPoint lands just before it, so
+            ' a hole that leaves early is restored too.
             holes.holeDirection.x = x ' die originaldrehung wieder ausgleichen
         Next
 

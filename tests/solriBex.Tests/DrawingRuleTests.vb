@@ -326,6 +326,28 @@ Public Class DrawingRuleTests
     End Sub
 
     <Fact>
+    Public Sub FrontHolesInASubAreaAreDrilledFromEachLeafsRearFace()
+        If TestRun.RunInOwnProcess(Me) Then Return
+        TestRun.StartBehindLicenceCheck()
+        ' A double door on an area taken as a sub-area (tower or oven); a pattern with a +y hole of
+        ' reference 3 into each leaf (x 50 and 450).
+        AddFront(Draw("600", "0", "0", False), "1", New cabAreaParameter.front(3))
+        Dim cab As cabParameter = globalVars.cabParameterList(0)
+        Dim area As cabArea = cab.cabAreaList(0)
+        area.idSubAreaprop = 10
+        Dim pattern As New cncFreePattern("Sub")
+        pattern.freePatternHoles.Add(New cncHoles(50, 0, 0.5, 10, 5, New vec3DTC(0, 1, 0), 0, 16, 3))
+        pattern.freePatternHoles.Add(New cncHoles(450, 0, 0.5, 10, 5, New vec3DTC(0, 1, 0), 0, 16, 3))
+        cabDrawingMiddle.drawFreePatternHoles(area, pattern)
+        ' Each is drilled 10 deep from its leaf's rear face (y -560), the right one too, not from
+        ' its visible face (-579) with the direction the left leaf had flipped.
+        For Each part In {"frontDOL", "frontDOR"}.Select(Function(n) cab.cabPartList.Single(Function(p) p.partName = n & "\1_f1"))
+            Dim hole As cabParts.Drilling = Assert.Single(part.partDrillings, Function(d) d.drillPatternName.StartsWith("Sub"))
+            Assert.Equal({-560.0, -570.0}, {hole.drillPosY, hole.drillPosY1})
+        Next
+    End Sub
+
+    <Fact>
     Public Sub SideSectionDrawersTakeWoodenAndSystemModelsThatFitTheDepth()
         If TestRun.RunInOwnProcess(Me) Then Return
         TestRun.StartBehindLicenceCheck()
