@@ -276,7 +276,6 @@ namespace PelvaTor
             this.ribbonBarCameraModes.Style = DevComponents.DotNetBar.eDotNetBarStyle.StyleManagerControlled;
             this.ribbonBarCameraModes.TitleStyle.CornerType = DevComponents.DotNetBar.eCornerType.Square;
             this.ribbonBarCameraModes.TitleStyleMouseOver.CornerType = DevComponents.DotNetBar.eCornerType.Square;
-            this.ribbonBarCameraModes.Click += new System.EventHandler(this.buttonCameraSetTopView_Click);
             this.itemContainerCameraNumber3.BackgroundStyle.CornerType = DevComponents.DotNetBar.eCornerType.Square;
             this.itemContainerCameraNumber3.Name = "itemContainerCameraNumber3";
             this.itemContainerCameraNumber3.SubItems.AddRange(new DevComponents.DotNetBar.BaseItem[] {

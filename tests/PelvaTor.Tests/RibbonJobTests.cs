@@ -103,6 +103,24 @@ namespace PelvaTor.Tests
         }
 
         [Fact]
+        public void AClickOnTheCameraModesBarBesideItsButtonsLeavesTheCameraWhereItIs()
+        {
+            if (PelvaTorRun.RunInOwnProcess(this)) return;
+            WithScene((form, folder) =>
+            {
+                var camera = (LookAtCamera)form.SceneControlExtension.SceneControl.Scene.CurrentCamera;
+                var position = camera.Position;
+
+                var bar = Field<RibbonBar>(form, "ribbonBarCameraModes");
+                typeof(Control).GetMethod("OnClick", System.Reflection.BindingFlags.Instance | System.Reflection.BindingFlags.NonPublic).Invoke(bar, new object[] { EventArgs.Empty });
+
+                Assert.Equal(position.X, camera.Position.X);
+                Assert.Equal(position.Y, camera.Position.Y);
+                Assert.Equal(position.Z, camera.Position.Z);
+            });
+        }
+
+        [Fact]
         public void TheLightSwitchTurnsTheChosenLightOff()
         {
             if (PelvaTorRun.RunInOwnProcess(this)) return;
