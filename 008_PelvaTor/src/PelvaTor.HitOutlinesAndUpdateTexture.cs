@@ -442,9 +442,9 @@ namespace PelvaTor
                             break;
                         }
 
-                        // Only this branch keeps going through the scene. With updateEverywhere at
-                        // visibility 100, the loop stops after the first element that is handled.
-                        if (updateEverywhere && visibility < 100)
+                        // Only this branch keeps going through the scene; the selected element
+                        // alone ends the loop once it is handled.
+                        if (updateEverywhere)
                         {
                             UpdateTexture(updateAlphaChannel, child, visibility);
                             continue;
@@ -458,7 +458,7 @@ namespace PelvaTor
                     {
                         item = polygonChild;
 
-                        if (updateEverywhere && visibility < 100)
+                        if (updateEverywhere)
                         {
                             UpdateTexture(updateAlphaChannel, child, visibility);
                             continue;
@@ -472,7 +472,7 @@ namespace PelvaTor
                     {
                         item = sphereChild;
 
-                        if (updateEverywhere && visibility < 100)
+                        if (updateEverywhere)
                         {
                             UpdateTexture(updateAlphaChannel, child, visibility);
                             continue;

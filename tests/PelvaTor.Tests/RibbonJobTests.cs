@@ -311,6 +311,23 @@ namespace PelvaTor.Tests
         }
 
         [Fact]
+        public void ATransparencyForTheWholeSceneReachesEveryPart()
+        {
+            if (PelvaTorRun.RunInOwnProcess(this)) return;
+            WithScene((form, folder) =>
+            {
+                // The slider stands at 40 (% visible); the update for every element takes it.
+                Field<SliderItem>(form, "sliderTextureAlpha").Value = 40;
+                PelvaTorRun.Pump();
+                form.GetType().GetMethod("UpdateTexture", System.Reflection.BindingFlags.Instance | System.Reflection.BindingFlags.NonPublic, null,
+                    new[] { typeof(bool), typeof(bool), typeof(int) }, null).Invoke(form, new object[] { true, true, 100 });
+
+                foreach (var name in new[] { "Seite links1", "Seite rechts2", "Boden3", "Deckel4" })
+                    Assert.All(Part(form, name).Polygons, p => Assert.Equal(153, p.MaterialExt.AlphaChannelValue));
+            });
+        }
+
+        [Fact]
         public void AnExportGivenByFileNameAloneIsReloadedWhenItChanges()
         {
             if (PelvaTorRun.RunInOwnProcess(this)) return;
