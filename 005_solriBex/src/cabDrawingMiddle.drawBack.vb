@@ -1338,7 +1338,7 @@ Partial Module cabDrawingMiddle
                             rebatePosZStart = globalVars.cabParameterList(globalVars.cabParameterActive).cabPartList(index_rw).posZprop
                             rebatePosZEnd = globalVars.cabParameterList(globalVars.cabParameterActive).cabPartList(index_rw).posZprop + globalVars.cabParameterList(globalVars.cabParameterActive).cabPartList(index_rw).lengthZprop
                             If cabRWleft > 0 And cabRWleft < maxHeight And rebatePosYStart < arXstart Then
-                                changeVarsUI.cabParameterList_cabPartList_partGrooves_Add(globalVars.cabParameterActive, index_rw, New cabParts.Groove(rebatePosXStart, rebatePosYStart, rebatePosZStart, rebatePosXStart, rebatePosYEnd, rebatePosZEnd, maxHeight - (rebatePosXEnd - rebatePosXStart), cabRWright, globalVars.cabParameterList(globalVars.cabParameterActive).cabPartList(index_rw).lengthZprop, "rebate", New vec3DTC(1, 0, 0)))
+                                changeVarsUI.cabParameterList_cabPartList_partGrooves_Add(globalVars.cabParameterActive, index_rw, New cabParts.Groove(rebatePosXStart, rebatePosYStart, rebatePosZStart, rebatePosXStart, rebatePosYEnd, rebatePosZEnd, maxHeight - (rebatePosXEnd - rebatePosXStart), cabRWleft, globalVars.cabParameterList(globalVars.cabParameterActive).cabPartList(index_rw).lengthZprop, "rebate", New vec3DTC(1, 0, 0)))
                             End If
 
                             rebatePosYStart = globalVars.cabParameterList(globalVars.cabParameterActive).cabPartList(index_rw).posYprop
@@ -1358,7 +1358,7 @@ Partial Module cabDrawingMiddle
                             rebatePosZStart = globalVars.cabParameterList(globalVars.cabParameterActive).cabPartList(index_rw).posZprop
                             rebatePosZEnd = globalVars.cabParameterList(globalVars.cabParameterActive).cabPartList(index_rw).posZprop + globalVars.cabParameterList(globalVars.cabParameterActive).cabPartList(index_rw).lengthZprop
                             If cabRWright > 0 And cabRWright < maxHeight And rebatePosYEnd > arXend Then
-                                changeVarsUI.cabParameterList_cabPartList_partGrooves_Add(globalVars.cabParameterActive, index_rw, New cabParts.Groove(rebatePosXStart, rebatePosYStart, rebatePosZStart, rebatePosXStart, rebatePosYEnd, rebatePosZEnd, maxHeight - (rebatePosXEnd - rebatePosXStart), cabRWleft, globalVars.cabParameterList(globalVars.cabParameterActive).cabPartList(index_rw).lengthZprop, "rebate", New vec3DTC(1, 0, 0)))
+                                changeVarsUI.cabParameterList_cabPartList_partGrooves_Add(globalVars.cabParameterActive, index_rw, New cabParts.Groove(rebatePosXStart, rebatePosYStart, rebatePosZStart, rebatePosXStart, rebatePosYEnd, rebatePosZEnd, maxHeight - (rebatePosXEnd - rebatePosXStart), cabRWright, globalVars.cabParameterList(globalVars.cabParameterActive).cabPartList(index_rw).lengthZprop, "rebate", New vec3DTC(1, 0, 0)))
                             End If
 
                             rebatePosYStart = globalVars.cabParameterList(globalVars.cabParameterActive).cabPartList(index_rw).posYprop

@@ -182,6 +182,27 @@ Public Class DrawingTests
     End Sub
 
     <Fact>
+    Public Sub ARebateOfACabinetTurnedTo270IsAsWideAsTheBackReachesPastItsArea()
+        If TestRun.RunInOwnProcess(Me) Then Return
+        TestRun.StartBehindLicenceCheck()
+        ' A grooved back (detail 1) with rebates up to 5 wide, one divider, the cabinet turned to
+        ' 270: each column's back reaches 10 into its side's groove and 7 into the divider.
+        globalVars.cabParameterList.Clear()
+        globalVars.cabParameterActive = 0
+        cabDrawing.addCabinetParameters("800", "720", "560", "1", "0", False, 1)
+        Dim cab As cabParameter = globalVars.cabParameterList(0)
+        cab.cabAngleZprop = 270
+        cab.cabBackMaxGrooveWidth = 5
+        MainForm.drawCabinetLocal(0)
+        cab = globalVars.cabParameterList(0)
+        ' A side rebate spans only the end of its back that reaches past the area, and is as wide
+        ' as that end; the top and bottom rebates span the back's whole y.
+        Dim ends As List(Of cabParts.Groove) = cab.cabPartList.Where(Function(p) p.partName = cabConstants.nameRW).SelectMany(Function(p) p.partGrooves.Where(Function(g) Math.Abs(g.groovePosY1 - g.groovePosY - p.lengthYprop) > 0.001)).ToList()
+        Assert.Equal(2, ends.Count)
+        Assert.All(ends, Sub(g) Assert.Equal(g.groovePosY1 - g.groovePosY, g.grooveWidth, 3))
+    End Sub
+
+    <Fact>
     Public Sub LeftCornerCabinetDimensionTurnsWithTheLeftEnd()
         If TestRun.RunInOwnProcess(Me) Then Return
         TestRun.StartBehindLicenceCheck()
