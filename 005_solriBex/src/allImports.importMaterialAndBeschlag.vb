@@ -156,6 +156,7 @@ Partial Module allImports
                     temp1(8) = Mid(temp1(8), InStr(temp1(8), "=") + 1)
                     temp1(9) = Mid(temp1(9), InStr(temp1(9), "=") + 1)
                     temp1(10) = Mid(temp1(10), InStr(temp1(10), "=") + 1)
+                    Dim objIsDrawer As Boolean = temp1(1) = tempCompareType
                     If temp1(1) = tempCompareType Then
                         drawerFamilyList += temp1(4) + ";"
                         cabCNCDrawersList.Add(New cncDrawers)
@@ -193,9 +194,9 @@ Partial Module allImports
                     temp1 = Split(temp, ";")
                     cnt += 1
                     Do While Not ((temp = "" And sr.EndOfStream) Or temp1(0) = tempCompare)
-                        If temp1(0) = tempCompare1 Then
-                            ' Hole lines are attached to whichever entry is last in
-                            ' cabCNCDrawersList.
+                        If temp1(0) = tempCompare1 And objIsDrawer Then
+                            ' Hole lines are attached to the drawer just added. Those of any
+                            ' other object are skipped.
                             cabCNCDrawersList.Last.drawerHoles.Add(New cncHoles)
                             cabCNCDrawersList.Last.drawerHoles.Last.holeDepth = valFromString(Mid(temp1(6), InStr(temp1(6), "=") + 1))
                             cabCNCDrawersList.Last.drawerHoles.Last.holeDiameter = valFromString(Mid(temp1(7), InStr(temp1(7), "=") + 1))

@@ -316,6 +316,20 @@ Public Class LibraryImportTests
     End Sub
 
     <Fact>
+    Public Sub PelraToImportGivesADrawerOnlyItsOwnHoles()
+        If TestRun.RunInOwnProcess(Me) Then Return
+        Dim folder As String = Start()
+        AnswerMessages("Yes")
+        ' A drawer with one hole, then a hinge with a hole of its own.
+        Dim csv As String = Path.Combine(folder, "hardware.csv")
+        Dim bea As String = "[BEA];a;b;c;Ref=B01;Dir=x-;T=13;D=5;X={0};Y=0;Z=32;Sp=0"
+        File.WriteAllLines(csv, {"[OBJ];Typ=Schubkasten;Bauart=Zargensystem;Art=Frontauszug;Familie=Box;H=90;Last=30;x=1;Farbe=grau;Open=TIP;Fix=S;a;b;Preis=10;MinH=90;c;MinT=450", String.Format(bea, 37),
+                                 "[OBJ];Typ=Scharnier;Bauart=Topf;Art=Aufschlag;Familie=Clip;H=0;Last=0;x=1;Farbe=grau;Open=0;Fix=S", String.Format(bea, 22)})
+        allImports.importBeschlagPelraTo(csv, "Schubkasten")
+        Assert.Equal({37.0}, globalVars.cabCNCDrawersList.Single().drawerHoles.Select(Function(h) h.holePosX))
+    End Sub
+
+    <Fact>
     Public Sub HingeCsvImportKeepsTheLastLine()
         If TestRun.RunInOwnProcess(Me) Then Return
         Dim folder As String = Start()
