@@ -220,7 +220,7 @@ Partial Module allImports
             autoColumns = Split(autoLine, ";")
             Dim readlineCount As Integer = 0
             While Not (autoLine = "" And textFileReader.EndOfStream)
-                If autoColumns(0).Length > 1 Then
+                If autoColumns(0).Length > 1 And autoColumns.Length > 6 Then
                     If valFromString(autoColumns(6)) > 0 Then
                         If InStr(checkString, ";" + autoColumns(0) + ";") = 0 Then
                             checkString = checkString + autoColumns(0) + ";"

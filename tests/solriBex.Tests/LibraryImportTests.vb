@@ -348,6 +348,17 @@ Public Class LibraryImportTests
     End Sub
 
     <Fact>
+    Public Sub HingeCsvImportSkipsATitleLine()
+        If TestRun.RunInOwnProcess(Me) Then Return
+        Dim folder As String = Start()
+        AnswerMessages("Yes")
+        Dim csv As String = Path.Combine(folder, "hinges.csv")
+        File.WriteAllLines(csv, {"Hettich hinges", "Clip;Clip 110;0;Mittelseite;0;0;110", "1;0;22;0;35;13"})
+        allImports.importHingesHettich(csv)
+        Assert.Equal("Clip 110", globalVars.cabCNCHingesList.Single().hingeName)
+    End Sub
+
+    <Fact>
     Public Sub ADwgImportedInTheDrawerWindowStaysInItsView()
         If TestRun.RunInOwnProcess(Me) Then Return
         Dim folder As String = Start()
