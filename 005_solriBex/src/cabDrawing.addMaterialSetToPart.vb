@@ -270,7 +270,7 @@ Partial Module cabDrawing
 
         ElseIf setEdgeFront Or setEdgeBack Or setEdgeRight Or setEdgeLeft Then                                    'Bauteil eingefügt (setPanel == False)
 
-            cabPartsBackupList.Last.partMaterialPanel = New Panels()
+            If tmpPartList.Count = 0 Then cabPartsBackupList.Last.partMaterialPanel = New Panels()
 
             Dim idpartStrRef As String = idPartStr
 
@@ -286,7 +286,7 @@ Partial Module cabDrawing
             If articlePartList.Count > 0 Then
                 Dim subPanelList As List(Of Panels) = cabPanelList.Where(Function(i) i.panelName = articlePartList.Item(0).Materialprop).ToList
 
-                If subPanelList.Count > 0 Then
+                If subPanelList.Count > 0 And tmpPartList.Count = 0 Then
                     If setPanel Then
                         cabPartsBackupList.Last.partMaterialPanel = subPanelList.Item(0)
                     Else
@@ -299,8 +299,8 @@ Partial Module cabDrawing
                         End If
                     End If
                 End If
-                ' Defaults apply only when there is no earlier record, because an earlier record's
-                ' edges were already copied above. The edge named by the edge info must exist in
+                ' Defaults apply only when there is no earlier record, because an earlier record's panel
+                ' and edges were already copied above. The edge named by the edge info must exist in
                 ' cabEdgeList, or Item(0) throws. An edge named by the edge article number then
                 ' overrides it when present.
                 If Not setEdgeFront And tmpPartList.Count = 0 Then

@@ -168,4 +168,21 @@ Public Class DesignJobTests
         Assert.Equal({"A front", "B back", "C left", "A right"}, {last.partMaterialEdgeFront, last.partMaterialEdgeBack, last.partMaterialEdgeLeft, last.partMaterialEdgeRight}.Select(Function(e) e.edgeName))
     End Sub
 
+    <Fact>
+    Public Sub AMaterialSetOnOneEdgeKeepsThePanelOfThePartsRecord()
+        If TestRun.RunInOwnProcess(Me) Then Return
+        TestRun.StartBehindLicenceCheck()
+        Dim side As cabParts = DrawDividedCabinet().cabPartList.First(Function(p) p.partName = cabConstants.nameSeiteLinks)
+        Dim sets As Materialsets() = {"A", "B"}.Select(Function(n) New Materialsets(n, New Panels With {.panelName = n}, New Veneers, New Veneers, New Surfaces, New Surfaces,
+            New Edges With {.edgeName = n & " front"}, New Edges With {.edgeName = n & " back"}, New Edges With {.edgeName = n & " left"}, New Edges With {.edgeName = n & " right"})).ToArray()
+        ' Set A on the whole part, then B with the main form's list on its fourth entry, the front edge only.
+        MainForm.ComboBoxEx2.Text = ""
+        cabDrawing.addMaterialSetToPart(side.idPartStr, sets(0), 0, "")
+        MainForm.ComboBoxEx2.Text = MainForm.ComboBoxEx2.Items(3).ToString
+        cabDrawing.addMaterialSetToPart(side.idPartStr, sets(1), 0, "")
+
+        Dim last As cabPartsParameter = globalVars.cabPartsBackupList.Last
+        Assert.Equal({"A", "B front"}, {last.partMaterialPanel.panelName, last.partMaterialEdgeFront.edgeName})
+    End Sub
+
 End Class
