@@ -240,7 +240,7 @@ Partial Module cabDrawing
                             cabPartsBackupList.Last.partMaterialEdgeInfoBack = tmpPart.Item(0).edgeInfoBackprop
                         Else
                             cabPartsBackupList.Last.partMaterialEdgeBack = tmpListEdges.Item(0)
-                            cabPartsBackupList.Last.partMaterialEdgeInfoBack = tmpPart.Item(1).edgeInfoBackprop
+                            cabPartsBackupList.Last.partMaterialEdgeInfoBack = tmpPart.Item(0).edgeInfoBackprop
                         End If
                     End If
                 End If

@@ -185,4 +185,22 @@ Public Class DesignJobTests
         Assert.Equal({"A", "B front"}, {last.partMaterialPanel.panelName, last.partMaterialEdgeFront.edgeName})
     End Sub
 
+    <Fact>
+    Public Sub AMaterialSetOnThePanelOnlyGivesANewPartTheEdgesItsArticleNames()
+        If TestRun.RunInOwnProcess(Me) Then Return
+        TestRun.StartBehindLicenceCheck()
+        Dim side As cabParts = DrawDividedCabinet().cabPartList.First(Function(p) p.partName = cabConstants.nameSeiteLinks)
+        side.edgeInfoFrontprop = "ABS 1"
+        side.edgeInfoBackprop = "ABS 2"
+        side.edgeInfoLeftprop = "ABS 1"
+        side.edgeInfoRightprop = "ABS 1"
+        globalVars.cabEdgeList.AddRange({New Edges With {.edgeName = "ABS 1"}, New Edges With {.edgeName = "ABS 2"}})
+        ' The main form's list on its second entry, the panel only.
+        MainForm.ComboBoxEx2.Text = MainForm.ComboBoxEx2.Items(1).ToString
+        cabDrawing.addMaterialSetToPart(side.idPartStr, New Materialsets("A", New Panels With {.panelName = "A"}, New Veneers, New Veneers, New Surfaces, New Surfaces, New Edges, New Edges, New Edges, New Edges), 0, "")
+
+        Dim last As cabPartsParameter = globalVars.cabPartsBackupList.Last
+        Assert.Equal({"A", "ABS 1", "ABS 2"}, {last.partMaterialPanel.panelName, last.partMaterialEdgeFront.edgeName, last.partMaterialEdgeBack.edgeName})
+    End Sub
+
 End Class
