@@ -796,11 +796,12 @@ Public Class SettingsWoodenDrawer
                 If drawerTypeInterior Then
                     ' Interior row 9 adds a long arrow along +Y at the front. Entities(2), the
                     ' third entity added and the ms board for types 1 to 4, is then scaled by 0.5
-                    ' in Z.
+                    ' in Z. Type 0 has no third body entity, so its single block, clamped like the
+                    ' indices above, is scaled instead.
                     box = devDept.Eyeshot.Entities.Mesh.CreateArrow(New Point3D(10, 20, 200), New Vector3D(0, 1, 0), 10, 100, 20, 10)
                     Me.ViewportLayout1.Entities.Add(box, 0, System.Drawing.Color.Red)
 
-                    Me.ViewportLayout1.Entities(2).Scale(1, 1, 0.5)
+                    Me.ViewportLayout1.Entities(Math.Min(2, boxIndexLeft)).Scale(1, 1, 0.5)
                     Me.ViewportLayout1.SetView(viewType.Left)
 
                     RichTextBox1.Text = listSettings(9).textSetting

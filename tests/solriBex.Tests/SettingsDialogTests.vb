@@ -98,6 +98,22 @@ Public Class SettingsDialogTests
     End Sub
 
     <Fact>
+    Public Sub InteriorDrawerSettingsOfTypeZeroDrawTheFrontDistanceRow()
+        If TestRun.RunInOwnProcess(Me) Then Return
+        TestRun.StartBehindLicenceCheck()
+        Dim cab As cabParameter = DrawCabinetWithFront()
+        globalVars.valSVVersion = 202428
+        cab.cabWoodenDrawerTypeInterior = 0
+        Dim drawer As SettingsWoodenDrawer = Global.solriBex.My.MyProject.Forms.settingsWoodenDrawer
+        drawer.drawerTypeInterior = True
+        Open(drawer, "x_2_0")
+        drawer.DataGridView1.CurrentCell = Row(drawer, drawer.listSettings(9).nameSetting).Cells(1)
+        ' The single block, halved in height, and the arrow.
+        Assert.Equal(2, drawer.ViewportLayout1.Entities.Count)
+        Assert.Equal(drawer.listSettings(9).textSetting, drawer.RichTextBox1.Text)
+    End Sub
+
+    <Fact>
     Public Sub BackSettingsSaveIntoTheNextDrawing()
         If TestRun.RunInOwnProcess(Me) Then Return
         TestRun.StartBehindLicenceCheck()
