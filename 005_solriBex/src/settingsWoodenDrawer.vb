@@ -1247,9 +1247,10 @@ Public Class SettingsWoodenDrawer
     End Sub
 
     ''' <summary>
-    ''' Loading a preset writes straight into grid rows 0 to 15 by fixed index, not by name. The
-    ''' values are only displayed. They reach the cabinet when Save runs fillParameter, and the
-    ''' preview changes on the next cell entry.
+    ''' Loading a preset writes straight into grid rows 0 to 15 by fixed index, not by name, each
+    ''' interior index one less when the type row is hidden. The values are only displayed. They
+    ''' reach the cabinet when Save runs fillParameter, and the preview changes on the next cell
+    ''' entry.
     ''' </summary>
     Private Sub ComboBox1_SelectedIndexChanged(sender As Object, e As EventArgs) Handles ComboBox1.SelectedIndexChanged
         If drawerTypeInterior Then
@@ -1257,26 +1258,29 @@ Public Class SettingsWoodenDrawer
 
             ' The interior indices assume every interior row is shown. Row 10 is then the top
             ' safety distance (list entry 18), rows 12 to 15 are the offsets, and row 16
-            ' (one-part) is left as it was.
-            DataGridView1.Item(1, 0).Value = INI.Lesen("Interior_" + ComboBox1.Text, "cabWoodenDrawerTypeInterior", drawerINI)
-            DataGridView1.Item(1, 1).Value = INI.Lesen("Interior_" + ComboBox1.Text, "cabDrawerDistBottomInterior", drawerINI)
-            DataGridView1.Item(1, 2).Value = INI.Lesen("Interior_" + ComboBox1.Text, "cabDrawerOverlapBottomInterior", drawerINI)
-            DataGridView1.Item(1, 3).Value = INI.Lesen("Interior_" + ComboBox1.Text, "cabDrawerDistBackTopInterior", drawerINI)
-            DataGridView1.Item(1, 4).Value = INI.Lesen("Interior_" + ComboBox1.Text, "cabDrawerDistBackBottomInterior", drawerINI)
-            DataGridView1.Item(1, 5).Value = INI.Lesen("Interior_" + ComboBox1.Text, "cabDrawerDistFrontTopInterior", drawerINI)
-            DataGridView1.Item(1, 6).Value = INI.Lesen("Interior_" + ComboBox1.Text, "cabDrawerDistFrontBottomInterior", drawerINI)
-            DataGridView1.Item(1, 7).Value = INI.Lesen("Interior_" + ComboBox1.Text, "cabDrawerDistFrontLeftInterior", drawerINI)
-            DataGridView1.Item(1, 8).Value = INI.Lesen("Interior_" + ComboBox1.Text, "cabDrawerDistFrontRightInterior", drawerINI)
-            DataGridView1.Item(1, 9).Value = INI.Lesen("Interior_" + ComboBox1.Text, "cabDrawerDistFrontEnglishInterior", drawerINI)
+            ' (one-part) is left as it was. With the type row hidden (startPelraToCustomer) the
+            ' preset's type is not loaded, as Save would not store it, and every other value goes
+            ' one row up, to the row of the same name.
+            Dim typeRow As Integer = If(listSettings(0).nameSetting = "", 1, 0)
+            If typeRow = 0 Then DataGridView1.Item(1, 0).Value = INI.Lesen("Interior_" + ComboBox1.Text, "cabWoodenDrawerTypeInterior", drawerINI)
+            DataGridView1.Item(1, 1 - typeRow).Value = INI.Lesen("Interior_" + ComboBox1.Text, "cabDrawerDistBottomInterior", drawerINI)
+            DataGridView1.Item(1, 2 - typeRow).Value = INI.Lesen("Interior_" + ComboBox1.Text, "cabDrawerOverlapBottomInterior", drawerINI)
+            DataGridView1.Item(1, 3 - typeRow).Value = INI.Lesen("Interior_" + ComboBox1.Text, "cabDrawerDistBackTopInterior", drawerINI)
+            DataGridView1.Item(1, 4 - typeRow).Value = INI.Lesen("Interior_" + ComboBox1.Text, "cabDrawerDistBackBottomInterior", drawerINI)
+            DataGridView1.Item(1, 5 - typeRow).Value = INI.Lesen("Interior_" + ComboBox1.Text, "cabDrawerDistFrontTopInterior", drawerINI)
+            DataGridView1.Item(1, 6 - typeRow).Value = INI.Lesen("Interior_" + ComboBox1.Text, "cabDrawerDistFrontBottomInterior", drawerINI)
+            DataGridView1.Item(1, 7 - typeRow).Value = INI.Lesen("Interior_" + ComboBox1.Text, "cabDrawerDistFrontLeftInterior", drawerINI)
+            DataGridView1.Item(1, 8 - typeRow).Value = INI.Lesen("Interior_" + ComboBox1.Text, "cabDrawerDistFrontRightInterior", drawerINI)
+            DataGridView1.Item(1, 9 - typeRow).Value = INI.Lesen("Interior_" + ComboBox1.Text, "cabDrawerDistFrontEnglishInterior", drawerINI)
 
-            DataGridView1.Item(1, 10).Value = INI.Lesen("Interior_" + ComboBox1.Text, "cabDrawerSafetyDistTopInterior", drawerINI)
+            DataGridView1.Item(1, 10 - typeRow).Value = INI.Lesen("Interior_" + ComboBox1.Text, "cabDrawerSafetyDistTopInterior", drawerINI)
 
-            DataGridView1.Item(1, 11).Value = INI.Lesen("Interior_" + ComboBox1.Text, "cabDrawerSafetyDistBottomInterior", drawerINI)
+            DataGridView1.Item(1, 11 - typeRow).Value = INI.Lesen("Interior_" + ComboBox1.Text, "cabDrawerSafetyDistBottomInterior", drawerINI)
 
-            DataGridView1.Item(1, 12).Value = INI.Lesen("Interior_" + ComboBox1.Text, "cabDrawerDistInteriorOffsetFront", drawerINI)
-            DataGridView1.Item(1, 13).Value = INI.Lesen("Interior_" + ComboBox1.Text, "cabDrawerDistInteriorOffsetBack", drawerINI)
-            DataGridView1.Item(1, 14).Value = INI.Lesen("Interior_" + ComboBox1.Text, "cabDrawerDistInteriorOffsetTop", drawerINI)
-            DataGridView1.Item(1, 15).Value = INI.Lesen("Interior_" + ComboBox1.Text, "cabDrawerDistInteriorOffsetBottom", drawerINI)
+            DataGridView1.Item(1, 12 - typeRow).Value = INI.Lesen("Interior_" + ComboBox1.Text, "cabDrawerDistInteriorOffsetFront", drawerINI)
+            DataGridView1.Item(1, 13 - typeRow).Value = INI.Lesen("Interior_" + ComboBox1.Text, "cabDrawerDistInteriorOffsetBack", drawerINI)
+            DataGridView1.Item(1, 14 - typeRow).Value = INI.Lesen("Interior_" + ComboBox1.Text, "cabDrawerDistInteriorOffsetTop", drawerINI)
+            DataGridView1.Item(1, 15 - typeRow).Value = INI.Lesen("Interior_" + ComboBox1.Text, "cabDrawerDistInteriorOffsetBottom", drawerINI)
         Else
             ' The front rows map one-to-one onto list entries 0 to 15 when the minimum-height row
             ' (entry 13) is shown.

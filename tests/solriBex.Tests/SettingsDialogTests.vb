@@ -114,6 +114,30 @@ Public Class SettingsDialogTests
     End Sub
 
     <Fact>
+    Public Sub InteriorDrawerPresetWithoutTheTypeRowPutsEachValueInItsOwnSettingsRow()
+        If TestRun.RunInOwnProcess(Me) Then Return
+        TestRun.StartBehindLicenceCheck()
+        Dim cab As cabParameter = DrawCabinetWithFront()
+        globalVars.valSVVersion = 202428
+        globalVars.startPelraToCustomer = True
+        globalVars.drawerINI = IO.Path.Combine(Application.StartupPath, "DrawersWood.ini")
+        IO.File.WriteAllText(globalVars.drawerINI, "[DrawerNameInterior]" & vbCrLf & "Name1=Low" & vbCrLf &
+                             "[Interior_Low]" & vbCrLf & "cabWoodenDrawerTypeInterior=2" & vbCrLf & "cabDrawerDistBottomInterior=12" & vbCrLf &
+                             "cabDrawerOverlapBottomInterior=5" & vbCrLf & "cabDrawerDistInteriorOffsetBottom=30" & vbCrLf)
+        cab.cabDrawerDistInteriorOnePart = False
+        Dim drawer As SettingsWoodenDrawer = Global.solriBex.My.MyProject.Forms.settingsWoodenDrawer
+        drawer.drawerTypeInterior = True
+        Open(drawer, "x_2_0")
+        drawer.ComboBox1.SelectedIndex = 0
+
+        ' Save reads each row by its name: each value stands in its own setting's row, one-part stays off.
+        Assert.Equal("12", CStr(Row(drawer, cabConstants.SettingsDrawerDistBottomConst).Cells(1).Value))
+        Assert.Equal("5", CStr(Row(drawer, cabConstants.SettingsDrawerOverlapBottomConst).Cells(1).Value))
+        Assert.Equal("30", CStr(Row(drawer, drawer.listSettings(23).nameSetting).Cells(1).Value))
+        Assert.Equal("0", CStr(Row(drawer, drawer.listSettings(24).nameSetting).Cells(1).Value))
+    End Sub
+
+    <Fact>
     Public Sub BackSettingsSaveIntoTheNextDrawing()
         If TestRun.RunInOwnProcess(Me) Then Return
         TestRun.StartBehindLicenceCheck()
