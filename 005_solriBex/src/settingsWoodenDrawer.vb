@@ -1066,9 +1066,10 @@ Public Class SettingsWoodenDrawer
             numbers = "0123456789,."
         End If
 
-        ' The condition reduces to: front-drawer row 7, or row 0, or row 1000. Interior row 7
-        ' (left front distance) is therefore not restricted.
-        If Not (Not (DataGridView1.CurrentCell.RowIndex = 7 And Not drawerTypeInterior) And DataGridView1.CurrentCell.RowIndex <> 0 And DataGridView1.CurrentCell.RowIndex <> 1000) Then
+        ' The condition reduces to: front-drawer row 7, or row 0 while it is the type row, or row
+        ' 1000. Interior row 7 (left front distance) is therefore not restricted, nor is row 0 when
+        ' startPelraToCustomer hides the type row and row 0 is the bottom distance.
+        If Not (Not (DataGridView1.CurrentCell.RowIndex = 7 And Not drawerTypeInterior) And (DataGridView1.CurrentCell.RowIndex <> 0 Or listSettings(0).nameSetting = "") And DataGridView1.CurrentCell.RowIndex <> 1000) Then
             ' InStr returns 0 when the typed character is not in the set. On row 0 with "0123",
             ' typing "5" gives 0 and is dropped, while typing "2" gives 3 and is accepted.
             If InStr(numbers, e.KeyChar) = 0 Then

@@ -138,6 +138,19 @@ Public Class SettingsDialogTests
     End Sub
 
     <Fact>
+    Public Sub InteriorDrawerSettingsWithoutTheTypeRowTakeATwoDigitBottomDistance()
+        If TestRun.RunInOwnProcess(Me) Then Return
+        TestRun.StartBehindLicenceCheck()
+        DrawCabinetWithFront()
+        globalVars.startPelraToCustomer = True
+        Dim drawer As SettingsWoodenDrawer = Global.solriBex.My.MyProject.Forms.settingsWoodenDrawer
+        drawer.drawerTypeInterior = True
+        Open(drawer, "x_2_0")
+        Type(drawer, cabConstants.SettingsDrawerDistBottomConst, "15")
+        Assert.Equal("15", CStr(Row(drawer, cabConstants.SettingsDrawerDistBottomConst).Cells(1).Value))
+    End Sub
+
+    <Fact>
     Public Sub BackSettingsSaveIntoTheNextDrawing()
         If TestRun.RunInOwnProcess(Me) Then Return
         TestRun.StartBehindLicenceCheck()
@@ -186,16 +199,16 @@ Public Class SettingsDialogTests
     End Sub
 
     ''' <summary>Types text into the value cell of a row as the keyboard does (WM_CHAR to the grid's editing box).</summary>
-    Private Shared Function Type(dialog As SettingsFront, name As String, text As String) As String
-        dialog.DataGridView1.CurrentCell = Row(dialog, name).Cells(1)
-        dialog.DataGridView1.BeginEdit(True)
-        Dim box As Control = dialog.DataGridView1.EditingControl
+    Private Shared Function Type(dialog As Form, name As String, text As String) As String
+        Grid(dialog).CurrentCell = Row(dialog, name).Cells(1)
+        Grid(dialog).BeginEdit(True)
+        Dim box As Control = Grid(dialog).EditingControl
         Dim wndProc As MethodInfo = GetType(Control).GetMethod("WndProc", BindingFlags.NonPublic Or BindingFlags.Instance)
         For Each c As Char In text
             wndProc.Invoke(box, New Object() {Message.Create(box.Handle, &H102, New IntPtr(AscW(c)), IntPtr.Zero)})
         Next
         Type = box.Text
-        dialog.DataGridView1.EndEdit()
+        Grid(dialog).EndEdit()
     End Function
 
     <Fact>
