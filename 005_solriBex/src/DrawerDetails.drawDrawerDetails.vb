@@ -204,10 +204,9 @@ Partial Public Class DrawerDetails
                     End If
                     If zn.holePosYEval.StartsWith("=") Then
                         Dim cncExpYY As String = Mid(Replace(UCase(zn.holePosYEval), "$PLY$", plz), 2)
-                        ' Only for reference 6 or 26 does $LY$ take the TextBoxX11 value instead
-                        ' of 500.
+                        ' $LY$ becomes 500 for every reference, as on the original hole.
                         If zn.holeReferenceID = 6 Or zn.holeReferenceID = 26 Then
-                            cncExpYY = Replace(UCase(cncExpYY), "$LY$", plz)
+                            cncExpYY = Replace(UCase(cncExpYY), "$LY$", 500)
                         Else
                             cncExpYY = Replace(UCase(cncExpYY), "$LY$", 500)
                         End If

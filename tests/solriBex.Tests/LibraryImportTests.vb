@@ -233,6 +233,25 @@ Public Class LibraryImportTests
     End Sub
 
     <Fact>
+    Public Sub ABottomHoleAndItsMirroredCopyStandAtTheSameDepth()
+        If TestRun.RunInOwnProcess(Me) Then Return
+        Start()
+        ' A hole into the box bottom with a mirrored copy (reference 26), its y the formula
+        ' "=$LY$-100", in a drawer whose bottom is 450 long.
+        Dim box As New cncDrawers With {.drawerName = "Box 450", .drawerFamilyName = "Box", .drawerMake = 2, .drawerType = 2, .drawerMinDepth = 450, .drawerMinHeight = 90, .drawerLengthBottomSystemDrawer = 450}
+        box.drawerHoles.Add(New cncHoles(37, 0, 10, 13, 5, New vec3DTC(-1, 0, 0), 2, 0, 26) With {.holePosYEval = "=$LY$-100"})
+        globalVars.cabCNCDrawersList.Add(box)
+        Dim form As DrawerDetails = Global.solriBex.My.MyProject.Forms.DrawerDetails
+        form.fillDrawer()
+        form.Show()
+        form.ComboBoxEx3.SelectedItem = "Box"
+        form.ComboBoxEx5.SelectedItem = "Box 450"
+
+        Dim holes = form.ViewportLayout1.Entities.Where(Function(en) TypeOf en.EntityData Is partDetails AndAlso CType(en.EntityData, partDetails).partNameprop = "hole")
+        Assert.Equal({400.0, 400.0}, holes.Select(Function(en) Math.Round((en.BoxMin.Y + en.BoxMax.Y) / 2, 3)))
+    End Sub
+
+    <Fact>
     Public Sub TheHoleListHoldsOneRowPerHoleAndAPickEditsThatHole()
         If TestRun.RunInOwnProcess(Me) Then Return
         Dim folder As String = Start()
