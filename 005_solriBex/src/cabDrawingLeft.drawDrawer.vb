@@ -321,7 +321,7 @@ Partial Module cabDrawingLeft
                                      globalVars.cabParameterList(globalVars.cabParameterActive).partType(26).partTypeThickness, 0, nameDrawerboxBottom, "XY", cabAreaIn.idCAprop, frontPartID)
                         Else
                             ' The bottom grows by drawerOverlapBottom on all four edges.
-                            drawPart(drawerPosXr - globalVars.cabParameterList(globalVars.cabParameterActive).partType(20).partTypeThickness - drawerOverlapBottom,
+                            drawPart(drawerPosXr + globalVars.cabParameterList(globalVars.cabParameterActive).partType(23).partTypeThickness - drawerOverlapBottom,
                                      drawerPosYr + globalVars.cabParameterList(globalVars.cabParameterActive).partType(21).partTypeThickness - drawerOverlapBottom, drawerPosZr + globalVars.cabParameterList(globalVars.cabParameterActive).cabDrawerDistBottom,
                                      drawerLength - globalVars.cabParameterList(globalVars.cabParameterActive).partType(23).partTypeThickness - globalVars.cabParameterList(globalVars.cabParameterActive).partType(20).partTypeThickness + drawerOverlapBottom + drawerOverlapBottom,
                                      drawerBoxWidth - globalVars.cabParameterList(globalVars.cabParameterActive).partType(22).partTypeThickness - globalVars.cabParameterList(globalVars.cabParameterActive).partType(21).partTypeThickness + drawerOverlapBottom + drawerOverlapBottom,

@@ -371,6 +371,30 @@ Public Class DrawingRuleTests
     End Sub
 
     <Fact>
+    Public Sub ASideSectionDrawersBottomLiesBetweenItsBackAndFront()
+        If TestRun.RunInOwnProcess(Me) Then Return
+        TestRun.StartBehindLicenceCheck()
+        ' The wooden "Box 400" as a front drawer of construction 1 (sides full length, front and
+        ' back between them), its bottom reaching 8 into the back and the front.
+        globalVars.cabCNCDrawersList.Clear()
+        globalVars.cabCNCDrawersList.Add(New cncDrawers("Box 400") With {.drawerMake = 1, .drawerMinDepth = 400, .drawerMinHeight = 100, .drawerLengthWoodenDrawer = 400})
+        Dim cab As cabParameter = Draw("600", "0", "0", False)
+        cab.cabDetailBack = 1
+        AddFront(cab, "1", New cabAreaParameter.front(5))
+        cab = globalVars.cabParameterList(0)
+        cab.cabWoodenDrawerType = 1
+        cab.cabDrawerOverlapBottom = 8
+        Dim count As Integer = cab.cabPartList.Count
+        cabDrawingLeft.drawDrawerLeft(cab.cabAreaList(0), 300, 119, 1, "0", 0)
+        Dim box As List(Of cabParts) = cab.cabPartList.Skip(count).ToList()
+        Dim back As cabParts = box.Single(Function(p) p.partName = cabConstants.nameDrawerboxBack)
+        Dim front As cabParts = box.Single(Function(p) p.partName = cabConstants.nameDrawerboxFront)
+        Dim bottom As cabParts = box.Single(Function(p) p.partName = cabConstants.nameDrawerboxBottom)
+        ' From 8 inside the back's inner face to 8 inside the front's, not out behind the box.
+        Assert.Equal({Math.Round(back.posXprop + back.lengthXprop - 8, 3), Math.Round(front.posXprop + 8, 3)}, {Math.Round(bottom.posXprop, 3), Math.Round(bottom.posXprop + bottom.lengthXprop, 3)})
+    End Sub
+
+    <Fact>
     Public Sub ARightHingedDoorLeavesItsHingesCupHoleAsDefined()
         If TestRun.RunInOwnProcess(Me) Then Return
         TestRun.StartBehindLicenceCheck()
