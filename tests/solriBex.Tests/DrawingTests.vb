@@ -64,6 +64,31 @@ Public Class DrawingTests
         Assert.Equal(part1.posYprop - part2.posYprop, CDbl(part1.partListArray(62)), 3)
     End Sub
 
+    <Fact>
+    Public Sub AnImportedShelfBesideTheLeftSideJoinsItInTheSidesPlane()
+        If TestRun.RunInOwnProcess(Me) Then Return
+        TestRun.StartBehindLicenceCheck()
+        ' An exported cabinet (its Y the height, its Z the depth): the area, the left side 19
+        ' thick, and a shelf 300 up that starts at the side's right face.
+        globalVars.cabParameterList.Clear()
+        cabDrawing.addCabinetParameters("600", "720", "560", "0", "0", False, 0)
+        Dim cab As cabParameter = globalVars.cabParameterList(0)
+        cab.cabDetailTopRightprop = 24
+        Dim board As String = "X:{0},Y:{1},Z:0,Width:{2},Height:{3},Depth:{4},BoardType:{5},MaterialName:Oak,MaterialThickness:19,ShelfBoardAreaID:0,ParentAreaID:0,ID:0,AreaLevel:0"
+        cab.cabAlsaVia24String.AddRange({String.Format(board, 0, 0, 600, 720, 560, "CA"), String.Format(board, 0, 0, 19, 720, 560, "CabinetBoardLeftOT"),
+                                         String.Format(board, 19, 300, 562, 19, 540, "ShelfBoardOT")})
+        MainForm.Model1.Entities.Clear()
+        MainForm.drawCabinetLocal(0)
+        cab = globalVars.cabParameterList(0)
+
+        Dim side As Integer = cab.cabPartList.FindIndex(Function(p) p.partName = cabConstants.nameSeiteLinks)
+        Dim shelf As Integer = cab.cabPartList.FindIndex(Function(p) p.partName = cabConstants.nameFachBoden)
+        ' The joint is the shelf's end face at x 19, upright like the side's face.
+        Dim joint As connectionAreas = Assert.Single(cab.cabConnectionAreas, Function(a) a.connectionAreaPartID1 = shelf And a.connectionAreaPartID2 = side)
+        Assert.Equal({19.0, 19.0}, {joint.connectionAreaPSX, joint.connectionAreaPEX})
+        Assert.Equal("YZ", joint.connectionAreaOrientation)
+    End Sub
+
 
     <Fact>
     Public Sub PalletsWithOneRowOfBoardsLieAtPlainPositions()
