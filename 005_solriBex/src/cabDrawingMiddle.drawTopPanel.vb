@@ -132,10 +132,10 @@ Partial Module cabDrawingMiddle
                     yDepth = yDepth - zOverlapTopNext
                     bollMS = cabParameterList(cabParameterActive).cabAreaList(idArea).cabAreaParameters.msThroughTop
                     ' Neighbour values come from the next list entry. When that entry is a
-                    ' sub-area they come from the one after it, so a run is compared with the next
-                    ' real area.
+                    ' sub-area and not the last child, they come from the one after it, so a run is
+                    ' compared with the next real area.
                     If idArea + 1 < cabParameterList(cabParameterActive).cabAreaList.Count Then
-                        If idArea < idAreaEndAB And cabParameterList(cabParameterActive).cabAreaList(idArea + 1).idSubAreaprop >= 10 Then
+                        If idArea + 1 < idAreaEndAB And cabParameterList(cabParameterActive).cabAreaList(idArea + 1).idSubAreaprop >= 10 Then
                             zHeight = cabParameterList(cabParameterActive).cabAreaList(idArea + 2).cabAreaParameters.zDiffTop
                             yPosNext = cabParameterList(cabParameterActive).cabAreaList(idArea + 2).cabAreaParameters.yDiffFront
                             yPosOut = cabParameterList(cabParameterActive).cabAreaList(idArea + 2).cabAreaParameters.yDiffBack

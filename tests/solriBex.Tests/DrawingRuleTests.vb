@@ -105,6 +105,24 @@ Public Class DrawingRuleTests
         Assert.Equal(count + 1, cab.cabPartList.Count)
     End Sub
 
+    ''' <summary>Horizontals first, two rows; the top row ends 200 before the back, so the rear area behind it is the last area.</summary>
+    Private Shared Function DrawTopRowSetBack() As cabParameter
+        Dim cab As cabParameter = Draw("800", "0", "1", True)
+        Dim id As Integer = cab.cabAreaList.First(Function(a) a.cabAreaParameters.areaIDString = "1_2").idCAprop
+        changeVarsUI.cabParameterList_cabAreaList_cabAreaParameters_offsetBack(id, -200, id, id)
+        MainForm.drawCabinetLocal(0)
+        Return globalVars.cabParameterList(0)
+    End Function
+
+    <Fact>
+    Public Sub ATopRowSetBackFromTheBackIsDrawnWithItsTop()
+        If TestRun.RunInOwnProcess(Me) Then Return
+        TestRun.StartBehindLicenceCheck()
+        Dim cab As cabParameter = DrawTopRowSetBack()
+        Assert.Equal({"1_2", "10"}, {cab.cabAreaList.Last().cabAreaParameters.areaIDString, cab.cabAreaList.Last().idSubAreaprop.ToString()})
+        Assert.Single(Parts(cab, cabConstants.nameBodenOben))
+    End Sub
+
     <Fact>
     Public Sub ARearAreaBehindAColumnTakesTheColumnsIds()
         If TestRun.RunInOwnProcess(Me) Then Return
