@@ -884,7 +884,7 @@ cont4:
                     ' it also takes over the parent's side and top panels.
                     If globalVars.cabParameterList(globalVars.cabParameterActive).cabAreaList.Count > .idCAprop + 1 Then
                         If globalVars.cabParameterList(globalVars.cabParameterActive).cabAreaList(.idCAprop + 1).idSubAreaprop >= 10 Then
-                            If globalVars.cabParameterList(globalVars.cabParameterActive).cabAreaList(.idCAprop + 2).lastInRowprop Then
+                            If globalVars.cabParameterList(globalVars.cabParameterActive).cabAreaList.Count > .idCAprop + 2 AndAlso globalVars.cabParameterList(globalVars.cabParameterActive).cabAreaList(.idCAprop + 2).lastInRowprop Then
                                 If globalVars.cabParameterList(globalVars.cabParameterActive).cabAreaList(.idParentCAprop).idFrontprop.Count > 0 Then
                                     Call cabParameterList_cabAreaList_idLeftprop_Add(globalVars.cabParameterActive, .idCAprop + 2, globalVars.cabParameterList(globalVars.cabParameterActive).cabAreaList(.idParentCAprop).idLeftprop(0))
                                 End If
@@ -898,7 +898,7 @@ cont4:
                                     Call cabParameterList_cabAreaList_idTopprop_Add(globalVars.cabParameterActive, .idCAprop + 2, globalVars.cabParameterList(globalVars.cabParameterActive).cabAreaList(.idParentCAprop).idTopprop(0))
                                 End If
                                 Call cabParameterList_cabAreaList_idBottomprop_Add(globalVars.cabParameterActive, .idCAprop + 2, globalVars.cabParameterList(globalVars.cabParameterActive).cabPartList.Count - 1)
-                            Else
+                            ElseIf globalVars.cabParameterList(globalVars.cabParameterActive).cabAreaList.Count > .idCAprop + 2 Then
                                 Call cabParameterList_cabAreaList_idBottomprop_Add(globalVars.cabParameterActive, .idCAprop + 2, globalVars.cabParameterList(globalVars.cabParameterActive).cabPartList.Count - 1)
                             End If
                         Else

@@ -124,6 +124,18 @@ Public Class DrawingRuleTests
     End Sub
 
     <Fact>
+    Public Sub ADividerOnARowWithOnlyItsRearAreaAfterItLinksNoAreaPastTheList()
+        If TestRun.RunInOwnProcess(Me) Then Return
+        TestRun.StartBehindLicenceCheck()
+        Dim cab As cabParameter = DrawTopRowSetBack()
+        Dim count As Integer = cab.cabPartList.Count
+        cabDrawingMiddle.drawcabHorizontalDividerMiddle(cab.cabAreaList.First(Function(a) a.cabAreaParameters.areaIDString = "1_2" And a.idSubAreaprop = 0))
+        Assert.Equal(count + 1, cab.cabPartList.Count)
+        ' The rear area stands behind the row, not above it: the divider is not its bottom.
+        Assert.DoesNotContain(count, cab.cabAreaList.Last().idBottomprop)
+    End Sub
+
+    <Fact>
     Public Sub ARearAreaBehindAColumnTakesTheColumnsIds()
         If TestRun.RunInOwnProcess(Me) Then Return
         TestRun.StartBehindLicenceCheck()
