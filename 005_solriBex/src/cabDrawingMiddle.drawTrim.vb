@@ -348,8 +348,8 @@ Partial Module cabDrawingMiddle
                     If Math.Abs(-(roomDepth1 - (globalVars.cabParameterList(globalVars.cabParameterActive).cabAreaList(0).posXprop)) - polygon.Last.y) < 0.01 And globalVars.cabParameterList(globalVars.cabParameterActive).cabDetailTopLeftprop = 1 And Not globalVars.cabParameterList(globalVars.cabParameterActive).cabTrimTopType = 1 Then
                         polygon.Last.y = polygon.Last.y - globalVars.cabParameterList(globalVars.cabParameterActive).partType(5).partTypeThickness
                     End If
-                    If Math.Abs(-(roomDepth1 - (globalVars.cabParameterList(globalVars.cabParameterActive).cabAreaList(0).posXprop + globalVars.cabParameterList(globalVars.cabParameterActive).cabAreaList(0).widthprop)) - polygon.Last.y) < 0.01 And globalVars.cabParameterList(globalVars.cabParameterActive).cabDetailTopLeftprop = 1 And Not globalVars.cabParameterList(globalVars.cabParameterActive).cabTrimTopType = 1 Then
-                        polygon.Last.y = polygon.Last.y + globalVars.cabParameterList(globalVars.cabParameterActive).partType(5).partTypeThickness
+                    If Math.Abs(-(roomDepth1 - (globalVars.cabParameterList(globalVars.cabParameterActive).cabAreaList(0).posXprop + globalVars.cabParameterList(globalVars.cabParameterActive).cabAreaList(0).widthprop)) - polygon.Last.y) < 0.01 And globalVars.cabParameterList(globalVars.cabParameterActive).cabDetailTopRightprop = 1 And Not globalVars.cabParameterList(globalVars.cabParameterActive).cabTrimTopType = 1 Then
+                        polygon.Last.y = polygon.Last.y + globalVars.cabParameterList(globalVars.cabParameterActive).partType(6).partTypeThickness
                     End If
                     ' Exact compare, no tolerance. It is checked on every pass, against the first
                     ' point after any shift above.

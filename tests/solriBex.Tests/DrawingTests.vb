@@ -299,6 +299,35 @@ Public Class DrawingTests
     End Sub
 
     <Fact>
+    Public Sub ATopTrimOnACabinetTurnedTo270ReachesOverTheRightSideByItsOwnDetail()
+        If TestRun.RunInOwnProcess(Me) Then Return
+        TestRun.StartBehindLicenceCheck()
+        globalVars.cabParameterList.Clear()
+        globalVars.cabParameterActive = 0
+        cabDrawing.addCabinetParameters("600", "720", "560", "0", "0", False, 0)
+        Dim cab As cabParameter = globalVars.cabParameterList(0)
+        ' A cabinet at x 1000 turned to 270 with a top trim 50 high along its top; top detail 1
+        ' on the right, 0 on the left.
+        cab.cabPosXText = "1000"
+        cab.cabAngleZprop = 270
+        cab.cabDetailTopRightprop = 1
+        cab.cabDetailTopLeftprop = 0
+        cab.cabTrimTopType = 2
+        cab.cabTrimTopHeight = 50
+        MainForm.drawCabinetLocal(0)
+        ' The top's outline as turned to the wall at 270: x = -y, y = x - roomDepth1.
+        Dim topPanel As cabParts = cab.cabPartList(cab.cabIDsTopPanel(0))
+        topPanel.partPolygonTop = topPanel.partPolygonTop.Select(Function(p) New vec3DTC(-p.y, p.x - cabDimensions.roomDepth1, p.z)).ToList()
+        MainForm.Model1.Entities.Clear()
+        cabDrawingMiddle.drawTrimMiddle(New List(Of vec3DTC) From {New vec3DTC(0, 0, 0), New vec3DTC(19, 0, 50)}, "top", 0, 0, 0, 0, 0, 0, cab.cabAreaList(0))
+        ' The right end, at the area's right edge (1581), moves out by the right side's 19, as
+        ' the right detail asks, whatever the left detail is.
+        Dim top As List(Of devDept.Eyeshot.Entities.Entity) = MainForm.Model1.Entities.Where(Function(e) CType(e.EntityData, partDetails).partNameprop = "top").ToList()
+        Assert.NotEmpty(top)
+        Assert.Equal(1581.0 + 19.0 - cabDimensions.roomDepth1, Math.Round(top.Max(Function(e) e.Vertices.Max(Function(v) v.Y)), 3))
+    End Sub
+
+    <Fact>
     Public Sub TheRightBackTrimsConnectionPanelStandsInFrontOfIt()
         If TestRun.RunInOwnProcess(Me) Then Return
         TestRun.StartBehindLicenceCheck()
