@@ -472,7 +472,7 @@ Partial Public Class TelteDex2017
                                                 If currentCellValue.StartsWith(strEinzelteilMarker) Then
                                                     ' Individual parts are changed in the active
                                                     ' parameter set, not in partID.
-                                                    addMaterialSetToIndividualPart(currentCellValue, availableMatsets.Last, cabParameterActive, "")
+                                                    addMaterialSetToIndividualPart(currentCellValue, availableMatsets.LastOrDefault, cabParameterActive, "")
                                                 Else
                                                     If ComboBox2.Text <> useLanguage.Materialschema Then partType -= 1
 

@@ -254,6 +254,39 @@ Public Class MainFormItemTests
         Assert.Equal(2, grid.CurrentCell.RowIndex)
     End Sub
 
+    ''' <summary>A board dropped on the row of a single part, with no materialset of its id, leaves the single part as it was.</summary>
+    <Fact>
+    Public Sub MaterialWithoutAMaterialsetDroppedOnASinglePartRowLeavesThePart()
+        If TestRun.RunInOwnProcess(Me) Then Return
+        TestRun.StartBehindLicenceCheck()
+        MainForm.Panel3.Width = 0
+        ' A single part of 600 x 400 of the board "Shelf", its edges from the library.
+        globalVars.cabPanelList.Add(New Panels("Shelf", 19, "", 1))
+        For Each edge As String In {"ABS 1", "ABS 2", "ABS 3"}
+            globalVars.cabEdgeList.Add(New Edges(edge, 1, "", 0))
+        Next
+        globalVars.cabParameterList.Clear()
+        globalVars.cabAreaParameterBackupList.Clear()
+        globalVars.cabParameterActive = 0
+        cabDrawing.addCabinetParameters("800", "720", "560", "1", "2", False, 0)
+        Dim record As String = "1;600;400;Shelf;;;;;ABS 1;ABS 1;ABS 1;ABS 1;;;;;1"
+        globalVars.cabParameterList(0).cabIndividualPartsList.Add(record)
+        MainForm.drawCabinetLocal(0)
+        Click(MainForm.ButtonX2)
+        globalVars.valSVVersion = 202200
+        globalVars.isProVersion = True
+        MainForm.DragStr = "Mat"
+        MainForm.DragVal = "Oak 19;$P1$"
+        Dim grid As DataGridView = MainForm.DataGridView1
+        grid.Size = New Drawing.Size(1000, 600)
+        Dim row As Integer = grid.Rows.Cast(Of DataGridViewRow).First(Function(r) r.Cells.Cast(Of DataGridViewCell).Any(Function(c) CStr(c.Value).StartsWith(globalVars.strEinzelteilMarker))).Index
+        Dim cell As Drawing.Rectangle = grid.GetCellDisplayRectangle(1, row, False)
+
+        Dim screen As Drawing.Point = grid.PointToScreen(New Drawing.Point(cell.X + 5, cell.Y + 5))
+        GetType(TelteDex2017).GetMethod("DataGridView1_DragDrop", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(MainForm, {grid, New DragEventArgs(Nothing, 0, screen.X, screen.Y, DragDropEffects.Copy, DragDropEffects.Copy)})
+        Assert.Equal(record, globalVars.cabParameterList(0).cabIndividualPartsList.Single())
+    End Sub
+
     <Fact>
     Public Sub PartListButtonOpensThePanelAndTheExportListsTheDrawnBoards()
         If TestRun.RunInOwnProcess(Me) Then Return
