@@ -250,19 +250,19 @@ Partial Public Class TelteDex2017
 
                                                             ElseIf hti.ColumnIndex = idColVeneerO And dragValFields(1).StartsWith("$F") Then
 
-                                                                changeVarsUI.cabParameterList_partType_VeneerOutsideName(cpt.partTypeID, dragValFields(1))
+                                                                If cpt.partTypeVeneerOutside.veneerName = curCell.Value Then changeVarsUI.cabParameterList_partType_VeneerOutsideName(cpt.partTypeID, dragValFields(1))
 
                                                             ElseIf hti.ColumnIndex = idColVeneerI And dragValFields(1).StartsWith("$F") Then
 
-                                                                changeVarsUI.cabParameterList_partType_VeneerInsideName(cpt.partTypeID, dragValFields(1))
+                                                                If cpt.partTypeVeneerInside.veneerName = curCell.Value Then changeVarsUI.cabParameterList_partType_VeneerInsideName(cpt.partTypeID, dragValFields(1))
 
                                                             ElseIf hti.ColumnIndex = idColSurfaceO And dragValFields(1).StartsWith("$O") Then
 
-                                                                changeVarsUI.cabParameterList_partType_surfaceOutsideName(cpt.partTypeID, dragValFields(1))
+                                                                If cpt.partTypeSurfaceOutside.surfaceName = curCell.Value Then changeVarsUI.cabParameterList_partType_surfaceOutsideName(cpt.partTypeID, dragValFields(1))
 
                                                             ElseIf hti.ColumnIndex = idColSurfaceI And dragValFields(1).StartsWith("$O") Then
 
-                                                                changeVarsUI.cabParameterList_partType_surfaceInsideName(cpt.partTypeID, dragValFields(1))
+                                                                If cpt.partTypeSurfaceInside.surfaceName = curCell.Value Then changeVarsUI.cabParameterList_partType_surfaceInsideName(cpt.partTypeID, dragValFields(1))
                                                             End If
                                                         End If
 

@@ -254,6 +254,40 @@ Public Class MainFormItemTests
         Assert.Equal(2, grid.CurrentCell.RowIndex)
     End Sub
 
+    ''' <summary>
+    ''' A veneer dropped with "same material" checked goes to the part types whose outside veneer is
+    ''' the dropped cell's, and to no other.
+    ''' </summary>
+    <Fact>
+    Public Sub VeneerDroppedWithSameMaterialChangesOnlyThePartTypesOfThatVeneer()
+        If TestRun.RunInOwnProcess(Me) Then Return
+        TestRun.StartBehindLicenceCheck()
+        MainForm.Panel3.Width = 0
+        StartWithDrawnCabinet()
+        Click(MainForm.ButtonX2)
+        ' Every part type has an oak veneer outside but the left side, which has none, as the dropped cell shows.
+        ' A licence of that version splits boards longer than their raw board; each type has a board.
+        For Each type As PartTypes In globalVars.cabParameterList(0).partType
+            type.partTypeVeneerOutside = New Veneers("Oak", 0.6, "", 0)
+            type.partTypePanel = New Panels() With {.panelName = "19-Box-2800-2070", .panelRawLength = 2800, .panelRawWidth = 2070}
+        Next
+        globalVars.cabParameterList(0).partType(5).partTypeVeneerOutside = New Veneers("", 0, "", 0)
+        globalVars.valSVVersion = 202952
+        globalVars.isProVersion = True
+        MainForm.CheckBoxItem30.Checked = True
+        MainForm.DragStr = "Mat"
+        MainForm.DragVal = "7;$F1$"
+        Dim grid As DataGridView = MainForm.DataGridView1
+        grid.Size = New Drawing.Size(1200, 600)
+        Dim cell As Drawing.Rectangle = grid.GetCellDisplayRectangle(8, 2, False)
+        Assert.Equal("", CStr(grid(8, 2).Value))
+
+        Dim screen As Drawing.Point = grid.PointToScreen(New Drawing.Point(cell.X + 5, cell.Y + 5))
+        GetType(TelteDex2017).GetMethod("DataGridView1_DragDrop", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(MainForm, {grid, New DragEventArgs(Nothing, 0, screen.X, screen.Y, DragDropEffects.Copy, DragDropEffects.Copy)})
+        Assert.Equal("$F1$", globalVars.cabParameterList(0).partType(5).partTypeVeneerOutside.veneerName)
+        Assert.Equal("Oak", globalVars.cabParameterList(0).partType(1).partTypeVeneerOutside.veneerName)
+    End Sub
+
     ''' <summary>A board dropped on the row of a single part, with no materialset of its id, leaves the single part as it was.</summary>
     <Fact>
     Public Sub MaterialWithoutAMaterialsetDroppedOnASinglePartRowLeavesThePart()
