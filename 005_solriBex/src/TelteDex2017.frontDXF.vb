@@ -294,7 +294,9 @@ Partial Public Class TelteDex2017
                             Dim values1((cabParameterList(c).cabPartList(p).partPolygonBottom.Count) - 1) As Double
                             Dim values1b((cabParameterList(c).cabPartList(p).partPolygonBottom.Count) - 1) As Double
                             For i2 = 0 To cabParameterList(c).cabPartList(p).partPolygonBottom.Count - 2
-                                listOfCurves.Add(New Line(values1(i2), values1b(i2), 0.0, values1(i2 + 1), values1b(i2 + 1), 0.0))
+                                values1(i2) = cabParameterList(c).cabPartList(p).partPolygonBottom(i2).x
+                                values1b(i2) = cabParameterList(c).cabPartList(p).partPolygonBottom(i2).z
+                                listOfCurves.Add(New Line(values1(i2), values1b(i2), 0.0, cabParameterList(c).cabPartList(p).partPolygonBottom(i2 + 1).x, cabParameterList(c).cabPartList(p).partPolygonBottom(i2 + 1).z, 0.0))
                             Next
                         ElseIf cabParameterList(c).cabPartList(p).partOrientation = "YZ" Then
                             ' For YZ parts the points run bottom 0, top 0, top 1, bottom 1 to keep

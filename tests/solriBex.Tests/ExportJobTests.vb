@@ -306,6 +306,27 @@ Public Class ExportJobTests
         Assert.DoesNotContain(vbLf & "3DFACE", text)
     End Sub
 
+    ''' <summary>The text of a DXF line from (x1, y1) to (x2, y2) in the drawing's plane, as the writer puts it.</summary>
+    Private Shared Function DxfLine(x1 As Double, y1 As Double, x2 As Double, y2 As Double) As String
+        Return String.Join(vbLf, New Object() {"", "10", x1, "20", y1, "30", "0", "11", x2, "21", y2, "31", "0", ""}.Select(Function(v) Convert.ToString(v, Globalization.CultureInfo.InvariantCulture)))
+    End Function
+
+    ''' <summary>The flat front DXF of part outlines (INI 2DFlat=1) draws a board standing in the front plane, the plinth, by its outline.</summary>
+    <Fact>
+    Public Sub FlatFrontDxfOfPartOutlinesDrawsThePlinthByItsOutline()
+        If TestRun.RunInOwnProcess(Me) Then Return
+        TestRun.StartBehindLicenceCheck()
+        INI.Schreiben("DXF", "2DFlat", "1", globalVars.iniTelteDex)
+        StartWithDrawnCabinet()
+
+        Click("ButtonItem228_Click")
+
+        ' The plinth is 800 wide and 100 high at the cabinet's foot.
+        Dim text As String = File.ReadAllText(Path.Combine(Application.StartupPath, "front.dxf")).Replace(vbCrLf, vbLf)
+        Assert.Contains(DxfLine(0, 0, 800, 0), text)
+        Assert.Contains(DxfLine(800, 100, 0, 100), text)
+    End Sub
+
     <Fact>
     Public Sub OutsideCadGetsALoftedSolidPerBoard()
         If TestRun.RunInOwnProcess(Me) Then Return
