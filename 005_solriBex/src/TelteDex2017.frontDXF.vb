@@ -71,12 +71,13 @@ Partial Public Class TelteDex2017
         If dimSRAngle > 0 And Model1.Entities.Count > dimSRAngle Then
             Model1.Entities(dimSRAngle).Visible = False
         End If
-        ' Any index here can be out of range, and a failure only leaves that dimension visible.
+        ' These indices are 0 when unset too. Any other index here can be out of range, and a
+        ' failure only leaves that dimension visible.
         Try
-            Model1.Entities(dimSRLength).Visible = False
-            Model1.Entities(dimSRStartZ).Visible = False
-            Model1.Entities(dimSLLength).Visible = False
-            Model1.Entities(dimSLStartZ).Visible = False
+            If dimSRLength > 0 Then Model1.Entities(dimSRLength).Visible = False
+            If dimSRStartZ > 0 Then Model1.Entities(dimSRStartZ).Visible = False
+            If dimSLLength > 0 Then Model1.Entities(dimSLLength).Visible = False
+            If dimSLStartZ > 0 Then Model1.Entities(dimSLStartZ).Visible = False
         Catch ex As Exception
 
         End Try

@@ -70,9 +70,9 @@ Partial Public Class TelteDex2017
             Model1.ActiveViewport.Camera.ProjectionMode = projectionType.Orthographic
 
 
-            ' Dimension entities are hidden by their stored index. The first two are skipped when
-            ' the index is zero or less and are wrapped in Try; the others are only touched when
-            ' the index is below Entities.Count.
+            ' Dimension entities are hidden by their stored index. Each is skipped when the index
+            ' is zero or less, as it is when unset. The first two are wrapped in Try; the others
+            ' are only touched when the index is below Entities.Count.
             If globalVars.dimSLAngle > &H0 Then
                 Try
                     Model1.Entities.Item(CInt(globalVars.dimSLAngle)).Visible = False
@@ -87,16 +87,16 @@ Partial Public Class TelteDex2017
 
                 End Try
             End If
-            If Model1.Entities.Count > globalVars.dimSRLength Then
+            If globalVars.dimSRLength > &H0 And Model1.Entities.Count > globalVars.dimSRLength Then
                 Model1.Entities.Item(CInt(globalVars.dimSRLength)).Visible = False
             End If
-            If Model1.Entities.Count > globalVars.dimSRStartZ Then
+            If globalVars.dimSRStartZ > &H0 And Model1.Entities.Count > globalVars.dimSRStartZ Then
                 Model1.Entities.Item(CInt(globalVars.dimSRStartZ)).Visible = False
             End If
-            If Model1.Entities.Count > globalVars.dimSLLength Then
+            If globalVars.dimSLLength > &H0 And Model1.Entities.Count > globalVars.dimSLLength Then
                 Model1.Entities.Item(CInt(globalVars.dimSLLength)).Visible = False
             End If
-            If Model1.Entities.Count > globalVars.dimSLStartZ Then
+            If globalVars.dimSLStartZ > &H0 And Model1.Entities.Count > globalVars.dimSLStartZ Then
                 Model1.Entities.Item(CInt(globalVars.dimSLStartZ)).Visible = False
             End If
             ' The max values start at -9999 and the min values at 9999, so the first visible part

@@ -327,6 +327,22 @@ Public Class ExportJobTests
         Assert.Contains(DxfLine(800, 100, 0, 100), text)
     End Sub
 
+    ''' <summary>The front DXF holds the first board drawn, the left side, as it holds the others.</summary>
+    <Fact>
+    Public Sub FrontDxfHoldsTheFirstBoardOfTheScene()
+        If TestRun.RunInOwnProcess(Me) Then Return
+        TestRun.StartBehindLicenceCheck()
+        INI.Schreiben("DXF", "2DFlat", "1", globalVars.iniTelteDex)
+        StartWithDrawnCabinet()
+
+        Click("ButtonItem228_Click")
+
+        ' The sides stand 100 over the floor, the left one at x 0 to 19, the right one at 781 to 800.
+        Dim text As String = File.ReadAllText(Path.Combine(Application.StartupPath, "front.dxf")).Replace(vbCrLf, vbLf)
+        Assert.Contains(DxfLine(781, 100, 800, 100), text)
+        Assert.Contains(DxfLine(0, 100, 19, 100), text)
+    End Sub
+
     <Fact>
     Public Sub OutsideCadGetsALoftedSolidPerBoard()
         If TestRun.RunInOwnProcess(Me) Then Return
