@@ -158,10 +158,11 @@ Partial Public Class TelteDex2017
                         Dim text_partID As New Entities.Text(New Point3D(0, 0, 0), cabPartdetailsData.partIDPartlistStr, tmpFontSize)
                         ' Turns the text into the XZ plane so it lies on the front face.
                         text_partID.Rotate(Math.PI / 2, New Vector3D(1, 0, 0))
-                        ' The part has not yet been shifted by oldX, so oldX is added here. This
-                        ' places the text 50 right of the part's left edge and 50 above its bottom
-                        ' after the shift.
-                        text_partID.Translate(Model1.Entities.Item(tmpPart).BoxMin.X + tmpFontSizeY + oldX, 0, Model1.Entities.Item(tmpPart).BoxMin.Z + tmpFontSizeZ)
+                        ' The part has not yet been shifted, so its shift below (oldX and down by
+                        ' its Z position, for a shown cabinet only) is added here. This places the
+                        ' text 50 right of the part's left edge and 50 above its bottom after the
+                        ' shift.
+                        text_partID.Translate(Model1.Entities.Item(tmpPart).BoxMin.X + tmpFontSizeY + If(cabParameterList(tmpcCab).cabShow, oldX, 0), 0, Model1.Entities.Item(tmpPart).BoxMin.Z + tmpFontSizeZ - If(cabParameterList(tmpcCab).cabShow, cabParameterList(tmpcCab).cabPosZprop, 0))
                         Model1.Entities.Add(text_partID, 0, System.Drawing.Color.FromArgb(55, 55, 55))
                     End If
                     If tmpDoCopy = True Then
