@@ -68,11 +68,11 @@ Partial Public Class TelteDex2017
             End Try
         End If
         ' Each index is checked against the entity count so that an index beyond the model is
-        ' ignored.
-        If Model1.Entities.Count > dimSRLength Then Model1.Entities(dimSRLength).Visible = False
-        If Model1.Entities.Count > dimSRStartZ Then Model1.Entities(dimSRStartZ).Visible = False
-        If Model1.Entities.Count > dimSLLength Then Model1.Entities(dimSLLength).Visible = False
-        If Model1.Entities.Count > dimSLStartZ Then Model1.Entities(dimSLStartZ).Visible = False
+        ' ignored, and skipped at 0, as it is when unset.
+        If dimSRLength > 0 And Model1.Entities.Count > dimSRLength Then Model1.Entities(dimSRLength).Visible = False
+        If dimSRStartZ > 0 And Model1.Entities.Count > dimSRStartZ Then Model1.Entities(dimSRStartZ).Visible = False
+        If dimSLLength > 0 And Model1.Entities.Count > dimSLLength Then Model1.Entities(dimSLLength).Visible = False
+        If dimSLStartZ > 0 And Model1.Entities.Count > dimSLStartZ Then Model1.Entities(dimSLStartZ).Visible = False
         Dim xplus As Double = 0
 
         ' Clearing every selection here means the part labels added below are the only selected

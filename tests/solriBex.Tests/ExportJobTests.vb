@@ -284,6 +284,8 @@ Public Class ExportJobTests
         ' The plan reads each board's part-list row from its entity ("cab_row").
         Click("ButtonItem288_Click")
         Assert.Contains(vbLf & "LINE", File.ReadAllText(plan).Replace(vbCrLf, vbLf))
+        ' The left side, the first board drawn, is in the plan too: its top face from x 0 to 19.
+        Assert.Contains(String.Join(vbLf, {"", "10", "0", "20", "-560", "30", "720", "11", "19", ""}), File.ReadAllText(plan).Replace(vbCrLf, vbLf))
     End Sub
 
     ''' <summary>The flat front DXF (INI 2DFlat=2) holds the flat outlines only, no solid of the scene.</summary>
