@@ -173,6 +173,7 @@ Partial Public Class partDisplay
         Dim beschreibungEdgeFrontID() As String
         Dim beschreibungEdgeBackID() As String
         Dim beschreibungEdgeLeftID() As String
+        Dim beschreibungEdgeRightID() As String
 
 
         ' Combo texts have the form "ID - description". Only the text before the first " - ",
@@ -195,14 +196,17 @@ Partial Public Class partDisplay
         beschreibungSurfaceBackID = Split(ComboBoxEx8.Text, trennerDescription)
         beschreibungSurfaceBackID(0).Trim()
 
-        beschreibungEdgeFrontID = Split(ComboBoxEx7.Text, trennerDescription)
+        beschreibungEdgeFrontID = Split(ComboBoxEx8.Text, trennerDescription)
         beschreibungEdgeFrontID(0).Trim()
 
-        beschreibungEdgeBackID = Split(ComboBoxEx9.Text, trennerDescription)
+        beschreibungEdgeBackID = Split(ComboBoxEx7.Text, trennerDescription)
         beschreibungEdgeBackID(0).Trim()
 
-        beschreibungEdgeLeftID = Split(ComboBoxEx10.Text, trennerDescription)
+        beschreibungEdgeLeftID = Split(ComboBoxEx9.Text, trennerDescription)
         beschreibungEdgeLeftID(0).Trim()
+
+        beschreibungEdgeRightID = Split(ComboBoxEx10.Text, trennerDescription)
+        beschreibungEdgeRightID(0).Trim()
 
         Dim newPanel As List(Of Panels) = cabPanelList.Where(Function(a) a.panelName = beschreibungBatchID(0).Trim).ToList
         Dim newSurfacesFront As List(Of Surfaces) = cabSurfaceList.Where(Function(a) a.surfaceName = beschreibungDecorSurfaceFrontID(0).Trim And a.surfaceID = beschreibungSurfaceFrontID(0).Trim).ToList
@@ -212,7 +216,7 @@ Partial Public Class partDisplay
         Dim newEdgesFront As List(Of Edges) = cabEdgeList.Where(Function(a) a.edgeName = beschreibungEdgeFrontID(0).Trim).ToList
         Dim newEdgesBack As List(Of Edges) = cabEdgeList.Where(Function(a) a.edgeName = beschreibungEdgeBackID(0).Trim).ToList
         Dim newEdgesLeft As List(Of Edges) = cabEdgeList.Where(Function(a) a.edgeName = beschreibungEdgeLeftID(0).Trim).ToList
-        Dim newEdgesRight As List(Of Edges) = cabEdgeList.Where(Function(a) a.edgeName = beschreibungEdgeLeftID(0).Trim).ToList
+        Dim newEdgesRight As List(Of Edges) = cabEdgeList.Where(Function(a) a.edgeName = beschreibungEdgeRightID(0).Trim).ToList
 
         ' An empty choice appends a default-constructed entry so a list is not empty at the count
         ' check below. Item(0) still prefers a real match when one exists.
