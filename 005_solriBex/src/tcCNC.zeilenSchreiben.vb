@@ -137,7 +137,7 @@ Partial Module tcCNC
                     If eVar.x IsNot Nothing Then
                         eVar.x = Replace((cabMath.valFromString(eVar.x) - cabMath.valFromString(partCNCUse.partListArray(16))).ToString, ",", ".")
                     End If
-                    If eVar.y IsNot Nothing And cabMath.valFromString(eVar.y) <> Nothing Then
+                    If eVar.y IsNot Nothing Then
                         eVar.y = Replace((cabMath.valFromString(eVar.y) - cabMath.valFromString(partCNCUse.partListArray(7))).ToString, ",", ".")
                         If INIRotate180 = "1" And YMirror = "1" Then
                             eVar.y = Replace((cabMath.valFromString(eVar.y) + cabMath.valFromString(partCNCUse.partListArray(7)) + cabMath.valFromString(partCNCUse.partListArray(13))).ToString, ",", ".")

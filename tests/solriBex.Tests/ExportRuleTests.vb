@@ -160,6 +160,38 @@ Public Class ExportRuleTests
         Directory.Delete(dir, True)
     End Sub
 
+    <Fact>
+    Public Sub BottomProgramWithoutEdgesShiftsAHoleInTheFrontFaceByTheFrontEdge()
+        If TestRun.RunInOwnProcess(Me) Then Return
+        TestRun.StartBehindLicenceCheck()
+        ' Boards formatted on the CNC; the bottom program leaves the edges off (CNC2NoEdges) and
+        ' gets the horizontal drillings.
+        INI.Schreiben("CNC", "Format", "TRUE", globalVars.iniTelteDex)
+        INI.Schreiben("CNC", "CNC2NoEdges", "TRUE", globalVars.iniTelteDex)
+        INI.Schreiben("CNC", "HDrillInBottom", "True", globalVars.iniTelteDex)
+        ExportJobTests.StartWithDrawnCabinet()
+        ' The top board with a 1 mm front edge and a hole into its front face, 100 from its end.
+        Dim board As cabParts = globalVars.cabParameterList(0).cabPartList.First(Function(p) p.partName = cabConstants.nameBodenOben)
+        board.partListArray(7) = "1"
+        Dim corner As vec3DTC = board.partPolygonTop(0)
+        board.partDrillings.Add(New cabParts.Drilling(corner.x + 100, corner.y, corner.z - 9.5, corner.x + 100, corner.y + 30, corner.z - 9.5, 8, 30, "hole", 0))
+        Dim dir As String = ExportJobTests.EmptyFolder("cncnoedges")
+        Dim template As String = Path.Combine(dir, "test.tccnc")
+        File.WriteAllLines(template, {"CNC test layout", "Ext=txt", "</Para>", "<HoleFront>", "FRONT $X$ $Y$", "</HoleFront>"})
+        INI.Schreiben("CNC", "Export", template, globalVars.iniTelteDex)
+        INI.Schreiben("CNC", "Export_Layout", template, globalVars.iniTelteDex)
+        INI.Schreiben("CNC", "Export_Path", dir, globalVars.iniTelteDex)
+        Global.solriBex.My.MyProject.Forms.partDisplay.cncWriteFindCNCPath()
+
+        tcCNC.partCNCUse = cabMath.placePartOnXY(board)
+        tcCNC.writeTop(Path.Combine(dir, "board"))
+        tcCNC.writeBottom(dir & "\CNCVARSUNTEN")
+
+        ' Turned over, the hole is 100 from the other end; its y of 0 moves by the edge as every y does.
+        Assert.Contains("FRONT 662 -1", File.ReadAllText(Path.Combine(dir, "CNCVARSUNTEN.txt")))
+        Directory.Delete(dir, True)
+    End Sub
+
     ''' <summary>The params of each part of the Production Manager list (.pmxml), by its barcode.</summary>
     Private Shared Function HomagParts(file As String) As Dictionary(Of String, Dictionary(Of String, String))
         Dim ns As XNamespace = "http://schemas.datacontract.org/2004/07/HomagGroup.ProductionManager.Core.Logic.Import"
