@@ -357,6 +357,7 @@ Partial Public Class partDisplay
 
         Catch ex As Exception
             'Fangen, wenn die Anzahl der Teile Koll
+            System.Windows.Forms.MessageBox.Show(ex.Message)
         End Try
 
         ' The remark box and the material and edge fields belong to one part, so with several
