@@ -275,10 +275,9 @@ Partial Public Class partDisplay
     Private partActiveID As String
     Public partActiveIDs As String
     ''' <summary>
-    ''' As a field without New, the list is Nothing until it is assigned. Calling Add or Count on it
-    ''' before then throws NullReferenceException.
+    ''' Every part drawPart draws is added to this list.
     ''' </summary>
-    Private partsOPT As List(Of cabParts)
+    Private partsOPT As New List(Of cabParts)
     ''' <summary>
     ''' A single Dim line with several "As Double" clauses gives each name its own type. All of
     ''' these Double fields start at 0 until assigned.

@@ -191,6 +191,25 @@ Public Class PartDisplayTests
         Assert.Contains("PART " & cabConstants.nameSeiteLinks & " 620 560 19", File.ReadAllText(fileAnswer))
     End Sub
 
+    <Fact>
+    Public Sub PartWindowDrawsAndWritesEachOfSeveralParts()
+        If TestRun.RunInOwnProcess(Me) Then Return
+        TestRun.StartBehindLicenceCheck()
+        AnswerDialogs()
+        Dim dir As String = EmptyFolder("partcncall")
+        INI.Schreiben("CNC", "Export_Path", Path.Combine(dir, "export"), globalVars.iniTelteDex)
+        INI.Schreiben("CNC", "Export", "HOP", globalVars.iniTelteDex)
+        DrawTwoCabinets()
+        DoubleClick(Board(0, cabConstants.nameSeiteLinks))
+        Dim boards As List(Of cabParts) = globalVars.cabParameterList(0).cabPartList.Where(Function(p) p.partName <> "CA" And p.partName <> "CI").ToList()
+
+        ' Several parts: each is drawn and written to CNC in turn.
+        PartWindow.drawPart(boards, 0)
+
+        Assert.StartsWith(boards.Last().partName & " : " & boards.Count & "/" & boards.Count & " ", PartWindow.Text)
+        Assert.All(boards, Sub(b) Assert.True(File.Exists(b.partListArray(32)), b.partName))
+    End Sub
+
     ''' <summary>Issue 54: a name typed with an upper-case extension is written like a lower-case one.</summary>
     <Fact>
     Public Sub SinglePartTopProgramTypedWithUpperCaseExtensionIsWritten()
