@@ -1,7 +1,7 @@
 Imports devDept.Eyeshot
 
 ''' <summary>
-''' Hidden-line view of the part viewport that prints itself: partDisplay starts it with StartWork
+''' Hidden-line view of the part viewport that prints itself: partDisplay works it out with DoWork
 ''' and, in PrintPage, sets PrintRect and calls Print.
 ''' </summary>
 Public Class MyHiddenLinesViewPrint

@@ -56,6 +56,7 @@ Partial Public Class partDisplay
 
         ' PrintPage takes the file for page n from partCurrent, so it must start at part 0.
         partCurrent = 0
+        hdlViews.Clear()
         '*****perspektivische anschicht aus, /dis
         ViewportLayout1Detail.ActiveViewport.Camera.ProjectionMode = devDept.Graphics.projectionType.Orthographic
 
@@ -122,7 +123,8 @@ Partial Public Class partDisplay
                 hlvs.IgnoreTransparency = True
                 hlvs.FillRegions = True
                 hdlView1 = New MyHiddenLinesViewPrint(hlvs)
-                ViewportLayout1Detail.StartWork(hdlView1)
+                ViewportLayout1Detail.DoWork(hdlView1)
+                hdlViews.Add(hdlView1)
 
             End If
 
@@ -163,7 +165,11 @@ Partial Public Class partDisplay
             Dim tnextY As Single = 0
             Dim tverticalOffset As Integer = 0
             Dim tmarginFromBorder As Integer = 5
+            hdlView1 = hdlViews(partCurrent)
             PrintPageVector(sender, e, tnextY, tverticalOffset, tPageMarginsBound, tmarginFromBorder)
+            ' As on the EMF path: one page per part, then partCurrent starts again at part 0.
+            e.HasMorePages = partCurrent < partEntityEnd.Count - 1
+            partCurrent = If(e.HasMorePages, partCurrent + 1, 0)
         Else
             Dim emf As Image = Image.FromFile((Application.StartupPath & "\part_" & partCurrent & ".emf").Replace("\"c, IO.Path.DirectorySeparatorChar))
             Dim adjustedPageSize As New SizeF((CSng(e.MarginBounds.Width)), (CSng(e.MarginBounds.Height)))

@@ -374,6 +374,8 @@ Partial Public Class partDisplay
     ''' Two fields of the same type declared on one line. Each is Nothing until assigned.
     ''' </summary>
     Private hdlView1 As MyHiddenLinesViewPrint, hdlView2 As MyHiddenLinesViewPrint
+    ''' <summary>The vector print's hidden-line view of each part, page by page.</summary>
+    Private hdlViews As New List(Of MyHiddenLinesViewPrint)
     ''' <summary>
     ''' Camera is Eyeshot's viewing-camera type. A separate Camera instance can hold a view position
     ''' independently of the viewport's current camera.

@@ -365,6 +365,47 @@ Public Class PartDisplayTests
         File.Delete(Path.Combine(Application.StartupPath, "part_0.emf"))
     End Sub
 
+    <Fact>
+    Public Sub PartWindowPrintsEachOfSeveralPartsOnAPageInVectorMode()
+        If TestRun.RunInOwnProcess(Me) Then Return
+        Assert.True(PrinterSettings.InstalledPrinters.Count > 0, "no printer: CUPS with the cups-pdf printer must run (see .ci/run)")
+        TestRun.StartBehindLicenceCheck()
+        AnswerDialogs()
+        DrawTwoCabinets()
+        DoubleClick(Board(0, cabConstants.nameSeiteLinks))
+        PartWindow.drawPart({Board(0, cabConstants.nameSeiteLinks), Board(0, cabConstants.nameBodenOben)}.ToList(), 0)
+        ' The window's vector print (printAS 1) in place of its EMF pictures.
+        GetType(partDisplay).GetField("printAS", BindingFlags.Instance Or BindingFlags.NonPublic).SetValue(PartWindow, 1)
+        Dim folder As String = PdfFolder()
+        Dim before As New HashSet(Of String)(If(Directory.Exists(folder), Directory.GetFiles(folder, "*.pdf"), {}))
+        Dim failure As Exception = Nothing
+        Dim sendPages As New Timer With {.Interval = 200}
+        AddHandler sendPages.Tick,
+            Sub()
+                Dim preview As PrintPreviewDialog = Application.OpenForms.OfType(Of PrintPreviewDialog)().FirstOrDefault()
+                If preview Is Nothing Then Return
+                sendPages.Stop()
+                preview.BeginInvoke(New Action(
+                    Sub()
+                        Try
+                            preview.Document.PrintController = New StandardPrintController()
+                            preview.Document.Print()
+                        Catch ex As Exception
+                            failure = ex
+                        End Try
+                        preview.Close()
+                    End Sub))
+            End Sub
+        sendPages.Start()
+
+        Click(PartWindow, "ButtonX1_Click_1")
+
+        Assert.Null(failure)
+        Dim jobs As List(Of String) = NewPdfJobs(folder, before, 1)
+        Assert.Contains("Pages:           2" & vbLf, Poppler("pdfinfo", """" & jobs.Single() & """"))
+        File.Delete(jobs.Single())
+    End Sub
+
     ''' <summary>A wall drawn in the part window while no wall outline is set takes the room's outline.</summary>
     <Fact>
     Public Sub WallWithoutAnOutlineIsDrawnAlongTheRoom()
