@@ -207,6 +207,12 @@ Public Class MainFormItemTests
         Assert.NotEmpty(details.ViewportLayout1.Entities)
     End Sub
 
+    ''' <summary>Drops the dragged value on the grid at a point of its client area, as the grid raises the drop: at the screen point.</summary>
+    Private Shared Sub Drop(grid As DataGridView, at As Drawing.Point)
+        Dim screen As Drawing.Point = grid.PointToScreen(at)
+        GetType(TelteDex2017).GetMethod("DataGridView1_DragDrop", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(MainForm, {grid, New DragEventArgs(Nothing, 0, screen.X, screen.Y, DragDropEffects.Copy, DragDropEffects.Copy)})
+    End Sub
+
     ''' <summary>Material dropped on the part list below its last row, on no cell, is ignored.</summary>
     <Fact>
     Public Sub MaterialDroppedBelowThePartListRowsIsIgnored()
@@ -227,8 +233,7 @@ Public Class MainFormItemTests
         Assert.Equal(DataGridViewHitTestType.None, grid.HitTest(below.X, below.Y).Type)
 
         ' The drop as the grid raises it, at the screen point; it must end without an error.
-        Dim screen As Drawing.Point = grid.PointToScreen(below)
-        GetType(TelteDex2017).GetMethod("DataGridView1_DragDrop", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(MainForm, {grid, New DragEventArgs(Nothing, 0, screen.X, screen.Y, DragDropEffects.Copy, DragDropEffects.Copy)})
+        Drop(grid, below)
     End Sub
 
     ''' <summary>Material dropped on a row of the part list is taken there, wherever the grid lies on the screen.</summary>
@@ -249,8 +254,7 @@ Public Class MainFormItemTests
         ' The grid moved up until that point of the third row lies 5 pixels below the screen's top edge.
         grid.Top -= grid.PointToScreen(onRow).Y - 5
 
-        Dim screen As Drawing.Point = grid.PointToScreen(onRow)
-        GetType(TelteDex2017).GetMethod("DataGridView1_DragDrop", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(MainForm, {grid, New DragEventArgs(Nothing, 0, screen.X, screen.Y, DragDropEffects.Copy, DragDropEffects.Copy)})
+        Drop(grid, onRow)
         Assert.Equal(2, grid.CurrentCell.RowIndex)
     End Sub
 
@@ -282,8 +286,7 @@ Public Class MainFormItemTests
         Dim cell As Drawing.Rectangle = grid.GetCellDisplayRectangle(8, 2, False)
         Assert.Equal("", CStr(grid(8, 2).Value))
 
-        Dim screen As Drawing.Point = grid.PointToScreen(New Drawing.Point(cell.X + 5, cell.Y + 5))
-        GetType(TelteDex2017).GetMethod("DataGridView1_DragDrop", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(MainForm, {grid, New DragEventArgs(Nothing, 0, screen.X, screen.Y, DragDropEffects.Copy, DragDropEffects.Copy)})
+        Drop(grid, New Drawing.Point(cell.X + 5, cell.Y + 5))
         Assert.Equal("$F1$", globalVars.cabParameterList(0).partType(5).partTypeVeneerOutside.veneerName)
         Assert.Equal("Oak", globalVars.cabParameterList(0).partType(1).partTypeVeneerOutside.veneerName)
     End Sub
@@ -316,8 +319,7 @@ Public Class MainFormItemTests
         Dim row As Integer = grid.Rows.Cast(Of DataGridViewRow).First(Function(r) r.Cells.Cast(Of DataGridViewCell).Any(Function(c) CStr(c.Value).StartsWith(globalVars.strEinzelteilMarker))).Index
         Dim cell As Drawing.Rectangle = grid.GetCellDisplayRectangle(1, row, False)
 
-        Dim screen As Drawing.Point = grid.PointToScreen(New Drawing.Point(cell.X + 5, cell.Y + 5))
-        GetType(TelteDex2017).GetMethod("DataGridView1_DragDrop", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(MainForm, {grid, New DragEventArgs(Nothing, 0, screen.X, screen.Y, DragDropEffects.Copy, DragDropEffects.Copy)})
+        Drop(grid, New Drawing.Point(cell.X + 5, cell.Y + 5))
         Assert.Equal(record, globalVars.cabParameterList(0).cabIndividualPartsList.Single())
     End Sub
 
