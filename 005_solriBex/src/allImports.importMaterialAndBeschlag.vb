@@ -157,7 +157,7 @@ Partial Module allImports
                     temp1(9) = Mid(temp1(9), InStr(temp1(9), "=") + 1)
                     temp1(10) = Mid(temp1(10), InStr(temp1(10), "=") + 1)
                     Dim objIsDrawer As Boolean = temp1(1) = tempCompareType
-                    If temp1(1) = tempCompareType Then
+                    If objIsDrawer Then
                         drawerFamilyList += temp1(4) + ";"
                         cabCNCDrawersList.Add(New cncDrawers)
                         cabCNCDrawersList.Last.drawerFamilyName = temp1(4)
