@@ -61,8 +61,8 @@ Partial Public Class TelteDex2017
                             cell3 = CType(dgv(hti.ColumnIndex, hti.RowIndex), DataGridViewCell)
                         End If
 
-                        Dim currentCellValue = DataGridView1.CurrentCell.Value.ToString
-                        Dim linkedCellValue = cell3.Value.ToString
+                        Dim currentCellValue = CStr(DataGridView1.CurrentCell.Value)
+                        Dim linkedCellValue = CStr(cell3.Value)
 
                         ' Get the Materialset ID
                         Dim dragValFields = Split(DragVal, ";")

@@ -323,6 +323,27 @@ Public Class MainFormItemTests
         Assert.Equal(record, globalVars.cabParameterList(0).cabIndividualPartsList.Single())
     End Sub
 
+    ''' <summary>Material dropped on the part list's empty row for a new part, below the parts, changes no part.</summary>
+    <Fact>
+    Public Sub MaterialDroppedOnTheEmptyNewRowChangesNothing()
+        If TestRun.RunInOwnProcess(Me) Then Return
+        TestRun.StartBehindLicenceCheck()
+        MainForm.Panel3.Width = 0
+        StartWithDrawnCabinet()
+        Click(MainForm.ButtonX2)
+        globalVars.valSVVersion = 202200
+        MainForm.DragStr = "Mat"
+        MainForm.DragVal = "Oak 19;$P1$"
+        Dim grid As DataGridView = MainForm.DataGridView1
+        grid.Size = New Drawing.Size(1000, 600)
+        Dim panels As List(Of Panels) = globalVars.cabParameterList(0).partType.Select(Function(t) t.partTypePanel).ToList()
+        Dim cell As Drawing.Rectangle = grid.GetCellDisplayRectangle(1, grid.NewRowIndex, False)
+
+        Drop(grid, New Drawing.Point(cell.X + 5, cell.Y + 5))
+        Assert.Equal(grid.NewRowIndex, grid.CurrentCell.RowIndex)
+        Assert.Equal(panels, globalVars.cabParameterList(0).partType.Select(Function(t) t.partTypePanel))
+    End Sub
+
     <Fact>
     Public Sub PartListButtonOpensThePanelAndTheExportListsTheDrawnBoards()
         If TestRun.RunInOwnProcess(Me) Then Return
