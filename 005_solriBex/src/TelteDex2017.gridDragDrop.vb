@@ -484,10 +484,10 @@ Partial Public Class TelteDex2017
                                                     For part2 = parStart To parEnd
                                                         cabParameterActive = part2
                                                         ' changeMatsetPartType receives the tag and the part
-                                                        ' type index of the row's part in each set.
+                                                        ' type of the dropped row's part, for each set.
                                                         ' cabParameterActive is set to that set just before
                                                         ' the call.
-                                                        changeMatsetPartType(dragValFields(1), cabParameterList(part2).cabPartList(partType).partType)
+                                                        changeMatsetPartType(dragValFields(1), cabParameterList(partID).cabPartList(partType).partType)
                                                     Next
 
                                                 End If

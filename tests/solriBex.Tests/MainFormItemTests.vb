@@ -344,6 +344,42 @@ Public Class MainFormItemTests
         Assert.Equal(panels, globalVars.cabParameterList(0).partType.Select(Function(t) t.partTypePanel))
     End Sub
 
+    ''' <summary>
+    ''' A materialset dropped on a part of the larger of two cabinets, with all cabinets checked, goes to
+    ''' that part's type in both cabinets.
+    ''' </summary>
+    <Fact>
+    Public Sub MaterialsetDroppedForAllCabinetsGoesToThePartTypeOfTheDroppedRowInEach()
+        If TestRun.RunInOwnProcess(Me) Then Return
+        TestRun.StartBehindLicenceCheck()
+        MainForm.Panel3.Width = 0
+        globalVars.cabParameterList.Clear()
+        globalVars.cabAreaParameterBackupList.Clear()
+        globalVars.cabParameterActive = 0
+        cabDrawing.addCabinetParameters("800", "720", "560", "0", "0", False, 0)
+        cabDrawing.addCabinetParameters("800", "720", "560", "1", "2", False, 0)
+        MainForm.drawCabinetLocal(0)
+        Click(MainForm.ButtonX2)
+        Dim oak As New Materialsets("Oak set", New Panels("Oak 19", 19, "", 1), Nothing, Nothing, Nothing, Nothing, Nothing, Nothing, Nothing, Nothing) With {.materialID = 7}
+        globalVars.cabMaterialsetList.Add(oak)
+        globalVars.valSVVersion = 202200
+        globalVars.isProVersion = True
+        MainForm.CheckBoxItem27.Checked = True
+        MainForm.DragStr = "Mat"
+        MainForm.DragVal = "7;Oak set"
+        Dim grid As DataGridView = MainForm.DataGridView1
+        grid.Size = New Drawing.Size(1000, 600)
+        ' The last row: the tenth part of the second cabinet; the first has five.
+        Dim row As Integer = grid.NewRowIndex - 1
+        Dim type As Integer = globalVars.cabParameterList(1).cabPartList(9).partType
+        Dim cell As Drawing.Rectangle = grid.GetCellDisplayRectangle(1, row, False)
+
+        Drop(grid, New Drawing.Point(cell.X + 5, cell.Y + 5))
+        For Each cabinet As cabParameter In globalVars.cabParameterList
+            Assert.Same(oak.materialPanel, cabinet.partType.Find(Function(t) t.partTypeID = type).partTypePanel)
+        Next
+    End Sub
+
     <Fact>
     Public Sub PartListButtonOpensThePanelAndTheExportListsTheDrawnBoards()
         If TestRun.RunInOwnProcess(Me) Then Return
