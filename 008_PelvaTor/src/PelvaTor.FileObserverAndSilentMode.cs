@@ -294,12 +294,12 @@ namespace PelvaTor
 
                 // Default Texturepath from Windows Registry
                 var regestry = Registry.CurrentUser.CreateSubKey("Software\\3DGENERATOR");
-                // Throws when the value is missing. The catch below then reports the load as
-                // failed.
+                // Without the value (a key just created by PelvaTor's own start) the folder is
+                // ".", so relative texture paths stay as the file wrote them.
                 string texturePath;
                 try
                 {
-                    texturePath = regestry.GetValue("TexturPfad").ToString();
+                    texturePath = regestry.GetValue("TexturPfad", ".").ToString();
                 }
                 finally
                 {
@@ -577,7 +577,7 @@ namespace PelvaTor
             SceneControlExtension.SceneControl.Scene.CurrentCamera = scene.CurrentCamera;
             var cam = scene.CurrentCamera as LookAtCamera;
             var regestry = Registry.CurrentUser.CreateSubKey("Software\\3DGENERATOR");
-            var texturePath = regestry.GetValue("TexturPfad").ToString();
+            var texturePath = regestry.GetValue("TexturPfad", ".").ToString();
             regestry.Close();
 
 

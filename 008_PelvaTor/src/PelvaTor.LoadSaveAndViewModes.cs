@@ -349,9 +349,9 @@ namespace PelvaTor
                     // keep their paths exactly as they were stored.
                     if (!UseViewerMode)
                     {
-                        // CreateSubKey opens the key, or creates it when it is missing. If it is
-                        // newly created, "TexturPfad" is absent, GetValue returns null, and the
-                        // ToString call below throws, which is caught by the outer handler.
+                        // CreateSubKey opens the key, or creates it when it is missing. Without a
+                        // "TexturPfad" value (a key just created, e.g. by PelvaTor's own start) the
+                        // folder is ".", so relative texture paths stay as the file wrote them.
                         var key = Microsoft.Win32.Registry.CurrentUser
                         .CreateSubKey("Software\\3DGENERATOR");
 
@@ -362,7 +362,7 @@ namespace PelvaTor
                             // ".\wood.bmp" give "C:\Tex\wood.bmp". The path ".bmp" on its own is
                             // always excluded from this replacement. An empty texture path would
                             // make First() throw.
-                            var textureFolder = key.GetValue("TexturPfad");
+                            var textureFolder = key.GetValue("TexturPfad", ".");
                             key.Close();
                             var valueTexturePath = textureFolder.ToString();
 

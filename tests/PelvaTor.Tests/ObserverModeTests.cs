@@ -54,6 +54,49 @@ namespace PelvaTor.Tests
         }
 
         [Fact]
+        public void WithoutATextureFolderInTheRegistryTheExportAndALaterLoadAreShownWhole()
+        {
+            if (PelvaTorRun.RunInOwnProcess(this)) return;
+            // A first start: nothing has written the texture folder; PelvaTor's start makes the key.
+            var folder = PelvaTorRun.NewSceneFolder();
+            var file = Path.Combine(folder, "OGL.xml");
+            var other = Path.Combine(folder, "wieder.xml");
+            var xml = File.ReadAllText(file);
+            var shelf = xml.Substring(xml.IndexOf("<Element Name=\"Boden3\""));
+            shelf = shelf.Substring(0, shelf.IndexOf("</Element>") + "</Element>".Length).Replace("Boden3", "Fachboden5");
+            File.WriteAllText(other, xml.Replace("</Session>", shelf + "\n</Session>"));
+
+            var form = PelvaTorRun.OpenObserver(file);
+            try
+            {
+                Assert.Null(PelvaTorRun.GetRegistry("TexturPfad"));
+                Assert.Empty(Application.OpenForms.OfType<Forms.SendCrashReport>());
+                Assert.Equal("PelvaTor - " + file, form.Text);
+                // A relative texture path stays as the export wrote it.
+                var texture = form.SceneControlExtension.SceneControl.Scene.SceneContainer.Traverse<PolygonContainer>()
+                    .First().Polygons.First().MaterialExt.TexturePath;
+                Assert.Equal(".\\holz.png", texture);
+
+                // The user loads another scene through the Load button.
+                System.Environment.SetEnvironmentVariable("XDG_DESKTOP_DIR", folder);
+                PelvaTorRun.AnswerFileDialogs(other);
+                PelvaTorRun.AnswerMessageBoxes(DialogResult.No);
+                PelvaTorRun.Call(form, "buttonItemLoad_Click", null, System.EventArgs.Empty);
+
+                Assert.Empty(Application.OpenForms.OfType<Forms.SendCrashReport>());
+                Assert.Equal("PelvaTor - " + other, form.Text);
+                Assert.Equal(new[] { "Boden3", "Deckel4", "Fachboden5", "Seite links1", "Seite rechts2" }, PartNames(form));
+                Assert.Contains("Fachboden5", PelvaTorRun.Get<DevComponents.DotNetBar.ComboBoxItem>(form, "comboBoxSceneElements").Items.Cast<object>().Select(i => i.ToString()));
+            }
+            finally
+            {
+                foreach (var report in Application.OpenForms.OfType<Forms.SendCrashReport>().ToList())
+                    report.Dispose();
+                form.Dispose();
+            }
+        }
+
+        [Fact]
         public void ABrokenExportShowsTheCrashReportOnceAndOffersTheFileLog()
         {
             if (PelvaTorRun.RunInOwnProcess(this)) return;

@@ -43,6 +43,27 @@ namespace PelvaTor.Tests
         }
 
         [Fact]
+        public void SilentModeRendersWithoutATextureFolderInTheRegistry()
+        {
+            var folder = PelvaTorRun.NewSceneFolder();
+            PelvaTorRun.SetRegistry("TexturPfad", null);
+            PelvaTorRun.SetRegistry("PelvaTorImageIsRendered", "0");
+            try
+            {
+                using (var p = PelvaTorRun.Start(folder, "-s", Path.Combine(folder, "OGL.xml"), Path.Combine(folder, "render"), "64", "48", "1", "0"))
+                    Assert.True(p.WaitForExit(120000), "silent mode did not end");
+
+                Assert.True(File.Exists(Path.Combine(folder, "render.Bmp")));
+                Assert.Equal("1", PelvaTorRun.GetRegistry("PelvaTorImageIsRendered"));
+            }
+            finally
+            {
+                PelvaTorRun.RestoreConfig();
+                PelvaTorRun.DeleteFolder(folder);
+            }
+        }
+
+        [Fact]
         public void ASilentRenderOfASceneThatCannotBeReadLogsTheErrorAndSetsNoFlag()
         {
             var folder = PelvaTorRun.NewSceneFolder();
