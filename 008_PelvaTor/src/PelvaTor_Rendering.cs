@@ -353,6 +353,13 @@ namespace PelvaTor
           SceneControlExtension.IsRenderingToFile = false;
         }
       } else {
+        // The worker parses the gap (the Cardboard field) as an integer (Int16), so it is checked
+        // here, before the worker starts, as for Cardboard output.
+        if (!short.TryParse(textBoxOutputStereoscopicCameraGap.Text, out _)) {
+          ProcessInfoMessageOnFooterPanel(MultiLang.ml.ml_string(595, "Cardboard camera gap is invalid"));
+          return;
+        }
+
         SceneControlExtension.SceneSettings.TextOnImage = switchButtonDescriptionOnImage.Value
           ? textBoxFilename.Text
           : "";

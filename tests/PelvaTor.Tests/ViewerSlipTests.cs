@@ -355,6 +355,32 @@ namespace PelvaTor.Tests
         }
 
         [Fact]
+        public void AStereoGapThatIsNoWholeNumberIsRefusedBeforeRendering()
+        {
+            if (PelvaTorRun.RunInOwnProcess(this)) return;
+            var form = Open(out var folder);
+            try
+            {
+                var background = form.AppSettings.RayTracingBackColor;
+                var width = form.SceneControlExtension.SceneSettings.RayTracingImageWidth;
+                form.AppSettings.RayTracingImageFolder = folder + Path.DirectorySeparatorChar;
+                form.SceneControlExtension.SceneSettings.MultiSampling = 1;
+                Field<TextBoxItem>(form, "textBoxFilename").Text = "stereo";
+                Field<TextBoxItem>(form, "textBoxOutputStereoscopicCameraGap").Text = "";
+                PelvaTorRun.Pump();
+
+                PelvaTorRun.Call(form, "buttonOutputStereoscopicLR_Click", null, EventArgs.Empty);
+                PelvaTorRun.WaitFor(() => false, 1, PelvaTorRun.Pump);
+                PelvaTorRun.WaitFor(() => !Field<BackgroundWorker>(form, "backgroundWorkerStereoscopicLR").IsBusy, 120, PelvaTorRun.Pump);
+
+                Assert.Equal(background, form.AppSettings.RayTracingBackColor);
+                Assert.Equal(width, form.SceneControlExtension.SceneSettings.RayTracingImageWidth);
+                Assert.Equal("Cardboard camera gap is invalid", Field<LabelX>(form, "labelFooterMessage").Text);
+            }
+            finally { form.Dispose(); }
+        }
+
+        [Fact]
         public void TheFileBenchmarkEndsWhenItsImageIsWritten()
         {
             if (PelvaTorRun.RunInOwnProcess(this)) return;
