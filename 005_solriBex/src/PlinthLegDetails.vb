@@ -739,8 +739,8 @@ Public Class PlinthLegDetails
     End Sub
 
     ''' <summary>
-    ''' Saves the working list into the shared list. The entry is found by family name plus
-    ''' legHeight equal to TextBoxX10, and the last match wins. TextBoxX10 is stored in legHeight
+    ''' Saves the working list into the shared list. The entry is found by family and leg name, as
+    ''' the leg is loaded and deleted, and the last match wins. TextBoxX10 is stored in legHeight
     ''' and TextBoxX9 in legHeightMin, which matches how ComboBoxEx4_SelectedIndexChanged loads
     ''' them.
     ''' </summary>
@@ -758,7 +758,7 @@ Public Class PlinthLegDetails
             legFH = Val(TextBoxX9.Text)
             legFHmin = Val(TextBoxX10.Text)
             For Each plinthLeg As cncPlinthLeg In cabCNCPlinthLegList
-                If plinthLeg.legFamilyName = ComboBoxEx3.Text And plinthLeg.legHeight = legFHmin Then
+                If plinthLeg.legFamilyName = ComboBoxEx3.Text And plinthLeg.legName = ComboBoxEx4.Text Then
                     index = counter
                 End If
                 counter += 1

@@ -482,6 +482,29 @@ Public Class LibraryImportTests
     End Sub
 
     <Fact>
+    Public Sub SavingALegLeavesAnotherLegOfItsFamilyWithTheSameHeight()
+        If TestRun.RunInOwnProcess(Me) Then Return
+        Start()
+        ' Two legs of one family, both 100 high, each with a hole of its own diameter.
+        globalVars.cabCNCPlinthLegList.Clear()
+        For Each leg As String() In {New String() {"Leg B", "8"}, New String() {"Leg A", "5"}}
+            Dim entry As New cncPlinthLeg("Steel") With {.legName = leg(0), .legHeight = 100, .legHeightMin = 99}
+            entry.patternHoles.Add(New cncHoles(10, 10, 0, 12, Val(leg(1)), New vec3DTC(0, 0, -1), 2, 0, 1))
+            globalVars.cabCNCPlinthLegList.Add(entry)
+        Next
+        changeVarsUI.saveHardware()
+
+        Dim legs As PlinthLegDetails = Global.solriBex.My.MyProject.Forms.PlinthLegDetails
+        legs.Show()
+        legs.fillPlinthLeg()
+        legs.ComboBoxEx3.SelectedItem = "Steel"
+        legs.ComboBoxEx4.SelectedItem = "Leg B"
+        legs.ButtonX5.PerformClick()
+
+        Assert.Equal({"Leg B 8", "Leg A 5"}, globalVars.cabCNCPlinthLegList.Select(Function(l) l.legName & " " & l.patternHoles.Single().holeDiameter))
+    End Sub
+
+    <Fact>
     Public Sub ChoosingADrawerBeforeASizeUsesTheTypedSize()
         If TestRun.RunInOwnProcess(Me) Then Return
         Start()
