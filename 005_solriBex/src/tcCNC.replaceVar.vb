@@ -1640,9 +1640,9 @@ Partial Module tcCNC
                     tab2 = cabMath.valFromString(eVar.WI)
                     Bulge = Math.Abs(Math.Tan((tab2 - tab1) / 4)).ToString
                 Else
-                    eVar.WO = 2 * Math.PI - tab1
-                    eVar.WO = Replace(tab1, ",", ".")
-                    tab1 = cabMath.valFromString(eVar.WI)
+                    eVar.WO = tab1 - 2 * Math.PI
+                    eVar.WO = Replace(eVar.WO, ",", ".")
+                    tab1 = cabMath.valFromString(eVar.WO)
                     Bulge = Math.Abs(Math.Tan((tab1 - tab2) / 4)).ToString
                 End If
             End If

@@ -192,6 +192,48 @@ Public Class ExportRuleTests
         Directory.Delete(dir, True)
     End Sub
 
+    ''' <summary>
+    ''' The outline of a flat board whose right edge bulges out as an arc of a quarter circle,
+    ''' held as outlines with arcs are: the middle of the arc is a point of type 1 with the radius.
+    ''' </summary>
+    Private Shared Function WithArcOnTheRight(outline As List(Of vec3DTC)) As List(Of vec3DTC)
+        Dim x0 As Double = outline.Min(Function(v) v.x), x1 As Double = outline.Max(Function(v) v.x)
+        Dim y0 As Double = outline.Min(Function(v) v.y), y1 As Double = outline.Max(Function(v) v.y)
+        Dim z As Double = outline(0).z
+        ' The chord is the right edge; a quarter circle over it has the radius chord / √2.
+        Dim r As Double = (y1 - y0) / Math.Sqrt(2)
+        Return New List(Of vec3DTC) From {New vec3DTC(x0, y0, z), New vec3DTC(x1, y0, z),
+            New vec3DTC(x1 + r - (y1 - y0) / 2, (y0 + y1) / 2, z, 1, r, 0, ""),
+            New vec3DTC(x1, y1, z), New vec3DTC(x0, y1, z), New vec3DTC(x0, y0, z)}
+    End Function
+
+    <Fact>
+    Public Sub ABoardWithAnArcAcrossZeroDegreesGetsTheBulgeOfItsArc()
+        If TestRun.RunInOwnProcess(Me) Then Return
+        TestRun.StartBehindLicenceCheck()
+        INI.Schreiben("CNC", "Format", "TRUE", globalVars.iniTelteDex)
+        ExportJobTests.StartWithDrawnCabinet()
+        ' The top board with its right edge bulging out as a quarter circle, from -45° to 45°.
+        Dim board As cabParts = globalVars.cabParameterList(0).cabPartList.First(Function(p) p.partName = cabConstants.nameBodenOben)
+        board.partPolygonBottom = WithArcOnTheRight(board.partPolygonBottom)
+        board.partPolygonTop = WithArcOnTheRight(board.partPolygonTop)
+        Dim dir As String = ExportJobTests.EmptyFolder("cncbulge")
+        Dim template As String = Path.Combine(dir, "test.tccnc")
+        File.WriteAllLines(template, {"CNC test layout", "Ext=txt", "</Para>", "<ArcCW>", "ARC $Bulge$", "</ArcCW>", "<ArcCCW>", "ARC $Bulge$", "</ArcCCW>"})
+        INI.Schreiben("CNC", "Export", template, globalVars.iniTelteDex)
+        INI.Schreiben("CNC", "Export_Layout", template, globalVars.iniTelteDex)
+        INI.Schreiben("CNC", "Export_Path", dir, globalVars.iniTelteDex)
+        Global.solriBex.My.MyProject.Forms.partDisplay.cncWriteFindCNCPath()
+
+        tcCNC.partCNCUse = cabMath.placePartOnXY(board)
+        tcCNC.writeTop(Path.Combine(dir, "board"))
+
+        ' A quarter circle has the bulge tan(90° / 4).
+        Dim arc As String = File.ReadAllLines(Path.Combine(dir, "board.txt")).Single(Function(l) l.StartsWith("ARC "))
+        Assert.Equal(Math.Tan(Math.PI / 8), Math.Abs(Val(arc.Substring(4))), 4)
+        Directory.Delete(dir, True)
+    End Sub
+
     ''' <summary>The params of each part of the Production Manager list (.pmxml), by its barcode.</summary>
     Private Shared Function HomagParts(file As String) As Dictionary(Of String, Dictionary(Of String, String))
         Dim ns As XNamespace = "http://schemas.datacontract.org/2004/07/HomagGroup.ProductionManager.Core.Logic.Import"
