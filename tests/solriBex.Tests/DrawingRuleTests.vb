@@ -567,4 +567,28 @@ Public Class DrawingRuleTests
         Assert.Equal({119.0, 582.0}, {Math.Round(area.posZprop, 3), Math.Round(area.heightprop, 3)})
     End Sub
 
+    <Fact>
+    Public Sub ARightHingesHoleInMinusXRunsTheMirroredWayOfItsOffsetInTheMainArea()
+        If TestRun.RunInOwnProcess(Me) Then Return
+        TestRun.StartBehindLicenceCheck()
+        ' A hinge with one hole 20 along and 10 deep in -x, hung on the right (2) in the main area
+        ' of a cabinet that is not turned, with two front parts: the right side, twice.
+        Dim cab As cabParameter = Draw("600", "0", "0", False)
+        Dim area As cabArea = cab.cabAreaList(0)
+        Dim side As Integer = cab.cabPartList.FindIndex(Function(p) p.partName = cabConstants.nameSeiteRechts)
+        area.idFrontprop.Clear()
+        area.idFrontprop.AddRange({side, side})
+        Dim hinge As New cncHinges("Pin", "Pin", 1)
+        hinge.hingeHoles.Add(New cncHoles(20, 0, 0, 10, 5, New vec3DTC(-1, 0, 0), 0, 0, 1))
+        cabDrawingRight.drawDoorHolesRight(area, hinge, 19, 581, 19, 581, -560, 300, 2, side)
+        ' The hole's offset is mirrored (20 before the side's y), so its depth runs mirrored too.
+        Dim hole As cabParts.Drilling = Assert.Single(cab.cabPartList(side).partDrillings, Function(d) d.drillPatternName = "Pin_0")
+        Assert.Equal({cab.cabPartList(side).posYprop - 20, 10.0}, {Math.Round(hole.drillPosY, 3), Math.Round(hole.drillPosY1 - hole.drillPosY, 3)})
+        ' The left section's twin measures it from the area's left part the same way.
+        hinge.hingeName = "PinL"
+        cabDrawingLeft.drawDoorHolesLeft(area, hinge, 19, 581, 19, 581, -560, 300, 2, side)
+        hole = Assert.Single(cab.cabPartList(side).partDrillings, Function(d) d.drillPatternName = "PinL_0")
+        Assert.Equal({cab.cabPartList(area.idLeftprop(0)).posYprop - 20, 10.0}, {Math.Round(hole.drillPosY, 3), Math.Round(hole.drillPosY1 - hole.drillPosY, 3)})
+    End Sub
+
 End Class
