@@ -252,7 +252,7 @@ Partial Module cabDrawingRight
         lengthCanc = globalVars.cabParameterList(globalVars.cabParameterActive).cabPartList.Count - 1
 
         'get hinge type  for this area
-        allHingeList = globalVars.cabCNCHingesList.Where(Function(p) p.hingeType = hingeTypeArea).ToList
+        allHingeList = globalVars.cabCNCHingesList.Where(Function(p) p.hingeName = hingeNameArea And p.hingeType = hingeTypeArea).ToList
 
 
         'Bohrbild für Front oben
@@ -267,8 +267,8 @@ Partial Module cabDrawingRight
             distCabHinges = CInt(Int((lengthSide1 - globalVars.cabParameterList(globalVars.cabParameterActive).cabHingeDistBottom - globalVars.cabParameterList(globalVars.cabParameterActive).cabHingeDistTop) / (numberHinges + 1)))
             startPosHinges = doorPosX + globalVars.cabParameterList(globalVars.cabParameterActive).cabHingeDistBottom
 
-            ' Only the first hinge of the matching type is used. With none, no holes are drilled
-            ' and no hinge is counted.
+            ' Only the first hinge of the matching name and type is used. With none, no holes are
+            ' drilled and no hinge is counted.
             If allHingeList.Count > 0 Then
                 ' Runs numberHinges + 2 times, so the end hinges sit at the two edge distances.
                 ' Example: width 800, bottom and top distance 100 and max distance 250 give

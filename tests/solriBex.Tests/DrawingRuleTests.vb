@@ -591,4 +591,28 @@ Public Class DrawingRuleTests
         Assert.Equal({cab.cabPartList(area.idLeftprop(0)).posYprop - 20, 10.0}, {Math.Round(hole.drillPosY, 3), Math.Round(hole.drillPosY1 - hole.drillPosY, 3)})
     End Sub
 
+    <Fact>
+    Public Sub ARightLidTakesTheOnlayHingeItsAreaNames()
+        If TestRun.RunInOwnProcess(Me) Then Return
+        TestRun.StartBehindLicenceCheck()
+        ' Two onlay hinges (type 1), each with one hole into the lid; the area names the second.
+        globalVars.cabCNCHingesList.Clear()
+        For Each name In {"Plain", "Chosen"}
+            Dim hinge As New cncHinges(name, name, 1)
+            hinge.hingeHoles.Add(New cncHoles(20, 0, 0, 10, 5, New vec3DTC(0, 1, 0), 0, 0, 1))
+            globalVars.cabCNCHingesList.Add(hinge)
+        Next
+        Dim cab As cabParameter = Draw("600", "0", "0", False)
+        Dim area As cabArea = cab.cabAreaList(0)
+        area.cabAreaParameters.areaHingeOnlayName = "Chosen"
+        Dim side As Integer = cab.cabPartList.FindIndex(Function(p) p.partName = cabConstants.nameSeiteRechts)
+        area.idFrontprop.Clear()
+        area.idFrontprop.Add(side)
+        ' A lid 500 wide whose lower edge lies 16 below the area: onlay, hinged at the bottom (1).
+        Dim lid As cabParts = cab.cabPartList.Last()
+        cabDrawingRight.drawLidRight(area, 500, 50, -560, area.posZprop - 16, area.posZprop + area.heightprop, 1)
+        Assert.NotEmpty(lid.partDrillings)
+        Assert.All(lid.partDrillings, Sub(d) Assert.StartsWith("Chosen_", d.drillPatternName))
+    End Sub
+
 End Class
