@@ -115,9 +115,9 @@ Partial Module cabDrawingMiddle
             End If
 
             Dim x2Trim As Double = x2
-            ' By default the connection panel starts at the last drawn part's Z plus the bottom
-            ' offset, and is as long as the trim including overlaps.
-            Dim zTrim As Double = cabParameterList(cabParameterActive).cabPartList(cabParameterList(cabParameterActive).cabPartList.Count - 1).posZprop + useOffsetBottom
+            ' By default the connection panel starts at the last drawn part's Z, which already holds
+            ' the bottom offset, and is as long as the trim including overlaps.
+            Dim zTrim As Double = cabParameterList(cabParameterActive).cabPartList(cabParameterList(cabParameterActive).cabPartList.Count - 1).posZprop
             Dim lenZTrim As Double = trimLength
             If checkVersionOK(202147L) And cabParameterList(cabParameterActive).cabTrimConnectionPanelWidth > 0 _
                 And cabParameterList(cabParameterActive).cabTrimConnectionPanel = True Then

@@ -87,9 +87,9 @@ Partial Module cabDrawingMiddle
         Dim angleArea As Integer = 0
         Dim isAngle90 As Boolean = True
         Dim angleVertical As Integer = 0
-        ' This is the bottom of the notch panel by default: the last part's Z plus the bottom
-        ' offset. The right connection branch may replace it with the trim's own Z.
-        Dim posZNotchRight As Double = cabParameterList(cabParameterActive).cabPartList(cabParameterList(cabParameterActive).cabPartList.Count - 1).posZprop + useOffsetBottom
+        ' This is the bottom of the notch panel by default: the last part's Z, which already holds
+        ' the bottom offset. The right connection branch may replace it with the trim's own Z.
+        Dim posZNotchRight As Double = cabParameterList(cabParameterActive).cabPartList(cabParameterList(cabParameterActive).cabPartList.Count - 1).posZprop
         ' This defaults to the trim length including both overlaps, because lengthNew was extended
         ' just above.
         Dim panelNotchRightlength As Double = lengthNew

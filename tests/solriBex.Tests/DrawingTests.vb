@@ -379,4 +379,34 @@ Public Class DrawingTests
         Dim rail As cabParts = cab.cabPartList.First(Function(p) p.partName = cabConstants.nameRail)
         Assert.Equal(-560.0 + 20.0, rail.posYprop, 3)
     End Sub
+    <Fact>
+    Public Sub ATrimsConnectionPanelStartsWhereTheTrimStartsAboveTheBottomOffset()
+        If TestRun.RunInOwnProcess(Me) Then Return
+        TestRun.StartBehindLicenceCheck()
+        ' Connection panels come with version 202147, as a licence of version 2022 has it.
+        globalVars.valSVVersion = 202200
+        Draw("600", "720", "560", "0", "0", 0, 0)
+        Dim cab As cabParameter = globalVars.cabParameterList(0)
+        ' Left and right trims 50 wide, not on the plinth, starting 30 above the cabinet, each
+        ' joined to the cabinet by a connection panel 30 wide.
+        cab.cabTrimLeftType = 2
+        cab.cabTrimLeftHeight = 50
+        cab.cabTrimLeftOffsetBottom = 30
+        cab.cabTrimLeftOnPlinth = False
+        cab.cabTrimRightType = 2
+        cab.cabTrimRightHeight = 50
+        cab.cabTrimRightOffsetBottom = 30
+        cab.cabTrimRightOnPlinth = False
+        cab.cabTrimConnectionPanel = True
+        cab.cabTrimConnectionPanelWidth = 30
+        MainForm.drawCabinetLocal(0)
+        cab = globalVars.cabParameterList(0)
+        For Each name In {cabConstants.nameBlendeLinks, cabConstants.nameBlendeRechts}
+            Dim trim As cabParts = cab.cabPartList.First(Function(p) p.partName = name And p.lengthXprop = 50)
+            Dim panel As cabParts = cab.cabPartList.First(Function(p) p.partName = name And p.lengthYprop = 30)
+            ' The panel starts with the trim, 30 up, not another 30 higher.
+            Assert.Equal(trim.posZprop, panel.posZprop, 3)
+        Next
+    End Sub
+
 End Class
