@@ -233,7 +233,7 @@ Partial Module cabDrawingMiddle
                 ElseIf globalVars.cabParameterList(globalVars.cabParameterActive).cabPartList(cabAreaIn.idBottomprop(0)).partListArray(cabConstants.partArrayListID) = cabConstants.nameRail Then
                     bottomType = 2
                 End If
-            ElseIf Not globalVars.cabParameterList(globalVars.cabParameterActive).topDeleted And cabAreaIn.idCAprop = 0 Then
+            ElseIf Not globalVars.cabParameterList(globalVars.cabParameterActive).bottomDeleted And cabAreaIn.idCAprop = 0 Then
                 If globalVars.cabParameterList(globalVars.cabParameterActive).cabAreaList(cabAreaIn.idCAprop).cabAreaParameters.typeOfBottom = 1 Then
                     bottomType = 0
                 ElseIf globalVars.cabParameterList(globalVars.cabParameterActive).cabAreaList(cabAreaIn.idCAprop).cabAreaParameters.typeOfBottom = 2 Then

@@ -409,4 +409,26 @@ Public Class DrawingTests
         Next
     End Sub
 
+    <Fact>
+    Public Sub AMainAreasBackWithItsTopDeletedStillReachesIntoTheBottomsGroove()
+        If TestRun.RunInOwnProcess(Me) Then Return
+        TestRun.StartBehindLicenceCheck()
+        ' A grooved back (detail 1), the top deleted, the bottom kept.
+        globalVars.cabParameterList.Clear()
+        globalVars.cabParameterActive = 0
+        cabDrawing.addCabinetParameters("600", "720", "560", "0", "0", False, 1)
+        Dim cab As cabParameter = globalVars.cabParameterList(0)
+        cab.topDeleted = True
+        MainForm.drawCabinetLocal(0)
+        cab = globalVars.cabParameterList(0)
+        ' The main area without bottom parts of its own takes its bottom type from its settings.
+        Dim area As cabArea = cab.cabAreaList(0)
+        area.idBottomprop.Clear()
+        cabDrawingMiddle.drawcabBackMiddle(area)
+        Dim back As cabParts = cab.cabPartList.Last()
+        Assert.Equal(cabConstants.nameRW, back.partName)
+        ' It reaches the groove depth below the area, not a metal bottom's thickness.
+        Assert.Equal(area.posZprop - cab.cabBackGrooveDepth, back.posZprop, 3)
+    End Sub
+
 End Class
