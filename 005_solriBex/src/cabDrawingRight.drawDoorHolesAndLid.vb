@@ -89,11 +89,11 @@ Partial Module cabDrawingRight
                         If cncObjects.holeDirection.x = 1 Then
                             hingeC1 = 1000
                             globalVars.cabParameterList(globalVars.cabParameterActive).cabPartList(idBackprop).partDrillings.Add(New cabParts.Drilling(
-                                referencePosYB1 + cncObjects.holePosY, referencePosXLB1 + cncObjects.holePosX, referencePosZB1 + cncObjects.holePosZ, referencePosYB1 - cncObjects.holePosY, referencePosXLB1 + cncObjects.holePosX + cncObjects.holeDirection.x * cncObjects.holeDepth, referencePosZB1 + cncObjects.holePosZ, cncObjects.holeDiameter, cncObjects.holeDepth, createHinge.hingeName & "_" & hingeC2, hingeC1))
+                                referencePosYB1 + cncObjects.holePosY, referencePosXLB1 + cncObjects.holePosX, referencePosZB1 + cncObjects.holePosZ, referencePosYB1 + cncObjects.holePosY, referencePosXLB1 + cncObjects.holePosX + cncObjects.holeDirection.x * cncObjects.holeDepth, referencePosZB1 + cncObjects.holePosZ, cncObjects.holeDiameter, cncObjects.holeDepth, createHinge.hingeName & "_" & hingeC2, hingeC1))
                         ElseIf cncObjects.holeDirection.x = -1 Then
                             hingeC1 = 1001
                             globalVars.cabParameterList(globalVars.cabParameterActive).cabPartList(idFrontprop).partDrillings.Add(New cabParts.Drilling(
-                                referencePosYB1 + cncObjects.holePosY, referencePosXLB1 + cncObjects.holePosX, referencePosZB1 + cncObjects.holePosZ, referencePosYB1 - cncObjects.holePosY, referencePosXLB1 + cncObjects.holePosX + cncObjects.holeDirection.x * cncObjects.holeDepth, referencePosZB1 + cncObjects.holePosZ, cncObjects.holeDiameter, cncObjects.holeDepth, createHinge.hingeName & "_" & hingeC2, hingeC1))
+                                referencePosYB1 + cncObjects.holePosY, referencePosXLB1 + cncObjects.holePosX, referencePosZB1 + cncObjects.holePosZ, referencePosYB1 + cncObjects.holePosY, referencePosXLB1 + cncObjects.holePosX + cncObjects.holeDirection.x * cncObjects.holeDepth, referencePosZB1 + cncObjects.holePosZ, cncObjects.holeDiameter, cncObjects.holeDepth, createHinge.hingeName & "_" & hingeC2, hingeC1))
                         End If
 
                     ElseIf Math.Abs(cncObjects.holeDirection.y) = 1 Then
@@ -143,14 +143,14 @@ Partial Module cabDrawingRight
 
                             Else
                                 globalVars.cabParameterList(globalVars.cabParameterActive).cabPartList(idBackprop).partDrillings.Add(New cabParts.Drilling(
-                                    referencePosYB1 + cncObjects.holePosY, referencePosXRB1 - cncObjects.holePosX, referencePosZB1 + cncObjects.holePosZ, referencePosYB1 - cncObjects.holePosY, referencePosXRB1 - cncObjects.holePosX - cncObjects.holeDirection.x * cncObjects.holeDepth, referencePosZB1 + cncObjects.holePosZ, cncObjects.holeDiameter, cncObjects.holeDepth, createHinge.hingeName & "_" & hingeC2, hingeC1))
+                                    referencePosYB1 + cncObjects.holePosY, referencePosXRB1 - cncObjects.holePosX, referencePosZB1 + cncObjects.holePosZ, referencePosYB1 + cncObjects.holePosY, referencePosXRB1 - cncObjects.holePosX - cncObjects.holeDirection.x * cncObjects.holeDepth, referencePosZB1 + cncObjects.holePosZ, cncObjects.holeDiameter, cncObjects.holeDepth, createHinge.hingeName & "_" & hingeC2, hingeC1))
                             End If
 
 
                         ElseIf cncObjects.holeDirection.x = 1 Then
                             hingeC1 = 1001 'rechts
                             globalVars.cabParameterList(globalVars.cabParameterActive).cabPartList(idFrontprop).partDrillings.Add(New cabParts.Drilling(
-                                referencePosYB1 + cncObjects.holePosY, referencePosXRB1 - cncObjects.holePosX, referencePosZB1 + cncObjects.holePosZ, referencePosYB1 - cncObjects.holePosY, referencePosXRB1 - cncObjects.holePosX - cncObjects.holeDirection.x * cncObjects.holeDepth, referencePosZB1 + cncObjects.holePosZ, cncObjects.holeDiameter, cncObjects.holeDepth, createHinge.hingeName & "_" & hingeC2, hingeC1))
+                                referencePosYB1 + cncObjects.holePosY, referencePosXRB1 - cncObjects.holePosX, referencePosZB1 + cncObjects.holePosZ, referencePosYB1 + cncObjects.holePosY, referencePosXRB1 - cncObjects.holePosX - cncObjects.holeDirection.x * cncObjects.holeDepth, referencePosZB1 + cncObjects.holePosZ, cncObjects.holeDiameter, cncObjects.holeDepth, createHinge.hingeName & "_" & hingeC2, hingeC1))
                         End If
 
                     ElseIf Math.Abs(cncObjects.holeDirection.y) = 1 Then

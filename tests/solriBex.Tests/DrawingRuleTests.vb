@@ -615,4 +615,30 @@ Public Class DrawingRuleTests
         Assert.All(lid.partDrillings, Sub(d) Assert.StartsWith("Chosen_", d.drillPatternName))
     End Sub
 
+    <Fact>
+    Public Sub ARightSectionHingesSideHolesRunStraight()
+        If TestRun.RunInOwnProcess(Me) Then Return
+        TestRun.StartBehindLicenceCheck()
+        ' A hinge with two holes 37 from its reference, 10 deep, one in +x and one in -x, on the
+        ' right column of a cabinet with a divider, with two front parts: the right side, twice.
+        Dim cab As cabParameter = Draw("800", "1", "0", False)
+        Dim area As cabArea = cab.cabAreaList.First(Function(a) a.cabAreaParameters.areaIDString = "1_2")
+        Dim side As Integer = cab.cabPartList.FindIndex(Function(p) p.partName = cabConstants.nameSeiteRechts)
+        area.idFrontprop.Clear()
+        area.idFrontprop.AddRange({side, side})
+        Dim hinge As New cncHinges("Pin", "Pin", 1)
+        hinge.hingeHoles.Add(New cncHoles(20, 37, 0, 10, 5, New vec3DTC(1, 0, 0), 0, 0, 1))
+        hinge.hingeHoles.Add(New cncHoles(20, 37, 0, 10, 5, New vec3DTC(-1, 0, 0), 0, 0, 1))
+        ' Hung on the left (1) and on the right (2), then on the right in sub-area 2, as the right
+        ' section's areas are.
+        cabDrawingRight.drawDoorHolesRight(area, hinge, 409.5, 781, 409.5, 781, -560, 300, 1, side)
+        cabDrawingRight.drawDoorHolesRight(area, hinge, 409.5, 781, 409.5, 781, -560, 400, 2, side)
+        area.idSubAreaprop = 2
+        cabDrawingRight.drawDoorHolesRight(area, hinge, 409.5, 781, 409.5, 781, -560, 500, 2, side)
+        Dim holes As List(Of cabParts.Drilling) = cab.cabPartList.SelectMany(Function(p) p.partDrillings).Where(Function(d) d.drillPatternName.StartsWith("Pin_")).ToList()
+        Assert.Equal(6, holes.Count)
+        ' Each runs only along its depth: it ends at the x it starts at.
+        Assert.All(holes, Sub(d) Assert.Equal(d.drillPosX, d.drillPosX1, 3))
+    End Sub
+
 End Class
