@@ -304,13 +304,13 @@ Partial Module cabDrawingMiddle
                                 yDepth = cabParameterList(cabParameterActive).cabParaDepthprop - (cabParameterList(cabParameterActive).cabParaDepthprop + cabParameterList(cabParameterActive).cabAreaList(idArea).posYprop - cabParameterList(cabParameterActive).cabPosYprop) - backBottomDistance
                             End If
 
-                            ' Collects every area in the whole list, of any level, whose left edge
-                            ' lies at or right of xPos, in list order. The run is cut at these
-                            ' areas: the first piece runs from xPos to the right edge of the first
-                            ' match, and each further match gets its own piece at its own position
-                            ' and width.
-                            Dim cabAreas1 = cabParameterList(cabParameterActive).cabAreaList.Where(Function(x)
-                                                                                                       If x.posXprop >= xPos Then
+                            ' Collects the run's own areas: the child areas (not sub-area entries)
+                            ' whose left edge lies from xPos up to the run's right end, in list
+                            ' order. The run is cut at these areas: the first piece runs from xPos
+                            ' to the right edge of the first match, and each further match gets its
+                            ' own piece at its own position and width.
+                            Dim cabAreas1 = cabAreas.Where(Function(x)
+                                                                                                       If x.idSubAreaprop < 10 And x.posXprop >= xPos And x.posXprop < xPos + xWidth Then
                                                                                                            Return True
                                                                                                        Else
                                                                                                            Return False
@@ -332,12 +332,13 @@ Partial Module cabDrawingMiddle
 
                                     drawPart(xPos, yPos, cabParameterList(cabParameterActive).cabAreaList(idArea).posZprop + cabParameterList(cabParameterActive).cabAreaList(idArea).heightprop, xWidth, yDepth + backBottomDistance, cabParameterList(cabParameterActive).partType(1).partTypeThickness, cabAreas1(cAct).idParentCAprop, cabConstants.nameBodenOben, "XY", cabAreas1(cAct).idCAprop, "f0", 0, 0, 0, 0, 0, 0)
                                 Next
-                                ' With two or more matches a closing piece follows, starting one
-                                ' divider thickness (partType(8)) right of the last match.
+                                ' With two or more matches, and the run reaching past one divider
+                                ' thickness (partType(8)) right of the last match, a closing piece
+                                ' covers the rest from there.
                                 ' Example: last match at 600 and 300 wide, divider 19, run from 0
                                 ' and 1200 wide gives a piece at 919 that is 281 wide. Its id is
                                 ' the last match's idCAprop + 1.
-                                If cabAreas1.Count > 1 Then
+                                If cabAreas1.Count > 1 And xPos + xWidth + cabParameterList(cabParameterActive).partType(8).partTypeThickness < zOP + zbreite Then
                                     xPos = xPos + xWidth + cabParameterList(cabParameterActive).partType(8).partTypeThickness
                                     xWidth = zOP + zbreite - xPos
                                     drawPart(xPos, yPos, cabParameterList(cabParameterActive).cabAreaList(idArea).posZprop + cabParameterList(cabParameterActive).cabAreaList(idArea).heightprop, xWidth, yDepth + backBottomDistance, cabParameterList(cabParameterActive).partType(1).partTypeThickness, cabAreas1(cabAreas1.Count - 1).idParentCAprop, cabConstants.nameBodenOben, "XY", cabAreas1(cabAreas1.Count - 1).idCAprop + 1, "f0", 0, 0, 0, 0, 0, 0)

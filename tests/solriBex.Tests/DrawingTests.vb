@@ -431,4 +431,25 @@ Public Class DrawingTests
         Assert.Equal(area.posZprop - cab.cabBackGrooveDepth, back.posZprop, 3)
     End Sub
 
+    <Fact>
+    Public Sub AreasWithTopsSetBackDifferentlyEachGetTheirOwnTop()
+        If TestRun.RunInOwnProcess(Me) Then Return
+        TestRun.StartBehindLicenceCheck()
+        Draw("1200", "720", "560", "2", "0", 0, 0)
+        Dim cab As cabParameter = globalVars.cabParameterList(0)
+        ' Two dividers, undivided top, only the right area's top set back 20: two runs narrower
+        ' than the cabinet, the left one over two areas.
+        cab.cabAreaList(3).cabAreaParameters.yDiffTopFront = 20
+        cab.cabPartList.Clear()
+        MainForm.Model1.Entities.Clear()
+        cabDrawingMiddle.drawcabToppanelMiddle(cab.cabAreaList(0))
+        Dim tops As List(Of cabParts) = cab.cabPartList.Where(Function(p) p.partName = cabConstants.nameBodenOben).ToList()
+        ' One top over each area, named after it; none over the whole cabinet or past the run.
+        Assert.Equal({"1_1", "1_2", "1_3"}, tops.Select(Function(p) p.idPartStr.Substring(0, 3)))
+        For i As Integer = 0 To 2
+            Assert.Equal(cab.cabAreaList(i + 1).posXprop, tops(i).posXprop, 3)
+            Assert.Equal(cab.cabAreaList(i + 1).widthprop, tops(i).lengthXprop, 3)
+        Next
+        Assert.Equal({-560.0, -560.0, -540.0}, tops.Select(Function(p) Math.Round(p.posYprop, 3)))
+    End Sub
 End Class
