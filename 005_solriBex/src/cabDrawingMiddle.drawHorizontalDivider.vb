@@ -412,11 +412,11 @@ cont4:
                                 Call cabParameterList_cabAreaList_idRightprop_Add(globalVars.cabParameterActive, .idCAprop, globalVars.cabParameterList(globalVars.cabParameterActive).cabAreaList(.idParentCAprop).idRightprop(1))
                             End If
                         End If
-                        ' A following sub-area gets this part as its bottom. If it is last in its
-                        ' row, it also takes over the parent's left, right and top panels, with
-                        ' the same left-panel check as above; otherwise it only takes over left
-                        ' and right.
-                        If globalVars.cabParameterList(globalVars.cabParameterActive).cabAreaList(.idCAprop + 1).idSubAreaprop >= 10 Then
+                        ' A following sub-area gets this part as its bottom; an area last in the
+                        ' list has none. If it is last in its row, it also takes over the
+                        ' parent's left, right and top panels, with the same left-panel check as
+                        ' above; otherwise it only takes over left and right.
+                        If globalVars.cabParameterList(globalVars.cabParameterActive).cabAreaList.Count > .idCAprop + 1 AndAlso globalVars.cabParameterList(globalVars.cabParameterActive).cabAreaList(.idCAprop + 1).idSubAreaprop >= 10 Then
                             If globalVars.cabParameterList(globalVars.cabParameterActive).cabAreaList(.idCAprop + 1).lastInRowprop Then
                                 Call cabParameterList_cabAreaList_idBottomprop_Add(globalVars.cabParameterActive, .idCAprop + 1, globalVars.cabParameterList(globalVars.cabParameterActive).cabPartList.Count - 1)
                                 If globalVars.cabParameterList(globalVars.cabParameterActive).cabAreaList(.idParentCAprop).idLeftprop.Count > 0 Then

@@ -136,6 +136,25 @@ Public Class DrawingRuleTests
     End Sub
 
     <Fact>
+    Public Sub ADividerOnTheRearAreaLastInTheListLooksAtNoAreaAfterIt()
+        If TestRun.RunInOwnProcess(Me) Then Return
+        TestRun.StartBehindLicenceCheck()
+        ' Three columns, the right one ends 200 before the back: the interior of the rear area
+        ' behind it is a sub-area and the last area in the list.
+        Dim cab As cabParameter = Draw("1200", "2", "0", False)
+        Dim id As Integer = cab.cabAreaList.First(Function(a) a.cabAreaParameters.areaIDString = "1_3").idCAprop
+        changeVarsUI.cabParameterList_cabAreaList_cabAreaParameters_offsetBack(id, -200, id, id)
+        MainForm.drawCabinetLocal(0)
+        cab = globalVars.cabParameterList(0)
+        Dim last As cabArea = cab.cabAreaList.Last()
+        Assert.True(last.idSubAreaprop >= 10 And cab.cabAreaList(last.idParentCAprop).idSubAreaprop >= 10, last.cabAreaParameters.areaIDString)
+        Dim count As Integer = cab.cabPartList.Count
+        cabDrawingMiddle.drawcabHorizontalDividerMiddle(last)
+        Assert.Equal(count + 1, cab.cabPartList.Count)
+        Assert.Contains(count, last.idTopprop)
+    End Sub
+
+    <Fact>
     Public Sub ARearAreaBehindAColumnTakesTheColumnsIds()
         If TestRun.RunInOwnProcess(Me) Then Return
         TestRun.StartBehindLicenceCheck()
