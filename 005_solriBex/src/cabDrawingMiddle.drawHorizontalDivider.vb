@@ -378,7 +378,7 @@ cont4:
                         Exit Sub
                     Else
                         If nameLocalHDivider = nameFachBoden Then
-                            drawPart(.posXprop + HDCabOffsetHHorizontalDividerM, .posYprop + 0, .posZprop + .heightprop, .widthprop - HDCabOffsetHHorizontalDividerM - HDCabOffsetHHorizontalDividerP, .depthprop + HDCabOffsetBackHorizontal - 0 - cabOffsetHHorizontalDividerM + cabOffsetHHorizontalDividerP, partTypeThicklocal, .idCAprop, nameLocalHDivider, "XY", .idCAprop, "f0", 0, 0, 0, 0, 0, 0)
+                            drawPart(.posXprop + HDCabOffsetHHorizontalDividerM, .posYprop + cabOffsetHHorizontalDividerM, .posZprop + .heightprop, .widthprop - HDCabOffsetHHorizontalDividerM - HDCabOffsetHHorizontalDividerP, .depthprop + HDCabOffsetBackHorizontal - 0 - cabOffsetHHorizontalDividerM + cabOffsetHHorizontalDividerP, partTypeThicklocal, .idCAprop, nameLocalHDivider, "XY", .idCAprop, "f0", 0, 0, 0, 0, 0, 0)
                         Else
                             drawPart(.posXprop, .posYprop + cabOffsetHHorizontalDividerM, .posZprop + .heightprop, .widthprop - HDCabOffsetHHorizontalDividerM - HDCabOffsetHHorizontalDividerP, .depthprop + HDCabOffsetBackHorizontal - cabOffsetHHorizontalDividerM + cabOffsetHHorizontalDividerP, partTypeThicklocal, .idCAprop, nameLocalHDivider, "XY", .idCAprop, "f0", 0, 0, 0, 0, 0, 0)
                         End If

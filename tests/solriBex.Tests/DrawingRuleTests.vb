@@ -135,23 +135,41 @@ Public Class DrawingRuleTests
         Assert.DoesNotContain(count, cab.cabAreaList.Last().idBottomprop)
     End Sub
 
-    <Fact>
-    Public Sub ADividerOnTheRearAreaLastInTheListLooksAtNoAreaAfterIt()
-        If TestRun.RunInOwnProcess(Me) Then Return
-        TestRun.StartBehindLicenceCheck()
-        ' Three columns, the right one ends 200 before the back: the interior of the rear area
-        ' behind it is a sub-area and the last area in the list.
+    ''' <summary>Three columns, the right one ends 200 before the back: the interior of the rear area behind it is a sub-area and the last area in the list.</summary>
+    Private Shared Function DrawRightColumnSetBack() As cabParameter
         Dim cab As cabParameter = Draw("1200", "2", "0", False)
         Dim id As Integer = cab.cabAreaList.First(Function(a) a.cabAreaParameters.areaIDString = "1_3").idCAprop
         changeVarsUI.cabParameterList_cabAreaList_cabAreaParameters_offsetBack(id, -200, id, id)
         MainForm.drawCabinetLocal(0)
-        cab = globalVars.cabParameterList(0)
+        Return globalVars.cabParameterList(0)
+    End Function
+
+    <Fact>
+    Public Sub ADividerOnTheRearAreaLastInTheListLooksAtNoAreaAfterIt()
+        If TestRun.RunInOwnProcess(Me) Then Return
+        TestRun.StartBehindLicenceCheck()
+        Dim cab As cabParameter = DrawRightColumnSetBack()
         Dim last As cabArea = cab.cabAreaList.Last()
         Assert.True(last.idSubAreaprop >= 10 And cab.cabAreaList(last.idParentCAprop).idSubAreaprop >= 10, last.cabAreaParameters.areaIDString)
         Dim count As Integer = cab.cabPartList.Count
         cabDrawingMiddle.drawcabHorizontalDividerMiddle(last)
         Assert.Equal(count + 1, cab.cabPartList.Count)
         Assert.Contains(count, last.idTopprop)
+    End Sub
+
+    <Fact>
+    Public Sub AShelfInARearAreaIsSetBackAtTheFrontAndReachesItsBack()
+        If TestRun.RunInOwnProcess(Me) Then Return
+        TestRun.StartBehindLicenceCheck()
+        Dim cab As cabParameter = DrawRightColumnSetBack()
+        Dim last As cabArea = cab.cabAreaList.Last()
+        Dim count As Integer = cab.cabPartList.Count
+        cabDrawingMiddle.drawcabHorizontalDividerMiddle(last)
+        Dim shelf As cabParts = cab.cabPartList(count)
+        ' The cabinet's interior offset (15) sets the shelf back at the front, not at the back.
+        Assert.Equal(cabConstants.nameFachBoden, shelf.partName)
+        Assert.Equal(last.posYprop + cab.cabOffsetInterior, shelf.posYprop, 3)
+        Assert.Equal(last.posYprop + last.depthprop, shelf.posYprop + shelf.lengthYprop, 3)
     End Sub
 
     <Fact>
