@@ -380,7 +380,7 @@ cont4:
                         If nameLocalHDivider = nameFachBoden Then
                             drawPart(.posXprop + HDCabOffsetHHorizontalDividerM, .posYprop + cabOffsetHHorizontalDividerM, .posZprop + .heightprop, .widthprop - HDCabOffsetHHorizontalDividerM - HDCabOffsetHHorizontalDividerP, .depthprop + HDCabOffsetBackHorizontal - 0 - cabOffsetHHorizontalDividerM + cabOffsetHHorizontalDividerP, partTypeThicklocal, .idCAprop, nameLocalHDivider, "XY", .idCAprop, "f0", 0, 0, 0, 0, 0, 0)
                         Else
-                            drawPart(.posXprop, .posYprop + cabOffsetHHorizontalDividerM, .posZprop + .heightprop, .widthprop - HDCabOffsetHHorizontalDividerM - HDCabOffsetHHorizontalDividerP, .depthprop + HDCabOffsetBackHorizontal - cabOffsetHHorizontalDividerM + cabOffsetHHorizontalDividerP, partTypeThicklocal, .idCAprop, nameLocalHDivider, "XY", .idCAprop, "f0", 0, 0, 0, 0, 0, 0)
+                            drawPart(.posXprop + HDCabOffsetHHorizontalDividerM, .posYprop + cabOffsetHHorizontalDividerM, .posZprop + .heightprop, .widthprop - HDCabOffsetHHorizontalDividerM - HDCabOffsetHHorizontalDividerP, .depthprop + HDCabOffsetBackHorizontal - cabOffsetHHorizontalDividerM + cabOffsetHHorizontalDividerP, partTypeThicklocal, .idCAprop, nameLocalHDivider, "XY", .idCAprop, "f0", 0, 0, 0, 0, 0, 0)
                         End If
 
                         ' This registers the last entry of cabPartList as the area's top, so no

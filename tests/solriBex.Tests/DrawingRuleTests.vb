@@ -173,6 +173,25 @@ Public Class DrawingRuleTests
     End Sub
 
     <Fact>
+    Public Sub ADividerInARearAreaIsShortenedAtTheSideItsOverlapNames()
+        If TestRun.RunInOwnProcess(Me) Then Return
+        TestRun.StartBehindLicenceCheck()
+        Dim cab As cabParameter = DrawRightColumnSetBack()
+        Dim last As cabArea = cab.cabAreaList.Last()
+        ' typeOfTop 1 makes the shelf a divider (from version 202103); its left overlap of 10
+        ' takes 10 off its left end.
+        globalVars.valSVVersion = 202103
+        last.cabAreaParameters.typeOfTop = 1
+        last.cabAreaParameters.overlapHorizontalLeft = 10
+        Dim count As Integer = cab.cabPartList.Count
+        cabDrawingMiddle.drawcabHorizontalDividerMiddle(last)
+        Dim divider As cabParts = cab.cabPartList(count)
+        Assert.Equal(cabConstants.nameZwischenBoden, divider.partName)
+        Assert.Equal(last.posXprop + 10, divider.posXprop, 3)
+        Assert.Equal(last.posXprop + last.widthprop, divider.posXprop + divider.lengthXprop, 3)
+    End Sub
+
+    <Fact>
     Public Sub ARearAreaBehindAColumnTakesTheColumnsIds()
         If TestRun.RunInOwnProcess(Me) Then Return
         TestRun.StartBehindLicenceCheck()
