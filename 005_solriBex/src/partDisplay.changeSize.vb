@@ -35,7 +35,7 @@ Partial Public Class partDisplay
             If partCNC.partName = cabConstants.nameBodenUnten And globalVars.cabParameterList.Item(globalVars.cabParameterActive).cabAreaList.Item(partCNC.idParentAreaprop).idLevelprop = 0 Then
                 changeVarsUI.cabParameterList_cabOverlapBottomFront(valChange)
             ElseIf partCNC.partName = cabConstants.nameBodenUnten Then
-                changeVarsUI.cabParameterList_cabAreaList_cabAreaParameters_overlapHorizontalTopBack(partCNC.idParentAreaprop, valChange, partCNC.idParentAreaprop, partCNC.idParentAreaprop)
+                changeVarsUI.cabParameterList_cabAreaList_cabAreaParameters_offsetBottomFront(partCNC.idParentAreaprop, valChange, partCNC.idParentAreaprop, partCNC.idParentAreaprop)
             End If
             ' Intermediate and shelf boards share the same area overlap parameter.
             If partCNC.partName = cabConstants.nameZwischenBoden Or partCNC.partName = cabConstants.nameFachBoden Then

@@ -406,6 +406,43 @@ Public Class PartDisplayTests
         File.Delete(jobs.Single())
     End Sub
 
+    ''' <summary>
+    ''' An overlap entered in the part window as its button does: entry is one of the last four
+    ''' entries of its list (front, back, right, left).
+    ''' </summary>
+    Private Shared Sub EnterOverlap(entry As Integer, value As String)
+        PartWindow.ComboBoxEx1.Text = PartWindow.ComboBoxEx1.Items(PartWindow.ComboBoxEx1.Items.Count - 4 + entry).ToString
+        PartWindow.TextBoxX9.Text = value
+        Click(PartWindow, "ButtonX4_Click")
+    End Sub
+
+    ''' <summary>The first cabinet of DrawTwoCabinets with its bottom divided, a bottom of an area of level 1 opened in the part window.</summary>
+    Private Shared Function OpenDividedBottom() As cabParts
+        AnswerDialogs()
+        globalVars.isProVersion = True
+        DrawTwoCabinets()
+        globalVars.cabParameterList(0).cabDivideBottom = True
+        MainForm.drawCabinetLocal(0)
+        Dim bottom As cabParts = Board(0, cabConstants.nameBodenUnten)
+        DoubleClick(bottom)
+        Assert.Equal(1, globalVars.cabParameterList(0).cabAreaList(PartWindow.partCNC.idParentAreaprop).idLevelprop)
+        Return bottom
+    End Function
+
+    ''' <summary>Issue 66: the front overlap of a bottom of a divided bottom moves that bottom's front edge.</summary>
+    <Fact>
+    Public Sub FrontOverlapOfADividedBottomMovesItsFrontEdge()
+        If TestRun.RunInOwnProcess(Me) Then Return
+        TestRun.StartBehindLicenceCheck()
+        Dim bottom As cabParts = OpenDividedBottom()
+
+        EnterOverlap(0, "15")
+
+        MainForm.drawCabinetLocal(0)
+        Dim drawn As cabParts = Board(0, cabConstants.nameBodenUnten)
+        Assert.Equal({bottom.posYprop + 15, bottom.lengthYprop - 15}, {drawn.posYprop, drawn.lengthYprop})
+    End Sub
+
     ''' <summary>A wall drawn in the part window while no wall outline is set takes the room's outline.</summary>
     <Fact>
     Public Sub WallWithoutAnOutlineIsDrawnAlongTheRoom()
