@@ -70,7 +70,7 @@ Partial Public Class partDisplay
         ElseIf cabChangeStr = "ArrowPartXmin" Then
 
             If partCNC.partName = cabConstants.nameBenchtop Then
-                changeVarsUI.cabParameterList_cabTrimOffsetBack(valChange)
+                changeVarsUI.cabParameterList_cabTrimPanelTopOverlapLeft(valChange)
             ElseIf partCNC.partName = cabConstants.nameZwischenBoden Then
                 changeVarsUI.cabParameterList_cabAreaList_cabAreaParameters_overlapHorizontalLeft(partCNC.idParentAreaprop, valChange, partCNC.idParentAreaprop, partCNC.idParentAreaprop)
             End If

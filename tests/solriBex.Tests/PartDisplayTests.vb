@@ -443,6 +443,32 @@ Public Class PartDisplayTests
         Assert.Equal({bottom.posYprop + 15, bottom.lengthYprop - 15}, {drawn.posYprop, drawn.lengthYprop})
     End Sub
 
+    ''' <summary>The first cabinet of DrawTwoCabinets with a benchtop (top trim type 3), the benchtop opened in the part window.</summary>
+    Private Shared Function OpenBenchtop() As cabParts
+        AnswerDialogs()
+        globalVars.isProVersion = True
+        DrawTwoCabinets()
+        globalVars.cabParameterList(0).cabTrimTopType = 3
+        MainForm.drawCabinetLocal(0)
+        Dim benchtop As cabParts = Board(0, cabConstants.nameBenchtop)
+        DoubleClick(benchtop)
+        Return benchtop
+    End Function
+
+    ''' <summary>Issue 66: the left overlap of a benchtop entered in the part window lengthens it to the left.</summary>
+    <Fact>
+    Public Sub LeftOverlapOfABenchtopLengthensItToTheLeft()
+        If TestRun.RunInOwnProcess(Me) Then Return
+        TestRun.StartBehindLicenceCheck()
+        Dim benchtop As cabParts = OpenBenchtop()
+
+        EnterOverlap(3, "25")
+
+        MainForm.drawCabinetLocal(0)
+        Dim drawn As cabParts = Board(0, cabConstants.nameBenchtop)
+        Assert.Equal({benchtop.posXprop - 25, benchtop.lengthXprop + 25}, {drawn.posXprop, drawn.lengthXprop})
+    End Sub
+
     ''' <summary>A wall drawn in the part window while no wall outline is set takes the room's outline.</summary>
     <Fact>
     Public Sub WallWithoutAnOutlineIsDrawnAlongTheRoom()
