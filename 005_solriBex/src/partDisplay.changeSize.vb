@@ -77,7 +77,7 @@ Partial Public Class partDisplay
         ElseIf cabChangeStr = "ArrowPartXmax" Then
 
             If partCNC.partName = cabConstants.nameBenchtop Then
-                changeVarsUI.cabParameterList_cabTrimOffsetBack(valChange)
+                changeVarsUI.cabParameterList_cabTrimPanelTopOverlapRight(valChange)
             ElseIf partCNC.partName = cabConstants.nameZwischenBoden Then
                 changeVarsUI.cabParameterList_cabAreaList_cabAreaParameters_overlapHorizontalRight(partCNC.idParentAreaprop, valChange, partCNC.idParentAreaprop, partCNC.idParentAreaprop)
             End If

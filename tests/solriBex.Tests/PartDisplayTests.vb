@@ -469,6 +469,20 @@ Public Class PartDisplayTests
         Assert.Equal({benchtop.posXprop - 25, benchtop.lengthXprop + 25}, {drawn.posXprop, drawn.lengthXprop})
     End Sub
 
+    ''' <summary>Issue 66: the right overlap of a benchtop entered in the part window lengthens it to the right.</summary>
+    <Fact>
+    Public Sub RightOverlapOfABenchtopLengthensItToTheRight()
+        If TestRun.RunInOwnProcess(Me) Then Return
+        TestRun.StartBehindLicenceCheck()
+        Dim benchtop As cabParts = OpenBenchtop()
+
+        EnterOverlap(2, "30")
+
+        MainForm.drawCabinetLocal(0)
+        Dim drawn As cabParts = Board(0, cabConstants.nameBenchtop)
+        Assert.Equal({benchtop.posXprop, benchtop.lengthXprop + 30}, {drawn.posXprop, drawn.lengthXprop})
+    End Sub
+
     ''' <summary>A wall drawn in the part window while no wall outline is set takes the room's outline.</summary>
     <Fact>
     Public Sub WallWithoutAnOutlineIsDrawnAlongTheRoom()
