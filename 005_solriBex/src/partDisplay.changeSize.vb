@@ -16,9 +16,9 @@ Partial Public Class partDisplay
         ' refreshed at the end.
         If cabChangeStr = "ArrowPartYmin" Then
             If partCNC.partName = cabConstants.nameBenchtop Then
-                ' The benchtop writes the cabinet-level trim, not an area value, so no area index
-                ' is passed.
-                changeVarsUI.cabParameterList_cabTrimOffsetFront(valChange)
+                ' The benchtop writes the cabinet-level benchtop overlap, not an area value, so no
+                ' area index is passed.
+                changeVarsUI.cabParameterList_cabTrimPanelTopOverlapFront(valChange)
             ElseIf partCNC.partName = cabConstants.nameSeiteLinks And globalVars.cabParameterList.Item(globalVars.cabParameterActive).cabAreaList.Item(partCNC.idParentAreaprop).idLevelprop = 0 Then
                 ' Side parts on deeper levels match no branch here and leave the parameters
                 ' unchanged.
@@ -46,7 +46,7 @@ Partial Public Class partDisplay
             End If
         ElseIf cabChangeStr = "ArrowPartYmax" Then
             If partCNC.partName = cabConstants.nameBenchtop And globalVars.cabParameterList.Item(globalVars.cabParameterActive).cabPartList.Item(partCNC.idPartprop).idPartStr = globalVars.cabParameterList.Item(globalVars.cabParameterActive).cabPartList.Item(partCNC.idPartprop).idPartStr Then
-                changeVarsUI.cabParameterList_cabTrimOffsetBack(valChange)
+                changeVarsUI.cabParameterList_cabTrimPanelTopOverlapBack(valChange)
             ElseIf partCNC.partName = cabConstants.nameSeiteLinks And globalVars.cabParameterList.Item(globalVars.cabParameterActive).cabAreaList.Item(partCNC.idParentAreaprop).idLevelprop = 0 Then
                 changeVarsUI.cabParameterList_cabOverlapLeftSideBack(valChange)
             ElseIf partCNC.partName = cabConstants.nameSeiteRechts And globalVars.cabParameterList.Item(globalVars.cabParameterActive).cabAreaList.Item(partCNC.idParentAreaprop).idLevelprop = 0 Then

@@ -483,6 +483,21 @@ Public Class PartDisplayTests
         Assert.Equal({benchtop.posXprop, benchtop.lengthXprop + 30}, {drawn.posXprop, drawn.lengthXprop})
     End Sub
 
+    ''' <summary>Issue 66: the front and back overlaps of a benchtop entered in the part window deepen it.</summary>
+    <Fact>
+    Public Sub FrontAndBackOverlapOfABenchtopDeepenIt()
+        If TestRun.RunInOwnProcess(Me) Then Return
+        TestRun.StartBehindLicenceCheck()
+        Dim benchtop As cabParts = OpenBenchtop()
+
+        EnterOverlap(0, "10")
+        EnterOverlap(1, "20")
+
+        MainForm.drawCabinetLocal(0)
+        Dim drawn As cabParts = Board(0, cabConstants.nameBenchtop)
+        Assert.Equal({benchtop.posYprop - 10, benchtop.lengthYprop + 30}, {drawn.posYprop, drawn.lengthYprop})
+    End Sub
+
     ''' <summary>A wall drawn in the part window while no wall outline is set takes the room's outline.</summary>
     <Fact>
     Public Sub WallWithoutAnOutlineIsDrawnAlongTheRoom()
