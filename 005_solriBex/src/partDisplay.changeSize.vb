@@ -58,7 +58,7 @@ Partial Public Class partDisplay
             ElseIf partCNC.partName = cabConstants.nameBodenUnten And globalVars.cabParameterList.Item(globalVars.cabParameterActive).cabAreaList.Item(partCNC.idParentAreaprop).idLevelprop = 0 Then
                 changeVarsUI.cabParameterList_cabOverlapBottomBack(valChange)
             ElseIf partCNC.partName = cabConstants.nameBodenUnten Then
-                changeVarsUI.cabParameterList_cabAreaList_cabAreaParameters_offsetBottomBack(partCNC.idParentAreaprop, valChange, partCNC.idPartprop, partCNC.idParentAreaprop)
+                changeVarsUI.cabParameterList_cabAreaList_cabAreaParameters_offsetBottomBack(partCNC.idParentAreaprop, valChange, partCNC.idParentAreaprop, partCNC.idParentAreaprop)
             ElseIf (partCNC.partName = cabConstants.nameZwischenBoden Or partCNC.partName = cabConstants.nameFachBoden) And globalVars.cabParameterList.Item(globalVars.cabParameterActive).cabAreaList.Item(partCNC.idParentAreaprop).idSubAreaprop = 0 Then
                 changeVarsUI.cabParameterList_cabAreaList_cabAreaParameters_overlapHorizontalBack(partCNC.idParentAreaprop, valChange, partCNC.idParentAreaprop, partCNC.idParentAreaprop)
             ElseIf (partCNC.partName = cabConstants.nameZwischenBoden Or partCNC.partName = cabConstants.nameFachBoden) And globalVars.cabParameterList.Item(globalVars.cabParameterActive).cabAreaList.Item(partCNC.idParentAreaprop).idSubAreaprop >= 10 Then

@@ -498,6 +498,19 @@ Public Class PartDisplayTests
         Assert.Equal({benchtop.posYprop - 10, benchtop.lengthYprop + 30}, {drawn.posYprop, drawn.lengthYprop})
     End Sub
 
+    ''' <summary>Issue 66: the back overlap of a bottom of a divided bottom is kept when the cabinet is drawn again.</summary>
+    <Fact>
+    Public Sub BackOverlapOfADividedBottomIsKeptWhenTheCabinetIsDrawnAgain()
+        If TestRun.RunInOwnProcess(Me) Then Return
+        TestRun.StartBehindLicenceCheck()
+        Dim bottom As cabParts = OpenDividedBottom()
+
+        EnterOverlap(1, "20")
+
+        MainForm.drawCabinetLocal(0)
+        Assert.Equal(bottom.lengthYprop + 20, Board(0, cabConstants.nameBodenUnten).lengthYprop)
+    End Sub
+
     ''' <summary>A wall drawn in the part window while no wall outline is set takes the room's outline.</summary>
     <Fact>
     Public Sub WallWithoutAnOutlineIsDrawnAlongTheRoom()
