@@ -118,10 +118,11 @@ Partial Public Class partDisplay
         INI.Schreiben("Rohteil" & RohteileAnzahlInt, "PlattenAnzahl", "100", cncOutPath & "\TC.nst")
         INI.Schreiben("Rohteil" & RohteileAnzahlInt, "Lagerbez", "''", cncOutPath & "\TC.nst")
         INI.Schreiben("Rohteil" & RohteileAnzahlInt, "Werkstoff", "'" & usePartMaterialMat & "'", cncOutPath & "\TC.nst")
-        ' Breite takes the raw length and Hoehe the raw width.
-        INI.Schreiben("Rohteil" & RohteileAnzahlInt, "Breite", bpPlatteLaenge.ToString(), cncOutPath & "\TC.nst")
-        INI.Schreiben("Rohteil" & RohteileAnzahlInt, "Hoehe", bpPlatteBreite.ToString(), cncOutPath & "\TC.nst")
-        INI.Schreiben("Rohteil" & RohteileAnzahlInt, "Dicke", bpPlatteHoehe.ToString(), cncOutPath & "\TC.nst")
+        ' Breite takes the raw length and Hoehe the raw width. A decimal comma of the current
+        ' culture is replaced to give the "." the rest of the file uses.
+        INI.Schreiben("Rohteil" & RohteileAnzahlInt, "Breite", Replace(bpPlatteLaenge.ToString(), ",", "."), cncOutPath & "\TC.nst")
+        INI.Schreiben("Rohteil" & RohteileAnzahlInt, "Hoehe", Replace(bpPlatteBreite.ToString(), ",", "."), cncOutPath & "\TC.nst")
+        INI.Schreiben("Rohteil" & RohteileAnzahlInt, "Dicke", Replace(bpPlatteHoehe.ToString(), ",", "."), cncOutPath & "\TC.nst")
         INI.Schreiben("Rohteil" & RohteileAnzahlInt, "Randabstand", "10", cncOutPath & "\TC.nst")
         INI.Schreiben("Rohteil" & RohteileAnzahlInt, "Orientierung", "0", cncOutPath & "\TC.nst")
         INI.Schreiben("Rohteil" & RohteileAnzahlInt, "WendenUmAchse", "0", cncOutPath & "\TC.nst")
