@@ -525,11 +525,11 @@ Partial Public Class partDisplay
         appendToFile(usePartMaterialFile, ";BUTTONBILD=")
         appendToFile(usePartMaterialFile, ";DIMENSION_UNIT=0")
         appendToFile(usePartMaterialFile, "VARS")
-        ' Numbers are joined with the current culture's format. For example, 18.5 is written as
-        ' "18,5" under a German locale.
-        appendToFile(usePartMaterialFile, "   DX := " & materialDX & ";*VAR*")
-        appendToFile(usePartMaterialFile, "   DY := " & materialDY & ";*VAR*")
-        appendToFile(usePartMaterialFile, "   DZ := " & materialDZ & ";")
+        ' A decimal comma of the current culture is replaced to give the "." the macro uses. For
+        ' example, 18.5 is written as "18.5" under a German locale too.
+        appendToFile(usePartMaterialFile, "   DX := " & Replace(materialDX.ToString, ",", ".") & ";*VAR*")
+        appendToFile(usePartMaterialFile, "   DY := " & Replace(materialDY.ToString, ",", ".") & ";*VAR*")
+        appendToFile(usePartMaterialFile, "   DZ := " & Replace(materialDZ.ToString, ",", ".") & ";")
         appendToFile(usePartMaterialFile, "   Werkstoff := '';")
         appendToFile(usePartMaterialFile, "   Lagerbezeichnung := '';")
         appendToFile(usePartMaterialFile, "   Anzahl := 100;")
