@@ -377,11 +377,7 @@ cont4:
                         drawRailsMiddle(cabAreaHHorizontalDividerMLocal, .posXprop + HDCabOffsetHHorizontalDividerM, .widthprop - HDCabOffsetHHorizontalDividerM - HDCabOffsetHHorizontalDividerP, .posYprop, .depthprop + HDCabOffsetBackHorizontal - cabOffsetHHorizontalDividerM + cabOffsetHHorizontalDividerP, cabOffsetHHorizontalDividerM, 0, .idCAprop, .idCAprop, False)
                         Exit Sub
                     Else
-                        If nameLocalHDivider = nameFachBoden Then
-                            drawPart(.posXprop + HDCabOffsetHHorizontalDividerM, .posYprop + cabOffsetHHorizontalDividerM, .posZprop + .heightprop, .widthprop - HDCabOffsetHHorizontalDividerM - HDCabOffsetHHorizontalDividerP, .depthprop + HDCabOffsetBackHorizontal - 0 - cabOffsetHHorizontalDividerM + cabOffsetHHorizontalDividerP, partTypeThicklocal, .idCAprop, nameLocalHDivider, "XY", .idCAprop, "f0", 0, 0, 0, 0, 0, 0)
-                        Else
-                            drawPart(.posXprop + HDCabOffsetHHorizontalDividerM, .posYprop + cabOffsetHHorizontalDividerM, .posZprop + .heightprop, .widthprop - HDCabOffsetHHorizontalDividerM - HDCabOffsetHHorizontalDividerP, .depthprop + HDCabOffsetBackHorizontal - cabOffsetHHorizontalDividerM + cabOffsetHHorizontalDividerP, partTypeThicklocal, .idCAprop, nameLocalHDivider, "XY", .idCAprop, "f0", 0, 0, 0, 0, 0, 0)
-                        End If
+                        drawPart(.posXprop + HDCabOffsetHHorizontalDividerM, .posYprop + cabOffsetHHorizontalDividerM, .posZprop + .heightprop, .widthprop - HDCabOffsetHHorizontalDividerM - HDCabOffsetHHorizontalDividerP, .depthprop + HDCabOffsetBackHorizontal - cabOffsetHHorizontalDividerM + cabOffsetHHorizontalDividerP, partTypeThicklocal, .idCAprop, nameLocalHDivider, "XY", .idCAprop, "f0", 0, 0, 0, 0, 0, 0)
 
                         ' This registers the last entry of cabPartList as the area's top, so no
                         ' part may be appended between drawPart and this call.
